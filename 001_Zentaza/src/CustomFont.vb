@@ -1,0 +1,51 @@
+Module CustomFont
+    ''' <summary>
+    ''' The collection is built once, on the first GetInstance call, and every later call reuses it.
+    ''' </summary>
+    Private _pfc As Drawing.Text.PrivateFontCollection = Nothing
+
+#Region " GetInstance "
+    Public ReadOnly Property GetInstance(ByVal Name As String, ByVal Size As Single, ByVal style As Drawing.FontStyle) As Drawing.Font
+        Get
+            If _pfc Is Nothing Then
+                ' Name is compared trimmed and case-insensitive. "CODE 128" loads the code128
+                ' resource, and anything else loads FRE3OF9X.
+                If Name.Trim.ToUpper = "CODE 128" Then
+                    LoadFont_128()
+                Else
+                    LoadFont()
+                End If
+            End If
+            ' Each call returns a new Font, which the caller owns.
+            Return New Drawing.Font(_pfc.Families(0), Size, style)
+        End Get
+    End Property
+#End Region
+
+    Private Sub LoadFont()
+        Try
+            ' Create the Font Collection
+            _pfc = New Drawing.Text.PrivateFontCollection
+            ' AddMemoryFont takes an unmanaged pointer, so the resource bytes are copied into
+            ' CoTaskMem first.
+            Dim fontMemPointer As IntPtr = Runtime.InteropServices.Marshal.AllocCoTaskMem(My.Resources.FRE3OF9X.Length)
+            Runtime.InteropServices.Marshal.Copy(My.Resources.FRE3OF9X, 0, fontMemPointer, My.Resources.FRE3OF9X.Length)
+            _pfc.AddMemoryFont(fontMemPointer, My.Resources.FRE3OF9X.Length)
+            Runtime.InteropServices.Marshal.FreeCoTaskMem(fontMemPointer)
+        Catch ex As Exception
+        End Try
+    End Sub
+    Private Sub LoadFont_128()
+        Try
+            ' Create the Font Collection
+            _pfc = New Drawing.Text.PrivateFontCollection
+            Dim fontMemPointer As IntPtr =
+            Runtime.InteropServices.Marshal.AllocCoTaskMem(My.Resources.code128.Length)
+            Runtime.InteropServices.Marshal.Copy(My.Resources.code128, 0, fontMemPointer, My.Resources.code128.Length)
+            _pfc.AddMemoryFont(fontMemPointer, My.Resources.code128.Length)
+            Runtime.InteropServices.Marshal.FreeCoTaskMem(fontMemPointer)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+End Module

@@ -1,0 +1,57 @@
+Partial Class PrintAll_Dialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents OK_Button As System.Windows.Forms.Button
+    Friend WithEvents Cancel_Button As System.Windows.Forms.Button
+    Friend WithEvents DataGridView2 As System.Windows.Forms.DataGridView
+    Friend WithEvents Num_Days As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Start_Date As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents SelectAll_Btn As System.Windows.Forms.Button
+    Friend WithEvents Clear_Btn As System.Windows.Forms.Button
+    Friend WithEvents Print_SElect_Btn As System.Windows.Forms.Button
+    Friend WithEvents Gen_Empty_MAR As System.Windows.Forms.CheckBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Chk_Fac_Label As System.Windows.Forms.CheckBox
+    Friend WithEvents Chk_Fac_POS As System.Windows.Forms.CheckBox
+    Friend WithEvents Chk_Fac_MAR As System.Windows.Forms.CheckBox
+    Friend WithEvents FacilityCListBox As System.Windows.Forms.CheckedListBox
+    Friend WithEvents Chk_Fac_MDC As System.Windows.Forms.CheckBox
+    Friend WithEvents Chk_Fac_MVR As System.Windows.Forms.CheckBox
+    Friend WithEvents Chk_Fac_RxList As System.Windows.Forms.CheckBox
+    Friend WithEvents Prt_Sel_Menu As System.Windows.Forms.MenuStrip
+    Friend WithEvents SelectReportsToShowToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MedAdminReportMARToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PhysORderSheetPOSToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MedDeliveryChecklistMDCToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MedVerifReportMVRToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RxListRxLstToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProfileReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Chk_Fac_Profile As System.Windows.Forms.CheckBox
+    Friend WithEvents Label_MenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents SelectAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClearAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Fill_Date As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents PRNSheetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Chk_Fac_PRN_Sheet As System.Windows.Forms.CheckBox
+    Friend WithEvents MedicationForecastToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Chk_Fac_Med_ForeCast As System.Windows.Forms.CheckBox
+    Friend WithEvents Chk_Fac_Ctrl_Drug As System.Windows.Forms.CheckBox
+    Friend WithEvents ControlledDrugReportCDRToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MOR_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents POC_ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Chk_Fac_MOR As System.Windows.Forms.CheckBox
+    Friend WithEvents Chk_Fac_POC As System.Windows.Forms.CheckBox
+    Friend WithEvents LastName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents FirstName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents PatientID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents BirthDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents IDNO As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Facility As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Print_Label As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents MOR As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents Print_MAR As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents POS As System.Windows.Forms.DataGridViewCheckBoxColumn
+End Class

@@ -1,0 +1,4 @@
+Public NotInheritable Class Archive_Box
+
+
+End Class

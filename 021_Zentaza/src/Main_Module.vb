@@ -1,0 +1,69 @@
+Imports Common
+
+Partial Module Main_Module
+
+    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Long)
+    Public usrProfile As New UserProfile
+    Public Config_Db_Ok As Boolean
+    ''' <summary>
+    ''' WithEvents is required for the Handles clause on Process_Load_Config_Progress.
+    ''' </summary>
+    Public WithEvents Common As New SQL_Cls(My.Application.CommandLineArgs)
+    Public Cmn_NonSQL As New Common.Non_SQL
+    Public Not_Ok_Msg As String     'Message indicating what's wrong with current configuration
+    Public Wait_To_Appear As Integer = 0    'Take over as wait indication from Form_Load
+    Public Curr_Cfg_No As Integer = 0   'Currently configured Rptcfg_No
+    Public Configuration_Change As Boolean
+
+    Public Config As Non_SQL.Config_Struc
+    Public Valid_Connection As Boolean = False
+
+    'The 'Orig_Preview_Values_Struc' structure is used to hold template names and their
+    ' original formats.
+    Public Structure Orig_Preview_Values_Struc
+        Dim Tmplt_Name As String    'Template name e.g. 'RUT'
+        Dim Orig_Medium As String   'Original format e.g. 'Preview'
+    End Structure
+    Public Original_Preview_Values As New List(Of Orig_Preview_Values_Struc)
+    Private Full_Cfg As Non_SQL.Full_Config_Struc
+
+    Private Cur_DG As DataGridView
+    Private Cur_Row As Integer
+    Private Config_Ignore_List As New List(Of String)
+    Public CurPatch_No As String = FileVersionInfo.GetVersionInfo(Application.ExecutablePath).FileMajorPart
+
+    'Process any event to show configuration loading progress
+    Public Sub Process_Load_Config_Progress(ByVal Prog As Long) Handles Common.Config_Progress_Changed
+        ' The wait form is shown on the first progress report.
+        If Config_Wait.Visible = False Then Config_Wait.Show()
+        ' Caps reports above 100 so the bar is not set past a maximum of 100; ProgressBar throws
+        ' when Value exceeds Maximum.
+        Config_Wait.Config_Progress.Value = Math.Min(Prog, 100)
+        Common.DoEvents()
+    End Sub
+
+    'Add handler to set PRN_Seperate appropriately on QA screen for MAR
+    Public Sub Set_MAR_Separate_Page_Handlers()
+        ' Each call attaches the handlers again, so calling this twice runs the handler twice per
+        ' change.
+        AddHandler Form1.MAR_No_PRN.CheckedChanged, AddressOf PRN_MAR_Separate_Page_CheckedChanged
+        AddHandler Form1.MAR_All_PRN_Separate_Page.CheckedChanged, AddressOf PRN_MAR_Separate_Page_CheckedChanged
+        AddHandler Form1.MAR_Each_PRN_SeparatePage.CheckedChanged, AddressOf PRN_MAR_Separate_Page_CheckedChanged
+        AddHandler Form1.MAR_PRN_With_Others.CheckedChanged, AddressOf PRN_MAR_Separate_Page_CheckedChanged
+        ' Changes to the sequence values also re-run the page-separation check, not just the
+        ' option buttons.
+        AddHandler Form1.MAR_Seq_Trt.ValueChanged, AddressOf PRN_MAR_Separate_Page_CheckedChanged
+        AddHandler Form1.MAR_Seq_PRN.ValueChanged, AddressOf PRN_MAR_Separate_Page_CheckedChanged
+        AddHandler Form1.MAR_Seq_Oth.ValueChanged, AddressOf PRN_MAR_Separate_Page_CheckedChanged
+        AddHandler Form1.MAR_Seq_Meds.ValueChanged, AddressOf PRN_MAR_Separate_Page_CheckedChanged
+    End Sub
+
+    'Add handler to set PRN_Seperate appropriately on QA screen for MOR
+    Public Sub Set_MOR_Separate_Page_Handlers()
+        AddHandler Form1.MOR_No_PRN.CheckedChanged, AddressOf PRN_MOR_Separate_Page_CheckedChanged
+        AddHandler Form1.MOR_All_PRN_Separate.CheckedChanged, AddressOf PRN_MOR_Separate_Page_CheckedChanged
+        AddHandler Form1.MOR_Each_PRN_Separate.CheckedChanged, AddressOf PRN_MOR_Separate_Page_CheckedChanged
+        AddHandler Form1.MOR_PRN_With_Others.CheckedChanged, AddressOf PRN_MOR_Separate_Page_CheckedChanged
+    End Sub
+
+End Module
