@@ -1,0 +1,65 @@
+#!/usr/bin/env bash
+# Prepares this machine as the suite's installer would (see ../shared/PLAN.md): MariaDB on
+# 127.0.0.1:3306, CUPS with a cups-pdf printer as default, DataDir with DISPDDL.DB3, the stand-in
+# servers from stubs/. Idempotent: a second call reuses what runs. Source it or run it.
+set -u
+ROOT="$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)"
+RUN="$ROOT/.run"                       # git-ignored state: database files, logs
+DATADIR="${ZENTAZA_DATADIR:-/usr/share/Zentaza}"
+DB_USER="${ZENTAZA_DB_USER:-zentaza}"
+DB_PASS="${ZENTAZA_DB_PASS:-Zentaza-2026}"
+mkdir -p "$RUN"
+
+start_mariadb() {
+  if mysqladmin --protocol=tcp -h127.0.0.1 -P3306 -uroot ping >/dev/null 2>&1 ||
+     mysqladmin -S "$RUN/mysqld.sock" -uroot ping >/dev/null 2>&1; then return 0; fi
+  if [ ! -d "$RUN/mysql/mysql" ]; then
+    mkdir -p "$RUN/mysql"
+    mysql_install_db --user=root --datadir="$RUN/mysql" --auth-root-authentication-method=normal >"$RUN/mysql_install.log" 2>&1
+  fi
+  (mysqld --user=root --datadir="$RUN/mysql" --bind-address=127.0.0.1 --port=3306 \
+     --socket="$RUN/mysqld.sock" --lower_case_table_names=1 --pid-file="$RUN/mysqld.pid" \
+     --log-error="$RUN/mysqld.err" --max-connections=500 >/dev/null 2>&1 &)
+  for _ in $(seq 1 60); do
+    mysqladmin -S "$RUN/mysqld.sock" -uroot ping >/dev/null 2>&1 && break; sleep 1
+  done
+  mysql -S "$RUN/mysqld.sock" -uroot -e "CREATE USER IF NOT EXISTS '$DB_USER'@'localhost' IDENTIFIED BY '$DB_PASS';
+    CREATE USER IF NOT EXISTS '$DB_USER'@'127.0.0.1' IDENTIFIED BY '$DB_PASS';
+    CREATE USER IF NOT EXISTS '$DB_USER'@'%' IDENTIFIED BY '$DB_PASS';
+    GRANT ALL PRIVILEGES ON *.* TO '$DB_USER'@'localhost' WITH GRANT OPTION;
+    GRANT ALL PRIVILEGES ON *.* TO '$DB_USER'@'127.0.0.1' WITH GRANT OPTION;
+    GRANT ALL PRIVILEGES ON *.* TO '$DB_USER'@'%' WITH GRANT OPTION; FLUSH PRIVILEGES;"
+}
+
+start_cups() {
+  command -v cupsd >/dev/null 2>&1 || return 0
+  if ! lpstat -r 2>/dev/null | grep -q "is running"; then
+    (cupsd >/dev/null 2>&1 || /usr/sbin/cupsd >/dev/null 2>&1) ; sleep 2
+  fi
+  if ! lpstat -p PDF >/dev/null 2>&1; then
+    lpadmin -p PDF -v cups-pdf:/ -E -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd >/dev/null 2>&1 ||
+      lpadmin -p PDF -v cups-pdf:/ -E -m everywhere >/dev/null 2>&1
+  fi
+  lpadmin -d PDF >/dev/null 2>&1 || true
+}
+
+lay_datadir() {
+  mkdir -p "$DATADIR" "$DATADIR/Temp"
+  if [ -f "$ROOT/schema/DISPDDL.sql" ]; then
+    if [ ! -f "$DATADIR/DISPDDL.DB3" ] || [ "$ROOT/schema/DISPDDL.sql" -nt "$DATADIR/DISPDDL.DB3" ]; then
+      rm -f "$DATADIR/DISPDDL.DB3"; sqlite3 "$DATADIR/DISPDDL.DB3" < "$ROOT/schema/DISPDDL.sql"
+    fi
+  fi
+}
+
+start_stubs() {
+  # each stand-in server in stubs/ has a start script stubs/*/start.sh (idempotent)
+  for s in "$ROOT"/stubs/*/start.sh; do [ -f "$s" ] && bash "$s" >/dev/null 2>&1; done
+  return 0
+}
+
+export ZENTAZA_DB_USER="$DB_USER" ZENTAZA_DB_PASS="$DB_PASS" ZENTAZA_DATADIR="$DATADIR"
+export MONO_IOMAP=all
+if [ "${1:-}" != "--functions-only" ]; then
+  start_mariadb; start_cups; lay_datadir; start_stubs
+fi
