@@ -6,6 +6,7 @@ set -u
 ROOT="$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)"
 RUN="$ROOT/.run"                       # git-ignored state: database files, logs
 DATADIR="${ZENTAZA_DATADIR:-/usr/share/Zentaza}"
+PROGRAMDIR="${ZENTAZA_PROGRAMDIR:-/Zentaza}"
 DB_USER="${ZENTAZA_DB_USER:-zentaza}"
 DB_PASS="${ZENTAZA_DB_PASS:-Zentaza-2026}"
 mkdir -p "$RUN"
@@ -52,14 +53,25 @@ lay_datadir() {
   fi
 }
 
+install_programs() {
+  # ProgramDir is SpecialFolder.ProgramFiles & "\Zentaza": "" under Mono, so "/Zentaza" with
+  # MONO_IOMAP=all. The suite's programs start each other from there, so the built programs are laid
+  # in as the installer would.
+  mkdir -p "$PROGRAMDIR"
+  for d in "$ROOT"/0*/src/bin/Debug; do
+    ls "$d"/*.exe >/dev/null 2>&1 && cp -ru "$d"/. "$PROGRAMDIR"/
+  done
+  return 0
+}
+
 start_stubs() {
   # each stand-in server in stubs/ has a start script stubs/*/start.sh (idempotent)
   for s in "$ROOT"/stubs/*/start.sh; do [ -f "$s" ] && bash "$s" >/dev/null 2>&1; done
   return 0
 }
 
-export ZENTAZA_DB_USER="$DB_USER" ZENTAZA_DB_PASS="$DB_PASS" ZENTAZA_DATADIR="$DATADIR"
+export ZENTAZA_PROGRAMDIR="$PROGRAMDIR" ZENTAZA_DB_USER="$DB_USER" ZENTAZA_DB_PASS="$DB_PASS" ZENTAZA_DATADIR="$DATADIR"
 export MONO_IOMAP=all
 if [ "${1:-}" != "--functions-only" ]; then
-  start_mariadb; start_cups; lay_datadir; start_stubs
+  start_mariadb; start_cups; lay_datadir; install_programs; start_stubs
 fi
