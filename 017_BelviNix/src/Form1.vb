@@ -29,7 +29,7 @@ Public Class Form1
             Catch ex As SQLiteException
                 ' Only NotADatabase triggers the fallbacks. Any other SQLite error returns False,
                 ' and non-SQLite exceptions propagate to the caller.
-                If ex.ErrorCode = SQLiteErrorCode.NotADatabase Then
+                If ex.ErrorCode = SQLiteErrorCode.NotADb Then
                     Try
                         Conn.SetPassword("")
                         Conn.Open()
@@ -549,7 +549,7 @@ Public Class Form1
         End If
         Dim rk As RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(ksNETFrameworkv4Full)
         ' Is the key present and does it contain the Release field ?
-        If (Not (rk) Is Nothing) And (rk.GetValue("Release") IsNot Nothing) Then
+        If (Not (rk) Is Nothing) AndAlso (rk.GetValue("Release") IsNot Nothing) Then
             ' Evaluate the Release key value to determine .NET Framework version
             Return (CheckFor45PlusVersion(CInt(rk.GetValue("Release"))) >= DotNet)
         Else

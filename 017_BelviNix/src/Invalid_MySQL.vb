@@ -1,0 +1,3 @@
+Public Class Invalid_MySQL
+
+End Class
