@@ -1772,9 +1772,9 @@ namespace pritaNex {
         /// Runs Finalize now instead of leaving it to the runtime.
         /// </summary>
         public void Dispose() {
-            // Finalize is called directly here. SuppressFinalize then keeps the runtime from
-            // calling it a second time for this object.
-            this.Finalize();
+            // The finalizer's work is done here. SuppressFinalize then keeps the runtime from
+            // doing it a second time for this object.
+            this.ReleaseSinks();
             System.GC.SuppressFinalize(this);
         }
     }
