@@ -73,6 +73,7 @@ Public Class Main
             DBMS.ExportInfo.TablesToBeExportedDic = ExportInfo.TablesToBeExportedDic
             DBMS.ExportInfo.TablesToBeExportedList = ExportInfo.TablesToBeExportedList
             DBMS.ExportInfo.ExportDebug_File = ExportInfo.ExportDebug_File
+            DBMS.ExportInfo.IntervalForProgressReport = ExportInfo.IntervalForProgressReport
             ''----------------------------------------------------------------------------------
             Dim SQL_SCChain As New SQL_Connectors
             ' The argument only selects the constructor that creates Conn and Cmd. Its value is
@@ -177,6 +178,7 @@ Public Class Main
             DBMS.ExportInfo.TablesToBeExportedList = ExportInfo.TablesToBeExportedList
             DBMS.ExportInfo.GetTotalRowsBeforeExport = ExportInfo.GetTotalRowsBeforeExport
             DBMS.ExportInfo.ExportDebug_File = ExportInfo.ExportDebug_File
+            DBMS.ExportInfo.IntervalForProgressReport = ExportInfo.IntervalForProgressReport
             ''----------------------------------------------------------------------------------
             Dim SQL_SCChain As New SQL_Connectors
             Dim SQL As New SQL_Connectors.SQLite_Connectors(1)
