@@ -17,14 +17,14 @@ Imports System.Threading
 
 Module Program
     Private Mail_Dir As String
-    Private Certificate As X509Certificate2
+    Private Certificate_File As String
     Private Count As Integer
 
     Sub Main(ByVal Args As String())
         Dim Port As Integer = CInt(Args(0))
         Mail_Dir = Path.GetFullPath(Args(1))
         Directory.CreateDirectory(Mail_Dir)
-        Certificate = New X509Certificate2(Args(2), "")
+        Certificate_File = Args(2)
         Dim Listener As New TcpListener(IPAddress.Loopback, Port)
         Listener.Start()
         Console.WriteLine("MailStandin on 127.0.0.1:" & Port & " writing to " & Mail_Dir)
@@ -59,7 +59,7 @@ Module Program
                         Case "STARTTLS"
                             Send(Net, "220 Ready to start TLS")
                             Dim Tls As New SslStream(Net, False)
-                            Tls.AuthenticateAsServer(Certificate, False, SslProtocols.Tls Or SslProtocols.Tls11 Or SslProtocols.Tls12, False)
+                            Tls.AuthenticateAsServer(New X509Certificate2(Certificate_File, ""), False, SslProtocols.Tls Or SslProtocols.Tls11 Or SslProtocols.Tls12, False)
                             Net = Tls
                             Secure = True
                         Case "AUTH"

@@ -27,7 +27,7 @@ Imports System.Threading
 Module Program
     Private Root As String
     Private LogDir As String
-    Private Certificate As X509Certificate2
+    Private Certificate_File As String = ""
     Private ReadOnly LogLock As New Object
 
     Sub Main(ByVal Args As String())
@@ -36,7 +36,7 @@ Module Program
         LogDir = Path.GetFullPath(Args(2))
         Directory.CreateDirectory(Root)
         Directory.CreateDirectory(LogDir)
-        If Args.Length > 3 AndAlso File.Exists(Args(3)) Then Certificate = New X509Certificate2(Args(3), "")
+        If Args.Length > 3 Then Certificate_File = Args(3)
         Dim Listener As New TcpListener(IPAddress.Loopback, Port)
         Listener.Start()
         Console.WriteLine("WebStandin on 127.0.0.1:" & Port & " serving " & Root)
@@ -56,7 +56,7 @@ Module Program
                 If Request Is Nothing Then Return
                 If Request.Method = "CONNECT" Then
                     Dim HostPort As String() = Request.Target.Split(":"c)
-                    If Certificate Is Nothing AndAlso HostPort(1) <> "80" Then
+                    If Not File.Exists(Certificate_File) AndAlso HostPort(1) <> "80" Then
                         Reply(Net, 502, "text/plain", Encoding.ASCII.GetBytes("no certificate"))
                         Return
                     End If
@@ -64,7 +64,7 @@ Module Program
                     Net.Write(Ok, 0, Ok.Length)
                     If HostPort(1) <> "80" Then
                         Dim Tls As New SslStream(Net, False)
-                        Tls.AuthenticateAsServer(Certificate, False, SslProtocols.Tls Or SslProtocols.Tls11 Or SslProtocols.Tls12, False)
+                        Tls.AuthenticateAsServer(New X509Certificate2(Certificate_File, ""), False, SslProtocols.Tls Or SslProtocols.Tls11 Or SslProtocols.Tls12, False)
                         Net = Tls
                     End If
                     Request = HttpRequest.Read(Net)
