@@ -4,11 +4,12 @@
 ' stand-in certificate) or directly through the URL settings:
 '  - the SOAP service at Config.Common.Zentaza_Service_URL (any POST carrying a <Msg>): stats, error
 '    reports, installation info and the like are acknowledged and logged; EULA and BAA agreements are
-'    recorded and accepted; REFRESH_PHOTOS / REFRESHDB_60 return the records of data/PILL_PHOTOS.txt
-'    and data/MASTER_DRUG.txt (in the served folder) newer than the date asked for; PATCH (013's
-'    Patch_WS/Service1.asmx) and PATCH_PATCHER list the files under download/Patches/<version>/ as
-'    Name;Ext;FileMajor;Size;AppVer. Every licence-key request (KEY RESET or any other key task) is
-'    refused: this stand-in issues no key.
+'    recorded and accepted; REFRESH_PHOTOS / REFRESHDB_60 return the records of files/pill_photos.txt
+'    ("ID|PHOTO|LAST_UPDT") and files/drug_data.txt (14-15 "|" fields, LAST_UPDT 12th) in the served
+'    folder newer than the date asked for; PATCH (013's Patch_WS/Service1.asmx) and PATCH_PATCHER
+'    list the files under download/Patches/<version>/ as Name;Ext;FileMajor;Size;AppVer; VERSION*
+'    answers the newest version held there and files/support_userids.txt. Every licence-key request
+'    (KEY RESET or any other key task) is refused: this stand-in issues no key.
 '  - the fixed download URLs (MASTER_DRUG.zip, MASTER_DRUG_PHOTOS.zip, download/Patches/..., installers,
 '    change notes, Customization/...): files of the served folder, whatever the host, path matched
 '    without regard to case; a missing file gives 404.
@@ -137,13 +138,36 @@ Module Program
     Private Function Stats_Answer(ByVal F As String()) As String
         If F.Length <> 8 Then Return String.Join("##", {"", "", "False", "True", "", "Invalid Message", "", ""})
         Dim Parameters As String = ""
+        Dim Version As String = F(4)
         Select Case F(0).ToUpper
             Case "PATCH"
                 Parameters = Patch_List(F(4), "")
             Case "PATCH_PATCHER"
                 Parameters = Patch_List(F(4), "Zentaza_Patcher")
+            Case Else
+                If F(0).ToUpper.StartsWith("VERSION") Then
+                    Dim Users As String = Find_File("/files/support_userids.txt")
+                    If Users IsNot Nothing Then Parameters = File.ReadAllText(Users).Trim
+                    Version = Newest_Version(F(4))
+                End If
         End Select
-        Return F(0) & "##" & Parameters & "##True##True##" & F(4) & "##Received##" & F(6) & "##" & F(7)
+        Return F(0) & "##" & Parameters & "##True##True##" & Version & "##Received##" & F(6) & "##" & F(7)
+    End Function
+
+    ''' <summary>
+    ''' The newest version held (folders of download/Patches), or the sender's own.
+    ''' </summary>
+    Private Function Newest_Version(ByVal Senders As String) As String
+        Dim Best As Version = Nothing
+        Version.TryParse(Senders, Best)
+        Dim Folder As String = Find_File("/download/Patches")
+        If Folder IsNot Nothing AndAlso Directory.Exists(Folder) Then
+            For Each Held As String In Directory.GetDirectories(Folder)
+                Dim V As Version = Nothing
+                If Version.TryParse(Path.GetFileName(Held), V) AndAlso (Best Is Nothing OrElse V > Best) Then Best = V
+            Next
+        End If
+        Return If(Best Is Nothing, Senders, Best.ToString)
     End Function
 
     ''' <summary>
@@ -180,10 +204,10 @@ Module Program
             Case "EULA", "BAA"
                 Return_Msg = F(0) & " recorded"
             Case "REFRESH_PHOTOS"
-                Return_Key = Records_Since("data/PILL_PHOTOS.txt", 2, F(5))
+                Return_Key = Records_Since("files/pill_photos.txt", 2, F(5))
                 Return_Msg = "Photos"
             Case "REFRESHDB_60"
-                Return_Key = Records_Since("data/MASTER_DRUG.txt", 11, F(5))
+                Return_Key = Records_Since("files/drug_data.txt", 11, F(5))
                 Return_Msg = "Drugs"
             Case Else
                 ' Licence keys: always refused.
