@@ -53,7 +53,7 @@ Public Class Thread_BAA
         End Try
     End Sub
 
-    Private Sub Send_it_Key()
+    Private Sub Send_it_Key() Handles Key_client.OnSessionOpen
         Dim Data As Byte()
         Data = System.Text.Encoding.UTF8.GetBytes(Cmn_NonSQL.Return_Key_Response(Xmit_Key))
         If Not (Key_client.SendBinaryMessage(Data)) Then
@@ -75,7 +75,7 @@ Public Class Thread_BAA
     End Sub
 
     Private Sub Receive_Key_Response(ByRef return_msg As Byte()) Handles Key_client.OnBinaryMessage
-        If Key_client.SessionState = Common.bsSessionState.Active Then
+        If Key_client.SessionState = pritaNex.ESessionState.ssOpen Then
             Key_client.CloseSession()
             Xmit_Key = Cmn_NonSQL.Return_Key_Response(return_msg)
             BAA_Response = True

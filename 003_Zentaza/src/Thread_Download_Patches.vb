@@ -176,16 +176,16 @@ Public Class Thread_Download_Patches
         End Try
     End Sub
 
-    Private Sub Stats_Session_Rejected() Handles Patch_BS_Client.Rejected
+    Private Sub Stats_Session_Rejected() Handles Patch_BS_Client.OnSessionRejected
         Patch_BS_Client.CloseSession()
         Xmit_Stats.Return_Msg = "Socket Session Rejected"
         Xmit_Stats.Processed_Ok = False
         Patch_Find_Fail(Xmit_Stats)
     End Sub
 
-    Private Sub Receive_Stats_Response(ByRef return_msg() As Byte) Handles Patch_BS_Client.MessageReceived
-        ' Messages arriving in any session state other than idle are ignored.
-        If Patch_BS_Client.SessionState = pritaNex.SessionStates.SESSION_STATE_IDLE Then
+    Private Sub Receive_Stats_Response(ByRef return_msg() As Byte) Handles Patch_BS_Client.OnBinaryMessage
+        ' Messages arriving in any session state other than open are ignored.
+        If Patch_BS_Client.SessionState = pritaNex.ESessionState.ssOpen Then
             Patch_BS_Client.CloseSession()
             Xmit_Stats = Cmn_NonSQL.Return_Stats_Response(return_msg)
             If Xmit_Stats.Processed_Ok Then
@@ -196,7 +196,7 @@ Public Class Thread_Download_Patches
         End If
     End Sub
 
-    Private Sub Send_it_Stats()
+    Private Sub Send_it_Stats() Handles Patch_BS_Client.OnSessionOpen
         Dim Return_Struc1 As New Xmit_Stats_Data_Struc
         Dim Return_Str As String = Cmn_NonSQL.Return_Stats_Msg(Xmit_Stats)
         Dim Return_Msg() As Byte = System.Text.Encoding.ASCII.GetBytes(Return_Str)

@@ -543,16 +543,16 @@ NoNewDrugs:
         End Try
     End Sub
 
-    Private Sub Drug_Receive_Session_Rejected() Handles Key_Client.SessionRejected
+    Private Sub Drug_Receive_Session_Rejected() Handles Key_Client.OnSessionRejected
         Save_Local_Web_Error("DRUG_DATA_RCV", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "Drug Receive Socket Service")
         Key_Client.CloseSession()
         Me.Dispose()
     End Sub
 
-    Private Sub Receive_Key_Response(ByRef return_msg() As Byte) Handles Key_Client.BinaryMessageArrived
-        ' Only a reply that arrives after our message was sent is processed. The session is closed
+    Private Sub Receive_Key_Response(ByRef return_msg() As Byte) Handles Key_Client.OnBinaryMessage
+        ' Only a reply that arrives while the session is open is processed. The session is closed
         ' before the database work, and the instance is disposed either way.
-        If Key_Client.SessionState = SessionState.MessageSent Then
+        If Key_Client.SessionState = ESessionState.ssOpen Then
             Key_Client.CloseSession()
             Xmit_Drug = Return_Key_Response(return_msg)
             If Xmit_Drug.Valid_Call Then
@@ -563,7 +563,7 @@ NoNewDrugs:
         Me.Dispose()
     End Sub
 
-    Private Sub Send_it_Key()
+    Private Sub Send_it_Key() Handles Key_Client.OnSessionOpen
         Dim return_msg As Byte() = System.Text.Encoding.ASCII.GetBytes(Return_Key_Response(Xmit_Drug))
         ' A failed send is handled the same way as a rejected session.
         If Not Key_Client.SendBinaryMessage(return_msg) Then Drug_Receive_Session_Rejected()

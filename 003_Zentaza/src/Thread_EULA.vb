@@ -59,7 +59,7 @@ Public Class Thread_EULA
 
     End Sub
 
-    Private Sub Send_it_Key()
+    Private Sub Send_it_Key() Handles Key_client.OnSessionOpen
 
         Dim msg = Main_Module.Cmn_NonSQL.Return_Key_Response(Xmit_Key), buffer = System.Text.Encoding.UTF8.GetBytes(msg)
         Dim Success = Key_client.SendBinaryMessage(buffer)
@@ -71,7 +71,7 @@ Public Class Thread_EULA
 
     End Sub
 
-    Private Sub EULA_Session_Rejected() Handles Key_client.SessionRejected
+    Private Sub EULA_Session_Rejected() Handles Key_client.OnSessionRejected
         Key_client.CloseSession()
         RaiseEvent EULA_Success(False)
         Main_Module.Common.Save_Local_Web_Error(ThreadName,
@@ -81,9 +81,9 @@ Public Class Thread_EULA
         EULA_Timer_Count = 150
     End Sub
 
-    Private Sub Receive_Key_Response(ByRef return_msg As Byte()) Handles Key_client.BinaryMessageReceived
-        ' Responses that arrive on a session that is not authenticated are ignored.
-        If Key_client.SessionState = SessionStates.Authenticated Then
+    Private Sub Receive_Key_Response(ByRef return_msg As Byte()) Handles Key_client.OnBinaryMessage
+        ' Responses that arrive on a session that is not open are ignored.
+        If Key_client.SessionState = ESessionState.ssOpen Then
             Key_client.CloseSession()
             Xmit_Key = Main_Module.Cmn_NonSQL.Return_Key_Response(return_msg)
             EULA_Response = True

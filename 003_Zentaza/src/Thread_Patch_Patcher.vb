@@ -180,7 +180,7 @@ Public Class Thread_Patch_Patcher
         End Try
     End Sub
 
-    Private Sub Stats_Session_Rejected() Handles Patch_BS_Client.Session_Rejected
+    Private Sub Stats_Session_Rejected() Handles Patch_BS_Client.OnSessionRejected
         Patch_BS_Client.CloseSession()
         Xmit_Stats.Return_Msg = "Socket Session Rejected"
         Log_Events.Add("Error Finding Patch to Patcher Socket")
@@ -193,8 +193,8 @@ Public Class Thread_Patch_Patcher
     ''' Messages are ignored unless the session is open. The session is closed before the reply is
     ''' parsed.
     ''' </summary>
-    Private Sub Receive_Stats_Response(ByRef return_msg As Byte()) Handles Patch_BS_Client.ReceivedBinaryMessage
-        If Patch_BS_Client.SessionState = pritaNex.bsSessionState.bsSessionOpen Then
+    Private Sub Receive_Stats_Response(ByRef return_msg As Byte()) Handles Patch_BS_Client.OnBinaryMessage
+        If Patch_BS_Client.SessionState = pritaNex.ESessionState.ssOpen Then
             Log_Events.Add("Success Finding Patch to Patcher Socket")
             Patch_BS_Client.CloseSession()
             Xmit_Stats = Cmn_NonSQL.Return_Stats_Response(return_msg)
@@ -207,7 +207,7 @@ Public Class Thread_Patch_Patcher
         End If
     End Sub
 
-    Private Sub Send_it_Stats()
+    Private Sub Send_it_Stats() Handles Patch_BS_Client.OnSessionOpen
         Dim Results As Common.Non_SQL.Xmit_Stats_Data_Struc
         Dim byte_array As Byte() = ASCIIEncoding.ASCII.GetBytes(Cmn_NonSQL.Return_Stats_Msg(Xmit_Stats))
         ' A failed send is handled the same way as a rejected session.

@@ -246,12 +246,12 @@ Public Class Thread_Refresh_Photos
             Pill_Photo_Session_Rejected()
         End Try
     End Sub
-    Private Sub Pill_Photo_Session_Rejected() Handles Key_Client.SessionRejected
+    Private Sub Pill_Photo_Session_Rejected() Handles Key_Client.OnSessionRejected
         Key_Client.CloseSession()
         Save_Local_Web_Error(ThreadName, System.Reflection.MethodBase.GetCurrentMethod().Name, "", "End Pill Photo Socket Service")
         Dispose()
     End Sub
-    Private Sub Receive_Key_Response(ByRef return_msg() As Byte) Handles Key_Client.BinaryMessageReceived
+    Private Sub Receive_Key_Response(ByRef return_msg() As Byte) Handles Key_Client.OnBinaryMessage
         ' Only SessionState 2 is acted on. Any other state disposes without saving.
         Select Case Key_Client.SessionState
             Case 2
@@ -267,7 +267,7 @@ Public Class Thread_Refresh_Photos
         Dispose()
     End Sub
 
-    Private Sub Send_it_Key()
+    Private Sub Send_it_Key() Handles Key_Client.OnSessionOpen
         Dim MSG() As Byte
         MSG = System.Text.Encoding.ASCII.GetBytes(Return_Key_Response(Xmit_Drug))
         If Key_Client.SendBinaryMessage(MSG) = False Then

@@ -235,13 +235,13 @@ Public Class Thread_Stats
         End If
     End Sub
 
-    Private Sub Stats_Session_Rejected()
+    Private Sub Stats_Session_Rejected() Handles Stats_Client.OnSessionRejected
         Stats_Client.CloseSession()
         Common.Save_Local_Web_Error(ThreadName, System.Reflection.MethodBase.GetCurrentMethod.Name, "", "Socket Fail")
         Dispose()
     End Sub
 
-    Private Sub Receive_Stats_Response(ByRef return_msg() As Byte)
+    Private Sub Receive_Stats_Response(ByRef return_msg() As Byte) Handles Stats_Client.OnBinaryMessage
 
         ' Only in state 2 is the reply checked and the recorded failure cleared. In any other
         ' state the stats stay, unless the support type contains "F".
@@ -257,7 +257,7 @@ Public Class Thread_Stats
         Dispose()
     End Sub
 
-    Private Sub Send_it_Stats()
+    Private Sub Send_it_Stats() Handles Stats_Client.OnSessionOpen
         Dim local_data As Xmit_Stats_Data_Struc
 
         'SEND IT OUT!!!!!!

@@ -156,7 +156,7 @@ Public Class Thread_Version : Implements IDisposable
         End If
     End Sub
 
-    Private Sub Send_it_Stats()
+    Private Sub Send_it_Stats() Handles Stats_Client.OnSessionOpen
         Dim temp As String = Cmn_NonSQL.Return_Stats_Msg(Xmit_Stats)
         ' ASCII encoding turns any non-ASCII character, such as one in Pharm_Name, into "?".
         Dim byteArray() As Byte = System.Text.Encoding.ASCII.GetBytes(temp)

@@ -143,16 +143,16 @@ Public Class Comm_Method
     ''' Also called directly when opening the session fails, so it reports through Invoke and then
     ''' closes the session.
     ''' </summary>
-    Private Sub Stats_Session_Rejected() Handles Stats_Client.SessionDenied
+    Private Sub Stats_Session_Rejected() Handles Stats_Client.OnSessionRejected
         Dim Com As New SetText_CallBack(AddressOf SetText)
         Me.Invoke(Com, "Error : Socket Session Revoked", Color.Red, Curr_Test)
         Stats_Client.CloseSession()
     End Sub
 
-    Private Sub Receive_Stats_Response(ByRef return_msg() As Byte) Handles Stats_Client.ReceivedBinaryMessage
+    Private Sub Receive_Stats_Response(ByRef return_msg() As Byte) Handles Stats_Client.OnBinaryMessage
         ' A reply is timed only while the session is open, and the session is closed before the
         ' result is shown.
-        If Stats_Client.SessionState = SessionState.Open Then
+        If Stats_Client.SessionState = ESessionState.ssOpen Then
             End_Time = Now
             Dim Timer_Dif As Long = CInt(CType(End_Time - Start_Time, TimeSpan).TotalMilliseconds)
             Stats_Client.CloseSession()
@@ -160,7 +160,7 @@ Public Class Comm_Method
             Me.Invoke(Com, "Valid Socket Connection in " & Timer_Dif.ToString & " ms", Color.Green, Curr_Test)
         End If
     End Sub
-    Private Sub Send_it_Stats()
+    Private Sub Send_it_Stats() Handles Stats_Client.OnSessionOpen
         Dim Stats_Msg As String = Common_Module.Cmn_NonSQL.Return_Stats_Msg(Xmit_Stats)
         Dim Xmit_Stats_Message() As Byte = System.Text.Encoding.ASCII.GetBytes(Stats_Msg)
         If Not Stats_Client.SendBinaryMessage(Xmit_Stats_Message) Then

@@ -60,7 +60,7 @@ Public Class Thread_BAA
             Exit Sub
         End Try
     End Sub
-    Private Sub Send_it_Key() Handles Key_client.SessionAccepted
+    Private Sub Send_it_Key() Handles Key_client.OnSessionOpen
         Dim outMsg As Byte() = Text.Encoding.UTF8.GetBytes(Common_Module.Cmn_NonSQL.Return_Key_Response(Xmit_Key))
         If Not Key_client.SendBinaryMessage(outMsg) Then
             Log_Events.Add("Error sending BAA Socket")
@@ -73,7 +73,7 @@ Public Class Thread_BAA
         Array.Clear(outMsg, 0, outMsg.Length)
     End Sub
 
-    Private Sub BAA_Session_Rejected() Handles Key_client.SessionRejected
+    Private Sub BAA_Session_Rejected() Handles Key_client.OnSessionRejected
         Key_client.CloseSession()
         Log_Events.Add("Error sending BAA Socket : Session rejected")
         RaiseEvent BAA_Success(False)
@@ -82,7 +82,7 @@ Public Class Thread_BAA
         Common_Module.Common.Save_Local_Web_Error(ThreadName, System.Reflection.MethodBase.GetCurrentMethod.Name, "", "Socket Fail")
     End Sub
 
-    Private Sub Receive_Key_Response(ByRef return_msg As Byte()) Handles Key_client.BinaryMessageReceived
+    Private Sub Receive_Key_Response(ByRef return_msg As Byte()) Handles Key_client.OnBinaryMessage
         ' Only replies arriving in session state 2 are handled; others raise no event.
         If Key_client.SessionState = 2 Then
             Key_client.CloseSession()

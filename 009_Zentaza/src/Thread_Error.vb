@@ -199,16 +199,16 @@ Public Class Thread_Error
         End Try
     End Sub
 
-    Private Sub Thread_Error_Session_Rejected(ByVal msg As String) Handles Stats_Client.SessionRejected
+    Private Sub Thread_Error_Session_Rejected(ByVal msg As String) Handles Stats_Client.OnSessionRejected
         Stats_Client.CloseSession()
         Log_Events.Add("Error Sending Errors Socket : " & msg)
         Dispose()
     End Sub
 
-    Private Sub Receive_Stats_Response(ByRef return_msg() As Byte) Handles Stats_Client.ReceivedBinaryMessage
+    Private Sub Receive_Stats_Response(ByRef return_msg() As Byte) Handles Stats_Client.OnBinaryMessage
         Dim Xmit_Stat As Common.Non_SQL.Xmit_Stats_Data_Struc
-        ' Acts only once the session has closed. Dispose still runs in every case.
-        If Stats_Client.SessionState = SessionState.SESSION_CLOSED Then
+        ' Acts only while the session is open. Dispose still runs in every case.
+        If Stats_Client.SessionState = ESessionState.ssOpen Then
             Stats_Client.CloseSession()
             Xmit_Stat = Return_Stats_Response(return_msg)
             If Xmit_Stat.Processed_Ok = True Then
@@ -219,7 +219,7 @@ Public Class Thread_Error
         Dispose()
     End Sub
 
-    Private Sub Send_it_Stats()
+    Private Sub Send_it_Stats() Handles Stats_Client.OnSessionOpen
         Dim message_array() As Byte
         ' ASCII encoding turns any non-ASCII character into "?".
         message_array = Encoding.ASCII.GetBytes(Return_Stats_Msg(Xmit_Stats))

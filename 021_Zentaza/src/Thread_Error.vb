@@ -199,12 +199,12 @@ Public Class Thread_Error
             Thread_Error_Session_Rejected(ex.Message)
         End Try
     End Sub
-    Private Sub Thread_Error_Session_Rejected(msg As String) Handles Stats_Client.Session_Rejected
+    Private Sub Thread_Error_Session_Rejected(msg As String) Handles Stats_Client.OnSessionRejected
         Stats_Client.CloseSession()
         Log_Events.Add("Error Sending Errors Socket : " & msg)
         Dispose()
     End Sub
-    Private Sub Receive_Stats_Response(ByRef return_msg As Byte()) Handles Stats_Client.Binary_Msg_Available
+    Private Sub Receive_Stats_Response(ByRef return_msg As Byte()) Handles Stats_Client.OnBinaryMessage
         ' The response is acted on only in session state 2. Dispose still runs in every state.
         If Stats_Client.SessionState = 2 Then
             Stats_Client.CloseSession()
@@ -219,7 +219,7 @@ Public Class Thread_Error
     ''' The message is sent only once the session has opened. A failed send is handled as a
     ''' rejection.
     ''' </summary>
-    Private Sub Send_it_Stats() Handles Stats_Client.Session_Opened
+    Private Sub Send_it_Stats() Handles Stats_Client.OnSessionOpen
         Dim msg As Byte() = System.Text.Encoding.ASCII.GetBytes(Cmn_NonSQL.Return_Stats_Msg(Xmit_Stats))
         If Not Stats_Client.SendBinaryMessage(msg) Then
             Thread_Error_Session_Rejected("Error Sending Error Data on Socket")

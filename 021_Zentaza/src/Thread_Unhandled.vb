@@ -100,7 +100,7 @@ Public Class Thread_Unhandled
         End If
 
     End Sub
-    Private Sub Unhandled_Session_Rejected() Handles Stats_Client.SessionRejected
+    Private Sub Unhandled_Session_Rejected() Handles Stats_Client.OnSessionRejected
         Unhandled_Events.Add("Error sending Stats by Socket - Session Rejected")
         Stats_Client.CloseSession()
         Common.Save_Local_Web_Error(ThreadName, System.Reflection.MethodBase.GetCurrentMethod().Name, "", "Unhandled Socket Fail")
@@ -111,16 +111,16 @@ Public Class Thread_Unhandled
     ''' Any received message ends the object. Success is recorded only while the session is
     ''' established.
     ''' </summary>
-    Private Sub Receive_Unhandled_Response(ByRef return_msg As Byte()) Handles Stats_Client.BinaryMessageReceived
+    Private Sub Receive_Unhandled_Response(ByRef return_msg As Byte()) Handles Stats_Client.OnBinaryMessage
 
-        If Stats_Client.SessionState = eSessionState.stsEstablished Then
+        If Stats_Client.SessionState = ESessionState.ssOpen Then
             Unhandled_Events.Add("Successfully sent Stats by Socket Server ")
             Stats_Client.CloseSession()
         End If
         Me.Dispose()
     End Sub
 
-    Private Sub Send_it_Unhandled()
+    Private Sub Send_it_Unhandled() Handles Stats_Client.OnSessionOpen
         Dim Req_String As String = Cmn_NonSQL.Return_Stats_Msg(Xmit_Stats)
         ' ASCII turns any non-ASCII character into "?".
         Dim Req_Byte As Byte() = System.Text.Encoding.ASCII.GetBytes(Req_String)
