@@ -3,13 +3,18 @@
 # in the background; idempotent. Served folder: ${ZENTAZA_WWW:-.run/www}; request log: .run/web/.
 # The suite reaches it with http_proxy=http://127.0.0.1:8088 (fixed download URLs, translation,
 # patch service) and through Config.Common.Zentaza_Service_URL.
+# One data set with the socket stand-in (stubs/VendorServer): files/ and download/Patches/ of the
+# served folder are links to its files/ and files/patches/.
 set -u
 HERE="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 ROOT="$(cd "$HERE/../.." && pwd)"
 PORT="${ZENTAZA_WEB_PORT:-8088}"
 WWW="${ZENTAZA_WWW:-$ROOT/.run/www}"
 LOG="$ROOT/.run/web"
-mkdir -p "$WWW" "$LOG"
+VENDOR="${VENDOR_DIR:-$ROOT/.run/vendor}"
+mkdir -p "$WWW/download" "$LOG" "$VENDOR/files/patches"
+[ -e "$WWW/files" ] || ln -s "$VENDOR/files" "$WWW/files"
+[ -e "$WWW/download/Patches" ] || ln -s "$VENDOR/files/patches" "$WWW/download/Patches"
 if (exec 3<>"/dev/tcp/127.0.0.1/$PORT") 2>/dev/null; then exit 0; fi
 EXE="$HERE/bin/Debug/WebStandin.exe"
 if [ ! -f "$EXE" ] || [ "$HERE/Program.vb" -nt "$EXE" ]; then
