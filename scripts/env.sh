@@ -7,6 +7,9 @@ ROOT="$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)"
 RUN="$ROOT/.run"                       # git-ignored state: database files, logs
 DATADIR="${ZENTAZA_DATADIR:-/usr/share/Zentaza}"
 PROGRAMDIR="${ZENTAZA_PROGRAMDIR:-/Zentaza}"
+STANDIN_HOSTS="smtp.gmail.com"
+# the vendor's web endpoints and fixed download URLs reach the web stand-in (stubs/WebStandin)
+export http_proxy=http://127.0.0.1:8088 https_proxy=http://127.0.0.1:8088 no_proxy=localhost,127.0.0.1
 DB_USER="${ZENTAZA_DB_USER:-zentaza}"
 DB_PASS="${ZENTAZA_DB_PASS:-Zentaza-2026}"
 mkdir -p "$RUN"
@@ -64,6 +67,14 @@ install_programs() {
   return 0
 }
 
+map_hosts() {
+  # the hosts the code names for the vendor's servers and mail reach the stand-ins on this machine
+  local h
+  for h in $STANDIN_HOSTS; do
+    grep -qE "^127\.0\.0\.1[[:space:]]+$h\$" /etc/hosts 2>/dev/null || echo "127.0.0.1 $h" >> /etc/hosts
+  done
+}
+
 start_stubs() {
   # each stand-in server in stubs/ has a start script stubs/*/start.sh (idempotent)
   for s in "$ROOT"/stubs/*/start.sh; do [ -f "$s" ] && bash "$s" >/dev/null 2>&1; done
@@ -73,5 +84,5 @@ start_stubs() {
 export ZENTAZA_PROGRAMDIR="$PROGRAMDIR" ZENTAZA_DB_USER="$DB_USER" ZENTAZA_DB_PASS="$DB_PASS" ZENTAZA_DATADIR="$DATADIR"
 export MONO_IOMAP=all
 if [ "${1:-}" != "--functions-only" ]; then
-  start_mariadb; start_cups; lay_datadir; install_programs; start_stubs
+  start_mariadb; start_cups; lay_datadir; install_programs; map_hosts; start_stubs
 fi
