@@ -94,6 +94,15 @@ Public Class SQL_Connectors
                 Conn.SetPassword("<SQLITE_DB_PASSWORD>")
                 Conn.Open()
                 Open_Sqlite = True
+            Catch ex As Global.System.IO.FileNotFoundException
+                ' No encryption codec (under Mono the SEE licence assembly is missing): the file
+                ' opens without a password.
+                Try
+                    Conn.SetPassword("")
+                    Conn.Open()
+                Catch ex1 As Exception
+                    Return False
+                End Try
             Catch ex As SQLiteException
                 ' SQLite error 26 means the file is not a database, which is what a wrong or
                 ' unexpected key produces. The file is then retried with no password. If that
