@@ -305,7 +305,7 @@ Partial Public Class SQL_Cls
                     ' The first failing insert rolls back every earlier one and stops the loop, so
                     ' the copy is all or nothing. With no rows to copy the result stays True
                     ' unless the select failed.
-                    For X = 0 To My_List.Count - 1
+                    For X As Integer = 0 To My_List.Count - 1
                         SQL.Cmd.CommandText = My_List(X)
                         Try
                             SQL.Cmd.ExecuteNonQuery()
@@ -457,7 +457,7 @@ Partial Public Class SQL_Cls
             ' IN (3,7,9999)", and an empty list gives "NOT IN (9999)", so every eligible med
             ' counts as an orphan. PILL_NO < 500 below means 9999 never excludes a real candidate.
             Dim In_Clause As String = " WHERE PILL_NO NOT IN ("
-            For X = 0 To Med_Nos.Count - 1
+            For X As Integer = 0 To Med_Nos.Count - 1
                 In_Clause &= Med_Nos.Item(X).ToString & ","
             Next
             In_Clause &= "9999)"
@@ -505,7 +505,7 @@ Partial Public Class SQL_Cls
                 RxNo = ""
                 Log_ID = Insert_Log(ID, Name, Userid, Apply_Log, "IMPORT")
                 If Deleted_Med_List.Count > 0 Then
-                    For X = 0 To Deleted_Med_List.Count - 1
+                    For X As Integer = 0 To Deleted_Med_List.Count - 1
                         RxNo = "Rx:" & Deleted_Med_List.Item(X).RXNO & "  Med:" & Deleted_Med_List.Item(X).RXName
                         ' The old value is the Rx text and the new value is "", so they always
                         ' differ and a detail row is written whenever Apply_Log is set.
@@ -532,7 +532,7 @@ Partial Public Class SQL_Cls
             SQL.Cmd = SQL.Conn.CreateCommand
 
             Dim In_Clause As String = " WHERE PILL_NO NOT IN ("
-            For X = 0 To Med_Nos.Count - 1
+            For X As Integer = 0 To Med_Nos.Count - 1
                 In_Clause &= Med_Nos.Item(X).ToString & ","
             Next
             In_Clause &= "9999)"

@@ -134,7 +134,7 @@ Partial Public Class SQL_Cls
             Catch ex As SQLiteException
                 ' NotADatabase under the password is treated as a file that is already
                 ' unencrypted, so it is opened again with no password.
-                If ex.ErrorCode = SQLiteErrorCode.NotADatabase Then
+                If ex.ErrorCode = SQLiteErrorCode.NotADb Then
                     Try
                         SQLite.Conn.SetPassword("")
                         SQLite.Conn.Open()

@@ -8,6 +8,29 @@ Partial Public Class SQL_Cls
     ''' pointer to struc structure container for SQLIte specific connection to reduce the number of collapsable options
     ''' </summary>
     Partial Public Structure SQLite_Connectors
+        Public Enum Connector_Name
+            Normal_DB = 1
+            VFA = 2
+        End Enum
+        ''' <summary>
+        ''' Rdr and Reader are one field under two names.
+        ''' </summary>
+        Public Property Rdr As SQLiteDataReader
+            Get
+                Return Reader
+            End Get
+            Set(value As SQLiteDataReader)
+                Reader = value
+            End Set
+        End Property
+        Public Property Trx As SQLiteTransaction
+            Get
+                Return Transaction
+            End Get
+            Set(value As SQLiteTransaction)
+                Transaction = value
+            End Set
+        End Property
         ''' <summary>
         ''' Each release step runs in its own Try, so one failure does not stop the others. Any
         ''' field may be Nothing. The fields are references, so calling Dispose on any copy of this
@@ -101,20 +124,52 @@ Partial Public Class SQL_Cls
         End Sub
     End Structure
     ''' <summary>
-    ''' pointer to struc structure container to reduce the number of collapsable options
+    ''' pointer to struc container to reduce the number of collapsable options. A class, so that
+    ''' fields can be set through With New SQL_Connectors(1).
     ''' </summary>
-    Public Structure SQL_Connectors
+    Public Class SQL_Connectors
         Public Conn As MySqlConnection
         Public Cmd As MySqlCommand
         Public Rdr As MySqlDataReader
         Public Trx As MySqlTransaction
+        Public Enum Connector_Types
+            MySQL = 1
+            SQLite = 2
+        End Enum
+        Public Enum SQL_Type
+            MySQL_Type = 1
+        End Enum
+        Public Enum Connector_Name
+            Normal_DB = 1
+            VFA = 2
+        End Enum
         ''' <summary>
-        ''' S is never read. It only allows a constructor on a Structure. A default instance leaves
-        ''' Conn and Cmd as Nothing.
+        ''' Reader and Rdr are one field under two names.
+        ''' </summary>
+        Public Property Reader As MySqlDataReader
+            Get
+                Return Rdr
+            End Get
+            Set(value As MySqlDataReader)
+                Rdr = value
+            End Set
+        End Property
+        Public Property Transaction As MySqlTransaction
+            Get
+                Return Trx
+            End Get
+            Set(value As MySqlTransaction)
+                Trx = value
+            End Set
+        End Property
+        ''' <summary>
+        ''' S is never read. Without it (New SQL_Connectors) Conn and Cmd stay Nothing.
         ''' </summary>
         Sub New(S As Int32)
             Conn = New MySqlConnection
             Cmd = New MySqlCommand
+        End Sub
+        Sub New()
         End Sub
         ''' <summary>
         ''' Every step is guarded, so this can be called on a partly built or default instance. Trx
@@ -151,7 +206,7 @@ Partial Public Class SQL_Cls
                 End Try
             End If
         End Sub
-    End Structure
+    End Class
     Public Structure Img_List_Struc
         Public Cfg_ITEM As String
         Public FN As String
@@ -186,6 +241,30 @@ Partial Public Class SQL_Cls
         Public SPC As String
     End Structure
 
+    ''' <summary>
+    ''' Constructor arguments of the connector structures (the value is not read).
+    ''' </summary>
+    Public Enum Connector_Level
+        One = 1
+    End Enum
+    Public Enum Constants
+        SQL = 1
+    End Enum
+    ''' <summary>
+    ''' Report settings stored as the index of their list in the reporting configuration.
+    ''' </summary>
+    Public Enum SORT_Seq_Enum
+        NDC = 3
+    End Enum
+    Public Enum CTRL_SUBST_Enum
+        NO_PRINT = 0
+    End Enum
+    Public Enum CtrlDrug_CSA_Level_Enum
+        Schedule_4 = 3
+    End Enum
+    Public Enum MAR_Non_Used_Line
+        Both = 2
+    End Enum
 #Region "Events"
     Public Delegate Sub Archive_Task_DebugEventHandler(Msg As String)
     Public Delegate Sub Task_ProgressEventHandler(Cur As Int32, Tot As Int32)

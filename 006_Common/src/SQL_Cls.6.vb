@@ -9,12 +9,6 @@ Imports System.Data.OleDb
 Partial Public Class SQL_Cls
     Implements IDisposable
 
-    ''' <summary>
-    ''' Connection target passed to OpenConnection2. It must be set before Load_Dispenser_Config is
-    ''' called.
-    ''' </summary>
-    Public Dispenser_CFG_DB As String
-    Private cfg_struct As Non_SQL.Dispense_Config_Struc
 
     ''' <summary>
     ''' Returns the dispenser configuration. Defaults are applied first, then overridden by CONFIG

@@ -8,15 +8,15 @@ Imports SQL_Backup_CS.SQL_Backup_CS
 
 Partial Public Class SQL_Cls
     Implements IDisposable
-    Public Event Task_Progress(reader As Sql_Cls.Reader_Writer_Struc)
-    Public Event SplashBox_Progress(message As String)
-    Public Event Archive_Task_Debug(Message As String)
-    Public Event Config_Progress_Changed(ProgressChange As Non_SQL.Progress_Change_Struc)
-    Public Event Start_Config_Progress(Estimate As Integer)
-    Public Event Reformat_Date_Count(count As Integer)
-    Public Event Reformat_Progress_Changed(ProgressChange As Non_SQL.Progress_Change_Struc)
-    Public Event LocalMed_Apply_Progress_Changed(ProgressChange As Non_SQL.Progress_Change_Struc)
-    Public Event Master_Drug_DB_Progress(ProgressChange As Non_SQL.Master_Drug_DB_Struc)
+    Public Event Task_Progress As Task_ProgressEventHandler
+    Public Event SplashBox_Progress As SplashBox_ProgressEventHandler
+    Public Event Archive_Task_Debug As Archive_Task_DebugEventHandler
+    Public Event Config_Progress_Changed As Config_Progress_ChangedEventHandler
+    Public Event Start_Config_Progress As Start_Config_ProgressEventHandler
+    Public Event Reformat_Date_Count As Reformat_Date_CountEventHandler
+    Public Event Reformat_Progress_Changed As Reformat_Progress_ChangedEventHandler
+    Public Event LocalMed_Apply_Progress_Changed As LocalMed_Apply_Progress_ChangedEventHandler
+    Public Event Master_Drug_DB_Progress As Master_Drug_DB_ProgressEventHandler
     Public F_Line As F_Line_Struc
     Public Shared SECURITY_DB As String = "DISPSECU"
     Dim Debug_Mode As Boolean

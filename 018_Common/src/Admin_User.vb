@@ -897,3 +897,28 @@ Friend Structure SID_AND_ATTRIBUTES
     Dim Sid As IntPtr
     Dim Attributes As Int32
 End Structure
+
+''' <summary>
+''' Token information classes of GetTokenInformation, at their native values.
+''' </summary>
+Friend Enum TOKEN_INFORMATION_CLASS
+    TokenElevationType = 18
+    TokenLinkedToken = 19
+End Enum
+
+''' <summary>
+''' The advapi32 token calls of the administrator check.
+''' </summary>
+Friend Class NativeMethod
+    <DllImport("advapi32.dll", CharSet:=CharSet.Auto, SetLastError:=True)>
+    Friend Shared Function OpenProcessToken(hProcess As IntPtr, desiredAccess As TokenAccessLevels, ByRef hToken As SafeTokenHandle) As Boolean
+    End Function
+
+    <DllImport("advapi32.dll", CharSet:=CharSet.Auto, SetLastError:=True)>
+    Friend Shared Function GetTokenInformation(hToken As SafeTokenHandle, tokenInfoClass As TOKEN_INFORMATION_CLASS, pTokenInfo As IntPtr, tokenInfoLength As Integer, ByRef returnLength As Integer) As Boolean
+    End Function
+
+    <DllImport("advapi32.dll", CharSet:=CharSet.Auto, SetLastError:=True)>
+    Friend Shared Function DuplicateToken(ExistingTokenHandle As SafeTokenHandle, ImpersonationLevel As SECURITY_IMPERSONATION_LEVEL, ByRef DuplicateTokenHandle As SafeTokenHandle) As Boolean
+    End Function
+End Class

@@ -599,4 +599,8 @@ again:  While True
     End Function
 #End Region
 
+    Public Sub Dispose() Implements IDisposable.Dispose
+        GC.SuppressFinalize(Me)
+    End Sub
+
 End Class

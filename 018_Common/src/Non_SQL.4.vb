@@ -330,6 +330,9 @@ Partial Public Class Non_SQL
         Implements IComparable
         Dim Colname As String
         Dim Col_loc As Integer
+        Dim Size As Integer
+        Dim Viewable As Boolean
+        Dim View_Name As String
         ''' <summary>
         ''' A Col_loc of -1 puts a column after all others, and such columns are ordered by Colname.
         ''' All other columns are ordered by Col_loc. For example, locations 2, -1 "B", 0 and -1 "A"
@@ -453,6 +456,111 @@ Partial Public Class Non_SQL
         Dim Config_No As Integer
         Dim Keep As String
     End Structure
+    Public Structure Facility_Struc
+        Dim Fac_No As Integer
+        Dim Facility_ID As String
+        Dim Facility_GUID As String
+        Dim Facility_name As String
+        Dim Facility_Adr1 As String
+        Dim Facility_Adr2 As String
+        Dim Facility_City As String
+        Dim Facility_State As String
+        Dim Facility_Zip As String
+        Dim Facility_Phone As String
+        Dim Facility_Intake As String
+        Dim Facility_Schedule As String
+        Dim Facility_Config As String
+        Dim Facility_Date_Format As Integer
+        Dim Facility_Custom_Set As String
+        Dim Facility_Smart_Card As Boolean
+        Dim Facility_eMAR_Cie As String
+        Dim Facility_eMAR_Profile As Boolean
+        Dim Facility_eMAR_Treatment As Boolean
+        Dim Facility_eMAR_Patient_Info As Boolean
+        Dim Facility_eMAR_2D As Boolean
+        Dim Facility_eMAR_ACC_Path As String
+        Dim eMAR_AM_HOA As String
+        Dim eMAR_PM_HOA As String
+        Dim eMAR_SP_HOA As String
+        Dim eMAR_HS_HOA As String
+    End Structure
+    Public Structure Int_Times_Struc
+        Dim Int_Name As String
+        Dim Defaut As Boolean
+        Dim Int_Color_Set As String
+        Dim AM_Start_Time As Date
+        Dim AM_Long_Desc As String
+        Dim AM_Short_Desc As String
+        Dim AM_Custom_Desc As String
+        Dim AM_Custom_Shrt_Desc As String
+        Dim PM_Start_Time As Date
+        Dim PM_Long_Desc As String
+        Dim PM_Short_Desc As String
+        Dim PM_Custom_Desc As String
+        Dim PM_Custom_Shrt_Desc As String
+        Dim SP_Start_Time As Date
+        Dim SP_Long_Desc As String
+        Dim SP_Short_Desc As String
+        Dim SP_Custom_Desc As String
+        Dim SP_Custom_Shrt_Desc As String
+        Dim HS_Start_Time As Date
+        Dim HS_Long_Desc As String
+        Dim HS_Short_Desc As String
+        Dim HS_Custom_Desc As String
+        Dim HS_Custom_Shrt_Desc As String
+    End Structure
+    Public Structure Prescribers_Struc
+        Dim Presc_ID As Integer
+        Dim Prescriber_Title As Integer
+        Dim Prescriber_FirstName As String
+        Dim Prescriber_LastName As String
+        Dim Prescriber_Adr1 As String
+        Dim Prescriber_Adr2 As String
+        Dim Prescriber_City As String
+        Dim Prescriber_State As String
+        Dim Prescriber_Zip As String
+        Dim Prescriber_Phone As String
+        Dim Prescriber_Fax As String
+        Dim Prescriber_eMail As String
+    End Structure
+    Public Structure Prescriber_Info_Struc
+        Dim Presc_ID As Integer
+        Dim Prescriber_Title As Integer
+        Dim Prescriber_FirstName As String
+        Dim Prescriber_MI As String
+        Dim Prescriber_LastName As String
+        Dim Prescriber_FullName As String
+        Dim Original_Full_Name As String
+        Dim Prescriber_Adr1 As String
+        Dim Prescriber_Adr2 As String
+        Dim Prescriber_City As String
+        Dim Prescriber_State As String
+        Dim Prescriber_Zip As String
+        Dim Prescriber_Phone As String
+        Dim Prescriber_Fax As String
+        Dim Prescriber_eMail As String
+        Dim Valid_Info As Boolean
+    End Structure
+    Public Structure Field_Titles_Struc
+        Dim Field_Name As String
+        Dim Show_Name As String
+        Dim Section As String
+        Dim Avail As Boolean
+        Dim Label_Title As String
+        Dim MAR_MOR_Title As String
+        Dim MDC_MVR_Title As String
+        Dim POS_Title As String
+        Dim RXLIST_Profile_Title As String
+        Dim SNList_Title As String
+    End Structure
+    ''' <summary>
+    ''' One field that differs between two records, as DetailedCompare returns it.
+    ''' </summary>
+    Public Class Variance
+        Public Prop As String
+        Public valA As Object
+        Public valB As Object
+    End Class
     Public Structure HL7_Facility_Struc
         Dim Facility_Id As String
         Dim Server As String
