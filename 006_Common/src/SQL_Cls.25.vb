@@ -250,7 +250,7 @@ exit_Function:
                 Try
                     MyCommand.Dispose()
                     Conn.Close()
-                    Conn.ConnectionString &= ";Version=3;" & "Password=<DB_PASSWORD>;"
+                    Conn.ConnectionString &= ";Version=3;" & "Password=" & SQLite_Password & ";"
                     Conn.Open()
                     Conn.ChangePassword("")
                     OpenConnection_Local_UnEncrypted = True

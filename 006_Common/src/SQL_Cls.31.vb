@@ -127,7 +127,7 @@ Partial Public Class SQL_Cls
         If SQLite.Conn.State = ConnectionState.Closed Then
             SQLite.Conn.ConnectionString = "Data Source=" & DataDir & "\" & DB & ".db3"
             Try
-                SQLite.Conn.SetPassword("DB_PASSWORD_PLACEHOLDER")
+                SQLite.Conn.SetPassword(SQLite_Password)
                 SQLite.Conn.Open()
                 SQLite.Conn.ChangePassword("")
                 Decrypt_Event = 0
