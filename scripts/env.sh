@@ -9,6 +9,7 @@ DATADIR="${ZENTAZA_DATADIR:-/usr/share/Zentaza}"
 PROGRAMDIR="${ZENTAZA_PROGRAMDIR:-/Zentaza}"
 STANDIN_HOSTS="smtp.gmail.com"
 # the vendor's web endpoints and fixed download URLs reach the web stand-in (stubs/WebStandin)
+export ZENTAZA_FTDI_DIR="$RUN/ftdi"
 export http_proxy=http://127.0.0.1:8088 https_proxy=http://127.0.0.1:8088 no_proxy=localhost,127.0.0.1
 DB_USER="${ZENTAZA_DB_USER:-zentaza}"
 DB_PASS="${ZENTAZA_DB_PASS:-Zentaza-2026}"
