@@ -125,11 +125,13 @@ Partial Public Class SQL_Cls
             DataDir = DB_Dir
         End If
         If SQLite.Conn.State = ConnectionState.Closed Then
-            SQLite.Conn.ConnectionString = "Data Source=" & DataDir & "\" & DB & ".db3"
+            SQLite.Conn.ConnectionString = "Data Source=" & DataDir & "\" & DB & ".DB3"
             Try
                 SQLite.Conn.SetPassword(SQLite_Password)
                 SQLite.Conn.Open()
-                SQLite.Conn.ChangePassword("")
+                ' Without a codec (Mono) any ChangePassword throws; an empty password has nothing
+                ' to remove.
+                If SQLite_Password.Length > 0 Then SQLite.Conn.ChangePassword("")
                 Decrypt_Event = 0
             Catch ex As SQLiteException
                 ' NotADatabase under the password is treated as a file that is already

@@ -316,6 +316,8 @@ ExitTry:            SqlCmd.Conn.Close()
             ' SECURITY_DB is Shared, so this value applies to all instances.
             SECURITY_DB = "ZENTAZA"
         End If
+        ' The saved server login (with its Store_ID) from the DataDir chosen above.
+        MySQL_Auth = Load_MySql_Auth()
     End Sub
 
     ''' <summary>

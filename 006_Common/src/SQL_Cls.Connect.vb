@@ -80,6 +80,8 @@ Partial Public Class SQL_Cls
         Auth.Server = "LOCALHOST" : Auth.Port = "3306" : Auth.User = "" : Auth.Password = ""
         Auth.Store_ID = "" : Auth.WS_ID = "" : Auth.Pharm_Server = "" : Auth.Pharm_Server2 = ""
         Auth.New_Install = False
+        ' Nothing saved yet: the defaults (a read creates no MYSQLCFG file).
+        If Not My.Computer.FileSystem.FileExists(DataDir & "\MYSQLCFG.DB3") Then Return Auth
         Dim Lite As New SQLite_Connectors(1)
         If OpenConnection2(Lite.Conn, "MYSQLCFG", False, False) Then
             Lite.Cmd = Lite.Conn.CreateCommand

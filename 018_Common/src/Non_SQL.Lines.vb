@@ -33,17 +33,19 @@ Partial Public Class Non_SQL
         "M/d/yyyy H:mm:ss", "M/d/yyyy h:mm:ss tt", "yyyy-MM-ddTHH:mm:ss"}
 
     ''' <summary>
-    ''' The date a text holds: the line forms (yyMMdd in intake codes, yyyyMMdd, yyyy-MM-dd,
-    ''' yyyy/MM/dd, with or without a time), else whatever the current culture reads. Text that
-    ''' is no date gives Default_Date.
+    ''' The date a value holds (callers pass texts, reader columns and grid cells): a date as it
+    ''' is; a text in the line forms (yyMMdd in intake codes, yyyyMMdd, yyyy-MM-dd, yyyy/MM/dd,
+    ''' with or without a time), else whatever the current culture reads. Anything else, NULL or
+    ''' blank gives Default_Date.
     ''' </summary>
-    Public Function REturn_Date(ByVal Value As String, Optional ByVal Default_Date As Date = #12/31/2099#) As Date
+    Public Function REturn_Date(ByVal Value As Object, Optional ByVal Default_Date As Date = #12/31/2099#) As Date
         Dim Ret As Date
-        If Value Is Nothing Then Return Default_Date
-        Value = Value.Trim
-        If Value.Length = 0 Then Return Default_Date
-        If Date.TryParseExact(Value, Date_Formats, CultureInfo.InvariantCulture, DateTimeStyles.None, Ret) Then Return Ret
-        If Date.TryParse(Value, Ret) Then Return Ret
+        If Value Is Nothing OrElse TypeOf Value Is DBNull Then Return Default_Date
+        If TypeOf Value Is Date Then Return CDate(Value)
+        Dim Text As String = Value.ToString.Trim
+        If Text.Length = 0 Then Return Default_Date
+        If Date.TryParseExact(Text, Date_Formats, CultureInfo.InvariantCulture, DateTimeStyles.None, Ret) Then Return Ret
+        If Date.TryParse(Text, Ret) Then Return Ret
         Return Default_Date
     End Function
 
