@@ -165,20 +165,46 @@ Partial Public Class Non_SQL
         Return DirectCast(Boxed, T)
     End Function
 
+    ''' <summary>
+    ''' The reset records carry the values the line readers fall back to: -1 for an unknown
+    ''' number (patient, med, prescriber), 1/1/2013 for a start or hold date, 12/31/2099 for an
+    ''' end date, today for a fill.
+    ''' </summary>
     Public Function Reset_F_Line() As F_Line_Struc
-        Return Reset_Fields(New F_Line_Struc)
+        Reset_F_Line = Reset_Fields(New F_Line_Struc)
+        Reset_F_Line.FirstDay = Today
+        Reset_F_Line.Fill_Date = Today
+        Reset_F_Line.Patient_Dr_ID = -1
+        Reset_F_Line.MI_IDNO = -1
     End Function
 
     Public Function Reset_M_Line() As M_Line_Struc
-        Return Reset_Fields(New M_Line_Struc)
+        Reset_M_Line = Reset_Fields(New M_Line_Struc)
+        Reset_M_Line.Rx_StartDate = #1/1/2013#
+        Reset_M_Line.Rx_EndDate = #12/31/2099#
+        Reset_M_Line.HoldUntil_Date = #1/1/2013#
+        Reset_M_Line.MI_MEDNO = -1
+        Reset_M_Line.Presc_ID = -1
     End Function
 
     Public Function Reset_Med_Info() As Med_Info_Struc
-        Return Reset_Fields(New Med_Info_Struc)
+        Reset_Med_Info = Reset_Fields(New Med_Info_Struc)
+        Reset_Med_Info.Med_No = -1
+        Reset_Med_Info.IDNO = -1
+        Reset_Med_Info.Presc_ID = -1
+        Reset_Med_Info.START_DATE = #1/1/2013#
+        Reset_Med_Info.HOLD_DATE = #1/1/2013#
+        Reset_Med_Info.Orig_Rx_Date = #1/1/2013#
+        Reset_Med_Info.END_DATE = #12/31/2099#
     End Function
 
     Public Function Reset_PAtient_Info() As Patient_Info_Struc
-        Return Reset_Fields(New Patient_Info_Struc)
+        Reset_PAtient_Info = Reset_Fields(New Patient_Info_Struc)
+        Reset_PAtient_Info.IDNO = -1
+        Reset_PAtient_Info.PATIENT_DR_ID = -1
+        Reset_PAtient_Info.LAST_DISP_DATE = Today
+        Reset_PAtient_Info.LAST_Import = #12/31/2099#
+        Reset_PAtient_Info.Fill_Date = Today
     End Function
 
     ''' <summary>

@@ -91,6 +91,9 @@ Public Class CommonTests
         Assert.Equal(14, M.RX_Qty)
         Assert.Equal("1.0;0;0;1.0", M.RX_Intake_Code)
         Assert.Equal("Global", M.Drug_Mfg)
+        ' A short line keeps the open end date and no hold.
+        Assert.Equal(#12/31/2099#, M.Rx_EndDate)
+        Assert.Equal(-1, M.Presc_ID)
     End Sub
 
     <Fact>
