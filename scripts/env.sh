@@ -55,6 +55,17 @@ lay_datadir() {
       rm -f "$DATADIR/DISPDDL.DB3"; sqlite3 "$DATADIR/DISPDDL.DB3" < "$ROOT/schema/DISPDDL.sql"
     fi
   fi
+  # the saved server login (Common's Load_MySql_Auth), as 022's MySQL setup would save it
+  if [ ! -f "$DATADIR/MYSQLCFG.DB3" ] && [ -f "$DATADIR/DISPDDL.DB3" ]; then
+    local cols
+    cols=$(sqlite3 "$DATADIR/DISPDDL.DB3" "SELECT group_concat(COL_NAME || ' ' || COL_TYPE, ', ') FROM DDL_DEF
+      WHERE DB_NAME='MYSQLCFG' AND TB_NAME='CONFIG' AND ENGINE='SQLITE'")
+    sqlite3 "$DATADIR/MYSQLCFG.DB3" "CREATE TABLE CONFIG ($cols);
+      INSERT INTO CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP, CONFIG_NO) VALUES
+      ('MYSQL_SERVER', '127.0.0.1', 0, 'Y', 0), ('MYSQL_PORT', '3306', 0, 'Y', 0),
+      ('MYSQL_USER', '$DB_USER', 0, 'Y', 0), ('MYSQL_PW', '$DB_PASS', 0, 'Y', 0),
+      ('MYSQL_STORE_ID', '', 0, 'Y', 0), ('MYSQL_NEW_INSTALL', 'False', 0, 'Y', 0);"
+  fi
 }
 
 install_programs() {
