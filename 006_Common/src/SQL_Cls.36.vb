@@ -261,6 +261,89 @@ Partial Public Class SQL_Cls : Implements IDisposable
         Return Remove_Blank_Error_Entries(Errors)
     End Function
 
+    ''' <summary>
+    ''' Reads the distinct MySQL database names from DDL_DEF in the local SQLite file and creates
+    ''' each one. LTC databases are excluded unless running in LTC mode. If the SQLite file cannot
+    ''' be opened, the list is empty and no database is created. IF NOT EXISTS makes reruns
+    ''' harmless, and each failure is collected without stopping the rest. The retry database,
+    ''' which DDL_DEF gives no table, is created too, so that its validation can connect.
+    ''' </summary>
+    Function Create_Databases() As List(Of String)
+
+        Dim Create_DB_Base As New SQL_Connectors(1)
+        Dim ErrList As New List(Of String)
+        Dim DefListfixed As New List(Of String)
+
+        Dim Config_Data As New SQLite_Connectors(1)
+
+        If OpenConnection_Local_UnEncrypted(Config_Data.Conn, DDL_DataBase, Nothing) Then
+            '
+            ' Process application Data
+            '
+            Config_Data.Cmd = Config_Data.Conn.CreateCommand
+
+            Config_Data.Cmd.CommandText = "SELECT DISTINCT DB_NAME FROM DDL_DEF WHERE ENGINE = 'MYSQL'"
+            If Not Run_In_LTC_Mode Then Config_Data.Cmd.CommandText += " AND DB_NAME NOT LIKE 'LTC%'"
+            Config_Data.Rdr = Config_Data.Cmd.ExecuteReader
+
+            Do While Config_Data.Rdr.Read()
+
+                DefListfixed.Add(Config_Data.Rdr(0).ToString)
+
+            Loop
+            Config_Data.Rdr.Close() : Config_Data.Conn.Close()
+            DefListfixed.Add(Retry_DataBase)
+
+        End If
+
+        Config_Data.Dispose()
+
+        With Create_DB_Base
+
+            ' This connects with no default database, since the databases may not exist yet.
+            If OpenConnection2(.Conn, "", True, False) Then
+
+                .Cmd = .Conn.CreateCommand
+
+                For Y As Integer = 0 To DefListfixed.Count - 1
+
+                    ' Each store's databases carry its suffix, as OpenConnection2 opens them.
+                    If MySQL_Auth.Store_ID.Trim.Length > 0 And Not DefListfixed(Y).Contains("_") Then DefListfixed(Y) &= "_" & MySQL_Auth.Store_ID
+                    .Cmd.CommandText = "CREATE DATABASE IF NOT EXISTS " & DefListfixed(Y)
+
+                    Try
+                        .Cmd.ExecuteNonQuery()
+                    Catch ex As Exception
+                        ErrList.Add("Error Creating Database DISPCFG " & " " & ex.Message)
+                    End Try
+
+                Next
+
+                .Conn.Close()
+
+            End If
+            .Dispose()
+
+        End With
+
+        Return ErrList
+
+    End Function
+
+    ''' <summary>
+    ''' The local SQLite side of Validate_Config_DB: the local configuration database (the LTC one
+    ''' too in LTC mode) and its default config 0 in CFG_MGR.
+    ''' </summary>
+    Public Function Validate_SQlite_Config_DB(LTC_Mode As Boolean) As List(Of String)
+        Dim Errors As New List(Of String)
+        Errors.AddRange(Validate_SQlite_Database("DISPCFG"))
+        If LTC_Mode Then
+            Errors.AddRange(Validate_SQlite_Database("LTCCFG"))
+        End If
+        Validate_Sqlite_CfgMgr_Main_Config()
+        Return Remove_Blank_Error_Entries(Errors)
+    End Function
+
     Public Function DBMS_Table_Exists(DB As String, TbName As String) As Boolean
         Return MySQL_Table_Exists(DB, TbName)
     End Function

@@ -70,7 +70,7 @@ Public Class Form1
 
 
         ' The databases are created before validation so that the validation finds them.
-        Create_Databases()
+        Common.Create_Databases()
 
         Do_Validate_Config_DB() ' Validate and Load DataBase Parameters and Constants
 
@@ -141,75 +141,5 @@ Public Class Form1
         Skip = True
 
     End Sub
-
-
-#Region "Zentaza Downloader Tasks"
-
-    ''' <summary>
-    ''' Reads the distinct MySQL database names from DDL_DEF in the local SQLite file and creates
-    ''' each one. LTC databases are excluded unless running in LTC mode. If the SQLite file cannot
-    ''' be opened, the list is empty and no database is created. IF NOT EXISTS makes reruns
-    ''' harmless, and each failure is collected without stopping the rest.
-    ''' </summary>
-    Function Create_Databases() As List(Of String)
-
-        Dim Create_DB_Base As New Common.SQL_Cls.SQL_Connectors(1)
-        Dim ErrList As New List(Of String)
-        Dim DefListfixed As New List(Of String)
-
-        Dim Config_Data As New Common.SQL_Cls.SQLite_Connectors(1)
-
-        If Common.OpenConnection_Local_UnEncrypted(Config_Data.Conn, Common.DDL_DataBase, Nothing) Then
-            '
-            ' Process application Data
-            '
-            Config_Data.Cmd = Config_Data.Conn.CreateCommand
-
-            Config_Data.Cmd.CommandText = "SELECT DISTINCT DB_NAME FROM DDL_DEF WHERE ENGINE = 'MYSQL'"
-            If Not Common.Run_In_LTC_Mode Then Config_Data.Cmd.CommandText += " AND DB_NAME NOT LIKE 'LTC%'"
-            Config_Data.Rdr = Config_Data.Cmd.ExecuteReader
-
-            Do While Config_Data.Rdr.Read()
-
-                DefListfixed.Add(Config_Data.Rdr(0).ToString)
-
-            Loop
-            Config_Data.Rdr.Close() : Config_Data.Conn.Close()
-
-        End If
-
-        Config_Data.Dispose()
-
-        With Create_DB_Base
-
-            ' This connects with no default database, since the databases may not exist yet.
-            If Common.OpenConnection2(.Conn, "", True, False) Then
-
-                .Cmd = .Conn.CreateCommand
-
-                For Y As Integer = 0 To DefListfixed.Count - 1
-
-                    .Cmd.CommandText = "CREATE DATABASE IF NOT EXISTS " & DefListfixed(Y)
-
-                    Try
-                        .Cmd.ExecuteNonQuery()
-                    Catch ex As Exception
-                        ErrList.Add("Error Creating Database DISPCFG " & " " & ex.Message)
-                    End Try
-
-                Next
-
-                .Conn.Close()
-
-            End If
-            .Dispose()
-
-        End With
-
-        Return ErrList
-
-    End Function
-
-#End Region
 
 End Class
