@@ -20,7 +20,7 @@ Public Class Config_Mgr
         Cfg_Dflt.Clear()
         Cfg_No_Lst.Clear()
         ' If the connection cannot be opened, the list and both parallel lists stay empty.
-        If OpenConnection2(SQLS.Conn, Config_DataBase, True, False) Then
+        If Common.OpenConnection2(SQLS.Conn, Common.Config_DataBase, True, False) Then
             SQLS.Cmd = SQLS.Conn.CreateCommand
             SQLS.Cmd.CommandText = "SELECT NAME, DFLT_CFG, CONFIG_NO from CFG_MGR order by NAME"
             SQLS.Rdr = SQLS.Cmd.ExecuteReader
@@ -38,7 +38,7 @@ Public Class Config_Mgr
         If Cfg_List.Items.Count > 0 Then Cfg_List.SelectedIndex = 0
     End Sub
     Private Sub Config_Mgr_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = Get_App_Icon(False)
+        Me.Icon = Common.Get_App_Icon(False)
         Me.ControlBox = True
         Load_Config_List()
     End Sub
@@ -61,7 +61,7 @@ Public Class Config_Mgr
             ElseIf New_Cfg_Name.Trim.Length > 0 Then
                 ' And evaluates both calls, so both connections are opened even when the first
                 ' fails. If either fails, control jumps to label 2, which skips the close calls.
-                If OpenConnection2(SQLS.Conn, Config_DataBase, True, False) And OpenConnection2(SQLL.Conn, Config_DataBase, True, True) Then
+                If Common.OpenConnection2(SQLS.Conn, Common.Config_DataBase, True, False) And Common.OpenConnection2(SQLL.Conn, Common.Config_DataBase, True, True) Then
                     SQLS.Cmd = SQLS.Conn.CreateCommand
                     SQLL.Cmd = SQLL.Conn.CreateCommand
                     ' The duplicate check ignores case and surrounding spaces.
@@ -221,7 +221,7 @@ Public Class Config_Mgr
         If Not Dflt_Config.Checked Then
             MsgBox("Cannot Remove Default Config" & vbCrLf & _
                    "To Set default configuration, select the Configuration and then check the Default", vbCritical)
-        ElseIf OpenConnection2(SQLS.Conn, Config_DataBase, True, False) Then
+        ElseIf Common.OpenConnection2(SQLS.Conn, Common.Config_DataBase, True, False) Then
             SQLS.Cmd = SQLS.Conn.CreateCommand
             SQLS.Trx = SQLS.Conn.BeginTransaction
             SQLS.Cmd.Transaction = SQLS.Trx
@@ -261,7 +261,7 @@ Public Class Config_Mgr
         If MsgBox("Are you sure you want to delete this Configuration ?", vbYesNo) = vbYes Then
             Dim SQLS As New Common.SQL_Cls.SQL_Connectors(1)
             Dim SQLL As New Common.SQL_Cls.SQLite_Connectors(1)
-            If OpenConnection2(SQLS.Conn, Config_DataBase, True, False) Then
+            If Common.OpenConnection2(SQLS.Conn, Common.Config_DataBase, True, False) Then
                 SQLS.Cmd = SQLS.Conn.CreateCommand
                 SQLS.Trx = SQLS.Conn.BeginTransaction
                 SQLS.Cmd.Transaction = SQLS.Trx
@@ -298,7 +298,7 @@ Public Class Config_Mgr
             End If
             ' The local LCL_CONFIG delete runs after the central block whatever its outcome, and
             ' without a transaction.
-            If OpenConnection2(SQLL.Conn, Config_DataBase, True, True) Then
+            If Common.OpenConnection2(SQLL.Conn, Common.Config_DataBase, True, True) Then
                 SQLL.Cmd = SQLL.Conn.CreateCommand
                 SQLL.Cmd.CommandText = "DELETE FROM LCL_CONFIG WHERE CONFIG_NO = " & Cfg_No_Lst(Cfg_List.SelectedIndex).ToString
                 Try

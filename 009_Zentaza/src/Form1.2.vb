@@ -6,7 +6,7 @@ Imports Common_Lib
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub Form1_Load(sender As System.Object, e As System.EventArgs)
+    Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Me.ControlBox = True
 
         ' With OwnerDrawFixed, the tab headers are painted by DrawItem handling rather than by the

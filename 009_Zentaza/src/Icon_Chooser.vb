@@ -6,7 +6,7 @@ Public Class Icon_Chooser
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
         Dim SC As New Common.SQL_Cls.SQL_Connectors(1)
 
-        If OpenConnection2(SC.Conn, Common_Module.Common.Config_DataBase, True, False) Then
+        If Common.OpenConnection2(SC.Conn, Common_Module.Common.Config_DataBase, True, False) Then
 
             SC.Cmd = SC.Conn.CreateCommand
             Try

@@ -19,7 +19,7 @@ Partial Module Main_Module
         ' Disabled before sending, and DoEvents repaints it, so a second click cannot start
         ' another send.
         Form1.eMail_LTC_Guid_Btn.Enabled = False
-        DoEvents()                                               'Update the VB Screen
+        Common.DoEvents()                                               'Update the VB Screen
         Dim SMTP As New SmtpClient("smtp.gmail.com", Port_eMail)
         SMTP.UseDefaultCredentials = True
         SMTP.EnableSsl = True 'TLS security on google works like a SSL cert  

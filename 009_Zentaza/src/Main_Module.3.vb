@@ -64,7 +64,7 @@ Partial Module Main_Module
         Next
         Dim SQL_Form As New Common.SQL_Cls.SQL_Connectors(1)
 
-        If OpenConnection2(SQL_Form.Conn, Common_Module.Common.Config_DataBase, True, False) = True Then
+        If Common.OpenConnection2(SQL_Form.Conn, Common_Module.Common.Config_DataBase, True, False) = True Then
             SQL_Form.Cmd = SQL_Form.Conn.CreateCommand
             SQL_Form.Trx = SQL_Form.Conn.BeginTransaction
             SQL_Form.Cmd.Transaction = SQL_Form.Trx

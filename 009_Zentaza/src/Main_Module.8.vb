@@ -394,4 +394,197 @@ Partial Module Main_Module
         Return mTime.Add(mSpan)
     End Function
 
+    ''' <summary>
+    ''' Attaches the form's handlers that have no Handles clause, the common ones included.
+    ''' Remove_Handlers must list the same handlers. It runs first so that repeated calls do not
+    ''' stack a second subscription.
+    ''' </summary>
+    Sub Set_Handlers()
+        Remove_Handlers()
+        Set_Common_Handlers()
+        AddHandler Form1.QM_Limit_Color.Click, AddressOf QM_Limit_Color_Click
+        AddHandler Form1.QM_PRN_Cell_Numbers.Click, AddressOf QM_PRN_Cell_Numbers_Click
+        AddHandler Form1.QM_PRN_ALL_Cells.Click, AddressOf Help_28days_Click
+        AddHandler Form1.QM_Retention.Click, AddressOf QM_Retention_Click
+        AddHandler Form1.QM_Archive.Click, AddressOf QM_Archive_Click
+        AddHandler Form1.QM_Force_DB_Desc.Click, AddressOf QM_Force_Saved_Desc_Click
+        AddHandler Form1.QM_PRN_Number_Seq.Click, AddressOf QM_PRN_Sequence_Click
+        AddHandler Form1.QM_PRN_Instr_ASIS.Click, AddressOf QM_PRN_Instr_ASIS_Click
+        AddHandler Form1.QM_Manual_Always_Import.Click, AddressOf QM_Manual_Always_Import_Click
+        AddHandler Form1.QM_Compressed.Click, AddressOf QM_Compressed_Click
+        AddHandler Form1.QM_Non_Contigu.Click, AddressOf QM_Non_Contigu_Click
+        AddHandler Form1.QM_Split_MOT.Click, AddressOf QM_MOT_Split_Click
+        AddHandler Form1.QM_Header_Format.Click, AddressOf QM_Header_Format_Click
+        AddHandler Form1.QM_Manual_Synchro.Click, AddressOf QM_Manual_Synchro_Click
+        AddHandler Form1.QM_Auto_Capture.Click, AddressOf QM_Auto_Capture_Click
+        AddHandler Form1.QM_Zentaza_eMAR.Click, AddressOf QM_Zentaza_eMAR_Clicked
+        AddHandler Form1.Weekly_32_Video.Click, AddressOf Weekly_32_Click
+        AddHandler Form1.Pack_2D_Video.Click, AddressOf Pack_2D_Click
+        AddHandler Form1.Video_ALignment.Click, AddressOf Video_Alignment_Click
+        AddHandler Form1.Video_2D_eMAR.Click, AddressOf Video_2D_Emar_Click
+        AddHandler Form1.Video_Backup.Click, AddressOf Video_Backup_Click
+        AddHandler Form1.Video_Header.Click, AddressOf Video_Header_Click
+        AddHandler Form1.Video_Expiry.Click, AddressOf Video_Expiry_Click
+        AddHandler Form1.Video_Intake.Click, AddressOf Video_Intake_Click
+        AddHandler Form1.Video_Language.Click, AddressOf Video_Language_Click
+        AddHandler Form1.Video_Serial.Click, AddressOf Video_Serial_Click
+        AddHandler Form1.Video_Header_Cust.Click, AddressOf Video_Header_Cust_Click
+        AddHandler Form1.Video_Label_Bottom.Click, AddressOf Video_Label_Bottom_Click
+        AddHandler Form1.Video_PRN.Click, AddressOf Video_PRN_Click
+        AddHandler Form1.Video_Date_Format.Click, AddressOf Video_Date_Format_Click
+        AddHandler Form1.Video_Manage_Config.Click, AddressOf Video_Manage_Config_Click
+        AddHandler Form1.Video_Compressed.Click, AddressOf Video_Compressed_Click
+        AddHandler Form1.Video_Drug_Forms.Click, AddressOf Video_Drug_Forms_Click
+        AddHandler Form1.Video_MOT.Click, AddressOf Video_MOT_Click
+        AddHandler Form1.Video_MI_Logs.Click, AddressOf Video_MI_Logs_Click
+        AddHandler Form1.Video_Blister_Format.Click, AddressOf Video_Blister_Format_Click
+        AddHandler Form1.Video_Comm_Folder.Click, AddressOf Video_Comm_Folder_Click
+        AddHandler Form1.Video_Extract_Mode.Click, AddressOf Video_Extract_Mode_Click
+        AddHandler Form1.Video_Print_Options.Click, AddressOf Video_Print_Options_Click
+        AddHandler Form1.AdjustCustomSetToolStripMenuItem.Click, AddressOf AdjustCustomSetToolStripMenuItem_Click
+        AddHandler Form1.ManualExtractFileToolStripMenuItem.Click, AddressOf ManualExtractFileToolStripMenuItem_Click
+        AddHandler Form1.MultiUserToolStripMenuItem.Click, AddressOf MultiUSerToolStripMenuItem_Click
+        AddHandler Form1.Intake_Name.SelectedIndexChanged, AddressOf Intake_Name_SelectedIndexChanged
+        AddHandler Form1.New_Facility_Btn.Click, AddressOf New_Facility_Btn_Click
+        AddHandler Form1.Facility_Remove_Btn.Click, AddressOf Facility_Remove_Btn_Click
+        AddHandler Form1.Fac_Guid_CB_Btn.Click, AddressOf Facility_Emar_Clipboard_Click
+        AddHandler Form1.eMail_LTC_Guid_Btn.Click, AddressOf Send_Mail_Click
+        AddHandler Form1.Presc_NewBtn.Click, AddressOf Prescriber_NewBtn_Click
+        AddHandler Form1.Presc_RmvBtn.Click, AddressOf Prescriber_Remove_Btn_Click
+        AddHandler Form1.Validate_Yandex.Click, AddressOf Validate_Yandex_Click
+        AddHandler Form1.ACC_Path_Choose.Click, AddressOf ACC_PAth_Choose_Button_Click
+        AddHandler Form1.ACC_Path_Clear.Click, AddressOf ACC_CLear_Click
+        AddHandler Form1.Comm_Folder_Choose.Click, AddressOf Comm_Folder_Choose_Button_Click
+        AddHandler Form1.Comm_Folder_Clear.Click, AddressOf Comm_Folder_Clear_Button_Click
+        AddHandler Form1.ExtractFileDialog_Button.Click, AddressOf ExtractFileDialog_Button_Click
+        AddHandler Form1.Extract_CLear.Click, AddressOf Extact_CLear_Click
+        AddHandler Form1.ExtractFileName.Leave, AddressOf ExtractFileName_Leave
+        AddHandler Form1.ExtractFileName.TextChanged, AddressOf ExtractFileName_TextChanged
+        AddHandler Form1.interface_name.SelectedIndexChanged, AddressOf interface_name_SelectedIndexChanged
+        AddHandler Form1.Auto_Capture.CheckedChanged, AddressOf Extract_Manual_Pick_CheckedChanged
+        AddHandler Form1.File_On_Demand.CheckedChanged, AddressOf Extract_Manual_Pick_CheckedChanged
+        AddHandler Form1.Extract_File_On_Demand.CheckedChanged, AddressOf Extract_Manual_Pick_CheckedChanged
+        AddHandler Form1.Terminal_Mode.CheckedChanged, AddressOf Extract_Manual_Pick_CheckedChanged
+        AddHandler Form1.Custom_SetName.SelectedIndexChanged, AddressOf Custom_SetName_Changed
+        AddHandler Form1.Date_Format.SelectedIndexChanged, AddressOf Date_Format_CheckedChanged
+        AddHandler Form1.INT_Times_Separate_Labels.CheckedChanged, AddressOf Date_Format_CheckedChanged
+        AddHandler Form1.Allow_Non_Continuous.CheckedChanged, AddressOf Date_Format_CheckedChanged
+        AddHandler Form1.Compress_Button_Yes.CheckedChanged, AddressOf Date_Format_CheckedChanged
+        AddHandler Form1.Label_32.CheckedChanged, AddressOf Date_Format_CheckedChanged
+        AddHandler Form1.Int_Time_Icon.CheckedChanged, AddressOf Icon_CheckChanged
+        AddHandler Form1.Choose_Icons.Click, AddressOf Choose_Icon_Click
+        AddHandler Form1.Generic_Check.CheckedChanged, AddressOf Generic_Check_CheckedChanged
+        AddHandler Form1.PRN_Num.CheckedChanged, AddressOf PRN_Num_CheckedChanged
+        AddHandler Form1.Top_Grid_Font_Size.KeyPress, AddressOf FontSize_KeyPress
+    End Sub
+
+    Sub Remove_Handlers()
+        Remove_Common_Handlers()
+        RemoveHandler Form1.QM_Limit_Color.Click, AddressOf QM_Limit_Color_Click
+        RemoveHandler Form1.QM_PRN_Cell_Numbers.Click, AddressOf QM_PRN_Cell_Numbers_Click
+        RemoveHandler Form1.QM_PRN_ALL_Cells.Click, AddressOf Help_28days_Click
+        RemoveHandler Form1.QM_Retention.Click, AddressOf QM_Retention_Click
+        RemoveHandler Form1.QM_Archive.Click, AddressOf QM_Archive_Click
+        RemoveHandler Form1.QM_Force_DB_Desc.Click, AddressOf QM_Force_Saved_Desc_Click
+        RemoveHandler Form1.QM_PRN_Number_Seq.Click, AddressOf QM_PRN_Sequence_Click
+        RemoveHandler Form1.QM_PRN_Instr_ASIS.Click, AddressOf QM_PRN_Instr_ASIS_Click
+        RemoveHandler Form1.QM_Manual_Always_Import.Click, AddressOf QM_Manual_Always_Import_Click
+        RemoveHandler Form1.QM_Compressed.Click, AddressOf QM_Compressed_Click
+        RemoveHandler Form1.QM_Non_Contigu.Click, AddressOf QM_Non_Contigu_Click
+        RemoveHandler Form1.QM_Split_MOT.Click, AddressOf QM_MOT_Split_Click
+        RemoveHandler Form1.QM_Header_Format.Click, AddressOf QM_Header_Format_Click
+        RemoveHandler Form1.QM_Manual_Synchro.Click, AddressOf QM_Manual_Synchro_Click
+        RemoveHandler Form1.QM_Auto_Capture.Click, AddressOf QM_Auto_Capture_Click
+        RemoveHandler Form1.QM_Zentaza_eMAR.Click, AddressOf QM_Zentaza_eMAR_Clicked
+        RemoveHandler Form1.Weekly_32_Video.Click, AddressOf Weekly_32_Click
+        RemoveHandler Form1.Pack_2D_Video.Click, AddressOf Pack_2D_Click
+        RemoveHandler Form1.Video_ALignment.Click, AddressOf Video_Alignment_Click
+        RemoveHandler Form1.Video_2D_eMAR.Click, AddressOf Video_2D_Emar_Click
+        RemoveHandler Form1.Video_Backup.Click, AddressOf Video_Backup_Click
+        RemoveHandler Form1.Video_Header.Click, AddressOf Video_Header_Click
+        RemoveHandler Form1.Video_Expiry.Click, AddressOf Video_Expiry_Click
+        RemoveHandler Form1.Video_Intake.Click, AddressOf Video_Intake_Click
+        RemoveHandler Form1.Video_Language.Click, AddressOf Video_Language_Click
+        RemoveHandler Form1.Video_Serial.Click, AddressOf Video_Serial_Click
+        RemoveHandler Form1.Video_Header_Cust.Click, AddressOf Video_Header_Cust_Click
+        RemoveHandler Form1.Video_Label_Bottom.Click, AddressOf Video_Label_Bottom_Click
+        RemoveHandler Form1.Video_PRN.Click, AddressOf Video_PRN_Click
+        RemoveHandler Form1.Video_Date_Format.Click, AddressOf Video_Date_Format_Click
+        RemoveHandler Form1.Video_Manage_Config.Click, AddressOf Video_Manage_Config_Click
+        RemoveHandler Form1.Video_Compressed.Click, AddressOf Video_Compressed_Click
+        RemoveHandler Form1.Video_Drug_Forms.Click, AddressOf Video_Drug_Forms_Click
+        RemoveHandler Form1.Video_MOT.Click, AddressOf Video_MOT_Click
+        RemoveHandler Form1.Video_MI_Logs.Click, AddressOf Video_MI_Logs_Click
+        RemoveHandler Form1.Video_Blister_Format.Click, AddressOf Video_Blister_Format_Click
+        RemoveHandler Form1.Video_Comm_Folder.Click, AddressOf Video_Comm_Folder_Click
+        RemoveHandler Form1.Video_Extract_Mode.Click, AddressOf Video_Extract_Mode_Click
+        RemoveHandler Form1.Video_Print_Options.Click, AddressOf Video_Print_Options_Click
+        RemoveHandler Form1.AdjustCustomSetToolStripMenuItem.Click, AddressOf AdjustCustomSetToolStripMenuItem_Click
+        RemoveHandler Form1.ManualExtractFileToolStripMenuItem.Click, AddressOf ManualExtractFileToolStripMenuItem_Click
+        RemoveHandler Form1.MultiUserToolStripMenuItem.Click, AddressOf MultiUSerToolStripMenuItem_Click
+        RemoveHandler Form1.Intake_Name.SelectedIndexChanged, AddressOf Intake_Name_SelectedIndexChanged
+        RemoveHandler Form1.New_Facility_Btn.Click, AddressOf New_Facility_Btn_Click
+        RemoveHandler Form1.Facility_Remove_Btn.Click, AddressOf Facility_Remove_Btn_Click
+        RemoveHandler Form1.Fac_Guid_CB_Btn.Click, AddressOf Facility_Emar_Clipboard_Click
+        RemoveHandler Form1.eMail_LTC_Guid_Btn.Click, AddressOf Send_Mail_Click
+        RemoveHandler Form1.Presc_NewBtn.Click, AddressOf Prescriber_NewBtn_Click
+        RemoveHandler Form1.Presc_RmvBtn.Click, AddressOf Prescriber_Remove_Btn_Click
+        RemoveHandler Form1.Validate_Yandex.Click, AddressOf Validate_Yandex_Click
+        RemoveHandler Form1.ACC_Path_Choose.Click, AddressOf ACC_PAth_Choose_Button_Click
+        RemoveHandler Form1.ACC_Path_Clear.Click, AddressOf ACC_CLear_Click
+        RemoveHandler Form1.Comm_Folder_Choose.Click, AddressOf Comm_Folder_Choose_Button_Click
+        RemoveHandler Form1.Comm_Folder_Clear.Click, AddressOf Comm_Folder_Clear_Button_Click
+        RemoveHandler Form1.ExtractFileDialog_Button.Click, AddressOf ExtractFileDialog_Button_Click
+        RemoveHandler Form1.Extract_CLear.Click, AddressOf Extact_CLear_Click
+        RemoveHandler Form1.ExtractFileName.Leave, AddressOf ExtractFileName_Leave
+        RemoveHandler Form1.ExtractFileName.TextChanged, AddressOf ExtractFileName_TextChanged
+        RemoveHandler Form1.interface_name.SelectedIndexChanged, AddressOf interface_name_SelectedIndexChanged
+        RemoveHandler Form1.Auto_Capture.CheckedChanged, AddressOf Extract_Manual_Pick_CheckedChanged
+        RemoveHandler Form1.File_On_Demand.CheckedChanged, AddressOf Extract_Manual_Pick_CheckedChanged
+        RemoveHandler Form1.Extract_File_On_Demand.CheckedChanged, AddressOf Extract_Manual_Pick_CheckedChanged
+        RemoveHandler Form1.Terminal_Mode.CheckedChanged, AddressOf Extract_Manual_Pick_CheckedChanged
+        RemoveHandler Form1.Custom_SetName.SelectedIndexChanged, AddressOf Custom_SetName_Changed
+        RemoveHandler Form1.Date_Format.SelectedIndexChanged, AddressOf Date_Format_CheckedChanged
+        RemoveHandler Form1.INT_Times_Separate_Labels.CheckedChanged, AddressOf Date_Format_CheckedChanged
+        RemoveHandler Form1.Allow_Non_Continuous.CheckedChanged, AddressOf Date_Format_CheckedChanged
+        RemoveHandler Form1.Compress_Button_Yes.CheckedChanged, AddressOf Date_Format_CheckedChanged
+        RemoveHandler Form1.Label_32.CheckedChanged, AddressOf Date_Format_CheckedChanged
+        RemoveHandler Form1.Int_Time_Icon.CheckedChanged, AddressOf Icon_CheckChanged
+        RemoveHandler Form1.Choose_Icons.Click, AddressOf Choose_Icon_Click
+        RemoveHandler Form1.Generic_Check.CheckedChanged, AddressOf Generic_Check_CheckedChanged
+        RemoveHandler Form1.PRN_Num.CheckedChanged, AddressOf PRN_Num_CheckedChanged
+        RemoveHandler Form1.Top_Grid_Font_Size.KeyPress, AddressOf FontSize_KeyPress
+    End Sub
+
+    ''' <summary>
+    ''' The day counts and the expiry radio buttons all run Expiry_Period_ValueChanged, which
+    ''' detaches them while it sets the others.
+    ''' </summary>
+    Sub Add_Expiry_Handlers()
+        Remove_Expiry_Handlers()
+        AddHandler Form1.Expiry_Period.ValueChanged, AddressOf Expiry_Period_ValueChanged
+        AddHandler Form1.Expiry_PRN.ValueChanged, AddressOf Expiry_Period_ValueChanged
+        AddHandler Form1.Expiry_Cell_None.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+        AddHandler Form1.Expiry_Cell_STD.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+        AddHandler Form1.Expiry_Cell_PRN.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+        AddHandler Form1.Expiry_Cell_Both.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+        AddHandler Form1.Expiry_Hdr_None.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+        AddHandler Form1.Expiry_Hdr_STD.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+        AddHandler Form1.Expiry_Hdr_PRN.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+        AddHandler Form1.Expiry_Hdr_Both.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+    End Sub
+
+    Sub Remove_Expiry_Handlers()
+        RemoveHandler Form1.Expiry_Period.ValueChanged, AddressOf Expiry_Period_ValueChanged
+        RemoveHandler Form1.Expiry_PRN.ValueChanged, AddressOf Expiry_Period_ValueChanged
+        RemoveHandler Form1.Expiry_Cell_None.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+        RemoveHandler Form1.Expiry_Cell_STD.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+        RemoveHandler Form1.Expiry_Cell_PRN.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+        RemoveHandler Form1.Expiry_Cell_Both.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+        RemoveHandler Form1.Expiry_Hdr_None.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+        RemoveHandler Form1.Expiry_Hdr_STD.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+        RemoveHandler Form1.Expiry_Hdr_PRN.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+        RemoveHandler Form1.Expiry_Hdr_Both.CheckedChanged, AddressOf Expiry_Period_ValueChanged
+    End Sub
+
 End Module

@@ -122,6 +122,49 @@ Partial Module Main_Module
         End If
     End Sub
 
+    ''' <summary>
+    ''' Shows, as the tool tip of Date_Format, how the header begins: the logo file when the header
+    ''' prints it, then the chosen date format.
+    ''' </summary>
+    Public Sub SetExample_logo()
+        Dim Example As String = Form1.Date_Format.Text
+        If Form1.Logo_Header.Checked And Form1.PharmLogoFileName.Text.Trim.Length > 0 Then
+            Example = "[" & Path.GetFileName(Form1.PharmLogoFileName.Text.Trim) & "]  " & Example
+        End If
+        Form1.ToolTip1.SetToolTip(Form1.Date_Format, Example)
+    End Sub
+
+    ''' <summary>
+    ''' The generic text is printed with the brand only, so it can be edited only while Print
+    ''' Brand is checked.
+    ''' </summary>
+    Public Sub Generic_Check_CheckedChanged(sender As Object, e As EventArgs)
+        Form1.Gen_Txt_Texte.Enabled = Form1.Generic_Check.Checked
+    End Sub
+
+    ''' <summary>
+    ''' The PRN numbering and number order apply only when PRN numbers are printed.
+    ''' </summary>
+    Public Sub PRN_Num_CheckedChanged(sender As Object, e As EventArgs)
+        Form1.PRN_Num_Static.Parent.Enabled = Form1.PRN_Num.Checked
+        Form1.PRN_Num_Order_RLT.Parent.Enabled = Form1.PRN_Num.Checked
+    End Sub
+
+    ''' <summary>
+    ''' Font sizes take digits only. Called with no key (e Nothing) it has nothing to check.
+    ''' </summary>
+    Public Sub FontSize_KeyPress(sender As Object, e As KeyPressEventArgs)
+        If e Is Nothing Then Exit Sub
+        If Not Char.IsDigit(e.KeyChar) And Not Char.IsControl(e.KeyChar) Then e.Handled = True
+    End Sub
+
+    ''' <summary>
+    ''' In Instruction Mode no pills are dispensed, so the number of meds in a blister does not apply.
+    ''' </summary>
+    Public Sub Cells_Instr_CheckChanged(sender As Object, e As EventArgs)
+        Form1.Blister_Limit_Meds.Enabled = Not Form1.Cells_Instr.Checked
+    End Sub
+
     Public Sub Reset_Filternames()
         ' The seven built-in entries always come first so their indices stay fixed. Database set
         ' names are appended after them.
@@ -218,7 +261,7 @@ Partial Module Main_Module
                 Remove_Facility_Handlers()
                 Remove_eMAR_Handlers()
                 Change_Of_Config(Form1, Nothing)
-                DoEvents()
+                Common.DoEvents()
                 ' Loading another configuration isn't an unsaved change, so the flag is cleared
                 ' after the load.
                 Configuration_Change = False
@@ -235,7 +278,7 @@ Partial Module Main_Module
                 Remove_All_change_Handlers()
                 Remove_Prescribers_Handlers()
                 Presc_Fullname_SelectedIndexChanged(Form1, Nothing)
-                DoEvents()
+                Common.DoEvents()
                 Set_Buttons()
                 Set_All_change_Handlers()
                 Add_Prescribers_Handlers()
@@ -243,7 +286,7 @@ Partial Module Main_Module
                 Remove_All_change_Handlers()
                 Remove_Facility_Handlers()
                 Facility_ID_SelectedIndexChanged(Form1, Nothing)
-                DoEvents()
+                Common.DoEvents()
                 Set_Buttons()
                 Set_All_change_Handlers()
                 Add_Facility_Handlers()
@@ -257,7 +300,7 @@ Partial Module Main_Module
                     Remove_All_change_Handlers()
                     Remove_Handlers()
                     Remove_Prescribers_Handlers()
-                    DoEvents()
+                    Common.DoEvents()
                     Set_Buttons()
                     Set_All_change_Handlers()
                     Set_Handlers()

@@ -6,8 +6,8 @@ Public Class New_Color_Set
         Color_Sel.ColSet_NAme.Items.Add(New_Set_Name.Text.Trim)
         Dim Color_Set_Name As Common.Non_SQL.Color_Set_Struc
         Dim Max_Color_No As Integer = 0
-        For I = 0 To Color_Sets.Count - 1
-            Max_Color_No = Math.Max(Max_Color_No, Color_Sets.Item(I).Color_Set_No)
+        For I = 0 To Config.Common.Color_Sets.Count - 1
+            Max_Color_No = Math.Max(Max_Color_No, Config.Common.Color_Sets.Item(I).Color_Set_No)
         Next
         ' The new number is one above the highest existing Color_Set_No, so gaps are not reused;
         ' with an empty list the first set gets 1. Example: numbers 1, 2 and 5 give 6.
@@ -21,7 +21,7 @@ Public Class New_Color_Set
         Color_Set_Name.Color_HS = HS_Sel.BackColor.ToArgb
         Color_Set_Name.Color_PRN = PRN_Sel.BackColor.ToArgb
 
-        Color_Sets.Add(Color_Set_Name)
+        Config.Common.Color_Sets.Add(Color_Set_Name)
         Me.Close()
     End Sub
 
@@ -37,9 +37,9 @@ Public Class New_Color_Set
     ''' </summary>
     Sub Set_Buttons()
         Error_Txt.Text = ""
-        For I = 0 To Color_Sets.Count - 1
+        For I = 0 To Config.Common.Color_Sets.Count - 1
             ' The comparison is case-sensitive, so names that differ only in letter case pass.
-            If Color_Sets.Item(I).Color_Set_Name = New_Set_Name.Text.Trim Then
+            If Config.Common.Color_Sets.Item(I).Color_Set_Name = New_Set_Name.Text.Trim Then
                 Error_Txt.Text = "Color Set Name Already exists"
             End If
         Next

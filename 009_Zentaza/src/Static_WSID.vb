@@ -20,7 +20,7 @@ Public Class Static_WSID
 
     Public Sub Save_Static_WSID(WS As String)
 
-        Save_Local_Config_Element("STATIC WS_ID", WS, 0, "Y")
+        Common.Save_Local_Config_Element("STATIC WS_ID", WS, 0, "Y")
     End Sub
 
 
@@ -41,7 +41,7 @@ Public Class Static_WSID
 
     Private Sub Static_WSID_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
-        Me.Icon = Get_App_Icon(False)
+        Me.Icon = Common.Get_App_Icon(False)
         Timer1.[Enabled] = False
         Timer1.Interval = 100
         Msg.Text = ""
@@ -92,7 +92,7 @@ Public Class Static_WSID
         Refresh()
 
         ' Lets the status text paint before the SMTP client is built and the send begins.
-        DoEvents()
+        Common.DoEvents()
 
         Dim Mail_Client As New SmtpClient("smtp.gmail.com", Port_eMail)
 
