@@ -135,13 +135,13 @@ Public Class Thread_Version : Implements IDisposable
         End Try
     End Sub
 
-    Private Sub Version_Session_Rejected() Handles BigSpeed.Session_Rejected
+    Private Sub Version_Session_Rejected() Handles Stats_Client.OnSessionRejected
         Stats_Client.CloseSession()
         Common.Save_Local_Web_Error(ThreadName, System.Reflection.MethodInfo.GetCurrentMethod.Name, "", "Socket Fail")
         Version_Fail(Return_Struc)
     End Sub
 
-    Private Sub Receive_Stats_Response(ByRef return_msg() As Byte) Handles BigSpeed.Binary_Message_Received
+    Private Sub Receive_Stats_Response(ByRef return_msg() As Byte) Handles Stats_Client.OnBinaryMessage
         ' Messages that arrive in any other session state are ignored.
         If Stats_Client.SessionState = 2 Then
             ' The session is closed before parsing, so only one reply is handled.
