@@ -178,18 +178,19 @@ Public Class Form1
         Else
             If Success_Box.Items.Count > 0 Then
                 AddHandler Me.MouseHover, AddressOf Form1_MouseHover
-                Timer_Close.Start()
+                Me.Invoke(New MethodInvoker(AddressOf Timer_Close.Start))
             End If
         End If
     End Sub
 
 #Region "ReLaunchApps"
     Public Sub ReLaunch()
+        ' Mono starts no program named with "\": the path takes this system's separator (unchanged on Windows)
         If My.Computer.FileSystem.FileExists(ProgramDir & "\DispBatch.exe") Then
-            Shell(ProgramDir & "\DispBatch.exe", vbMinimizedFocus)
+            Shell((ProgramDir & "\DispBatch.exe").Replace("\", IO.Path.DirectorySeparatorChar), vbMinimizedFocus)
         End If
         If My.Computer.FileSystem.FileExists(ProgramDir & "\DalvoVio.exe") And My.Application.Info.Version.Major >= 10 Then
-            Shell(ProgramDir & "\DalvoVio.exe", vbMinimizedFocus)
+            Shell((ProgramDir & "\DalvoVio.exe").Replace("\", IO.Path.DirectorySeparatorChar), vbMinimizedFocus)
         End If
         Thread.Sleep(1000)
     End Sub
@@ -202,6 +203,8 @@ Public Class Form1
 
         Proc_List = Process.GetProcesses
         For I As Integer = 0 To Proc_List.Length - 1
+            ' Mono reads a process's name when first asked: one that exited since the list was taken is passed over
+            Try : Call Proc_List(I).ProcessName.ToString() : Catch ex As InvalidOperationException : Continue For : End Try
             If Proc_List(I).ProcessName.ToUpper.Contains("DISPBATCH") Then
                 Try
                     Proc_List(I).Kill()
@@ -399,6 +402,8 @@ Public Class Form1
         P_Struc.Running = True
         Proc_List = Process.GetProcesses
         For j As Integer = 0 To Proc_List.Length - 1
+            ' Mono reads a process's name when first asked: one that exited since the list was taken is passed over
+            Try : Call Proc_List(j).ProcessName.ToString() : Catch ex As InvalidOperationException : Continue For : End Try
             If Not Proc_List(j).ProcessName.ToUpper.Contains("VSHOST") Then
                 If Proc_List(j).ProcessName.ToUpper.Contains("DISPBATCH") Then
                     P_Struc.ProcessID = Proc_List(j).Id

@@ -165,7 +165,8 @@ Public Class RunningApp
                 Try
                     ' GetProcessById throws when no process with that ID is running. Any exception
                     ' here is taken to mean the application has exited.
-                    System.Diagnostics.Process.GetProcessById(Running_Apps(index).ProcessID)
+                    ' Mono hands back a process it has listed even after it exited: HasExited tells it.
+                    If System.Diagnostics.Process.GetProcessById(Running_Apps(index).ProcessID).HasExited Then Throw New ArgumentException()
                 Catch ex As Exception
                     ' no longer running
                     temp_process = Running_Apps(index)
