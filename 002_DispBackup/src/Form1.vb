@@ -10,6 +10,7 @@ Partial Public Class Form1
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Icon = Common.Get_App_Icon(False)
         Startup_Tasks()
+        Timer1.Start()
         Me.Text = "Zentaza Backup  v" & My.Application.Info.Version.ToString & "." & CurPatch_No.ToString
     End Sub
 
@@ -18,6 +19,32 @@ Partial Public Class Form1
     ''' </summary>
     Public Sub Backup_Sqlite_Progress(Args1 As SQLBackup.ExportProgressArgs) Handles mb.SQLite_ExportProgressChanged
         Args = Args1
+    End Sub
+    ''' <summary>
+    ''' Runs the backup once, after the form is up. No argument, or DEBUG (which also turns the
+    ''' debug log on), shows the folder picker; any other first argument is the destination folder.
+    ''' </summary>
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
+        Timer1.Stop()
+        Dim Backup_Folder As String = ""
+        If My.Application.CommandLineArgs.Count < 1 OrElse My.Application.CommandLineArgs(0) = "DEBUG" Then
+            If My.Application.CommandLineArgs.Count > 0 Then Log_Debug = True
+            FolderBrowserDialog1.ShowNewFolderButton = True
+            FolderBrowserDialog1.SelectedPath = DataDir
+            If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then Backup_Folder = FolderBrowserDialog1.SelectedPath
+            If Backup_Folder.Trim.Length = 0 Then
+                MsgBox("Process cancelled by User", MsgBoxStyle.Exclamation)
+                Me.Close()
+                Exit Sub
+            End If
+        Else
+            Backup_Folder = My.Application.CommandLineArgs(0)
+        End If
+        If Cmn_Config.Debug_Active Then Log_Debug = True
+
+        Take_Backup(Backup_Folder)
+        Threading.Thread.Sleep(3000)
+        Me.Close()
     End Sub
     Public Sub Backup_MySQL_Progress(Args1 As SQLBackup.ExportProgressArgs) Handles mb.MYSQL_ExportProgressChanged
         Args = Args1
@@ -63,10 +90,11 @@ Partial Public Class Form1
         Return Pass
     End Function
     ''' <summary>
-    ''' This exports whichever engine Tbl_List(Tbl_No) names. Tbl and Tbl_No must be set first, and
-    ''' Tbl needs at least one entry.
+    ''' This exports the table Tbl_List(Tbl_No) names, with whichever engine it names. Tbl_No must
+    ''' be set first. False when the export throws.
     ''' </summary>
-    Public Sub MySQL_Backup()
+    Public Function MySQL_Backup() As Boolean
+        Dim Tbl As New List(Of String) From {Tbl_List(Tbl_No).Tb_Name}
         mb.ExportInfo.TablesToBeExportedList = Tbl
         mb.ExportInfo.EnableEncryption = True
         mb.ExportInfo.EncryptionPassword = "<BACKUP_ENCRYPTION_PASSWORD>"
@@ -87,19 +115,24 @@ Partial Public Class Form1
 
             End Try
         End If
-        If Tbl_List(Tbl_No).Engine = "SQLITE" Then
-            mb.Export_Sqlite(Output_File, Tbl_List(Tbl_No).DB_Name)
-        Else
-            ' The export takes its own auth type, so the fields are copied over one by one.
-            Dim Conn_Info As SQLBackup.SQL_Connectors.DBMS_Auth_Struc
-            Conn_Info.Password = Common.MySQL_Auth.Password
-            Conn_Info.Port = Common.MySQL_Auth.Port
-            Conn_Info.Server = Common.MySQL_Auth.Server
-            Conn_Info.User = Common.MySQL_Auth.User
-            Conn_Info.WS_ID = Common.MySQL_Auth.WS_ID
+        Try
+            If Tbl_List(Tbl_No).Engine = "SQLITE" Then
+                mb.Export_Sqlite(Output_File, Tbl_List(Tbl_No).DB_Name)
+            Else
+                ' The export takes its own auth type, so the fields are copied over one by one.
+                Dim Conn_Info As SQLBackup.SQL_Connectors.DBMS_Auth_Struc
+                Conn_Info.Password = Common.MySQL_Auth.Password
+                Conn_Info.Port = Common.MySQL_Auth.Port
+                Conn_Info.Server = Common.MySQL_Auth.Server
+                Conn_Info.User = Common.MySQL_Auth.User
+                Conn_Info.WS_ID = Common.MySQL_Auth.WS_ID
 
-            mb.Export_MySql(Output_File, Tbl_List(Tbl_No).DB_Name, Conn_Info)
-        End If
-    End Sub
+                mb.Export_MySql(Output_File, Tbl_List(Tbl_No).DB_Name, Conn_Info)
+            End If
+        Catch ex As Exception
+            Return False
+        End Try
+        Return True
+    End Function
 
 End Class

@@ -44,7 +44,7 @@ Module Backup_Module
     ''' Backup_Archive or Backup_Copies settings.
     ''' </summary>
     Public Sub Startup_Tasks()
-        Exec_Load_Common_Config(Cmn_Config, True)
+        Common.Exec_Load_Common_Config(Cmn_Config, True)
         Form1.DB_Backup_Lbl.Visible = False
         Form1.DB_Backup_Progressbar.Visible = False
         Form1.Backup_Table_Progress.Visible = False
@@ -87,7 +87,8 @@ Module Backup_Module
         Dim LC2 As New SQLite_Connectors(1), LC As New SQL_Connectors(1), Num_Rows As Integer = 0
 
         If Engine = "SQLITE" Then
-            If OpenConnection2(LC2.Conn, DB, False, True) Then
+            If Common.OpenConnection2(LC2.Conn, DB, False, True) Then
+                LC2.Cmd = LC2.Conn.CreateCommand
                 LC2.Cmd.CommandText = "SELECT COUNT(*) FROM " & table
                 Try
                     Num_Rows = CInt(LC2.Cmd.ExecuteScalar)
@@ -96,7 +97,8 @@ Module Backup_Module
                 LC2.Conn.Close()
             End If
         Else
-            If OpenConnection2(LC.Conn, DB, False, True) Then
+            If Common.OpenConnection2(LC.Conn, DB, False, True) Then
+                LC.Cmd = LC.Conn.CreateCommand
                 LC.Cmd.CommandText = "SELECT COUNT(*) FROM " & table
                 Try
                     Num_Rows = CInt(LC.Cmd.ExecuteScalar)
@@ -172,7 +174,7 @@ Module Backup_Module
         Dim loop_cnt As Integer
         For loop_cnt = 0 To Tbl_List.Count - 1
             ' Waits until the worker is idle before it starts the next table. Sleeping here blocks
-            ' the form, so labels only repaint at the DoEvents calls.
+            ' the form, so labels only repaint at the Common.DoEvents calls.
             Do While D.IsBusy
                 System.Threading.Thread.Sleep(300)
             Loop
@@ -183,7 +185,7 @@ Module Backup_Module
             Form1.DB_Backup_Lbl.Text = "Exporting Database : " & Tbl_List(loop_cnt).DB_Name & ", Table : " & Tbl_List(loop_cnt).Tb_Name
 
             Form1.Backup_Table_Progress.Value = 0
-            DoEvents()
+            Common.DoEvents()
             DoLog_Debug("Executing Export of Database : " & Tbl_List(loop_cnt).DB_Name & ", Table : " & Tbl_List(loop_cnt).Tb_Name & ", Rows : " & Tbl_List(loop_cnt).Rows.ToString)
             CurFile_Start = Now
 
@@ -208,7 +210,8 @@ Module Backup_Module
         ' reset.
         Tbl_List.Clear()
 
-        If OpenConnection_Local_UnEncrypted(LC.Conn, DDL_DataBase, Nothing) Then
+        If Common.OpenConnection_Local_UnEncrypted(LC.Conn, Common.DDL_DataBase, Nothing) Then
+            LC.Cmd = LC.Conn.CreateCommand
             If Log_Debug Then
                 ' Opened with append False, so each backup run starts a new debug log.
                 Dim Debug_Writer As New StreamWriter(Debug_File, False)
@@ -266,9 +269,9 @@ exit_for:
             Table = Tbl_List(i)
 
             If Table.Engine = "SQLITE" Then
-                Tbl_Exists = SQLite_Table_Exists(Table.DB_Name, Table.Tb_Name)
+                Tbl_Exists = Common.SQLite_Table_Exists(Table.DB_Name, Table.Tb_Name)
             Else
-                Tbl_Exists = MySQL_Table_Exists(Table.DB_Name, Table.Tb_Name)
+                Tbl_Exists = Common.MySQL_Table_Exists(Table.DB_Name, Table.Tb_Name)
             End If
             ' A table that does not exist stays in the list with Rows at 0, so it is still handed
             ' to the export.
@@ -379,7 +382,7 @@ exit_for:
         Form1.Backup_Dtl.Text = "Cleaning Data Folder"
 
         Form1.Refresh()
-        DoEvents()
+        Common.DoEvents()
         Empty_Folder(Temp_Backup_Folder, "*.*")
         Empty_Folder(ToZip_Folder, "*.*")
         ' Leftover export files in DataDir are removed so they cannot be picked up again.
@@ -388,7 +391,7 @@ exit_for:
         Form1.ProgressBar1.Value = 5
         Form1.Backup_Dtl.Text = "Verifying Disk Space"
         Form1.Refresh()
-        DoEvents()
+        Common.DoEvents()
         ' If the space check fails, the jump goes past try_exit. No history or detail rows are
         ' written, and only the kicker file is removed.
         If Not Calc_Disk_Space(REG_CS) Then GoTo Exit_sub
@@ -396,7 +399,7 @@ exit_for:
         Form1.ProgressBar1.Value = 10
         Form1.Backup_Dtl.Text = "Backing Up Databases"
         Form1.Refresh()
-        DoEvents()
+        Common.DoEvents()
 
         Backup_Err_Found = False
         Backup_Databases(10, 45)
@@ -417,7 +420,7 @@ exit_for:
         Form1.Backup_Speed_Lbl.Visible = False
 
         Form1.Backup_Dtl.Text = "Gathering File List to Backup "
-        DoEvents()
+        Common.DoEvents()
 
         Try
             Zip_Disp_File = "\BACKUP ZENTAZA " & Format(Now, "yyyy-MM-dd HH.mm.ss").ToString & "_" & My.Application.Info.Version.ToString & "-V4.zip"
@@ -483,7 +486,7 @@ exit_for:
                 Form1.DB_Backup_Progressbar.Value = 0
                 Form1.DB_Backup_Lbl.Visible = True
                 Form1.DB_Backup_Progressbar.Visible = True
-                DoEvents()
+                Common.DoEvents()
                 ' CreateFromDirectory throws if the zip already exists. The names carry the time
                 ' to the second, which keeps them distinct from earlier runs.
                 CreateFromDirectory(ToZip_Folder, Temp_File)
@@ -519,7 +522,7 @@ Save_Drug_DB:
 
         Form1.ProgressBar1.Value = 55
         Form1.DB_Backup_Progressbar.Visible = False
-        DoEvents()
+        Common.DoEvents()
 
 Save_Drug_DB2:
         Try
@@ -561,7 +564,7 @@ Save_Drug_DB2:
 
         Form1.ProgressBar1.Value = 60
         Form1.DB_Backup_Progressbar.Visible = False
-        DoEvents()
+        Common.DoEvents()
 
 Save_Pill_Photos:
 
@@ -603,7 +606,7 @@ Save_Pill_Photos:
 
         Form1.ProgressBar1.Value = 65
         Form1.DB_Backup_Progressbar.Visible = False
-        DoEvents()
+        Common.DoEvents()
 
 Save_Archives:
         Try
@@ -642,7 +645,7 @@ Save_Archives:
 
 
 Add_Files_To_Backup:
-        DoEvents()
+        Common.DoEvents()
         Empty_Folder(ToZip_Folder, "*.*")
         ' A blank or missing backup folder leaves every zip in Temp and records the run as failed.
         If (Backup_Folder.Trim.Length > 0) AndAlso My.Computer.FileSystem.DirectoryExists(Backup_Folder) Then
@@ -662,7 +665,7 @@ Add_Files_To_Backup:
                 Form1.DB_Backup_Lbl.Text = "Copying Main Backup File to Final Location"
                 My.Computer.FileSystem.CopyFile(Temp_Backup_Folder & Zip_Disp_File, Backup_Folder & "\" & Zip_Disp_File)
                 Form1.ProgressBar1.Value = 70
-                DoEvents()
+                Common.DoEvents()
             Catch ex As Exception
                 Err_Found = True
                 DoLog_Debug("Error Copying Main File to " & Backup_Folder & " - " & ex.Message)
@@ -685,7 +688,7 @@ save_drug_zip:
                 Form1.DB_Backup_Lbl.Text = "Copying Drug Database Backup File to Final Location"
                 My.Computer.FileSystem.CopyFile(Temp_Backup_Folder & Zip_Drug_File, Backup_Folder & "\" & Zip_Drug_File)
                 Form1.ProgressBar1.Value = 75
-                DoEvents()
+                Common.DoEvents()
             Catch ex As Exception
                 DoLog_Debug("Error Copying Drug Database Backup File at Final Location - " & ex.Message, True)
                 messages.Add("Error Copying Drug Database Backup File at final Location - " & ex.Message)
@@ -695,7 +698,7 @@ save_drug_zip:
             Try
                 My.Computer.FileSystem.DeleteFile(Temp_Backup_Folder & Zip_Drug_File)
                 Form1.ProgressBar1.Value = 80
-                DoEvents()
+                Common.DoEvents()
             Catch ex As Exception
                 DoLog_Debug("Error Deleting File " & Temp_Backup_Folder & Zip_Drug_File & " - " & ex.Message, True)
             End Try
@@ -709,7 +712,7 @@ save_Photo_Zip:
                 Form1.DB_Backup_Lbl.Text = "Copying Pill Photos Backup File to Final Location"
                 My.Computer.FileSystem.CopyFile(Temp_Backup_Folder & Zip_Photos_File, Backup_Folder & "\" & Zip_Photos_File)
                 Form1.ProgressBar1.Value = 85
-                DoEvents()
+                Common.DoEvents()
             Catch ex As Exception
                 Err_Found = True
                 DoLog_Debug("Error Copying Pill Photos Backup to " & Backup_Folder & " - " & ex.Message, True)
@@ -731,7 +734,7 @@ save_archive_Zip:
                 Form1.DB_Backup_Lbl.Text = "Copying Archive Backup File to Final Location"
                 My.Computer.FileSystem.CopyFile(Temp_Backup_Folder & Zip_Archive_File, Backup_Folder & "\" & Zip_Archive_File)
                 Form1.ProgressBar1.Value = 95
-                DoEvents()
+                Common.DoEvents()
             Catch ex As Exception
                 Err_Found = True
                 DoLog_Debug("Error Copying Archive Backup File to " & Backup_Folder & " - " & ex.Message, True)
@@ -749,32 +752,32 @@ save_archive_Zip:
 
         Form1.ProgressBar1.Value = 96
         Form1.DB_Backup_Lbl.Visible = False
-        DoEvents()
+        Common.DoEvents()
 
         ' Trimming runs only once every zip copy has been tried. run_date is the same stamp used
         ' for the history rows of this run.
-        Clean_Backup_Copies(Backup_Folder, Cmn_Config.Backup_Copies, run_date)
+        Common.Clean_Backup_Copies(Backup_Folder, Cmn_Config.Backup_Copies, run_date)
 
         Form1.ProgressBar1.Value = 97
-        DoEvents()
+        Common.DoEvents()
 
 try_exit:
 
         Form1.DB_Backup_Lbl.Visible = False
-        DoEvents()
+        Common.DoEvents()
 
         ' Either a table export error or a later step error marks the whole run as failed in the
         ' history.
         If Err_Found Or Backup_Err_Found Then
             Form1.Backup_Success.Text = "Error during Backup !"
             Form1.Backup_Success.BackColor = Color.Red
-            Log_Backup_History("Backup Failed - See details", run_date)
+            Common.Log_Backup_History("Backup Failed - See details", run_date)
         Else
-            Log_Backup_History("Backup Successful !", run_date)
+            Common.Log_Backup_History("Backup Successful !", run_date)
             Form1.Backup_Success.Text = "Backup Successful !"
         End If
         For i2 As Integer = 0 To messages.Count - 1
-            Log_Backup_Detail(messages(i2), run_date)
+            Common.Log_Backup_Detail(messages(i2), run_date)
         Next
         messages.Clear()
 
@@ -790,7 +793,7 @@ try_exit:
         Empty_Folder(Temp_Backup_Folder, "*.MYSQLBKP")
         Empty_Folder(ToZip_Folder, "*.*")
         Form1.ProgressBar1.Value = 97
-        DoEvents()
+        Common.DoEvents()
 
 Exit_sub:
 
@@ -803,7 +806,7 @@ Exit_sub:
             End Try
         End If
         Form1.ProgressBar1.Value = 100
-        DoEvents()
+        Common.DoEvents()
     End Sub
 
 End Module
