@@ -50,7 +50,7 @@ Public Class ForgetPW
     Private Sub Send_to_email_Click(sender As Object, e As EventArgs) Handles Send_to_email.Click
         Dim SmtpMail As New SmtpClient("smtp.gmail.com", Cmn_NonSQL.Port_eMail)
 
-        SmtpMail.UseDefaultCredentials = True
+        If Type.GetType("Mono.Runtime") Is Nothing Then SmtpMail.UseDefaultCredentials = True
         SmtpMail.EnableSsl = True
 
         Dim Common As Common_Config_Struc
