@@ -277,7 +277,7 @@ Module Common_Module
             If Config.Common.Languages(I).Full.Trim.Length = 0 Then
                 For J = 0 To Cmn_NonSQL.Language_List.Count - 1
                     If Cmn_NonSQL.Language_List.Item(J).Abbrev.ToUpper.Trim = Config.Common.Languages(I).Abbrev.ToUpper.Trim Then
-                        Dim Lang As Common.Non_SQL.Language_Struc = Cmn_NonSQL.Language_List.Item(J)
+                        Dim Lang As Common.Non_SQL.Language_Info_Struc = Cmn_NonSQL.Language_List.Item(J)
                     End If
                 Next
             End If

@@ -97,10 +97,11 @@ Partial Class Form1
     ' container of the radio buttons put in it.
     Private Function Box(parent As Control, gb As GroupBox, text As String, ParamArray ctrls() As Control) As GroupBox
         If gb Is Nothing Then gb = New GroupBox
-        gb.Text = text : gb.AutoSize = True : gb.AutoSizeMode = AutoSizeMode.GrowAndShrink
+        gb.Text = text
         Dim f As New FlowLayoutPanel With {.AutoSize = True, .Location = New Point(4, 18), .MaximumSize = New Size(540, 0)}
         f.Controls.AddRange(ctrls)
         gb.Controls.Add(f)
+        gb.Size = f.GetPreferredSize(New Size(540, 0)) + New Size(10, 24)
         parent.Controls.Add(gb)
         Return gb
     End Function

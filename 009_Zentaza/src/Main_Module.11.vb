@@ -21,7 +21,7 @@ Partial Module Main_Module
         Form1.eMail_LTC_Guid_Btn.Enabled = False
         Common.DoEvents()                                               'Update the VB Screen
         Dim SMTP As New SmtpClient("smtp.gmail.com", Port_eMail)
-        SMTP.UseDefaultCredentials = True
+        If Type.GetType("Mono.Runtime") Is Nothing Then SMTP.UseDefaultCredentials = True
         SMTP.EnableSsl = True 'TLS security on google works like a SSL cert  
         message.Subject = "Zentaza : eMAR Facility Code" 'Create the body of Email
         ' Must follow UseDefaultCredentials = True, because that setting replaces Credentials with

@@ -55,7 +55,7 @@ Public Class SecurityCenter
             Dim rol_cls As Roles_Struc = Get_Role_Info(Role1_LB.SelectedItem.ToString)
             If rol_cls.Role_Id > 0 And usr_cls.User_Id > 0 Then
                 Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
-                If Common.OpenConnection2(Sql_cls.Conn, SQL_Cls.SECURITY_DB, True, False) Then
+                If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
                     Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
                     Sql_cls.Cmd.CommandText = "INSERT INTO USER_BY_ROLES ( USER_ID, ROLE_ID, LAST_TMST, USERID) VALUES("
                     Sql_cls.Cmd.CommandText &= usr_cls.User_Id.ToString & "," & rol_cls.Role_Id.ToString & ","
@@ -124,7 +124,7 @@ Public Class SecurityCenter
         If Valid_User_creation() Then
             Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
             Dim next_user_id As Integer = 0
-            If Common.OpenConnection2(Sql_cls.Conn, SQL_Cls.SECURITY_DB, True, False) Then
+            If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
                 Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
                 Sql_cls.Cmd.CommandText = "SELECT MAX(USER_ID) FROM USERS "
                 Try
@@ -217,7 +217,7 @@ Label1:
             End While
             Load_UserRoleTab_component()
             Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
-            If Common.OpenConnection2(Sql_cls.Conn, SQL_Cls.SECURITY_DB, True, False) Then
+            If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
                 Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
                 Sql_cls.Cmd.CommandText = "DELETE FROM USER_BY_ROLES "
                 Sql_cls.Cmd.CommandText &= "WHERE USER_ID = " & usr_cls.User_Id.ToString
@@ -246,7 +246,7 @@ Label1:
 
     Private Sub DELETE_ROLE(ByRef rId As Integer)
         Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
-        If Common.OpenConnection2(Sql_cls.Conn, SQL_Cls.SECURITY_DB, True, False) Then
+        If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
             Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
             Sql_cls.Cmd.CommandText = "DELETE FROM ROLES "
             Sql_cls.Cmd.CommandText &= "WHERE ROLE_ID = " & rId.ToString
@@ -263,7 +263,7 @@ Label1:
 
     Private Sub DELETE_FUNC_ROLE(ByRef rId As Integer)
         Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
-        If Common.OpenConnection2(Sql_cls.Conn, SQL_Cls.SECURITY_DB, True, False) Then
+        If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
             Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
             Sql_cls.Cmd.CommandText = "DELETE FROM FUNCTION_BY_ROLES "
             Sql_cls.Cmd.CommandText &= "WHERE ROLE_ID = " & rId.ToString
@@ -280,7 +280,7 @@ Label1:
 
     Private Sub DELETE_USERS_ROLE(ByRef rId As Integer)
         Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
-        If Common.OpenConnection2(Sql_cls.Conn, SQL_Cls.SECURITY_DB, True, False) Then
+        If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
             Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
             Sql_cls.Cmd.CommandText = "DELETE FROM USER_BY_ROLES "
             Sql_cls.Cmd.CommandText &= "WHERE ROLE_ID = " & rId.ToString
@@ -332,7 +332,7 @@ Label1:
 
     Private Sub Init_Security_List()
         Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
-        If Common.OpenConnection2(Sql_cls.Conn, SQL_Cls.SECURITY_DB, True, False) Then
+        If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
             Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
             Sql_cls.Cmd.CommandText = "SELECT USER_ID, LOGON_USER_ID, USER_NAME, PASSWORD, NEW_FLG, LAST_TMST, "
             Sql_cls.Cmd.CommandText &= "MOD_USERID, KEEP_FLG, EMAIL_ADDR "
@@ -431,7 +431,7 @@ Label1:
     Private Sub INSERT_FUNC_ROLE(ByRef itm As Function_By_Roles_Struc)
         Dim dt_string As String = Format(Date.Now, "yyyy-MM-dd HH:mm")
         Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
-        If Common.OpenConnection2(Sql_cls.Conn, SQL_Cls.SECURITY_DB, True, False) Then
+        If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
             Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
             Sql_cls.Cmd.CommandText = "INSERT INTO FUNCTION_BY_ROLES (ROLE_ID, FUNC_ID, LAST_TMST, USERID) VALUES( "
             Sql_cls.Cmd.CommandText &= itm.Role_Id.ToString & "," & itm.Func_Id.ToString & ","
@@ -520,7 +520,7 @@ Label1:
             ' save 
             Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
             Dim next_role_id As Integer = 0
-            If Common.OpenConnection2(Sql_cls.Conn, SQL_Cls.SECURITY_DB, True, False) Then
+            If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
                 Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
                 Sql_cls.Cmd.CommandText = "SELECT MAX(ROLE_ID) FROM ROLES "
                 Try
@@ -589,7 +589,7 @@ Label1:
                     u.User_Name = Me.UserName_TB.Text
                     u.Email_addr = Me.Email_TB.Text
                     Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
-                    If Common.OpenConnection2(Sql_cls.Conn, SQL_Cls.SECURITY_DB, True, False) Then
+                    If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
                         Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
                         Sql_cls.Cmd.CommandText = "UPDATE USERS SET USER_NAME = @user_name, "
                         Sql_cls.Cmd.CommandText &= "EMAIL_ADDR = @email_addr "
@@ -642,7 +642,7 @@ Label1:
         Dim rol_cls As Roles_Struc = Get_Role_Info(User_TV.SelectedNode.Text)
         If rol_cls.Role_Id > 0 And usr_cls.User_Id > 0 Then
             Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
-            If Common.OpenConnection2(Sql_cls.Conn, SQL_Cls.SECURITY_DB, True, False) Then
+            If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
                 Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
                 Sql_cls.Cmd.CommandText = "DELETE FROM USER_BY_ROLES "
                 Sql_cls.Cmd.CommandText &= "WHERE USER_ID = " & usr_cls.User_Id.ToString
@@ -690,7 +690,7 @@ Label1:
         Next
 
         Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
-        If Common.OpenConnection2(Sql_cls.Conn, SQL_Cls.SECURITY_DB, True, False) Then
+        If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
             Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
             Sql_cls.Cmd.CommandText = " UPDATE USERS SET PASSWORD = @password, NEW_FLG = 'Y', "
             Sql_cls.Cmd.CommandText &= " LAST_PASSWORD10 = LAST_PASSWORD9, LAST_PASSWORD9 = LAST_PASSWORD8, LAST_PASSWORD8 = LAST_PASSWORD7, LAST_PASSWORD7 = LAST_PASSWORD6, "
@@ -979,7 +979,7 @@ Label2:
         Init_Security_List()
         Load_UserTab_component()
         Set_Create_Button()
-        Dim cmn_cfg_cls As Non_SQL.Common_Config_Struc = Exec_Load_Config(False, True, False, False).Common
+        Dim cmn_cfg_cls As Non_SQL.Common_Config_Struc = Common.Exec_Load_Config(False, True, False, False).Common
 
         If My.Application.Info.Version.Major >= 10 Then
             Me.Allow_Multiple_Logon.Visible = True
@@ -1237,7 +1237,7 @@ Label2:
     Private Function Validate_Admin_UserId() As Boolean
         Dim result As Boolean = False
         Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
-        If Common.OpenConnection2(Sql_cls.Conn, SQL_Cls.SECURITY_DB, True, False) Then
+        If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
             Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
             Sql_cls.Cmd.CommandText = "SELECT A.USER_ID, COUNT(*) "
             Sql_cls.Cmd.CommandText &= "FROM USERS A LEFT JOIN USER_BY_ROLES B ON A.USER_ID = B.USER_ID "

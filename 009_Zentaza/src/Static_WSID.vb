@@ -48,8 +48,8 @@ Public Class Static_WSID
 
         ' A blank or whitespace-only stored ID counts as none and causes a new one to be
         ' generated.
-        If Config.Static_Machine_GUID.Trim.Length > 0 Then
-            WS_ID.Text = Config.Static_Machine_GUID
+        If Config.Common.Static_Machine_GUID.Trim.Length > 0 Then
+            WS_ID.Text = Config.Common.Static_Machine_GUID
         Else
             ' A new ID is a GUID with hyphens removed and uppercased, 32 hex characters such as
             ' 3F2504E04F8911D39A0C0305E82C3301; saving it at once keeps the same ID on every later
@@ -61,7 +61,7 @@ Public Class Static_WSID
 
     End Sub
 
-    Private fromAddr As New MailAddress(MAil_Userid, "Zentaza Info")
+    Private fromAddr As New MailAddress(Config.Common.MAil_Userid, "Zentaza Info")
     Private message As MailMessage
 
     Private Key_AsyncState As Object
@@ -96,12 +96,12 @@ Public Class Static_WSID
 
         Dim Mail_Client As New SmtpClient("smtp.gmail.com", Port_eMail)
 
-        Mail_Client.UseDefaultCredentials = True
+        If Type.GetType("Mono.Runtime") Is Nothing Then Mail_Client.UseDefaultCredentials = True
         Mail_Client.EnableSsl = True
 
-        message.Subject = "WorkStation ID : " + Pharm_Name
+        message.Subject = "WorkStation ID : " + Config.Common.Pharm_Name
 
-        Mail_Client.Credentials = New System.Net.NetworkCredential(MAil_Userid, Mail_password)
+        Mail_Client.Credentials = New System.Net.NetworkCredential(Config.Common.MAil_Userid, Config.Common.Mail_password)
 
         message.Sender = fromAddr
         message.IsBodyHtml = True
@@ -110,11 +110,11 @@ Public Class Static_WSID
 
         message.Body += "<p>" & "WorkStation ID : " & "<span style=""font-family: arial,helvetica,sans-serif; color: #3366ff;""><strong><span style=""font-size: small;"">"
         message.Body += WS_ID.Text & "</span></strong></span></p><br>"
-        message.Body += "<p>" & "Pharmacy Address : " & Pharm_Adr1 & "</p>"
-        message.Body += "<p>" & "Pharmacy City    : " & Pharm_City & "</p>"
-        message.Body += "<p>" & "Pharmacy State   : " & Pharm_State & "</p>"
-        message.Body += "<p>" & "Pharmacy Zip     : " & Pharm_Zip & "</p>"
-        message.Body += "<p>" & "Pharmacy Phone   : " & Pharm_Phone & "</p><br>"
+        message.Body += "<p>" & "Pharmacy Address : " & Config.Common.Pharm_Adr1 & "</p>"
+        message.Body += "<p>" & "Pharmacy City    : " & Config.Common.Pharm_City & "</p>"
+        message.Body += "<p>" & "Pharmacy State   : " & Config.Common.Pharm_State & "</p>"
+        message.Body += "<p>" & "Pharmacy Zip     : " & Config.Common.Pharm_Zip & "</p>"
+        message.Body += "<p>" & "Pharmacy Phone   : " & Config.Common.Pharm_Phone & "</p><br>"
         message.Body += "<p>" & "Return email : " & email & "</p><br>"
 
         message.Body += "</body>"
