@@ -305,10 +305,11 @@ CloseDB:
         Dim sqlCons As New SQL_Cls.SQL_Connectors(1)
         If Common.OpenConnection2(sqlCons.Conn, SQL_Cls.SECURITY_DB, True, False) Then
             sqlCons.Cmd = sqlCons.Conn.CreateCommand
-            sqlCons.Cmd.CommandText = "UPDATE USERS SET PASSWORD = @pw, NEW_FLG = @new_flg, "
+            ' MySQL sets the columns left to right, so the old password moves into the history first.
+            sqlCons.Cmd.CommandText = "UPDATE USERS SET "
             sqlCons.Cmd.CommandText += " LAST_PASSWORD10 = LAST_PASSWORD9, LAST_PASSWORD9 = LAST_PASSWORD8, LAST_PASSWORD8 = LAST_PASSWORD7, LAST_PASSWORD7 = LAST_PASSWORD6, "
             sqlCons.Cmd.CommandText += " LAST_PASSWORD6 = LAST_PASSWORD5, LAST_PASSWORD5 = LAST_PASSWORD4, "
-            sqlCons.Cmd.CommandText += " LAST_PASSWORD4 = LAST_PASSWORD3, LAST_PASSWORD3 = LAST_PASSWORD2, LAST_PASSWORD2 = LAST_PASSWORD1, LAST_PASSWORD1 = PASSWORD, "
+            sqlCons.Cmd.CommandText += " LAST_PASSWORD4 = LAST_PASSWORD3, LAST_PASSWORD3 = LAST_PASSWORD2, LAST_PASSWORD2 = LAST_PASSWORD1, LAST_PASSWORD1 = PASSWORD, PASSWORD = @pw, NEW_FLG = @new_flg, "
             sqlCons.Cmd.CommandText += " LAST_TMST = '" + Format(Now, "yyyy-MM-dd HH:mm") + "'"
             sqlCons.Cmd.CommandText += " WHERE USER_ID = " + userId.ToString
             sqlCons.Cmd.Parameters.AddWithValue("@pw", pw)
