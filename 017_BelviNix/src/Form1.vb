@@ -18,7 +18,9 @@ Public Class Form1
     ''' alone.
     ''' </summary>
     Public Function OpenConnection2(ByRef Conn As SQLiteConnection, DB As String) As Boolean
-        Dim PW As String = "<DB_PASSWORD>"
+        ' The local files are plain here (the code held a placeholder): the Linux SQLite interop has
+        ' no encryption codec and refuses any non-empty password.
+        Dim PW As String = ""
         If Conn.State = ConnectionState.Closed Then
             ' DB is a base name. For example "DISPCFG" opens DataDir\DISPCFG.DB3.
             Conn.ConnectionString = "Data Source=" & DataDir & "\" & DB & ".DB3"
@@ -374,14 +376,19 @@ Public Class Form1
             p.StartInfo.RedirectStandardError = True
             p.StartInfo.CreateNoWindow = True
             p.StartInfo.UseShellExecute = False
-            p.Start()
-            Do Until p.HasExited = True
-                p.WaitForExit(100)
+            Try
+                p.Start()
+                Do Until p.HasExited = True
+                    p.WaitForExit(100)
 
-            Loop
-            Thread.Sleep(100)
-            Error_Message = p.StandardOutput.ReadToEnd
-            p.Close()
+                Loop
+                Thread.Sleep(100)
+                Error_Message = p.StandardOutput.ReadToEnd
+                p.Close()
+            Catch ex As Exception
+                ' No msiexec.exe (not Windows): the test below then counts the uninstall as failed.
+                Error_Message = ex.Message
+            End Try
         End If
 
         ' This is the same test that started msiexec. If the executable or the registry entry is
