@@ -341,7 +341,7 @@ Partial Public Class SQL_Cls
                                 If (Rdr(rdr_fld)).ToString.Length = 0 Then
                                     If IsDate(DDL_List(i).Col_Default) Then
                                         IE = Format(Cmn_NonSQL.REturn_Date(Rdr(rdr_fld).ToString, CDate(DDL_List(i).Col_Default)), "yyyy-MM-dd HH:mm:ss")
-                                    ElseIf DDL_List(i).Col_Default.Contains("CURRENT") Then
+                                    ElseIf DDL_List(i).Col_Default.ToUpper.Contains("CURRENT") Then
                                         IE = Format(Cmn_NonSQL.REturn_Date(Rdr(rdr_fld).ToString, Now), "yyyy-MM-dd HH:mm:ss")
                                     Else
                                         IE = Format(Cmn_NonSQL.REturn_Date(Rdr(rdr_fld).ToString, CDate(DDL_List(i).Col_Default)), "yyyy-MM-dd HH:mm:ss")

@@ -80,7 +80,7 @@ Partial Public Class SQL_Cls
                                     If IsDate(DDL_List(I).Col_Default) = True Then
                                         Dte_Value = Format(Cmn_NonSQL.REturn_Date(Rdr.Item(Fld_Idx).ToString, CDate(DDL_List(I).Col_Default)), "yyyy-MM-dd HH:mm:ss")
                                     Else
-                                        If DDL_List(I).Col_Default.Contains("CURRENT") = True Then
+                                        If DDL_List(I).Col_Default.ToUpper.Contains("CURRENT") = True Then
                                             Dte_Value = Format(Cmn_NonSQL.REturn_Date(Rdr.Item(Fld_Idx).ToString, Now), "yyyy-MM-dd HH:mm:ss")
                                         Else
                                             Dte_Value = Format(Cmn_NonSQL.REturn_Date(Rdr.Item(Fld_Idx).ToString, CDate(DDL_List(I).Col_Default)), "yyyy-MM-dd HH:mm:ss")
@@ -153,8 +153,9 @@ Partial Public Class SQL_Cls
     Public Function MySQL_Index_Exists(ByVal DB As String, ByVal Inx_Name As String, ByVal TB_Name As String) As Boolean
         Dim Conns As New SQL_Connectors(1)
         Dim Inx_count As Integer = 0
-        ' Unlike the table and field checks, DB is used as given without the store suffix. Query
+        ' As in the table and field checks, a name without "_" gets the store suffix. Query
         ' errors are reported and treated as not found.
+        If MySQL_Auth.Store_ID.Trim.Length > 0 And DB.Contains("_") = False Then DB = DB & "_" & MySQL_Auth.Store_ID
         If OpenConnection2(Conns.Conn, DB, False, False) = True Then
             Conns.Cmd = Conns.Conn.CreateCommand
             Conns.Cmd.CommandText = "SELECT COUNT(*) FROM INFORMATION_SCHEMA.STATISTICS WHERE index_name=@Inx_Name"
@@ -248,7 +249,7 @@ Partial Public Class SQL_Cls
                 If Default_Val_Str IsNot Nothing Then
                     ' A CURRENT... default on a DATETIME is an expression and must stay unquoted.
                     ' Every other string default is quoted.
-                    If Type.ToUpper.Contains("DATETIME") And Default_Val_Str.Contains("CURRENT") Then
+                    If Type.ToUpper.Contains("DATETIME") And Default_Val_Str.ToUpper.Contains("CURRENT") Then
                         Conns.Cmd.CommandText &= " NOT NULL DEFAULT " & Default_Val_Str
                     Else
                         Conns.Cmd.CommandText &= " NOT NULL DEFAULT '" & Default_Val_Str & "'"
@@ -399,9 +400,9 @@ Partial Public Class SQL_Cls
                             ' NULL and CURRENT... defaults are keywords and stay unquoted. Other
                             ' string defaults are wrapped in double quotes. Integer defaults are
                             ' never quoted.
-                            If Default_Val_Str IsNot Nothing And Use_Default_Val <> "NULL" And Not Use_Default_Val.StartsWith("CURRENT") Then
+                            If Default_Val_Str IsNot Nothing And Use_Default_Val <> "NULL" And Not Use_Default_Val.ToUpper.StartsWith("CURRENT") Then
                                 Conns.Cmd.CommandText &= " DEFAULT """ & Use_Default_Val & """"
-                            ElseIf Default_Val_Str IsNot Nothing And (Use_Default_Val = "NULL" Or Use_Default_Val.StartsWith("CURRENT")) Then
+                            ElseIf Default_Val_Str IsNot Nothing And (Use_Default_Val = "NULL" Or Use_Default_Val.ToUpper.StartsWith("CURRENT")) Then
                                 Conns.Cmd.CommandText &= " DEFAULT " & Use_Default_Val
                             ElseIf Default_Val_Int IsNot Nothing Then
                                 Conns.Cmd.CommandText &= " DEFAULT " & Use_Default_Val

@@ -18,9 +18,6 @@ Partial Public Class SQL_Cls
         Dim Key As New Non_SQL.Primary_Key_Struc
         Dim Last_Tb As String = ""
         Dim Temp_Fields As New List(Of String)
-        ' The store ID is appended unless the name already has an underscore, so "ABC" with store
-        ' "7" becomes "ABC_7". A name that is already suffixed is left as is.
-        If MySQL_Auth.Store_ID.Trim.Length > 0 And DB.Contains("_") = False Then DB = DB & "_" & MySQL_Auth.Store_ID
         If OpenConnection_Local_UnEncrypted(SqLite.Conn, DDL_DataBase, Nothing) = True Then
             SqLite.Cmd = SqLite.Conn.CreateCommand
             SqLite.Cmd.CommandText = "SELECT COL_NAME, TB_NAME FROM DDL_DEF "
@@ -59,6 +56,9 @@ Partial Public Class SQL_Cls
             End Try
             SqLite.Conn.Close()
         End If
+        ' The store ID is appended unless the name already has an underscore, so "ABC" with store
+        ' "7" becomes "ABC_7". DDL_DEF rows are keyed by the base name, so this follows their read.
+        If MySQL_Auth.Store_ID.Trim.Length > 0 And DB.Contains("_") = False Then DB = DB & "_" & MySQL_Auth.Store_ID
         Last_Tb = ""
         Temp_Fields.Clear()
         ' No default database is needed because the schema is chosen by the @DB filter.

@@ -1,0 +1,207 @@
+Imports System.IO
+Imports System.Data.SQLite
+Imports Common
+Imports MySql.Data.MySqlClient
+Imports Xunit
+
+''' <summary>
+''' The suite's own database creation (Create_Databases, Validate_*) on an empty DataDir holding
+''' only DISPDDL.DB3 and the saved login. The server side goes to scratch schemas: the login's
+''' store ID makes every database name carry its suffix (DISPCFG_ZT4 ...), which the tests drop.
+''' </summary>
+Public Class DatabaseTests
+
+    Private Const Store As String = "ZT4"
+
+    Private Shared Function Env(Name As String, Dflt As String) As String
+        Dim V As String = Environment.GetEnvironmentVariable(Name)
+        Return If(String.IsNullOrEmpty(V), Dflt, V)
+    End Function
+
+    ''' <summary>A fresh DataDir with a copy of DISPDDL.DB3 and the login saved through Common.</summary>
+    Private Shared Function New_DataDir(Saved_DataDir As String) As SQL_Cls
+        Dim Dir As String = Path.Combine(Path.GetTempPath, "zentaza_db_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(Dir)
+        File.Copy(Path.Combine(Saved_DataDir.Replace("\", "/"), "DISPDDL.DB3"), Path.Combine(Dir, "DISPDDL.DB3"))
+        SQL_Cls.DataDir = Dir
+        Dim Setup As New SQL_Cls(Nothing)
+        Setup.Validate_SQlite_Database("MYSQLCFG")
+        Dim Auth As SQL_Cls.DBMS_Auth_Struc = Setup.Load_MySql_Auth()
+        Auth.Server = "127.0.0.1" : Auth.Port = "3306" : Auth.Store_ID = Store
+        Auth.User = Env("ZENTAZA_DB_USER", "zentaza") : Auth.Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")
+        Setup.Save_Connection_Detail(Auth)
+        Dim Cmn As New SQL_Cls(Nothing)
+        Return Cmn
+    End Function
+
+    Private Shared Function Query(Sql As String) As List(Of String)
+        Dim Rows As New List(Of String)
+        Dim Csb As New MySqlConnectionStringBuilder With {.Server = "127.0.0.1", .Port = 3306,
+            .UserID = Env("ZENTAZA_DB_USER", "zentaza"), .Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")}
+        Using Conn As New MySqlConnection(Csb.ConnectionString)
+            Conn.Open()
+            Using Cmd As New MySqlCommand(Sql, Conn)
+                Using Rdr = Cmd.ExecuteReader
+                    While Rdr.Read
+                        Dim Cols As New List(Of String)
+                        For I As Integer = 0 To Rdr.FieldCount - 1
+                            Cols.Add(Rdr(I).ToString)
+                        Next
+                        Rows.Add(String.Join("|", Cols))
+                    End While
+                End Using
+            End Using
+        End Using
+        Return Rows
+    End Function
+
+    Private Shared Sub Drop_Scratch()
+        For Each Db In Query("SELECT SCHEMA_NAME FROM INFORMATION_SCHEMA.SCHEMATA WHERE SCHEMA_NAME LIKE '%\_" & Store.ToLower & "'")
+            Query("DROP DATABASE `" & Db & "`")
+        Next
+    End Sub
+
+    ''' <summary>022's install sequence, in its order.</summary>
+    Private Shared Function Install(Cmn As SQL_Cls) As List(Of String)
+        Dim Errs As New List(Of String)
+        Errs.AddRange(Cmn.Validate_SQlite_Config_DB(Cmn.Run_In_LTC_Mode))
+        Errs.AddRange(Cmn.Validate_SQlite_Database("MYSQLCFG"))
+        Errs.AddRange(Cmn.Create_Databases())
+        Errs.AddRange(Cmn.Validate_SQlite_Config_DB(Cmn.Run_In_LTC_Mode))
+        Errs.AddRange(Cmn.Validate_Config_DB(Cmn.Run_In_LTC_Mode))
+        Errs.AddRange(Cmn.Validate_Image_DB)
+        Errs.AddRange(Cmn.Validate_MySQL_Database(Cmn.Stats_DataBase))
+        Errs.AddRange(Cmn.Validate_MySQL_Database(Cmn.Custom_DataBase))
+        Errs.AddRange(Cmn.Validate_MySQL_Database(Cmn.Retry_DataBase))
+        Errs.AddRange(Cmn.Validate_SQlite_Database(Cmn.Error_DataBase))
+        Errs.AddRange(Cmn.Validate_History_DB)
+        Errs.AddRange(Cmn.Validate_SQlite_Database(Cmn.Manual_Interface_DataBase))
+        Errs.AddRange(Cmn.Validate_MySQL_Database(Cmn.Manual_Interface_DataBase))
+        Errs.AddRange(Cmn.Validate_Drug_DB("ZENTAZA"))
+        Errs.AddRange(Cmn.Validate_MySQL_Database(Cmn.Archive_DataBase))
+        Errs.AddRange(Cmn.Validate_MySQL_Database(Cmn.eMAR_DataBase))
+        Errs.AddRange(Cmn.Drop_Tables_No_Longer_Required())
+        Return Errs
+    End Function
+
+    Private Shared Function Snapshot() As List(Of String)
+        Dim S As List(Of String) = Query("SELECT TABLE_SCHEMA, TABLE_NAME, COLUMN_NAME, COLUMN_TYPE, IS_NULLABLE, IFNULL(COLUMN_DEFAULT,'<null>'), COLUMN_KEY, EXTRA FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA LIKE '%\_" & Store.ToLower & "' ORDER BY 1, 2, ORDINAL_POSITION")
+        S.AddRange(Query("SELECT TABLE_SCHEMA, TABLE_NAME, INDEX_NAME, SEQ_IN_INDEX, COLUMN_NAME FROM INFORMATION_SCHEMA.STATISTICS WHERE TABLE_SCHEMA LIKE '%\_" & Store.ToLower & "' ORDER BY 1, 2, 3, 4"))
+        For Each F In Directory.GetFiles(SQL_Cls.DataDir, "*.DB3")
+            Using Conn As New SQLiteConnection("Data Source=" & F)
+                Conn.Open()
+                Using Cmd As New SQLiteCommand("SELECT name, sql FROM sqlite_master ORDER BY name", Conn)
+                    Using Rdr = Cmd.ExecuteReader
+                        While Rdr.Read
+                            S.Add(Path.GetFileName(F) & "|" & Rdr(0).ToString & "|" & Rdr(1).ToString)
+                        End While
+                    End Using
+                End Using
+            End Using
+        Next
+        Return S
+    End Function
+
+    Private Shared Function Lite_Rows(File_Name As String, Sql As String) As List(Of String)
+        Dim Rows As New List(Of String)
+        Using Conn As New SQLiteConnection("Data Source=" & Path.Combine(SQL_Cls.DataDir, File_Name))
+            Conn.Open()
+            Using Cmd As New SQLiteCommand(Sql, Conn)
+                Using Rdr = Cmd.ExecuteReader
+                    While Rdr.Read
+                        Dim Cols As New List(Of String)
+                        For I As Integer = 0 To Rdr.FieldCount - 1
+                            Cols.Add(Rdr(I).ToString)
+                        Next
+                        Rows.Add(String.Join("|", Cols))
+                    End While
+                End Using
+            End Using
+        End Using
+        Return Rows
+    End Function
+
+    ''' <summary>Runs Test on a fresh DataDir and fresh scratch schemas, and clears both after.</summary>
+    Private Shared Sub With_Fresh_Install(Test As Action(Of SQL_Cls))
+        Dim Saved As String = SQL_Cls.DataDir
+        ' PILL_PHOTOS has a "_" in its name, so it takes no store suffix: it is dropped after only
+        ' if this test made it.
+        Dim Had_Photos As Boolean = Query("SHOW DATABASES LIKE 'pill\_photos'").Count > 0
+        Drop_Scratch()
+        Try
+            Dim Cmn As SQL_Cls = New_DataDir(Saved)
+            Assert.Empty(Install(Cmn))
+            Test(Cmn)
+        Finally
+            Dim Dir As String = SQL_Cls.DataDir
+            SQL_Cls.DataDir = Saved
+            Drop_Scratch()
+            If Not Had_Photos Then Query("DROP DATABASE IF EXISTS PILL_PHOTOS")
+            If Dir <> Saved Then Directory.Delete(Dir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Install_Creates_Every_Database_And_Table_On_Both_Engines()
+        With_Fresh_Install(
+            Sub(Cmn)
+                Dim Want As List(Of String) = Lite_Rows("DISPDDL.DB3", "SELECT DISTINCT DB_NAME || '|' || TB_NAME FROM DDL_DEF WHERE ENGINE = 'MYSQL' AND DB_NAME NOT LIKE 'LTC%' ORDER BY 1")
+                Dim Have As New List(Of String)
+                For Each Row In Query("SELECT TABLE_SCHEMA, TABLE_NAME FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_SCHEMA LIKE '%\_" & Store.ToLower & "' OR TABLE_SCHEMA = 'pill_photos'")
+                    Have.Add(Row.ToUpper.Replace("_" & Store & "|", "|"))
+                Next
+                Have.Sort(StringComparer.Ordinal)
+                Assert.Equal(Want, Have)
+                Assert.Single(Query("SHOW DATABASES LIKE 'dispretry\_" & Store.ToLower & "'"))
+                Dim Keys As List(Of String) = Lite_Rows("DISPDDL.DB3", "SELECT COUNT(*) FROM DDL_DEF WHERE ENGINE = 'MYSQL' AND DB_NAME NOT LIKE 'LTC%' AND KEY = 'PRI'")
+                Assert.Equal(Keys, Query("SELECT COUNT(*) FROM INFORMATION_SCHEMA.COLUMNS WHERE COLUMN_KEY = 'PRI' AND (TABLE_SCHEMA LIKE '%\_" & Store.ToLower & "' OR TABLE_SCHEMA = 'pill_photos')"))
+                For Each Db In {"DISPCFG", "MYSQLCFG", "DISPERR", "ZENTAZASA"}
+                    Assert.Equal(Lite_Rows("DISPDDL.DB3", "SELECT DISTINCT TB_NAME FROM DDL_DEF WHERE ENGINE = 'SQLITE' AND DB_NAME = '" & Db & "' ORDER BY 1"),
+                                 Lite_Rows(Db & ".DB3", "SELECT name FROM sqlite_master WHERE type = 'table' ORDER BY 1"))
+                Next
+                Assert.Equal({"0|MAIN CONFIG|Y"}, Query("SELECT CONFIG_NO, NAME, DFLT_CFG FROM DISPCFG_" & Store & ".CFG_MGR"))
+                Assert.Equal({"0|MAIN CONFIG|Y"}, Lite_Rows("DISPCFG.DB3", "SELECT CONFIG_NO, NAME, DFLT_CFG FROM CFG_MGR"))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Second_Run_Changes_Nothing()
+        With_Fresh_Install(
+            Sub(Cmn)
+                Dim First As List(Of String) = Snapshot()
+                Assert.Empty(Install(New SQL_Cls(Nothing)))
+                Assert.Empty(Cmn.Validate_All_Databases(Nothing))
+                Assert.Equal(First, Snapshot())
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Column_Rename_Listed_In_COLNAME_CHG_Is_Applied_On_Both_Engines()
+        With_Fresh_Install(
+            Sub(Cmn)
+                ' The next release's DISPDDL: CFG_MGR.NAME becomes CFG_NAME.
+                Lite_Rows("DISPDDL.DB3", "UPDATE DDL_DEF SET COL_NAME = 'CFG_NAME' WHERE DB_NAME = 'DISPCFG' AND TB_NAME = 'CFG_MGR' AND COL_NAME = 'NAME'")
+                Lite_Rows("DISPDDL.DB3", "INSERT INTO COLNAME_CHG VALUES ('DISPCFG', 'CFG_MGR', 'MYSQL', 'NAME', 'CFG_NAME', 'VARCHAR(100) NOT NULL DEFAULT '''''), ('DISPCFG', 'CFG_MGR', 'SQLITE', 'NAME', 'CFG_NAME', '')")
+                Dim Sel As String = "SELECT CONFIG_NO, CFG_NAME, DFLT_CFG FROM CFG_MGR"
+                Assert.Empty(Cmn.Validate_SQlite_Config_DB(False))
+                Assert.Empty(Cmn.Validate_Config_DB(False))
+                Assert.Equal({"0|MAIN CONFIG|Y"}, Lite_Rows("DISPCFG.DB3", Sel))
+                Assert.Equal({"0|MAIN CONFIG|Y"}, Query(Sel.Replace("CFG_MGR", "DISPCFG_" & Store & ".CFG_MGR")))
+                Assert.Equal({"CONFIG_NO|int(11)|PRI", "CFG_NAME|varchar(100)|", "DFLT_CFG|varchar(10)|"},
+                             Query("SELECT COLUMN_NAME, COLUMN_TYPE, COLUMN_KEY FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = 'dispcfg_" & Store.ToLower & "' AND TABLE_NAME = 'CFG_MGR' ORDER BY ORDINAL_POSITION"))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Validate_All_Databases_Restores_A_Dropped_Table_And_Date_Column()
+        With_Fresh_Install(
+            Sub(Cmn)
+                Query("DROP TABLE ZENTAZASA_" & Store & ".MEDS_EVENT")
+                Query("ALTER TABLE ZENTAZASA_" & Store & ".PATIENT DROP COLUMN LAST_DISP_DATE")
+                Assert.Empty(Cmn.Validate_All_Databases(Nothing))
+                Assert.Single(Query("SHOW TABLES FROM ZENTAZASA_" & Store & " LIKE 'MEDS\_EVENT'"))
+                Assert.Equal({"datetime|NO|current_timestamp()"}, Query("SELECT COLUMN_TYPE, IS_NULLABLE, COLUMN_DEFAULT FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = 'zentazasa_" & Store.ToLower & "' AND TABLE_NAME = 'PATIENT' AND COLUMN_NAME = 'LAST_DISP_DATE'"))
+            End Sub)
+    End Sub
+
+End Class
