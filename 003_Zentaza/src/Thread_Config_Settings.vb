@@ -123,7 +123,7 @@ Public Class Thread_Config_Settings
     Protected Sub Cleanup(ByVal disposing As Boolean)
         If Not Me.disposed Then
             If disposing Then
-                If Config.Common.Debug_Active Or Cmn_NonSQL.Is_Zentaza_Employee Then
+                If Config.Common.Debug_Active Or Cmn_NonSQL.Zentaza_Employee Then
                     If Log_Events.Count > 0 Then
                         ' The lock keeps log blocks from different threads from mixing in the
                         ' shared file.

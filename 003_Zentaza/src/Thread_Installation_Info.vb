@@ -344,7 +344,7 @@ Public Class Thread_Installation_Info
         If Not Me.disposed Then
             If disposing Then
                 ' Dispose other disposable objects owned by this instance.
-                If Config.Common.Debug_Active = True Or Cmn_NonSQL.Is_Zentaza_Employee() Then
+                If Config.Common.Debug_Active = True Or Cmn_NonSQL.Zentaza_Employee() Then
                     If Log_Events.Count > 0 Then
                         ' The log file is shared with other threads, so writes go through the
                         ' common lock.

@@ -154,7 +154,7 @@ Partial Public Class Non_SQL
     ''' A structure with every text field "" and every list empty, the other fields at zero.
     ''' </summary>
     Private Function Reset_Fields(Of T As Structure)(ByVal Item As T) As T
-        Dim Boxed As Object = Item
+        Dim Boxed As ValueType = Item
         For Each F In GetType(T).GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
             If F.FieldType Is GetType(String) Then
                 F.SetValue(Boxed, "")

@@ -1,7 +1,7 @@
 Public Class MySQL_eMAR_Setup
     Dim Valid_Conn As Boolean
     Dim Valid_Conn2 As Boolean
-    Dim Cfg As Common.SQL_Cls.Mysql_Cfg_Struc
+    Dim Cfg As Common.SQL_Cls.DBMS_Auth_Struc
 
     Public Sub New()
         ' Cfg is loaded before the controls are built. Load uses it to fill the addresses, and
@@ -79,7 +79,7 @@ Public Class MySQL_eMAR_Setup
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Test_Conn.Click
 
-        Dim Data As Common.SQL_Cls.Mysql_Cfg_Struc
+        Dim Data As Common.SQL_Cls.DBMS_Auth_Struc
         Dim Result As String
 
         ' Both addresses come from the text boxes, so a save from either test stores the current
@@ -134,7 +134,7 @@ Public Class MySQL_eMAR_Setup
     End Sub
 
     Private Sub Test_Conn2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Test_Conn2.Click
-        Dim Data As Common.SQL_Cls.Mysql_Cfg_Struc
+        Dim Data As Common.SQL_Cls.DBMS_Auth_Struc
         Dim Result As String
 
         Data.Password = Cfg.Password

@@ -1,0 +1,112 @@
+Imports Common
+Imports Xunit
+
+''' <summary>
+''' The members programs call on Non_SQL and SQL_Cls, on sample values as the programs pass them.
+''' </summary>
+Public Class MembersTests
+
+    Private ReadOnly Cmn As New Non_SQL
+
+    Private Shared Function HOA() As Non_SQL.HOA_Times
+        Dim T As Non_SQL.HOA_Times
+        T.Morning_Time = #1/1/2018 7:30:00 AM#
+        T.Noon_Time = #1/1/2018 11:30:00 AM#
+        T.Evening_Time = #1/1/2018 5:00:00 PM#
+        T.Bedtime_Time = #1/1/2018 9:15:00 PM#
+        Return T
+    End Function
+
+    <Fact>
+    Public Sub Military_Time_Reads_Interface_Times()
+        ' As the interface readers join it to the date: yyyyMMdd & HHmm.
+        Assert.Equal("2030", Cmn.Return_Military_Time("8:30 PM", "HHmm", HOA))
+        Assert.Equal("0800", Cmn.Return_Military_Time("800", "HHmm", HOA))
+        Assert.Equal("1415", Cmn.Return_Military_Time("14:15", "HHmm"))
+        Assert.Equal("0900", Cmn.Return_Military_Time("9AM", "HHmm", HOA))
+        Assert.Equal(#3/4/2024 8:30:00 PM#, Date.ParseExact("20240304" & Cmn.Return_Military_Time("20:30", "HHmm", HOA), "yyyyMMddHHmm", Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub Military_Time_Takes_Intake_Periods_From_HOA_Times()
+        Assert.Equal("0730", Cmn.Return_Military_Time("AM", "HHmm", HOA))
+        Assert.Equal("2115", Cmn.Return_Military_Time("bedtime", "HHmm", HOA))
+        Assert.Equal("1700", Cmn.Return_Military_Time("SP", "HHmm", HOA))
+        ' With no intake times and for text that is no time the value comes back unchanged, so
+        ' the caller's ParseExact rejects the row.
+        Assert.Equal("HS", Cmn.Return_Military_Time("HS", "HHmm"))
+        Assert.Equal("PRN", Cmn.Return_Military_Time("PRN", "HHmm", HOA))
+        Assert.Equal("202403040800", Cmn.Return_Military_Time("202403040800", "HHmm", HOA))
+    End Sub
+
+    <Fact>
+    Public Sub Date_Format_Codes_Render_Their_Samples()
+        Dim Sample As Date = #1/31/2020#
+        Dim Expected As New Dictionary(Of Integer, String) From {
+            {0, "Jan 31"}, {3, "January 31, 2020"}, {11, "Friday January 31, 2020"}, {12, "2020/01/31"},
+            {13, "01/31/2020"}, {14, "31/01/2020"}, {21, "Fri"}, {30, "Jan-31, 2020 Fri"}, {48, "01/31 Friday"}}
+        Assert.Equal(49, Non_SQL.Date_Format_Code.Length)
+        Dim Us As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        Try
+            For Each E In Expected
+                Assert.Equal(E.Value, Format(Sample, Non_SQL.Date_Format_Code(E.Key)))
+            Next
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Us
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Controlled_Drug_Report_Follows_CSA_Level()
+        ' Level index 1 is "Level 1 and 2"; 3 ("Level 1 to 4") is the default.
+        Assert.True(Cmn.CDR_Valid_Controlled_Med(1, "2"))
+        Assert.False(Cmn.CDR_Valid_Controlled_Med(1, "3"))
+        Assert.True(Cmn.CDR_Valid_Controlled_Med(SQL_Cls.CtrlDrug_CSA_Level_Enum.Schedule_4, "4"))
+        Assert.True(Cmn.CDR_Valid_Controlled_Med(1, "2N"))
+        Assert.False(Cmn.CDR_Valid_Controlled_Med(0, "2"))
+        Assert.False(Cmn.CDR_Valid_Controlled_Med(4, "N"))
+        Assert.False(Cmn.CDR_Valid_Controlled_Med(4, ""))
+    End Sub
+
+    <Fact>
+    Public Sub Config_Font_Reads_Saved_Text()
+        Dim F As Font = Cmn.Convert_Config_Font("Arial##12##1")
+        Assert.Equal(12.0F, F.Size)
+        Assert.Equal(FontStyle.Bold, F.Style)
+        Dim D As Font = Cmn.Convert_Config_Font("")
+        Assert.Equal(10.0F, D.Size)
+        Assert.Equal(FontStyle.Regular, D.Style)
+    End Sub
+
+    <Fact>
+    Public Sub New_Facility_Has_Readable_eMAR_Hours_And_Standard_Choices()
+        Dim Fac As Non_SQL.Facility_Struc = Cmn.Reset_Facility
+        Assert.Equal("", Fac.Facility_name)
+        Assert.Equal(-1, Fac.Facility_Date_Format)
+        Assert.Equal("-- Standard --", Fac.Facility_Intake)
+        ' Find_Intake_Time_To_Use reads these with ParseExact "HH:mm".
+        Assert.Equal(#8:00:00 AM#.TimeOfDay, Date.ParseExact(Fac.eMAR_AM_HOA, "HH:mm", Nothing).TimeOfDay)
+    End Sub
+
+    <Fact>
+    Public Sub Prescriber_Found_By_Name()
+        Dim List As New List(Of Non_SQL.Prescribers_Struc)
+        List.Add(New Non_SQL.Prescribers_Struc With {.Presc_ID = 7, .Prescriber_FirstName = "JOHN", .Prescriber_LastName = "SMITH"})
+        List.Add(New Non_SQL.Prescribers_Struc With {.Presc_ID = 9, .Prescriber_FirstName = "ANNA", .Prescriber_LastName = "LEE"})
+        Assert.Equal(7, Cmn.Find_Presc_ID("Dr. Smith, John", List))
+        Assert.Equal(-1, Cmn.Find_Presc_ID("Brown, Tom", List))
+    End Sub
+
+    <Fact>
+    Public Sub Languages_Carry_Cultures()
+        Dim Fr = Cmn.Language_List.First(Function(L) L.Abbrev = "FR")
+        Assert.Equal("French", Fr.Full)
+        ' 001 writes label dates in the patient's language through the culture.
+        Assert.Equal("janvier", #1/31/2020#.ToString("MMMM", New Globalization.CultureInfo(Fr.Culture)))
+        For Each L In Cmn.Language_List.Where(Function(X) X.Culture.Length > 0)
+            Assert.NotNull(New Globalization.CultureInfo(L.Culture))
+        Next
+    End Sub
+
+End Class
