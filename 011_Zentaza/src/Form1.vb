@@ -77,7 +77,8 @@ Public Class Form1
             End If
         End If
 
-        Sleep(300)
+        ' the kernel32 Sleep declared above is not there under Mono: the same pause through Thread.Sleep
+        Thread.Sleep(300)
 
         Common.DoEvents()
 
@@ -89,6 +90,8 @@ Public Class Form1
             Thread.Sleep(3000) ' Show Success for 3 seconds
 
             Me.Close()
+            ' Mono's DoEvents in Set_buttons would swallow the quit that closing the main form posts
+            Return
         Else
             Install_Icon.Image = Download_Icon.ErrorImage
             Install_Icon.Visible = True
