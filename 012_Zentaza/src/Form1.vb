@@ -6,7 +6,6 @@ Public Class Form1
     Private WithEvents _Downloader As New WebFileDownloader
     Private WithEvents Common As New Common.SQL_Cls(My.Application.CommandLineArgs)
     Private Cmn_NonSQL As New Common.Non_SQL
-    Private WithEvents Close_Timer As New Timers.Timer(5000)
 
     Sub Do_Tasks()
 
@@ -35,7 +34,7 @@ Public Class Form1
         Update_Result.Visible = True
         My.Application.DoEvents()
 
-        Close_Timer.Start()
+        Timer_Close.Start()
 
     End Sub
 
@@ -188,7 +187,7 @@ Public Class Form1
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Me.Icon = Common.Get_App_Icon(False)
-        Close_Timer.Stop()
+        Timer_Close.Stop()
 
         Download_Txt.Visible = False
         Download_Icon.Visible = False
@@ -219,7 +218,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Close_Timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Close_Timer.Elapsed
+    Private Sub Close_Timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer_Close.Tick
         Me.Close()
     End Sub
 
@@ -229,7 +228,7 @@ Public Class Form1
 
     Private Sub Form1_MouseMove(sender As Object, e As MouseEventArgs) Handles MyBase.MouseMove
 
-        Close_Timer.Stop()
+        Timer_Close.Stop()
 
     End Sub
 
