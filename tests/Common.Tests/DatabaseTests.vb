@@ -30,8 +30,7 @@ Public Class DatabaseTests
         Auth.Server = "127.0.0.1" : Auth.Port = "3306" : Auth.Store_ID = Store
         Auth.User = Env("ZENTAZA_DB_USER", "zentaza") : Auth.Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")
         Setup.Save_Connection_Detail(Auth)
-        Dim Cmn As New SQL_Cls(Nothing)
-        Return Cmn
+        Return New SQL_Cls(Nothing)
     End Function
 
     Private Shared Function Query(Sql As String) As List(Of String)
