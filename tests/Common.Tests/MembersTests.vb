@@ -109,4 +109,30 @@ Public Class MembersTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub DBMS_Connection_Test_Answers_Each_Caller_Form()
+        Dim Cls As New SQL_Cls(Nothing)
+        Cls.Validate_SQlite_Database("MYSQLCFG")
+        Dim Saved As SQL_Cls.DBMS_Auth_Struc = Cls.Load_MySql_Auth()
+        Dim Auth As SQL_Cls.DBMS_Auth_Struc = Saved
+        Auth.Server = "127.0.0.1" : Auth.Port = "3306" : Auth.Store_ID = ""
+        Auth.User = If(Environment.GetEnvironmentVariable("ZENTAZA_DB_USER"), "zentaza")
+        Auth.Password = If(Environment.GetEnvironmentVariable("ZENTAZA_DB_PASS"), "Zentaza-2026")
+        Try
+            Cls.Save_Connection_Detail(Auth)
+            ' The setup and configuration programs: blank means a good connection.
+            Assert.Equal("", Cls.Test_DBMS_Connection(True))
+            ' DispBatch's setup passes Nothing and reads "cipher|major|version|ssl".
+            Dim Vals() As String = Split(Cls.Test_DBMS_Connection(Nothing), "|")
+            Assert.Equal(4, Vals.Length)
+            Assert.StartsWith(Vals(1) & ".", Vals(2))
+            Auth.Password = "wrong"
+            Cls.Save_Connection_Detail(Auth)
+            Assert.Contains("denied", Cls.Test_DBMS_Connection(False))
+            Assert.NotEqual("", Cls.Test_eMAR_Pharmacy_Connection("ZENTAZASA", "127.0.0.1"))
+        Finally
+            Cls.Save_Connection_Detail(Saved)
+        End Try
+    End Sub
+
 End Class

@@ -1,0 +1,104 @@
+Imports System.Net
+Imports MySql.Data.MySqlClient
+
+Partial Public Class SQL_Cls
+    Implements IDisposable
+
+    ''' <summary>
+    ''' The eMAR cloud database server (the vendor's in the field; this computer here). Its login
+    ''' is the saved server login.
+    ''' </summary>
+    Public Shared eMAR_Cloud_Server As String = "LOCALHOST"
+
+    ''' <summary>
+    ''' Opens a connection to DB on Server with the saved login's port, user and password (the
+    ''' store suffix as OpenConnection2 adds it). Gives "" when it opens, else the error text.
+    ''' </summary>
+    Private Function Open_Server_Connection(ByRef Conn As MySqlConnection, ByVal Server As String, ByVal DB As String) As String
+        If MySQL_Auth.User Is Nothing Then MySQL_Auth = Load_MySql_Auth()
+        If DB Is Nothing Then DB = ""
+        If DB.Trim.Length > 0 And MySQL_Auth.Store_ID.Trim.Length > 0 And Not DB.Contains("_") Then DB = DB & "_" & MySQL_Auth.Store_ID
+        Dim Csb As New MySqlConnectionStringBuilder
+        Csb.Server = Server
+        If IsNumeric(MySQL_Auth.Port) Then Csb.Port = CUInt(MySQL_Auth.Port)
+        Csb.UserID = MySQL_Auth.User
+        Csb.Password = MySQL_Auth.Password
+        If DB.Trim.Length > 0 Then Csb.Database = DB
+        If Conn Is Nothing Then Conn = New MySqlConnection
+        Try
+            Conn.ConnectionString = Csb.ConnectionString
+            Conn.Open()
+            Return ""
+        Catch ex As Exception
+            Return ex.Message
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Tests the saved server login (read again when Reload_Auth is set or Nothing). "" when the
+    ''' server answers; given Nothing, the server's details instead: "SSL cipher|major version|
+    ''' version|SSL in use". A failure gives the server's error text.
+    ''' </summary>
+    Public Function Test_DBMS_Connection(ByVal Reload_Auth As Boolean?) As String
+        If Not Reload_Auth.HasValue OrElse Reload_Auth.Value Then MySQL_Auth = Load_MySql_Auth()
+        Dim Conn As MySqlConnection = Nothing
+        Dim Result As String = Open_Server_Connection(Conn, MySQL_Auth.Server, "")
+        If Result.Length = 0 And Not Reload_Auth.HasValue Then
+            Using Cmd As MySqlCommand = Conn.CreateCommand
+                Cmd.CommandText = "SHOW SESSION STATUS LIKE 'Ssl_cipher'"
+                Dim Cipher As String = ""
+                Using Rdr As MySqlDataReader = Cmd.ExecuteReader
+                    If Rdr.Read Then Cipher = Rdr(1).ToString
+                End Using
+                Dim Version As String = Conn.ServerVersion
+                Result = Cipher & "|" & Version.Split("."c)(0) & "|" & Version & "|" & (Cipher.Length > 0).ToString
+            End Using
+        End If
+        If Conn IsNot Nothing Then Conn.Dispose()
+        Return Result
+    End Function
+
+    ''' <summary>
+    ''' Tests the database DB on a pharmacy server of the group with the saved login: "" when it
+    ''' opens, else the error text.
+    ''' </summary>
+    Public Function Test_eMAR_Pharmacy_Connection(ByVal DB As String, ByVal Server As String) As String
+        Dim Conn As MySqlConnection = Nothing
+        Dim Result As String = Open_Server_Connection(Conn, Server, DB)
+        If Conn IsNot Nothing Then Conn.Dispose()
+        Return Result
+    End Function
+
+    ''' <summary>
+    ''' Tests the database DB on the eMAR cloud server: "" when it opens, else the error text.
+    ''' </summary>
+    Public Function Test_eMAR_Cloud_Connection(ByVal DB As String) As String
+        Dim Conn As MySqlConnection = Nothing
+        Dim Result As String = Open_Server_Connection(Conn, eMAR_Cloud_Server, DB)
+        If Result.Length > 0 Then Result = "eMAR Cloud database " & DB & " : " & Result
+        If Conn IsNot Nothing Then Conn.Dispose()
+        Return Result
+    End Function
+
+    ''' <summary>
+    ''' Opens the database DB on the eMAR cloud server with the saved login.
+    ''' </summary>
+    Public Shared Function Open_eMAR_Cloud_Connection(ByRef Conn As MySqlConnection, ByVal DB As String) As Boolean
+        If Conn IsNot Nothing AndAlso Conn.State <> ConnectionState.Closed Then Return True
+        Using Cls As New SQL_Cls(Nothing)
+            Return Cls.Open_Server_Connection(Conn, eMAR_Cloud_Server, DB).Length = 0
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Records a failed web request like Save_Local_Web_Error: the request status, the HTTP status
+    ''' when the server answered, and the message.
+    ''' </summary>
+    Public Sub Save_Local_Web_Exception(ByVal Thread As String, ByVal Method As String, ByVal Wex As WebException, ByVal Arguments As String)
+        Dim Err As String = Wex.Status.ToString
+        Dim Http As HttpWebResponse = TryCast(Wex.Response, HttpWebResponse)
+        If Http IsNot Nothing Then Err &= " " & CInt(Http.StatusCode).ToString & " " & Http.StatusDescription
+        Save_Local_Web_Error(Thread, Method, Err & " : " & Wex.Message, If(Arguments, ""))
+    End Sub
+
+End Class
