@@ -6,8 +6,8 @@ Partial Public Class Form1
     ''' Exact, case-sensitive match against the known date format codes.
     ''' </summary>
     Public Function Is_Date_Format(ByVal Formt As String) As Boolean
-        For X = 0 To Cmn_Nonsql.Date_Format_Code.Length - 1
-            If Cmn_Nonsql.Date_Format_Code(X) = Formt Then
+        For X = 0 To Date_Format_Code.Length - 1
+            If Date_Format_Code(X) = Formt Then
                 Return True
             End If
         Next

@@ -44,20 +44,6 @@ Partial Public Class Non_SQL
     End Function
 
     ''' <summary>
-    ''' Format codes of the label date formats, by the index of their samples in the layout
-    ''' editor's list (31 January 2020, a Friday): 0 "Jan 31" ... 48 "01/31 Friday".
-    ''' </summary>
-    Public Shared ReadOnly Date_Format_Code() As String = {
-        "MMM dd", "MMM-dd, yyyy", "MMMM dd", "MMMM dd, yyyy", "ddd MMM-dd", "ddd MMM-dd, yyyy", "ddd MMMM dd",
-        "ddd MMMM dd, yyyy", "dddd MMM-dd", "dddd MMM-dd, yyyy", "dddd MMMM dd", "dddd MMMM dd, yyyy", "yyyy/MM/dd",
-        "MM/dd/yyyy", "dd/MM/yyyy", "ddd yyyy/MM/dd", "dddd yyyy/MM/dd", "ddd MM/dd/yyyy", "dddd MM/dd/yyyy",
-        "ddd dd/MM/yyyy", "dddd dd/MM/yyyy", "ddd", "dddd", "ddd dd", "dddd dd", "ddd dd/MM", "dddd dd/MM", "ddd MM/dd",
-        "dddd MM/dd", "MMM-dd ddd", "MMM-dd, yyyy ddd", "MMMM dd ddd", "MMMM dd, yyyy ddd", "MMM-dd dddd",
-        "MMM-dd, yyyy dddd", "MMMM dd dddd", "MMMM dd, yyyy dddd", "yyyy/MM/dd ddd", "yyyy/MM/dd dddd", "MM/dd/yyyy ddd",
-        "MM/dd/yyyy dddd", "dd/MM/yyyy ddd", "dd/MM/yyyy dddd", "dd ddd", "dd dddd", "dd/MM ddd", "dd/MM dddd",
-        "MM/dd ddd", "MM/dd dddd"}
-
-    ''' <summary>
     ''' Fields the MDC file carries for each medication (its DM line, in that order).
     ''' </summary>
     Public MDC_Avail_Fields() As String = {"SIDE EFFECTS", "RX START", "RX END", "RX NO", "REFILLS", "PRESCRIBER", "NDC",

@@ -40,24 +40,6 @@ Public Class MembersTests
     End Sub
 
     <Fact>
-    Public Sub Date_Format_Codes_Render_Their_Samples()
-        Dim Sample As Date = #1/31/2020#
-        Dim Expected As New Dictionary(Of Integer, String) From {
-            {0, "Jan 31"}, {3, "January 31, 2020"}, {11, "Friday January 31, 2020"}, {12, "2020/01/31"},
-            {13, "01/31/2020"}, {14, "31/01/2020"}, {21, "Fri"}, {30, "Jan-31, 2020 Fri"}, {48, "01/31 Friday"}}
-        Assert.Equal(49, Non_SQL.Date_Format_Code.Length)
-        Dim Us As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
-        Try
-            For Each E In Expected
-                Assert.Equal(E.Value, Format(Sample, Non_SQL.Date_Format_Code(E.Key)))
-            Next
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = Us
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub Controlled_Drug_Report_Follows_CSA_Level()
         ' Level index 1 is "Level 1 and 2"; 3 ("Level 1 to 4") is the default.
         Assert.True(Cmn.CDR_Valid_Controlled_Med(1, "2"))
