@@ -267,30 +267,10 @@ Partial Public Class Form1
       ' This block runs whether or not the save succeeded, but only when the major version is 10
       ' or higher.
       If My.Application.Info.Version.Major >= 10 Then Common.Save_Local_Config_Element("REFRESH1", "", 0, "N")
-      Save_File_In_Comm_Folder()
+      Cmn_Nonsql.Save_File_In_Comm_Folder(Config.Common.Comm_Folder)
       Conn.Dispose()
       Return Add_Set_Error
    End Function
-   ''' <summary>
-   ''' Drops a marker file in the shared communication folder. Any write error is ignored.
-   ''' </summary>
-   Public Sub Save_File_In_Comm_Folder()
-      If Config.Common.Comm_Folder.Trim.Length > 0 And My.Application.Info.Version.Major >= 10 Then
-         If My.Computer.FileSystem.DirectoryExists(Config.Common.Comm_Folder) Then
-            Try
-               ' The name is stamped to hundredths of a second, e.g. "CFG_CHANGE_" followed by 16
-               ' digits. Two saves in the same hundredth write to the same file, and the second
-               ' overwrites the first.
-               Dim Writer As New StreamWriter(Config.Common.Comm_Folder & "\CFG_CHANGE_" & Format(Now, "yyyyMMddHHmmssff") & ".txt", False)
-               Writer.WriteLine("CONFIG CHANGE")
-               Writer.Close()
-               Writer.Dispose()
-            Catch ex As Exception
-            End Try
-         End If
-
-      End If
-   End Sub
    ''' <summary>
    ''' Uses the same trim and upper-case match as Delete_Set, so names that differ only in case or
    ''' surrounding spaces count as duplicates. A failed query reports that the name does not exist.

@@ -92,7 +92,7 @@ Public Class Basic_Config
             Dim Store_Rec As Cfg_Mgr_Struc = Get_Config_Mgr(Curr_Cfg_No)
             Dim Cfg_Log_No As Integer = Insert_Config_Log(Store_Rec.Cfg_Name, pUserProfile.Logon_User_Id)
             Insert_Config_Log_Details(Cfg_Log_No, Config_Change_List)
-            Save_File_In_Comm_Folder()
+            Cmn_NonSQL.Save_File_In_Comm_Folder(Config.Common.Comm_Folder)
         End If
         SQL_Con.Dispose()
         Me.Close()

@@ -631,7 +631,7 @@ Module Common_Module
 
             ' Runs whenever access was granted, including when the database could not be opened or
             ' some inserts failed.
-            Save_File_In_Comm_Folder()
+            Cmn_NonSQL.Save_File_In_Comm_Folder(Config.Common.Comm_Folder)
 
         End If
     End Sub

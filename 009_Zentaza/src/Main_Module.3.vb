@@ -104,7 +104,7 @@ Partial Module Main_Module
         ' was saved.
         Form1.ToolTip1.Show("Intake Times Saved in Database", Form1.Update_Intake_Btn, 50, 0, 2000)
 
-        Save_File_In_Comm_Folder()
+        Cmn_NonSQL.Save_File_In_Comm_Folder(Config.Common.Comm_Folder)
 
 
     End Sub

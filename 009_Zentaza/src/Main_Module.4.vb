@@ -628,7 +628,7 @@ Partial Module Main_Module
             End While
         End If
         ' Ordered after Save_Local_Config, so anything that call writes exists before the copy.
-        Save_File_In_Comm_Folder()
+        Cmn_NonSQL.Save_File_In_Comm_Folder(Config.Common.Comm_Folder)
 
 
         ' Cleared on every path, including a failed connection or failed inserts.

@@ -216,4 +216,24 @@ Partial Public Class Non_SQL
         Return AV
     End Function
 
+    ''' <summary>
+    ''' Drops a one-line change-notice file into the shared communication folder (the
+    ''' configuration's Comm_Folder) for the other workstations. Written only when the folder is
+    ''' set and exists and the major version is at least 10; any I/O error is discarded.
+    ''' </summary>
+    Public Sub Save_File_In_Comm_Folder(ByVal Comm_Folder As String)
+        If Comm_Folder.Trim.Length > 0 And My.Application.Info.Version.Major >= 10 AndAlso My.Computer.FileSystem.DirectoryExists(Comm_Folder) Then
+            Try
+                ' The name is stamped to hundredths of a second, for example CFG_CHANGE_ followed by
+                ' 16 digits. Two notices in the same hundredth share one name, and false overwrites
+                ' the earlier file.
+                Dim myStream As New System.IO.StreamWriter(Comm_Folder & "\" & "CFG_CHANGE_" & Format(Now, "yyyyMMddHHmmssff") & ".txt", False)
+                myStream.WriteLine("CONFIG CHANGE")
+                myStream.Close()
+                myStream.Dispose()
+            Catch ex As Exception
+            End Try
+        End If
+    End Sub
+
 End Class

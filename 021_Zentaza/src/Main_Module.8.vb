@@ -7,28 +7,6 @@ imports Common
 
 partial module Main_Module
    
-   ''' <summary>
-   ''' Drops a one-line change-notice file into the shared communication folder.
-   ''' </summary>
-   public Sub Save_File_In_Comm_Folder
-      ' A notice is written only when Comm_Folder is non-blank, the application's major version is
-      ' at least 10, and the folder exists.
-      If Config.Common.Comm_Folder.Trim.length >0 AND my.application.info.Version.major >= 10 AndAlso My.Computer.FileSystem.DirectoryExists(Config.Common.Comm_Folder) Then
-         ' Any I/O error is discarded, and the caller is never told whether the notice was
-         ' written.
-         Try
-            ' The name is stamped to hundredths of a second, for example CFG_CHANGE_ followed by
-            ' 16 digits. Two notices in the same hundredth share one name, and false overwrites
-            ' the earlier file.
-            dim myStream As new system.IO.StreamWriter(Config.Common.Comm_Folder & "\" & "CFG_CHANGE_" & Format(Now,"yyyyMMddHHmmssff") &  ".txt",false)
-            myStream.WriteLine("CONFIG CHANGE")
-            myStream.Close
-            MyStream.dispose
-         Catch ex As Exception
-         End Try
-      End If
-   End Sub
-
    public Sub Cancel_Button_Click(sender As System.Object, e As System.EventArgs) 
       Dim NewConsoleAns As MsgBoxResult
 

@@ -622,7 +622,7 @@ Partial Module Main_Module
         If My.Application.Info.Version.Major >= 10 Then
             Common.Save_Local_Config_Element("REFRESH1", "", 0, "N")
         End If
-        Save_File_In_Comm_Folder()
+        Cmn_NonSQL.Save_File_In_Comm_Folder(Config.Common.Comm_Folder)
         Configuration_Change = False ' Changes are saved to DB so there are no more changes to save
     End Sub
 

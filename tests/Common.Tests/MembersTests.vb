@@ -117,4 +117,20 @@ Public Class MembersTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Config_Change_Notice_Goes_To_Comm_Folder()
+        Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath, "comm_" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(Folder)
+        Try
+            Cmn.Save_File_In_Comm_Folder(Folder)
+            Dim Files() As String = IO.Directory.GetFiles(Folder, "CFG_CHANGE_*.txt")
+            Assert.Single(Files)
+            Assert.Equal("CONFIG CHANGE", IO.File.ReadAllText(Files(0)).Trim)
+            ' No folder set: nothing is written and nothing fails.
+            Cmn.Save_File_In_Comm_Folder("")
+        Finally
+            IO.Directory.Delete(Folder, True)
+        End Try
+    End Sub
+
 End Class
