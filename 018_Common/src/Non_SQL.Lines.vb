@@ -25,7 +25,7 @@ Partial Public Class Non_SQL
     ''' Port of the asynchronous socket (file transfer) service, and the tunnel URL that is the
     ''' default Zentaza_Service_URL (reached here through the web stand-in as http_proxy).
     ''' </summary>
-    Public Port_Async_Socket As Integer = 51489
+    Public Const Port_Async_Socket As Integer = 51489
     Public URL_Ngrok As String = "https://zentaza.ngrok.example/Service1.asmx"
 
     Private Shared ReadOnly Date_Formats() As String = {"yyMMdd", "yyyyMMdd", "yyyy-MM-dd", "yyyy/MM/dd", "yyyy-MM-dd HH:mm:ss",

@@ -56,7 +56,7 @@ Partial Public Class Non_SQL
     ''' (AM/MORNING, NOON/LUNCH, SP/EVENING/SUPPER, HS/BEDTIME), which takes that period's time
     ''' from HOA_Times. Anything else comes back as it is, so the caller's parse rejects it.
     ''' </summary>
-    Public Function Return_Military_Time(ByVal Time As Object, ByVal Time_Format As String, Optional ByVal HOA As HOA_Times = Nothing) As String
+    Public Shared Function Return_Military_Time(ByVal Time As Object, ByVal Time_Format As String, Optional ByVal HOA As HOA_Times = Nothing) As String
         Dim Text As String = If(Time Is Nothing OrElse TypeOf Time Is DBNull, "", Time.ToString.Trim)
         Dim Ret As Date
         ' 800 is 0800.
@@ -163,7 +163,7 @@ Partial Public Class Non_SQL
     ''' True when the Zentaza Windows service (older name ZentazaService) runs or is starting on
     ''' this computer. Where there is no such service, or no Windows services at all, False.
     ''' </summary>
-    Public Function Services_Running() As Boolean
+    Public Shared Function Services_Running() As Boolean
         For Each Name In {"Zentaza_Service", "ZentazaService"}
             Try
                 Using Service As New ServiceController(Name)
