@@ -101,4 +101,46 @@ Partial Public Class SQL_Cls
         Save_Local_Web_Error(Thread, Method, Err & " : " & Wex.Message, If(Arguments, ""))
     End Sub
 
+    ''' <summary>
+    ''' Writes every medication's hours of administration (AM/PM/SP/HS_HOA) as HH:mm, the form
+    ''' the HOA readers parse ("8:00", "0800" and "8:00 AM" become "08:00"). Values that are no
+    ''' time are left as they are.
+    ''' </summary>
+    Public Sub Standardize_HOAs()
+        Dim SQL As New SQL_Connectors(1)
+        Dim Changes As New List(Of String())
+        If OpenConnection2(SQL.Conn, Manual_Interface_DataBase, False, True) Then
+            SQL.Cmd = SQL.Conn.CreateCommand
+            SQL.Cmd.CommandText = "SELECT IDNO, PILL_NO, AM_HOA, PM_HOA, SP_HOA, HS_HOA FROM MEDS"
+            Try
+                SQL.Rdr = SQL.Cmd.ExecuteReader
+                While SQL.Rdr.Read
+                    Dim Row() As String = {SQL.Rdr(0).ToString, SQL.Rdr(1).ToString, "", "", "", ""}
+                    Dim Changed As Boolean = False
+                    For i As Integer = 2 To 5
+                        Row(i) = Non_SQL.Return_Military_Time(SQL.Rdr(i), "HH:mm")
+                        If Row(i) <> SQL.Rdr(i).ToString.Trim Then Changed = True
+                    Next
+                    If Changed Then Changes.Add(Row)
+                End While
+                SQL.Rdr.Close()
+                SQL.Cmd.CommandText = "UPDATE MEDS SET AM_HOA = @AM, PM_HOA = @PM, SP_HOA = @SP, HS_HOA = @HS WHERE IDNO = @IDNO AND PILL_NO = @PILL_NO"
+                For Each Row In Changes
+                    SQL.Cmd.Parameters.Clear()
+                    SQL.Cmd.Parameters.AddWithValue("@IDNO", Row(0))
+                    SQL.Cmd.Parameters.AddWithValue("@PILL_NO", Row(1))
+                    SQL.Cmd.Parameters.AddWithValue("@AM", Row(2))
+                    SQL.Cmd.Parameters.AddWithValue("@PM", Row(3))
+                    SQL.Cmd.Parameters.AddWithValue("@SP", Row(4))
+                    SQL.Cmd.Parameters.AddWithValue("@HS", Row(5))
+                    SQL.Cmd.ExecuteNonQuery()
+                Next
+            Catch ex As Exception
+                Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, SQL.Cmd.CommandText, ex.Message)
+            End Try
+            SQL.Conn.Close()
+        End If
+        SQL.Dispose()
+    End Sub
+
 End Class

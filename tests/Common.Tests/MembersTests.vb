@@ -133,4 +133,33 @@ Public Class MembersTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Medication_HOAs_Become_HH_mm()
+        Dim Cls As New SQL_Cls(Nothing)
+        Cls.Manual_Interface_DataBase = "ZT_MEMBERS_HOA"
+        Dim Conn As MySql.Data.MySqlClient.MySqlConnection = Nothing
+        Assert.True(Cls.OpenConnection2(Conn, "", False, True))
+        Using Cmd = Conn.CreateCommand
+            For Each Stmt As String In {"DROP DATABASE IF EXISTS ZT_MEMBERS_HOA", "CREATE DATABASE ZT_MEMBERS_HOA",
+                "CREATE TABLE ZT_MEMBERS_HOA.MEDS (IDNO INT, PILL_NO INT, AM_HOA VARCHAR(20), PM_HOA VARCHAR(20), SP_HOA VARCHAR(20), HS_HOA VARCHAR(20))",
+                "INSERT INTO ZT_MEMBERS_HOA.MEDS VALUES (1, 1, '8:00', '1200', '5:30 PM', ''), (1, 2, '07:30', '00:02', 'AM', '21:00')"}
+                Cmd.CommandText = Stmt
+                Cmd.ExecuteNonQuery()
+            Next
+            Try
+                Cls.Standardize_HOAs()
+                Cmd.CommandText = "SELECT CONCAT_WS('|', AM_HOA, PM_HOA, SP_HOA, HS_HOA) FROM ZT_MEMBERS_HOA.MEDS ORDER BY PILL_NO"
+                Dim Rows As New List(Of String)
+                Using Rdr = Cmd.ExecuteReader
+                    While Rdr.Read : Rows.Add(Rdr.GetString(0)) : End While
+                End Using
+                Assert.Equal({"08:00|12:00|17:30|", "07:30|00:02|AM|21:00"}, Rows.ToArray)
+            Finally
+                Cmd.CommandText = "DROP DATABASE ZT_MEMBERS_HOA"
+                Cmd.ExecuteNonQuery()
+            End Try
+        End Using
+        Conn.Close()
+    End Sub
+
 End Class
