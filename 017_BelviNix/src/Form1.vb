@@ -294,6 +294,13 @@ Public Class Form1
         pList = Process.GetProcesses()
 
         For j = 0 To pList.Length - 1
+            ' Mono reads the name when first asked (then keeps it): a process gone since the list
+            ' was taken has none and is skipped.
+            Try
+                Dim Name_Now As String = pList(j).ProcessName
+            Catch ex As InvalidOperationException
+                Continue For
+            End Try
             ' Names containing VSHOST are never recorded.
             If pList(j).ProcessName.ToUpper.Contains("VSHOST") = False Then
                 If pList(j).ProcessName.ToUpper.Contains("DISPBATCH") Then
