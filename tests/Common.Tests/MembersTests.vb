@@ -162,4 +162,13 @@ Public Class MembersTests
         Conn.Close()
     End Sub
 
+    <Fact>
+    Public Sub Windows_Lookups_Answer_Without_Windows()
+        ' No Zentaza service here: the key sessions go to Zentaza_Host, which points at this machine.
+        Assert.False(Non_SQL.Services_Running())
+        Assert.Equal("", Cmn.Get_AntiVirus.Name)
+        Assert.Equal("ABC-123", Cmn.MachineGuid(" ABC-123 "))
+        Assert.NotNull(Cmn.MachineGuid(""))
+    End Sub
+
 End Class
