@@ -97,7 +97,7 @@ Public Class MembersTests
         Cls.Validate_SQlite_Database("MYSQLCFG")
         Dim Saved As SQL_Cls.DBMS_Auth_Struc = Cls.Load_MySql_Auth()
         Dim Auth As SQL_Cls.DBMS_Auth_Struc = Saved
-        Auth.Server = "127.0.0.1" : Auth.Port = "3306" : Auth.Store_ID = ""
+        Auth.Server = "LOCALHOST" : Auth.Port = "3306" : Auth.Store_ID = ""
         Auth.User = If(Environment.GetEnvironmentVariable("ZENTAZA_DB_USER"), "zentaza")
         Auth.Password = If(Environment.GetEnvironmentVariable("ZENTAZA_DB_PASS"), "Zentaza-2026")
         Try
