@@ -42,7 +42,7 @@ Module Firewall
         Port_info.Port_No = Port_eMail   'Saturday, November 02, 2013
         Port_List.Add(Port_info)   'Saturday, November 02, 2013
 
-        If Run_In_LTC_Mode Then
+        If Common.Run_In_LTC_Mode Then
             Port_info.Port_Name = "Zentaza eMAR Server"
             Port_info.Port_No = 11000
             Port_List.Add(Port_info)
@@ -64,7 +64,7 @@ Module Firewall
             End Try
         Next I
         Form1.ProgressBar1.Value = 15
-        Call DoEvents()
+        Call Common.DoEvents()
 
         ' Need to add "DispBatch.exe" to Firewall exception list !!!
         AddHandler Auth_Event, AddressOf UAC_Module.Publish_Progress
@@ -145,10 +145,13 @@ Module Firewall
 
     Private Function getInstance(ByVal typeName As String) As Object   ' Sample function to create the instances 
         If typeName = "INetFwMgr" Then
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then Return CreateObject("HNetCfg.FwMgr")
             Return Activator.CreateInstance(System.Type.GetTypeFromCLSID(New Guid("{304CE942-6E39-40D8-943A-B913C40C9CD4}")))
         ElseIf typeName = "INetAuthApp" Then
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then Return CreateObject("HNetCfg.FwAuthorizedApplication")
             Return Activator.CreateInstance(System.Type.GetTypeFromCLSID(New Guid("{EC9846B3-2762-4A6B-A214-6ACB603462D2}")))
         ElseIf typeName = "INetOpenPort" Then
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then Return CreateObject("HNetCfg.FWOpenPort")
             Return Activator.CreateInstance(System.Type.GetTypeFromCLSID(New Guid("{0CA545C6-37AD-4A6C-BF92-9F7610067EF5}")))
         End If
         ' The keys must match exactly. Any other name yields Nothing, and the caller's use of it
@@ -165,13 +168,13 @@ Module Firewall
 
             Dim auth_app As NetFwTypeLib.INetFwAuthorizedApplication
 
-            auth_app = CType(Activator.CreateInstance(Type.GetTypeFromProgID("HnetCfg.FwAuthorizedApplication")), NetFwTypeLib.INetFwAuthorizedApplication)
+            auth_app = CType(CreateObject("HnetCfg.FwAuthorizedApplication"), NetFwTypeLib.INetFwAuthorizedApplication)
 
             auth_app.Name = Appl  'Zentaza.exe
             auth_app.ProcessImageFileName = "C:\Program Files (x86)\Zentaza\" & Appl
             auth_app.Enabled = True
 
-            Dim fwMgr As NetFwTypeLib.INetFwMgr = CType(Activator.CreateInstance(Type.GetTypeFromProgID("HnetCfg.FwMgr")), NetFwTypeLib.INetFwMgr)
+            Dim fwMgr As NetFwTypeLib.INetFwMgr = CType(CreateObject("HnetCfg.FwMgr"), NetFwTypeLib.INetFwMgr)
             ' Add to authorize list
             fwMgr.LocalPolicy.CurrentProfile.AuthorizedApplications.Add(auth_app)
 
@@ -187,7 +190,7 @@ Module Firewall
 
         Dim Token As New List(Of String)
 
-        Dim fwMgr As NetFwTypeLib.INetFwMgr = CType(Activator.CreateInstance(Type.GetTypeFromProgID("HNetCfg.FwMgr", False)), NetFwTypeLib.INetFwMgr)
+        Dim fwMgr As NetFwTypeLib.INetFwMgr = CType(CreateObject("HNetCfg.FwMgr"), NetFwTypeLib.INetFwMgr)
         auth_Exceptions = fwMgr.LocalPolicy.CurrentProfile.AuthorizedApplications
 
         For I As Integer = 0 To auth_Exceptions.Count - 1
