@@ -682,6 +682,8 @@ Public Class Admin_User
     ''' releases all handles and buffers either way.
     ''' </summary>
     Public Function IsUserInAdminGroup() As Boolean
+        ' Mono has no advapi32 token calls: only the process token (IsRunAsAdmin) is asked there.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then Return False
 
         Dim fInAdminGroup As Boolean = False
         ' Both handles own a native token and are closed in Finally. hTokenToCheck stays Nothing
