@@ -380,7 +380,7 @@ Partial Module Main_Module
             ' database cannot be opened, no row of either engine is restored.
             If Common.OpenConnection2(SLTT.Conn, Common.Config_DataBase, True, True) Then
                 SLTT.Cmd = SLTT.Conn.CreateCommand
-                For x = 0 To Original_Preview_Values.Count - 1
+                For x As Integer = 0 To Original_Preview_Values.Count - 1
                     ' Rows with Engine "STD" go back through the MySQL connection. Every other
                     ' engine value is written through SQLite.
                     If Original_Preview_Values.Item(x).Engine = "STD" Then

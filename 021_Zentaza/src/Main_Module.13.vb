@@ -55,7 +55,7 @@ Partial Module Main_Module
         Not_Ok_Msg = ""
         ' The loop stops at RowCount - 2, so the last grid row is never validated or added to the
         ' total.
-        For X = 0 To Form1.PRN_Med_Sheet_Cols.RowCount - 2 Step 1
+        For X As Integer = 0 To Form1.PRN_Med_Sheet_Cols.RowCount - 2 Step 1
             If IsNumeric(Form1.PRN_Med_Sheet_Cols.Rows(X).Cells(1).Value) = False Then
                 Not_Ok_Msg = "All Width Fields must be Numeric Values"
             Else
@@ -123,7 +123,7 @@ Partial Module Main_Module
         Dim W As Integer = 0
         ' Blank or non-numeric widths are skipped and count as zero. Widths 50, blank and 100 show
         ' 150.
-        For X = 0 To Form1.RxList_In_Fields.RowCount - 1 Step 1 'Calculates the lenght this will add all the missing Widths 
+        For X As Integer = 0 To Form1.RxList_In_Fields.RowCount - 1 Step 1 'Calculates the lenght this will add all the missing Widths 
             Try
                 W = W + CInt(Form1.RxList_In_Fields.Rows(X).Cells(2).Value)
             Catch ex As Exception
@@ -263,7 +263,7 @@ Partial Module Main_Module
             If Form1.MDC_In_Fields.SelectedRows.Item(0).Index = Form1.MDC_In_Fields.Rows.Count - 1 Then Form1.MDC_Field_down.Enabled = False Else Form1.MDC_Field_down.Enabled = True
         End If
         Dim W As Integer = 0
-        For X = 0 To Form1.MDC_In_Fields.RowCount - 1 Step 1 'Calculates the lenght this will add all the missing Widths 
+        For X As Integer = 0 To Form1.MDC_In_Fields.RowCount - 1 Step 1 'Calculates the lenght this will add all the missing Widths 
             Try
                 W = W + CInt(Form1.MDC_In_Fields.Rows(X).Cells(2).Value)
             Catch ex As Exception

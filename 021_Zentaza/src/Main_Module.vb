@@ -18,12 +18,6 @@ Partial Module Main_Module
     Public Config As Non_SQL.Config_Struc
     Public Valid_Connection As Boolean = False
 
-    'The 'Orig_Preview_Values_Struc' structure is used to hold template names and their
-    ' original formats.
-    Public Structure Orig_Preview_Values_Struc
-        Dim Tmplt_Name As String    'Template name e.g. 'RUT'
-        Dim Orig_Medium As String   'Original format e.g. 'Preview'
-    End Structure
     Public Original_Preview_Values As New List(Of Orig_Preview_Values_Struc)
     Private Full_Cfg As Non_SQL.Full_Config_Struc
 
@@ -64,6 +58,34 @@ Partial Module Main_Module
         AddHandler Form1.MOR_All_PRN_Separate.CheckedChanged, AddressOf PRN_MOR_Separate_Page_CheckedChanged
         AddHandler Form1.MOR_Each_PRN_Separate.CheckedChanged, AddressOf PRN_MOR_Separate_Page_CheckedChanged
         AddHandler Form1.MOR_PRN_With_Others.CheckedChanged, AddressOf PRN_MOR_Separate_Page_CheckedChanged
+    End Sub
+
+    'Auto log off: with security on, the user is warned by Auto_Logoff 30 seconds before the
+    ' configured minutes run out; its Cancel keeps the session, its count down ending logs off
+    ' as Cancel without saving does (the copied configuration is put back).
+    Public Auto_Timer_Count As Integer = 0
+    Private WithEvents Auto_Logoff_Timer As New Timer With {.Interval = 1000}
+
+    Public Sub Reset_Auto_Logoff_Timer()
+        Auto_Timer_Count = 0
+    End Sub
+
+    Public Sub Start_Auto_Logoff()
+        Reset_Auto_Logoff_Timer()
+        Auto_Logoff_Timer.Enabled = Config.Common.Security And Config.Common.Security_Auto_Logoff > 0
+    End Sub
+
+    Private Sub Auto_Logoff_Timer_Tick(sender As Object, e As EventArgs) Handles Auto_Logoff_Timer.Tick
+        Auto_Timer_Count += 1
+        If Auto_Timer_Count >= Config.Common.Security_Auto_Logoff * 60 - 30 Then
+            Auto_Logoff_Timer.Stop()
+            If Auto_Logoff.ShowDialog() = DialogResult.Abort Then
+                Restore_Copied_Config()
+                Form1.Close()
+            Else
+                Auto_Logoff_Timer.Start()
+            End If
+        End If
     End Sub
 
 End Module

@@ -198,7 +198,7 @@ Public Class Thread_Unhandled
                 ' is cleared either way.
                 If Config.Common.Debug_Active Or Config.Common.Comm_Method_Disabled.Trim.Length > 0 Then
                     If Unhandled_Events.Count > 0 Then
-                        Dim str_out As StreamWriter = New StreamWriter(Common.SQL_Cls.DataDir & "\Server_Requests.log", True)
+                        Dim str_out As StreamWriter = New StreamWriter(Global.Common.SQL_Cls.DataDir & "\Server_Requests.log", True)
                         str_out.WriteLine(Format(Now, "yyyy-MM-dd HH:mm:ss") & " : " & "Unhandled Thread")
                         For intcnt As Integer = 0 To Unhandled_Events.Count - 1
                             str_out.WriteLine(Unhandled_Events(intcnt))
@@ -212,7 +212,6 @@ Public Class Thread_Unhandled
                 Unhandled_Events.Clear()
                 Thread_Web.Dispose()
                 Thread_Socket.Dispose()
-                Config.Dispose()
             End If
         End If
         ' The flag makes any second Dispose call a no-op.

@@ -35,7 +35,7 @@ Public Class Unhandled
     Public Sub Create_Error_File()
 
         ' The same file name is used every time, so an earlier report is overwritten.
-        Dim sOFname As String = Common.SQL_Cls.DataDir + "\UNHANDLED.TXT"
+        Dim sOFname As String = Global.Common.SQL_Cls.DataDir + "\UNHANDLED.TXT"
         Dim srFile As New System.IO.StreamWriter(sOFname)
 
         srFile.WriteLine("Zentaza Unhandled : " + Config.Common.Pharm_Info(Store_No).Pharm_Name)
