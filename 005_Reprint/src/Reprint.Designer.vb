@@ -94,6 +94,8 @@ Partial Class Reprint
         Me.Auto_Logoff_Timer = New System.Windows.Forms.Timer(Me.components)
         Me.Button1 = New System.Windows.Forms.Button()
         Me.Video_Reprint = New System.Windows.Forms.PictureBox()
+        Me.QOH = New System.Windows.Forms.Button()
+        Me.QOH_Select = New System.Windows.Forms.CheckBox()
         CType(Me.DataGridView2, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.ContextMenuStrip1.SuspendLayout()
         Me.MenuStrip1.SuspendLayout()
@@ -534,6 +536,8 @@ Partial Class Reprint
         Me.TabPage1.AutoScroll = True
         Me.TabPage1.BackColor = System.Drawing.Color.Thistle
         Me.TabPage1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TabPage1.Controls.Add(Me.QOH_Select)
+        Me.TabPage1.Controls.Add(Me.QOH)
         Me.TabPage1.Controls.Add(Me.MOR_Select)
         Me.TabPage1.Controls.Add(Me.MOR_Button)
         Me.TabPage1.Controls.Add(Me.CSMDR_Select)
@@ -618,6 +622,39 @@ Partial Class Reprint
         Me.CSMDR_Select.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.CSMDR_Select.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
         Me.CSMDR_Select.UseVisualStyleBackColor = False
+        '
+        'QOH
+        '
+        Me.QOH.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.QOH.BackColor = System.Drawing.Color.White
+        Me.QOH.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.QOH.Location = New System.Drawing.Point(4, 465)
+        Me.QOH.Name = "QOH"
+        Me.QOH.Size = New System.Drawing.Size(95, 75)
+        Me.QOH.TabIndex = 87
+        Me.QOH.Text = "Quantity On Hand"
+        Me.QOH.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.QOH.UseVisualStyleBackColor = False
+        '
+        'QOH_Select
+        '
+        Me.QOH_Select.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.QOH_Select.Appearance = System.Windows.Forms.Appearance.Button
+        Me.QOH_Select.AutoEllipsis = True
+        Me.QOH_Select.BackColor = System.Drawing.Color.White
+        Me.QOH_Select.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
+        Me.QOH_Select.CheckAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.QOH_Select.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.QOH_Select.Font = New System.Drawing.Font("Arial Narrow", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.QOH_Select.Location = New System.Drawing.Point(58, 515)
+        Me.QOH_Select.Margin = New System.Windows.Forms.Padding(1)
+        Me.QOH_Select.Name = "QOH_Select"
+        Me.QOH_Select.Size = New System.Drawing.Size(38, 24)
+        Me.QOH_Select.TabIndex = 88
+        Me.QOH_Select.Text = "ALL"
+        Me.QOH_Select.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.QOH_Select.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
+        Me.QOH_Select.UseVisualStyleBackColor = False
         '
         'SN_List_Btn
         '
@@ -1031,4 +1068,6 @@ Partial Class Reprint
     Friend WithEvents MOR_Button As Button
     Friend WithEvents Button1 As Button
     Friend WithEvents Video_Reprint As PictureBox
+    Friend WithEvents QOH As Button
+    Friend WithEvents QOH_Select As CheckBox
 End Class
