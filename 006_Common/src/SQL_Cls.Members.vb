@@ -143,4 +143,45 @@ Partial Public Class SQL_Cls
         SQL.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' Brings the manual interface's saved grid columns (MAN_CONFIG, views MAIN, MEDS and PRTSEL)
+    ''' to the form Save_GridView writes, "name##size". A row of the older form
+    ''' "name##?##visible[##size]" is kept as "name##size" when visible (size -1 when it has none)
+    ''' and dropped when hidden, as Load_Manual_Config reads it.
+    ''' </summary>
+    Public Sub Validate_Manual_Cfg_Fields()
+        Dim SQLs As New SQLite_Connectors(1)
+        Dim Old_Rows As New List(Of KeyValuePair(Of Long, String()))
+        If OpenConnection2(SQLs.Conn, Manual_Interface_DataBase, False, True) Then
+            SQLs.Cmd = SQLs.Conn.CreateCommand
+            SQLs.Cmd.CommandText = "SELECT ROWID, VALUECHAR FROM MAN_CONFIG WHERE ITEM IN ('MAN INT VIEW MAIN', 'MAN INT VIEW MEDS', 'MAN INT VIEW PRTSEL')"
+            Try
+                SQLs.Reader = SQLs.Cmd.ExecuteReader
+                While SQLs.Reader.Read
+                    Dim Work As String() = Split(SQLs.Reader(1).ToString, "##")
+                    If Work.Length >= 3 Then Old_Rows.Add(New KeyValuePair(Of Long, String())(CLng(SQLs.Reader(0)), Work))
+                End While
+                SQLs.Reader.Close()
+                SQLs.Transaction = SQLs.Conn.BeginTransaction
+                SQLs.Cmd.Transaction = SQLs.Transaction
+                For Each Row In Old_Rows
+                    SQLs.Cmd.Parameters.Clear()
+                    SQLs.Cmd.Parameters.AddWithValue("@ID", Row.Key)
+                    If Row.Value(2).ToUpper = "TRUE" Then
+                        SQLs.Cmd.CommandText = "UPDATE MAN_CONFIG SET VALUECHAR = @VALUECHAR WHERE ROWID = @ID"
+                        SQLs.Cmd.Parameters.AddWithValue("@VALUECHAR", Row.Value(0) & "##" & If(Row.Value.Length = 4, Row.Value(3), "-1"))
+                    Else
+                        SQLs.Cmd.CommandText = "DELETE FROM MAN_CONFIG WHERE ROWID = @ID"
+                    End If
+                    SQLs.Cmd.ExecuteNonQuery()
+                Next
+                SQLs.Transaction.Commit()
+            Catch ex As Exception
+                Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, SQLs.Cmd.CommandText, ex.Message)
+            End Try
+            SQLs.Conn.Close()
+        End If
+        SQLs.Dispose()
+    End Sub
+
 End Class

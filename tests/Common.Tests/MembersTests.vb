@@ -171,4 +171,34 @@ Public Class MembersTests
         Assert.NotNull(Cmn.MachineGuid(""))
     End Sub
 
+    <Fact>
+    Public Sub Old_Manual_Grid_Rows_Take_The_Saved_Form()
+        Dim Cls As New SQL_Cls(Nothing)
+        Cls.Manual_Interface_DataBase = "ZT_MEMBERS_MI"
+        IO.File.Delete(SQL_Cls.DataDir & "\ZT_MEMBERS_MI.DB3")
+        Dim Lite As New SQL_Cls.SQLite_Connectors(1)
+        Assert.True(Cls.OpenConnection2(Lite.Conn, Cls.Manual_Interface_DataBase, False, False))
+        Lite.Cmd = Lite.Conn.CreateCommand
+        Lite.Cmd.CommandText = "CREATE TABLE MAN_CONFIG (ITEM VARCHAR(100), VALUECHAR TEXT, VALUEINT INTEGER, KEEP VARCHAR(10));" &
+            "INSERT INTO MAN_CONFIG VALUES ('MAN INT VIEW MAIN', 'NDC##x##True##120', 1, 'Y'), ('MAN INT VIEW MAIN', 'PID##x##false', 2, 'Y')," &
+            "('MAN INT VIEW MEDS', 'NAME##x##TRUE', 1, 'Y'), ('MAN INT VIEW MEDS', 'RXNO##80', 2, 'Y'), ('PATIENT SORT', 'A##B##C', 0, 'Y')"
+        Lite.Cmd.ExecuteNonQuery()
+        Dim File As String = Lite.Conn.FileName
+        Lite.Conn.Close()
+        Try
+            Cls.Validate_Manual_Cfg_Fields()
+            Assert.True(Cls.OpenConnection2(Lite.Conn, Cls.Manual_Interface_DataBase, False, False))
+            Lite.Cmd.CommandText = "SELECT GROUP_CONCAT(VALUECHAR, '|') FROM (SELECT VALUECHAR FROM MAN_CONFIG ORDER BY ITEM, VALUEINT)"
+            Assert.Equal("NDC##120|NAME##-1|RXNO##80|A##B##C", Lite.Cmd.ExecuteScalar.ToString)
+            Lite.Conn.Close()
+            ' The loader reads the rewritten rows as it read the old ones.
+            Dim Main = Cls.Load_Manual_Config.Man_Int_Main
+            Assert.Equal(120, Main.First(Function(G) G.Colname = "NDC").Size)
+        Finally
+            Lite.Dispose()
+            SQLite.SQLiteConnection.ClearAllPools()
+            IO.File.Delete(File)
+        End Try
+    End Sub
+
 End Class
