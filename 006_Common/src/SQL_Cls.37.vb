@@ -163,11 +163,12 @@ Partial Public Class SQL_Cls
             End Set
         End Property
         ''' <summary>
-        ''' S is never read. Without it (New SQL_Connectors) Conn and Cmd stay Nothing.
+        ''' S is never read. Without it (New SQL_Connectors) Conn and Cmd stay Nothing. Cmd is Conn's
+        ''' command: callers run it as soon as OpenConnection2 has opened Conn.
         ''' </summary>
         Sub New(S As Int32)
             Conn = New MySqlConnection
-            Cmd = New MySqlCommand
+            Cmd = Conn.CreateCommand
         End Sub
         Sub New()
         End Sub
