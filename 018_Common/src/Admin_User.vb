@@ -200,6 +200,8 @@ Partial Public Class Non_SQL
         Public Pharm_DEA As String
         Public Pharm_eMail As String
         Public Pharmacist As List(Of String)
+        Public Pharm_NPI As String
+        Public Pharm_No As Integer
     End Structure
 
     Public Structure Pill_Photo_Struc
@@ -557,6 +559,28 @@ Partial Public Class Non_SQL
         Public RXList_Comments As Boolean
         Public RXList_Med_Sort As Integer
         Public SCR_CA1_Automatic As Boolean
+        Public QOH_Title As String
+        Public QOH_Address As Boolean
+        Public QOH_Birth As Boolean
+        Public QOH_Gender As Boolean
+        Public QOH_Comments As Boolean
+        Public QOH_Facility As Boolean
+        Public QOH_Pharm_Address As Boolean
+        Public QOH_Logo As Boolean
+        Public QOH_Photo As Boolean
+        Public QOH_Med_Photos As Boolean
+        Public QOH_Drug_Desc As Boolean
+        Public QOH_NDC As Boolean
+        Public QOH_Presc As Boolean
+        Public QOH_RxNumber As Boolean
+        Public QOH_Ctrl_Subst As Integer
+        Public QOH_CSA_Color As String
+        Public QOH_Top_1_Image As String
+        Public QOH_Top As List(Of String)
+        Public QOH_Top_Font As String
+        Public QOH_Bot_1_Image As String
+        Public QOH_Bot As List(Of String)
+        Public QOH_Bot_Font As String
     End Structure
 
     Public Structure SIGS_Struc

@@ -440,8 +440,16 @@ Partial Public Class Non_SQL
         Dim HS_Long As String
         Dim PRN_Text As String
         Dim Unused_Text As String
+        ''' <summary>
+        ''' Days 0 (Sunday) to 6, months 1 to 12.
+        ''' </summary>
+        Dim Days_Short() As String
+        Dim Days_Long() As String
+        Dim Month_Short() As String
+        Dim Month_Long() As String
     End Structure
     Public Structure Color_Set_Struc
+        Dim Color_Set_No As Integer
         Dim Color_Set_Name As String
         Dim Color_AM As Integer
         Dim Color_PM As Integer
@@ -580,6 +588,7 @@ Partial Public Class Non_SQL
         Dim Fill_List As Boolean
         Dim Frequency_Code_Skip As String
         Dim Facilities As List(Of HL7_Facility_Struc)
+        Dim Expired_Retention As Integer
     End Structure
 
     Public Structure CustomSet_Item_Struc
@@ -737,6 +746,31 @@ Partial Public Class Non_SQL
         Dim Photos_WebCam As Boolean
         Dim Multi_User As String
         Dim Report_Defaults_Added As Boolean
+        ''' <summary>
+        ''' Entry 0 is the pharmacy of the flat Pharm_* fields (Pharm_No 0), then one entry per
+        ''' store of the STORES table.
+        ''' </summary>
+        Dim Pharm_Info As List(Of Pharm_Info_Struc)
+        Dim Active_Store As Integer
+        Dim Comm_Method_Disabled As String
+        Dim PTL_Photo As Integer
+        Dim PTL_Mot_Mode As Integer
+        Dim PTL_Delay As Integer
+        Dim Camera_GUID As String
+        Dim No_Ping As Boolean
+        ''' <summary>
+        ''' The printer settings (trays, offsets) of each configuration, in CFG_MGR order.
+        ''' </summary>
+        Dim Printer_List As List(Of Detailed_Config_Struc)
+        Dim Patches_Info As String
+        Dim Installation_Info As String
+        Dim Last_Installation_Info As Date
+        Dim History_Errors As Boolean
+        Dim Archive_Errors As Boolean
+        Dim Archive_Cleanup As Boolean
+        Dim Backup_Alert As String
+        Dim Alert_Pill_Photos As Integer
+        Dim Alert_Drug_DB As Integer
     End Structure
     Public Structure Full_Config_Struc
         Dim Common As Common_Config_Struc
@@ -746,6 +780,7 @@ Partial Public Class Non_SQL
         ''' </summary>
         Dim Std As List(Of Detailed_Config_Struc)
         Dim Rpt As List(Of Reporting_Config_Struc)
+        Dim HL7 As HL7_Config_Struc
     End Structure
     Public Structure Detailed_Config_Struc
         Dim Config_Name As String
