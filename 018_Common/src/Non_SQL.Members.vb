@@ -53,7 +53,7 @@ Partial Public Class Non_SQL
     ''' <summary>
     ''' A time of day in Time_Format ("HHmm" for the interfaces). The time may come as 24-hour or
     ''' AM/PM text (0800, 8:00, 8:00 PM, 8PM) or as an intake period named by its code or word
-    ''' (AM/MORNING, NOON/LUNCH, SP/EVENING/SUPPER, HS/BEDTIME), which takes that period's time
+    ''' (AM/MORNING, PM/NOON/LUNCH, SP/EVENING/SUPPER, HS/BEDTIME), which takes that period's time
     ''' from HOA_Times. Anything else comes back as it is, so the caller's parse rejects it.
     ''' </summary>
     Public Shared Function Return_Military_Time(ByVal Time As Object, ByVal Time_Format As String, Optional ByVal HOA As HOA_Times = Nothing) As String
@@ -63,7 +63,7 @@ Partial Public Class Non_SQL
         If Text.Length = 3 AndAlso IsNumeric(Text) Then Text = "0" & Text
         Select Case Text.ToUpper
             Case "AM", "MORNING", "BREAKFAST" : Ret = HOA.Morning_Time
-            Case "NOON", "LUNCH", "MIDDAY" : Ret = HOA.Noon_Time
+            Case "PM", "NOON", "LUNCH", "MIDDAY" : Ret = HOA.Noon_Time
             Case "SP", "EVENING", "SUPPER", "DINNER" : Ret = HOA.Evening_Time
             Case "HS", "BEDTIME", "NIGHT" : Ret = HOA.Bedtime_Time
             Case Else

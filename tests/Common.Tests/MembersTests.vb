@@ -32,6 +32,7 @@ Public Class MembersTests
         Assert.Equal("0730", Cmn.Return_Military_Time("AM", "HHmm", HOA))
         Assert.Equal("2115", Cmn.Return_Military_Time("bedtime", "HHmm", HOA))
         Assert.Equal("1700", Cmn.Return_Military_Time("SP", "HHmm", HOA))
+        Assert.Equal("1130", Cmn.Return_Military_Time("PM", "HHmm", HOA))
         ' With no intake times and for text that is no time the value comes back unchanged, so
         ' the caller's ParseExact rejects the row.
         Assert.Equal("HS", Cmn.Return_Military_Time("HS", "HHmm"))
