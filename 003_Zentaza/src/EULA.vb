@@ -153,7 +153,7 @@ Public Class EULA
     Private Sub Print_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim File_List As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
         File_List = My.Computer.FileSystem.GetFiles(
-            Common.SQL_Cls.DataDir, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "EULA Agreement*.rtf")
+            SQL_Cls.DataDir, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "EULA Agreement*.rtf")
         Dim File_Name As String = ""
         For i As Integer = 0 To File_List.Count - 1
             ' The initial "" loses to any name, so the upper-cased path that sorts last is chosen.

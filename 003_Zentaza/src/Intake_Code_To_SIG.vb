@@ -1241,7 +1241,7 @@ Public Class Intake_Code_To_SIG
         'Loading list SIG_Convert   
         Dim MySQL_Conn As New SQL_Connectors(1)
         SIG_Convert_List.Clear()
-        If OpenConnection2(MySQL_Conn.Conn, Stats_DataBase, True, False) Then
+        If Common.OpenConnection2(MySQL_Conn.Conn, Common.Stats_DataBase, True, False) Then
             MySQL_Conn.Cmd = MySQL_Conn.Conn.CreateCommand
             MySQL_Conn.Cmd.CommandText = "SELECT SIG, DRUG_FORM, INTAKE_CODE FROM SIG_CONVERT"
             MySQL_Conn.Rdr = MySQL_Conn.Cmd.ExecuteReader()
@@ -2123,7 +2123,7 @@ Bed_Display:
         Bed_Qty.Enabled = True
         HS_xxdays.Enabled = True
         Try
-            DoEvents()
+            Common.DoEvents()
         Catch ex As Exception
             System.Threading.Thread.Sleep(1000)
         End Try
@@ -2584,7 +2584,7 @@ Bed_Display:
         Dim GoodCode As Integer = 0
 
 
-        If OpenConnection2(MySQL_Conn.Conn, Stats_DataBase, True, False) Then
+        If Common.OpenConnection2(MySQL_Conn.Conn, Common.Stats_DataBase, True, False) Then
             MySQL_Conn.Cmd = MySQL_Conn.Conn.CreateCommand
             MySQL_Conn.Cmd.CommandText = "SELECT COUNT(*) FROM SIG_CONVERT WHERE SIG = @SIG"
             MySQL_Conn.Cmd.Parameters.AddWithValue("@SIG", Cleanup_SIG(Search_TextBox.Text))
@@ -2636,7 +2636,7 @@ Bed_Display:
         Dim GoodCode As Integer = 0
 
 
-        If OpenConnection2(MySQL_Conn.Conn, Stats_DataBase, True, False) Then
+        If Common.OpenConnection2(MySQL_Conn.Conn, Common.Stats_DataBase, True, False) Then
             MySQL_Conn.Cmd = MySQL_Conn.Conn.CreateCommand
             MySQL_Conn.Cmd.CommandText = "SELECT COUNT(*) FROM SIG_CONVERT WHERE SIG = @SIG"
             MySQL_Conn.Cmd.Parameters.AddWithValue("@SIG", Cleanup_SIG(Search_TextBox.Text))

@@ -8,7 +8,7 @@ Public Class Thread_Error
    Friend WithEvents Thread_Socket As New System.ComponentModel.BackgroundWorker
    Friend WithEvents Thread_Mail As New System.ComponentModel.BackgroundWorker
    Dim message As System.Net.Mail.MailMessage
-   Dim Common As New Common.SQL_Cls
+   Dim Common As New Common.SQL_Cls(Nothing)
    Dim Config As Common.Non_SQL.Config_Struc
    Dim Cmn_NonSQL As New Common.Non_SQL
    Dim Xmit_Stats As Common.Non_SQL.Xmit_Stats_Data_Struc

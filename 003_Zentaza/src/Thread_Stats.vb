@@ -91,7 +91,7 @@ Public Class Thread_Stats
     End Sub
 
     Sub Delete_STATS_Files()
-        Dim Files = My.Computer.FileSystem.GetFiles(Common.SQL_Cls.DataDir)
+        Dim Files = My.Computer.FileSystem.GetFiles(SQL_Cls.DataDir)
         For n = 0 To Files.Count - 1
             ' Create_Stats_File names files "STATS_" plus a yyyyMMddHHmmssfff timestamp, so this
             ' match catches those files for any year from 2000 to 2999.
@@ -117,7 +117,7 @@ Public Class Thread_Stats
         If Stats_Msg.Trim.Length > 0 Then
 
             'create new stats file
-            Output = Common.SQL_Cls.DataDir & "\STATS_" & Format(Now, "yyyyMMddHHmmssfff") & ".txt"
+            Output = SQL_Cls.DataDir & "\STATS_" & Format(Now, "yyyyMMddHHmmssfff") & ".txt"
             Dim tf As New IO.StreamWriter(Output)
             tf.WriteLine(Stats_Msg)
             tf.Close()
@@ -164,7 +164,7 @@ Public Class Thread_Stats
             Reader.Close()
             Response.Close()
             Request.Abort()
-            Dim Local_Data As Return_Stats_Data_Struc = Cmn_NonSQL.Return_HTTP_Stats_Response(responseFromServer)
+            Dim Local_Data As Non_SQL.Xmit_Stats_Data_Struc = Cmn_NonSQL.Return_HTTP_Stats_Response(responseFromServer)
             If Local_Data.Processed_Ok Then
                 'data was saved so delete it.  
                 Delete_Stats()

@@ -35,7 +35,7 @@ Public Class Thread_Stats_PTL
             Response.Close()
             Request.Abort()
 
-            Dim Local_Data As Return_Stats_Data_Struc = Cmn_NonSQL.Return_HTTP_Stats_Response(responseFromServer)
+            Dim Local_Data As Non_SQL.Xmit_Stats_Data_Struc = Cmn_NonSQL.Return_HTTP_Stats_Response(responseFromServer)
             ' Only STATS_PTL is cleared, and only on Processed_Ok. On any exception the rows stay
             ' for the next send.
             If Local_Data.Processed_Ok Then

@@ -38,7 +38,7 @@ Partial Public Class Non_SQL
     ''' with or without a time), else whatever the current culture reads. Anything else, NULL or
     ''' blank gives Default_Date.
     ''' </summary>
-    Public Function REturn_Date(ByVal Value As Object, Optional ByVal Default_Date As Date = #12/31/2099#) As Date
+    Public Shared Function REturn_Date(ByVal Value As Object, Optional ByVal Default_Date As Date = #12/31/2099#) As Date
         Dim Ret As Date
         If Value Is Nothing OrElse TypeOf Value Is DBNull Then Return Default_Date
         If TypeOf Value Is Date Then Return CDate(Value)

@@ -19,7 +19,7 @@ Partial Public Class Non_SQL
     ''' Shortens free-text directions to upper-case dose-and-time text. SIG must not be Nothing,
     ''' because the first step calls methods on it.
     ''' </summary>
-    Public Function Cleanup_SIG(ByVal SIG As String) As String
+    Public Shared Function Cleanup_SIG(ByVal SIG As String) As String
 
         Dim arrstr() As String
         Dim i, j, K As Integer
