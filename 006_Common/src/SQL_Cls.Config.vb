@@ -26,7 +26,7 @@ Partial Public Class SQL_Cls
         {"PILL_PHOTOS_WEBCAM", "Photos_WebCam"}, {"MAX VERSION", "MAX_Version"}, {"LAST DRUG REFRESH", "Last_Drug_Refresh"},
         {"LAST PHOTO REFRESH", "Last_Photo_Refresh"}, {"MAIL_USERID", "MAil_Userid"}, {"MAIL_PASSWORD", "Mail_password"},
         {"IMPORT OPTION", "Import_Option"}, {"PHARM_ID", "Pharm_ID"}, {"SUPPORT USERIDS", "Support_Userids"}, {"ICON AM", "Icon_AM"},
-        {"ICON PM", "Icon_PM"}, {"ICON SP", "Icon_SP"}, {"ICON HS", "Icon_HS"}, {"ICON PRN", "Icon_PRN"}, {"FORCE GUID", "Force_GUID"},
+        {"ICON PM", "Icon_PM"}, {"ICON SP", "Icon_SP"}, {"ICON HS", "Icon_HS"}, {"ICON PRN", "Icon_PRN"}, {"MULTI USER", "Multi_User"}, {"FORCE GUID", "Force_GUID"},
         {"FORCE GUID MACHINE NAME", "Force_GUID_Machine_Name"}, {"FACILITY EMAR ID", "Facility_EMAR_ID"}, {"PTL_MOT", "PTL_Mot_Mode"},
         {"SECURITY USE", "Security"}, {"SECURITY AUTO_LOGOFF", "Security_Auto_Logoff"}, {"SECURITY DOUBLE LOGON", "Security_Double_Logon"},
         {"PASSWORD CHARS", "Security_Chars"}, {"PASSWORD NUMBER", "Security_Number"}, {"PASSWORD SPECIAL", "Security_Sepcial_Char"},
