@@ -701,6 +701,8 @@ Module Reprint_Module
     End Sub
     Public Sub DataGridView2_SelectionChanged(sender As Object, e As EventArgs)
         Reset_Auto_Logoff_Timer()
+        ' Mono adds a row, and selects it, before it sets the row's values: the buttons follow once they are set.
+        If Reprint.DataGridView2.SelectedRows.Count > 0 AndAlso Reprint.DataGridView2.SelectedRows(0).Cells(3).Value Is Nothing Then Reprint.BeginInvoke(New MethodInvoker(AddressOf Set_Buttons)) : Exit Sub
         Set_Buttons()
     End Sub
 
