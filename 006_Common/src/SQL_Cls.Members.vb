@@ -184,4 +184,14 @@ Partial Public Class SQL_Cls
         SQLs.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' The row filter under which a migration counts a table in its SQLite source and its server
+    ''' target (string values in double quotes; the caller turns them into single quotes for the
+    ''' server). The table definitions give no table a filter, so every table is counted and moved
+    ''' whole, as Transfer_Table_From_DB moves its tables: "" for all.
+    ''' </summary>
+    Public Function Get_Where_Clause(ByVal Tb_Name As String, ByVal DB As String) As String
+        Return ""
+    End Function
+
 End Class
