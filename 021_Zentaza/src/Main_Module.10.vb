@@ -401,7 +401,7 @@ Partial Module Main_Module
 
         ' This is a fixed 2000 ms pause. The code here checks nothing about the configuration
         ' itself.
-        Sleep(2000)
+        If Type.GetType("Mono.Runtime") Is Nothing Then Sleep(2000) Else Threading.Thread.Sleep(2000) ' kernel32 is not there under Mono
 
     End Sub
     Private Sub Wait_For_Preview_to_Appear(ByVal sender As Object, ByVal e As System.EventArgs)
