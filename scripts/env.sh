@@ -7,7 +7,7 @@ ROOT="$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)"
 RUN="$ROOT/.run"                       # git-ignored state: database files, logs
 DATADIR="${ZENTAZA_DATADIR:-/usr/share/Zentaza}"
 PROGRAMDIR="${ZENTAZA_PROGRAMDIR:-/Zentaza}"
-STANDIN_HOSTS="smtp.gmail.com"
+STANDIN_HOSTS="smtp.gmail.com fileserver.example keyservice.example photo-sockets.example statsrelay.example statsserver.example statshost.example stats-host.example stats-server.example statsdns.example"
 # the vendor's web endpoints and fixed download URLs reach the web stand-in (stubs/WebStandin)
 export ZENTAZA_FTDI_DIR="$RUN/ftdi"
 export http_proxy=http://127.0.0.1:8088 https_proxy=http://127.0.0.1:8088 no_proxy=localhost,127.0.0.1
@@ -62,7 +62,7 @@ lay_datadir() {
       WHERE DB_NAME='MYSQLCFG' AND TB_NAME='CONFIG' AND ENGINE='SQLITE'")
     sqlite3 "$DATADIR/MYSQLCFG.DB3" "CREATE TABLE CONFIG ($cols);
       INSERT INTO CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP, CONFIG_NO) VALUES
-      ('MYSQL_SERVER', '127.0.0.1', 0, 'Y', 0), ('MYSQL_PORT', '3306', 0, 'Y', 0),
+      ('MYSQL_SERVER', 'LOCALHOST', 0, 'Y', 0), ('MYSQL_PORT', '3306', 0, 'Y', 0),
       ('MYSQL_USER', '$DB_USER', 0, 'Y', 0), ('MYSQL_PW', '$DB_PASS', 0, 'Y', 0),
       ('MYSQL_STORE_ID', '', 0, 'Y', 0), ('MYSQL_NEW_INSTALL', 'False', 0, 'Y', 0);"
   fi
