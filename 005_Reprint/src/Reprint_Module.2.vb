@@ -97,7 +97,8 @@ Module Reprint_Module
         Try
             If My.Computer.FileSystem.FileExists(SQL_Cls.DataDir & "\" & Common.Config_DataBase & ".DB3") = True Then
                 Config_Watcher.Filter = Common.Config_DataBase & ".DB3"
-                Config_Watcher.Path = SQL_Cls.DataDir
+                ' Mono watches nothing on a path written with "\" (DataDir's separator).
+                Config_Watcher.Path = SQL_Cls.DataDir.Replace("\", IO.Path.DirectorySeparatorChar)
                 Config_Watcher.EnableRaisingEvents = True
             End If
         Catch ex As Exception
