@@ -5,7 +5,8 @@ Imports Common.SQL_Cls
 ''' <summary>
 ''' Borderless tray popup for the suite. DGV_Menu rows are addressed by position everywhere: the add
 ''' order in Menu_Dialog_Load, the visibility rules and the click dispatcher must all agree.
-''' Reordering or inserting a row means updating all three.
+''' Reordering or inserting a row means updating all three. Program paths take this system's
+''' separator where a program is started: Mono starts none named with "\" (unchanged on Windows).
 ''' </summary>
 Public Class Menu_Dialog
     Public Click_Location As Point
@@ -290,7 +291,7 @@ Public Class Menu_Dialog
     ''' </summary>
     Private Sub TeamViewer_PictureBox_Click(sender As Object, e As EventArgs) Handles TeamViewer_PictureBox.Click, Label2.Click
         Dim proc As New Process
-        proc.StartInfo.FileName = ProgramDir & "\TeamViewerQS_en-<TEAMVIEWER_CONFIG_ID>.exe"
+        proc.StartInfo.FileName = (ProgramDir & "\TeamViewerQS_en-<TEAMVIEWER_CONFIG_ID>.exe").Replace("\", IO.Path.DirectorySeparatorChar)
         proc.StartInfo.Arguments = ""
         proc.StartInfo.RedirectStandardOutput = True
         proc.StartInfo.UseShellExecute = False
@@ -457,7 +458,7 @@ Public Class Menu_Dialog
         If Common.Run_In_LTC_Mode Then
             Dim proc1 As New Process
             Dim info As New ProcessStartInfo
-            info.FileName = ProgramDir & "\eMAR_Connector.exe"
+            info.FileName = (ProgramDir & "\eMAR_Connector.exe").Replace("\", IO.Path.DirectorySeparatorChar)
             info.WorkingDirectory = ProgramDir
             info.Arguments = "NYNNN"
             proc1.StartInfo = info
@@ -473,7 +474,7 @@ Public Class Menu_Dialog
         If Common.Run_In_LTC_Mode Then
             Try
                 If My.Computer.FileSystem.FileExists(ProgramDir & "\LTC_Patient_Profile.exe") Then
-                    Diagnostics.Process.Start(ProgramDir & "\LTC_Patient_Profile.exe")
+                    Diagnostics.Process.Start((ProgramDir & "\LTC_Patient_Profile.exe").Replace("\", IO.Path.DirectorySeparatorChar))
                 Else
                     MsgBox("Could Not find the Patient Profile Program")
                 End If
@@ -483,7 +484,7 @@ Public Class Menu_Dialog
         Else
             Try
                 If My.Computer.FileSystem.FileExists(ProgramDir & "\Zentaza Manual Interface.exe") Then
-                    Diagnostics.Process.Start(ProgramDir & "\Zentaza Manual Interface.exe")
+                    Diagnostics.Process.Start((ProgramDir & "\Zentaza Manual Interface.exe").Replace("\", IO.Path.DirectorySeparatorChar))
                 Else
                     MsgBox("Could Not find the Patient Profile Program")
                 End If
@@ -499,7 +500,7 @@ Public Class Menu_Dialog
         Me.Hide()
         Try
             If My.Computer.FileSystem.FileExists(ProgramDir & "\eMAR_Dispenser.exe") Then
-                Diagnostics.Process.Start(ProgramDir & "\eMAR_Dispenser.exe")
+                Diagnostics.Process.Start((ProgramDir & "\eMAR_Dispenser.exe").Replace("\", IO.Path.DirectorySeparatorChar))
             Else
                 MsgBox("Could Not find the eMAR Dispenser Program")
             End If
@@ -532,7 +533,7 @@ Public Class Menu_Dialog
         If Config.Common.Use_Pick_to_Light = False Then
             Try
                 If My.Computer.FileSystem.FileExists(ProgramDir & "\Visual_Filler_Aid.exe") Then
-                    Diagnostics.Process.Start(ProgramDir & "\Visual_Filler_Aid.exe")
+                    Diagnostics.Process.Start((ProgramDir & "\Visual_Filler_Aid.exe").Replace("\", IO.Path.DirectorySeparatorChar))
                 Else
                     MsgBox("Could Not find the Visual Fill Board Program")
                 End If
@@ -542,7 +543,7 @@ Public Class Menu_Dialog
         Else
             Try
                 If My.Computer.FileSystem.FileExists(ProgramDir & "\Pick_To_Light.exe") Then
-                    Diagnostics.Process.Start(ProgramDir & "\Pick_To_Light.exe")
+                    Diagnostics.Process.Start((ProgramDir & "\Pick_To_Light.exe").Replace("\", IO.Path.DirectorySeparatorChar))
                 Else
                     MsgBox("Could Not find the Pick-To-Light Program")
                 End If
@@ -647,7 +648,7 @@ Public Class Menu_Dialog
         Dim proc1 As New System.Diagnostics.Process
         Dim info As New System.Diagnostics.ProcessStartInfo
 
-        info.FileName = ProgramDir & "\DispRestore.exe"
+        info.FileName = (ProgramDir & "\DispRestore.exe").Replace("\", IO.Path.DirectorySeparatorChar)
         info.WorkingDirectory = ProgramDir
         info.Arguments = ""
         proc1.StartInfo = info
@@ -669,7 +670,7 @@ Public Class Menu_Dialog
         Me.Hide()
         Try
             If My.Computer.FileSystem.FileExists(ProgramDir & "\MedInfo_Update.exe") Then
-                Diagnostics.Process.Start(ProgramDir & "\MedInfo_Update.exe")
+                Diagnostics.Process.Start((ProgramDir & "\MedInfo_Update.exe").Replace("\", IO.Path.DirectorySeparatorChar))
             Else
                 MsgBox("Could Not find the Update Med Info Program")
             End If
@@ -685,7 +686,7 @@ Public Class Menu_Dialog
         Dim proc1 As New System.Diagnostics.Process
         Dim info As New System.Diagnostics.ProcessStartInfo
 
-        info.FileName = ProgramDir & "\DispBackup.exe"
+        info.FileName = (ProgramDir & "\DispBackup.exe").Replace("\", IO.Path.DirectorySeparatorChar)
         info.WorkingDirectory = ProgramDir
         info.Arguments = ""
         proc1.StartInfo = info
@@ -709,7 +710,7 @@ Public Class Menu_Dialog
         Me.Hide()
         Try
             If My.Computer.FileSystem.FileExists(ProgramDir & "\RptConfig.exe") Then
-                Diagnostics.Process.Start(ProgramDir & "\RptConfig.exe")
+                Diagnostics.Process.Start((ProgramDir & "\RptConfig.exe").Replace("\", IO.Path.DirectorySeparatorChar))
             Else
                 MsgBox("Could Not find the Configuration Program")
             End If
@@ -724,7 +725,7 @@ Public Class Menu_Dialog
         If Common.Run_In_LTC_Mode Then
             Try
                 If My.Computer.FileSystem.FileExists(ProgramDir & "\LTCConfig.exe") Then
-                    Diagnostics.Process.Start(ProgramDir & "\LTCConfig.exe")
+                    Diagnostics.Process.Start((ProgramDir & "\LTCConfig.exe").Replace("\", IO.Path.DirectorySeparatorChar))
                 Else
                     MsgBox("Could Not find the Configuration Program")
                 End If
@@ -734,7 +735,7 @@ Public Class Menu_Dialog
         Else
             Try
                 If My.Computer.FileSystem.FileExists(ProgramDir & "\ZentazaConfig.exe") Then
-                    Diagnostics.Process.Start(ProgramDir & "\ZentazaConfig.exe")
+                    Diagnostics.Process.Start((ProgramDir & "\ZentazaConfig.exe").Replace("\", IO.Path.DirectorySeparatorChar))
                 Else
                     MsgBox("Could Not find the Configuration Program")
                 End If
@@ -751,7 +752,7 @@ Public Class Menu_Dialog
     Public Sub ReprintLabels_Click()
         Me.Hide()
         Try
-            Diagnostics.Process.Start(ProgramDir & "\Zentaza Reprint.exe")
+            Diagnostics.Process.Start((ProgramDir & "\Zentaza Reprint.exe").Replace("\", IO.Path.DirectorySeparatorChar))
         Catch e As Exception
             MsgBox("Could Not find the Reprint Program")
         End Try
@@ -772,7 +773,7 @@ Public Class Menu_Dialog
             Dim info As New ProcessStartInfo
             With info
                 .UseShellExecute = True
-                .FileName = ProgramDir & "\Zentaza_Patcher.exe"
+                .FileName = (ProgramDir & "\Zentaza_Patcher.exe").Replace("\", IO.Path.DirectorySeparatorChar)
                 .WindowStyle = ProcessWindowStyle.Normal
                 .Verb = "runas"
                 .Arguments = Config.Common.Comm_Method
@@ -924,7 +925,7 @@ Public Class Menu_Dialog
             If Overall_Res = Windows.Forms.DialogResult.OK Then
                 Dim proc1 As New Process
                 Dim info As New ProcessStartInfo
-                info.FileName = ProgramDir & "\SQL_Editor.exe"
+                info.FileName = (ProgramDir & "\SQL_Editor.exe").Replace("\", IO.Path.DirectorySeparatorChar)
                 info.WorkingDirectory = ProgramDir
                 info.Arguments = "<SQL_EDITOR_KEY>"
                 proc1.StartInfo = info
@@ -945,7 +946,7 @@ Public Class Menu_Dialog
             If Overall_Res = Windows.Forms.DialogResult.OK Then
                 Dim proc1 As New Process
                 Dim info As New ProcessStartInfo
-                info.FileName = ProgramDir & "\MYSQL_Config.exe"
+                info.FileName = (ProgramDir & "\MYSQL_Config.exe").Replace("\", IO.Path.DirectorySeparatorChar)
                 info.WorkingDirectory = ProgramDir
                 info.Arguments = ""
                 proc1.StartInfo = info
