@@ -1,9 +1,11 @@
 Imports Common
 
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
 #Region " Windows Form Designer generated code "
+    Private components As System.ComponentModel.IContainer
     Friend WithEvents F_LINE_Val As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Universal As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents PRN As System.Windows.Forms.DataGridViewTextBoxColumn
@@ -17,7 +19,9 @@ Partial Public Class Form1
 
     Private Form_Loaded As Boolean
 
-    Public CurPatch_No As String
+    Public CurPatch_No As String = Diagnostics.FileVersionInfo.GetVersionInfo(Application.ExecutablePath).FileMajorPart
+    Public GB_Top_Space As Integer
+    Public Stats_Abbrev As String = "VFA"
 
     ''' <summary>
     ''' This hides the day navigation buttons and resets Matrix_Function to an empty string. It runs

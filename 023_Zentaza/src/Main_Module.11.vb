@@ -27,6 +27,10 @@ Partial Module Main_Module
         RX.Rx_No = ""
         RX.RX_Desc = ""
         If Form1.DGV_Patient.SelectedRows.Count = 1 Then
+            If Config_Change Then
+                Reload_Config()
+                Config_Change = False
+            End If
             Form1.DGV_Med.Rows.Clear()
             Form1.DGV_Med.ClearSelection()
             Form1.Clear_Devices()

@@ -26,7 +26,6 @@ Partial Module Main_Module
     End Structure
 
    
-    Public Const Expiry_Format = ("MM/yyyy")
 
     ''' <summary>
     ''' True when any day in the inclusive range Day_Min..Day_Max has a nonzero entry for TP.

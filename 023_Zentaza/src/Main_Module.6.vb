@@ -1,6 +1,5 @@
 Partial Module Main_Module
 
-    Public Property Common As Common.SQL_Cls
 
     ''' <summary>
     ''' Colours the four columns of band TP (1-4) and titles its group box from TP_Text(TP - 1). Any

@@ -6,7 +6,6 @@ Imports Common.Non_SQL
 
 
 Partial Module Main_Module
-    Public Property Common As Common.SQL_Cls
 
     Public Function Load_History_Patient() As Boolean
 
@@ -273,7 +272,7 @@ Partial Module Main_Module
     End Function
     Public Function Read_FileData(ByVal Fname As String, ByVal FLine As String) As List(Of String)
 
-        Read_FileData = New List(Of String)
+        Dim lret As New List(Of String)
         Dim Connectors As New SQL_Cls.SQL_Connectors(1)
 
         Dim cur_F_Line As F_Line_Struc = Common.Read_F_Line(FLine, False, Last_28_32)
@@ -286,7 +285,7 @@ Partial Module Main_Module
             Connectors.Cmd.Parameters.AddWithValue("@FNAME", Fname)
             Connectors.Rdr = Connectors.Cmd.ExecuteReader()
             Do While Connectors.Rdr.Read()
-                Read_FileData.Add(Connectors.Rdr(0))
+                lret.Add(Connectors.Rdr(0))
             Loop
             Connectors.Rdr.Close()
             Connectors.Conn.Close()
@@ -296,31 +295,31 @@ Partial Module Main_Module
         Dim Fnd As Boolean = False
         Dim prv_F_line As F_Line_Struc
         Do While Fnd = False
-            If Read_FileData.Count <= 0 Then Exit Do
-            If Read_FileData(0).Substring(0, 1).ToUpper = "F" Then
-                prv_F_line = Common.Read_F_Line(Read_FileData(0), False, Last_28_32)
+            If lret.Count <= 0 Then Exit Do
+            If lret(0).Substring(0, 1).ToUpper = "F" Then
+                prv_F_line = Common.Read_F_Line(lret(0), False, Last_28_32)
                 ' A stored F line matches when name, facility and first day agree. Birth dates are
                 ' compared with "/" and "-" removed, and an empty stored birth date matches a
                 ' current date of 19000101.
                 If prv_F_line.LastName = cur_F_Line.LastName And prv_F_line.FirstName = cur_F_Line.FirstName And (prv_F_line.BirthDate.Replace("/", "").Replace("-", "") = cur_F_Line.BirthDate.Replace("/", "").Replace("-", "") Or prv_F_line.BirthDate = "" And cur_F_Line.BirthDate.Replace("/", "").Replace("-", "") = "19000101") And prv_F_line.Facility = cur_F_Line.Facility And prv_F_line.FirstDay.Date = cur_F_Line.FirstDay.Date Then
                     Fnd = True
                 Else
-                    Read_FileData.RemoveAt(0)
+                    lret.RemoveAt(0)
                 End If
             Else
-                Read_FileData.RemoveAt(0)
+                lret.RemoveAt(0)
             End If
         Loop
         ' Same truncation to one patient block as in Read_SoftFile.
         Dim FNo As Integer
         If Fnd Then
             FNo = 1
-            Do While FNo < Read_FileData.Count
-                If Read_FileData.Count > 1 Then
-                    If Read_FileData(FNo).Trim.Length > 1 Then
-                        If Read_FileData(FNo).Substring(0, 1).ToUpper = "F" Then
-                            Do While FNo < Read_FileData.Count
-                                Read_FileData.RemoveAt(FNo)
+            Do While FNo < lret.Count
+                If lret.Count > 1 Then
+                    If lret(FNo).Trim.Length > 1 Then
+                        If lret(FNo).Substring(0, 1).ToUpper = "F" Then
+                            Do While FNo < lret.Count
+                                lret.RemoveAt(FNo)
                             Loop
                             Exit Do
                         End If
@@ -338,15 +337,15 @@ Partial Module Main_Module
 
         'Code to remove all PRN m-line if "RX_Intake_Code".StartsWith("PRN")
 Get_Another_Line:
-        For Smloop As Integer = 0 To Read_FileData.Count - 1
+        For Smloop As Integer = 0 To lret.Count - 1
             Try
-                my_Str = Read_FileData(Smloop)
+                my_Str = lret(Smloop)
                 If my_Str.Trim.Length > 0 Then
                     If UCase(my_Str(0)) = "M" Then
                         my_Str = my_Str.Substring(1, Len(my_Str) - 1)
                         M_Line = Common.Read_M_Line(my_Str, Config.Std.Force_Db_Desc)
                         If M_Line.RX_Intake_Code.ToUpper.StartsWith("PRN") Then
-                            Read_FileData.RemoveAt(Smloop)
+                            lret.RemoveAt(Smloop)
                             GoTo Get_Another_Line
                         End If
                     End If
@@ -355,12 +354,13 @@ Get_Another_Line:
             End Try
         Next
 
+        Return lret
     End Function
 
     Public Function Read_FileData_V6(ByVal Fname As String, ByVal fline As String, ByVal Lbl_Type As String, Optional ByVal Force_Guid As Boolean = False) As List(Of String)
 
         Dim Mlines As New List(Of String)
-        Read_FileData_V6 = New List(Of String)
+        Dim lret As New List(Of String)
         Dim Connectors As New SQL_Cls.SQL_Connectors(1)
         Dim cur_F_Line As F_Line_Struc = Common.Read_F_Line(fline, False, Last_28_32)
         Dim Guids As New List(Of String)
@@ -393,7 +393,7 @@ Get_Another_Line:
             Connectors.Cmd.Parameters.AddWithValue("@FNAME", Fname)
             Connectors.Rdr = Connectors.Cmd.ExecuteReader()
             Do While Connectors.Rdr.Read()
-                Read_FileData_V6.Add(Connectors.Rdr(0))
+                lret.Add(Connectors.Rdr(0))
             Loop
             Connectors.Rdr.Close()
             Connectors.Conn.Close()
@@ -403,9 +403,9 @@ Get_Another_Line:
         Dim my_Str As String
         my_Str = ""
 
-        For Smloop As Integer = 0 To Read_FileData_V6.Count - 1
+        For Smloop As Integer = 0 To lret.Count - 1
             Try
-                my_Str = Read_FileData_V6(Smloop)
+                my_Str = lret(Smloop)
                 If my_Str.Trim.Length > 0 Then
                     If UCase(my_Str(0)) = "M" Then
                         my_Str = my_Str.Substring(1, Len(my_Str) - 1)

@@ -43,7 +43,7 @@ Public Class Qty_Color_Cfg
     Public Sub Save_Config()
         Dim Sqlite As New SQL_Cls.SQLite_Connectors(SQL_Cls.SQLite_Connectors.Connector_Name.Normal_DB)
         ' When the connection does not open, nothing is written and the form still closes.
-        If OpenConnection2(Sqlite.Conn, Config_DataBase, True, True) Then
+        If Common.OpenConnection2(Sqlite.Conn, Common.Config_DataBase, True, True) Then
             Sqlite.Cmd = Sqlite.Conn.CreateCommand
             Sqlite.Trx = Sqlite.Conn.BeginTransaction
             ' The delete is committed on its own before any insert runs. VFA_NDC_CHK is the one
@@ -301,7 +301,7 @@ Public Class Qty_Color_Cfg
         ' change would run Reset_Labels and hide the percentage labels this method fills in. The
         ' ComboBox handlers stay attached through Handles and only run Set_Buttons.
         Me.Remove_Change_Handlers()
-        If OpenConnection2(SQL.Conn, Manual_Interface_DataBase, True, False) Then
+        If Common.OpenConnection2(SQL.Conn, Common.Manual_Interface_DataBase, True, False) Then
             SQL.Cmd = SQL.Conn.CreateCommand
             SQL.Cmd.CommandText = "SELECT INTAKE_TIME FROM MEDS"
             SQL.Rdr = SQL.Cmd.ExecuteReader
@@ -718,7 +718,7 @@ Public Class Qty_Color_Cfg
     End Sub
 
     Private Sub Qty_Color_Cfg_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = Get_App_Icon(False)
+        Me.Icon = Common.Get_App_Icon(False)
         Dim Config As Common.Non_SQL.Common_Config_Struc
         ' The defaults survive only where the config has an entry whose color text matches no
         ' item. Every other row is overwritten below.
@@ -740,7 +740,7 @@ Public Class Qty_Color_Cfg
         ' Visual_Filler_Color_Use holds none of the four codes. Setting it also raises
         ' Color_Use_CheckedChanged, which shows GroupBox1.
         RB_QC.Checked = True
-        Config = Exec_Load_Config(False, True, False, False).Common
+        Config = Common.Exec_Load_Config(False, True, False, False).Common
         Select Case Config.Visual_Filler_Color_Use
             Case "C"
                 RB_C.Checked = True

@@ -26,7 +26,7 @@ Public Class Split_By_Time_Cfg
     Sub Save_Config()
         Dim SQL_Item As New SQL_Connectors(1)
         ' When the connection cannot be opened nothing is written, yet the dialog still closes.
-        If OpenConnection2(SQL_Item.Conn, Main_Module.Common.Config_DataBase, True, True) = True Then
+        If Main_Module.Common.OpenConnection2(SQL_Item.Conn, Main_Module.Common.Config_DataBase, True, True) = True Then
             SQL_Item.Cmd = SQL_Item.Conn.CreateCommand
             SQL_Item.Trx = SQL_Item.Conn.BeginTransaction
             SQL_Item.Cmd.Transaction = SQL_Item.Trx
