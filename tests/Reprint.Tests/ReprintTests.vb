@@ -144,6 +144,7 @@ Public Class ReprintTests
 
     <Fact>
     Public Sub Pack_List_Shows_Printed_Packs_Coloured_By_Their_Print_State()
+        F.Refresh_Button.PerformClick()
         Assert.Equal("RPTEST, JOHN|RPTEST2, MARY|RPTEST3, ANN", Listed())
         Assert.Equal(Color.LightYellow, Row("RPTEST2, MARY").DefaultCellStyle.BackColor)
         Assert.Equal(Color.LightGoldenrodYellow, Row("RPTEST3, ANN").DefaultCellStyle.BackColor)
@@ -245,6 +246,8 @@ Public Class ReprintTests
         End Using
         Assert.Equal("RPTEST2, MARY", Listed())
         Assert.True(F.Showall_button.Visible)
+        Pump(500, Function() F.MAR_Button.Visible)      ' the print buttons follow the pack listed
+        Assert.True(F.MAR_Button.Visible)
         Assert.Empty(Messages)
     End Sub
 
