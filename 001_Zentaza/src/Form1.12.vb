@@ -440,7 +440,7 @@ Partial Public Class Form1
         Dim NewName As String
         ' A cancelled InputBox returns an empty string, which fails the minimum-length check
         ' below.
-        NewName = InputBox("Nom du Custom Set:", "Save CustomSet as...", Pharm_Name)
+        NewName = InputBox("Nom du Custom Set:", "Save CustomSet as...", pharmName)
 
         If NewName.Trim.Length < 5 Then
             MsgBox("Custom Set Name must be at least 5 characters", MsgBoxStyle.Information)
@@ -452,7 +452,7 @@ Partial Public Class Form1
             mycx.Dispose()
             Exit Sub
         End If
-        If Not OpenConnection2(mycx.Conn, Custom_DataBase, True, False) Then
+        If Not Common.OpenConnection2(mycx.Conn, Common.Custom_DataBase, True, False) Then
             mycx.Dispose()
             Exit Sub
         End If

@@ -123,6 +123,23 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
+    ''' The PRN card's own header (view "P"): the grid of Print_Header_Med_A drawn from PrintGrid,
+    ''' its title row and one medication row, whose intake columns print_cells fills with
+    ''' "1 As Needed".
+    ''' </summary>
+    Public Sub Print_Header_PRN(ev As Graphics, Pageno As Integer, Optional Start_Pos As Integer = 0)
+        Dim Ypos As Integer = 0
+        Dim Row_Hgt As Integer = 14
+        Set_HdrPos(PrintGrid)
+        For i = 0 To 1
+            Set_Sample_Data(PrintGrid, i)
+            Establish_Header_Info(ev, PrintGrid, i)
+            print_cells(ev, i, Ypos, Row_Hgt, PrintGrid)
+            Ypos = Ypos + Row_Hgt
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Rebuilds HdrPos with each row's X position plus one closing entry, so it holds RowCount + 1
     ''' values. HdrPos must already exist.
     ''' </summary>

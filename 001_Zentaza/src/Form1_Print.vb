@@ -55,6 +55,15 @@ Partial Public Class Form1
         Return CPS_Info
     End Function
 
+    ''' <summary>
+    ''' A PRN cell is drawn from PrintGrid as paintBlister draws a blister cell, without the two
+    ''' sample medication lines: the PRN medication is the grid's DRUGNAME row. Label is the cell's
+    ''' number on the PRN card.
+    ''' </summary>
+    Private Sub PaintPRNBlister(g As System.Drawing.Graphics, ByRef dt As DataGridView, TP As Integer, Label As String)
+        paintBlister(g, dt, "PRNBL", TP)
+    End Sub
+
     Private Sub paintBlister(g As System.Drawing.Graphics, ByRef dt As DataGridView, HeaderName As String, TP As Integer)
 
         Dim NO_MEDS As Boolean = False
@@ -150,7 +159,7 @@ Partial Public Class Form1
         ' Two sample names are drawn 14 units apart, at ybase+8 and ybase+22. For example, they
         ' land at 68 and 82 when no field lies lower than 60. A NO_MEDS row anywhere in the grid
         ' suppresses both.
-        If Config.Std.WithMed And NO_MEDS = False Then
+        If Config.Std.WithMed And NO_MEDS = False And HeaderName <> "PRNBL" Then
 
             If Config.Std.Med_Prefix = "QTY" Then
                 g.DrawString("1" & "-" & M_Line1.RX_Name, font1, Brushes.Black, 0, ybase + 8)
