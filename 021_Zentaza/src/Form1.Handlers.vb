@@ -5,6 +5,12 @@
 Partial Class Form1
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles Me.Load
+        ' Mono draws no text beside a check box whose TextImageRelation is not Overlay (these hold no image).
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            For Each Cb As CheckBox In FindControlRecursive(New List(Of Control), Me, GetType(CheckBox))
+                Cb.TextImageRelation = TextImageRelation.Overlay
+            Next
+        End If
         Initialize_Form()
         Start_Auto_Logoff()
     End Sub
