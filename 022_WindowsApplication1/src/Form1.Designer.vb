@@ -176,7 +176,7 @@ Partial Class Form1
         '
         'ServiceController1
         '
-        Me.ServiceController1.ServiceName = "DotNetMQService"
+        If Type.GetType("Mono.Runtime") Is Nothing Then Me.ServiceController1.ServiceName = "DotNetMQService"
         '
         'Reformat_Label
         '

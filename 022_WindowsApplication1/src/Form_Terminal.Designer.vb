@@ -109,7 +109,7 @@ Partial Class Form_Terminal
         '
         'ServiceController1
         '
-        Me.ServiceController1.ServiceName = "DotNetMQService"
+        If Type.GetType("Mono.Runtime") Is Nothing Then Me.ServiceController1.ServiceName = "DotNetMQService"
         '
         'Reformat_Label
         '

@@ -7,7 +7,7 @@ Public Class LTC_Basic_Config : Inherits Form
         Dim ODBC_Connector As New Common.SQL_Cls.SQL_Connectors(1)
 
         ' If the connection fails, nothing is saved and the dialog still closes.
-        If Common.SQL_Cls.OpenConnection2(ODBC_Connector.Conn, LORRENIA_Module.Common.Config_DataBase, True, True) Then
+        If Common.OpenConnection2(ODBC_Connector.Conn, UAC_Module.Common.Config_DataBase, True, True) Then
             ODBC_Connector.Cmd = ODBC_Connector.Conn.CreateCommand
             ODBC_Connector.Trx = ODBC_Connector.Conn.BeginTransaction
 
@@ -162,15 +162,15 @@ Public Class LTC_Basic_Config : Inherits Form
 
         Application.EnableVisualStyles()
 
-        Dflt_ph_name.Text = LORRENIA_Module.Config.Common.Pharm_Name
-        Dflt_Ph_Adr1.Text = LORRENIA_Module.Config.Common.Pharm_Adr1
-        Dflt_ph_Adr2.Text = LORRENIA_Module.Config.Common.Pharm_Adr2
-        Dflt_ph_City.Text = LORRENIA_Module.Config.Common.Pharm_City
+        Dflt_ph_name.Text = UAC_Module.Config.Common.Pharm_Name
+        Dflt_Ph_Adr1.Text = UAC_Module.Config.Common.Pharm_Adr1
+        Dflt_ph_Adr2.Text = UAC_Module.Config.Common.Pharm_Adr2
+        Dflt_ph_City.Text = UAC_Module.Config.Common.Pharm_City
 
         ' This matches the full item text, such as "CA - California", because the save stores
         ' Dflt_Ph_State.Text. If several items match, the last one wins.
         For i As Integer = 0 To Dflt_Ph_State.Items.Count - 1
-            If Dflt_Ph_State.Items.Item(i).ToString = LORRENIA_Module.Config.Common.Pharm_State Then
+            If Dflt_Ph_State.Items.Item(i).ToString = UAC_Module.Config.Common.Pharm_State Then
                 Dflt_Ph_State.SelectedIndex = i
             End If
         Next
@@ -178,12 +178,12 @@ Public Class LTC_Basic_Config : Inherits Form
         ' When nothing matches, the placeholder at index 0 is selected, so the state stays flagged
         ' until the user picks one.
         If Dflt_Ph_State.SelectedIndex = -1 Then Dflt_Ph_State.SelectedIndex = 0
-        Dflt_ph_Zip.Text = LORRENIA_Module.Config.Common.Pharm_Zip
-        Dflt_Ph_Phone.Text = LORRENIA_Module.Config.Common.Pharm_Phone
-        Dflt_Pharm_Fax.Text = LORRENIA_Module.Config.Common.Pharm_Fax
-        Dflt_Ph_Email.Text = LORRENIA_Module.Config.Common.Pharm_eMail
+        Dflt_ph_Zip.Text = UAC_Module.Config.Common.Pharm_Zip
+        Dflt_Ph_Phone.Text = UAC_Module.Config.Common.Pharm_Phone
+        Dflt_Pharm_Fax.Text = UAC_Module.Config.Common.Pharm_Fax
+        Dflt_Ph_Email.Text = UAC_Module.Config.Common.Pharm_eMail
         ' Only the first stored facility ID is shown and edited.
-        If LORRENIA_Module.Config.Common.Facility_EMAR_ID.Count > 0 Then Facility_Emar_ID.Text = LORRENIA_Module.Config.Common.Facility_EMAR_ID.Item(0)
+        If UAC_Module.Config.Common.Facility_EMAR_ID.Count > 0 Then Facility_Emar_ID.Text = UAC_Module.Config.Common.Facility_EMAR_ID.Item(0)
     End Sub
 
 End Class

@@ -6,7 +6,7 @@ Public Class MySQL_eMAR_Setup
     Public Sub New()
         ' Cfg is loaded before the controls are built. Load uses it to fill the addresses, and
         ' both tests copy its credentials and port.
-        Cfg = Common.SQL_Cls.Load_MySql_Auth()
+        Cfg = Common.Load_MySql_Auth()
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
 

@@ -17,7 +17,7 @@ Module UAC_Module
     Public WithEvents Common As SQL_Cls = New SQL_Cls(My.Application.CommandLineArgs)
     Public Cmn_NonSQL As New Non_SQL
     Public Config As Config_Struc
-    Public Error_List As New Generic.List(Of String)
+    Public Error_List As New List(Of String)
     Public Error_Count As Integer = 0
     Public Wait_Secs As Integer = 60
     Public C_ClassUser As New Admin_User
@@ -733,8 +733,8 @@ Module UAC_Module
 
     Public Sub Remove_Duplicate_NDC()
         Dim SQL_Stuff_From As New SQL_Cls.SQL_Connectors(1)
-        Dim NDC_List As New Generic.List(Of String)
-        Dim NDC_Data As New Generic.List(Of NDCData_Struc)
+        Dim NDC_List As New List(Of String)
+        Dim NDC_Data As New List(Of NDCData_Struc)
 
         If Common.OpenConnection2(SQL_Stuff_From.Conn, Common.Drug_DataBase, True, False) Then
             SQL_Stuff_From.Cmd = SQL_Stuff_From.Conn.CreateCommand
@@ -1242,7 +1242,7 @@ Fini:
         Dim SQL_Stuff As New SQL_Cls.SQL_Connectors(1)
         Dim Temp As Non_SQL.HOA_Times
         Dim Temp2 As New New_HOA_Struc
-        Dim All_HOA As New Generic.List(Of New_HOA_Struc)
+        Dim All_HOA As New List(Of New_HOA_Struc)
 
         If Common.OpenConnection2(SQL_Stuff.Conn, Common.Manual_Interface_DataBase, False, True) Then
             Try

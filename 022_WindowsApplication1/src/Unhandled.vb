@@ -28,7 +28,7 @@ Public Class Unhandled
     Private Sub Send_Data()
 
         Dim MailServer As New SmtpClient("smtp.gmail.com", UAC_Module.Cmn_NonSQL.Port_eMail)
-        MailServer.UseDefaultCredentials = True
+        If Type.GetType("Mono.Runtime") Is Nothing Then MailServer.UseDefaultCredentials = True
         MailServer.EnableSsl = True
 
         message.Subject = "UAC Unhandled : " & UAC_Module.Config.Common.Pharm_Name
@@ -102,7 +102,7 @@ Public Class Unhandled
     ''' leaves a blank line after every entry.
     ''' </summary>
     Public Sub Create_Error_File()
-        Dim ErrorFile As New IO.StreamWriter(Common.SQL_Cls.DataDir & "\UNHANDLED.TXT")
+        Dim ErrorFile As New IO.StreamWriter(Global.Common.SQL_Cls.DataDir & "\UNHANDLED.TXT")
         ErrorFile.WriteLine("Zentaza Unhandled : " & UAC_Module.Config.Common.Pharm_Name)
         ErrorFile.WriteLine("Pharmacy Name :  " & UAC_Module.Config.Common.Pharm_Name & vbCrLf)
         ErrorFile.WriteLine("Pharmacy Address: " & UAC_Module.Config.Common.Pharm_Adr1 & vbCrLf)

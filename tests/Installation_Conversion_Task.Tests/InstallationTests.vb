@@ -1,0 +1,160 @@
+Imports System.Data.SQLite
+Imports System.IO
+Imports Common
+Imports MySql.Data.MySqlClient
+Imports WindowsApplication1
+Imports Xunit
+
+''' <summary>
+''' Installation - Conversion Task's jobs on MariaDB from scripts/env.sh. DataDir is a folder of each
+''' test holding DISPDDL.DB3 and the saved login; its store ID puts the databases in scratch schemas
+''' (*_ZT22, dropped after).
+''' </summary>
+Public Class InstallationTests
+    Implements IDisposable
+
+    Private Const Store As String = "ZT22"
+    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "Installation_Conversion_Task.Tests." & Guid.NewGuid.ToString("N"))
+
+    Private Shared Function Env(Name As String, Dflt As String) As String
+        Dim V As String = Environment.GetEnvironmentVariable(Name)
+        Return If(String.IsNullOrEmpty(V), Dflt, V)
+    End Function
+
+    Public Sub New()
+        Directory.CreateDirectory(Dir)
+        File.Copy(Path.Combine(Env("ZENTAZA_DATADIR", "/usr/share/Zentaza"), "DISPDDL.DB3"), Path.Combine(Dir, "DISPDDL.DB3"))
+        SQL_Cls.DataDir = Dir
+        UAC_Module.Common = New SQL_Cls(Nothing)
+        UAC_Module.Common.Validate_SQlite_Database("MYSQLCFG")
+        Save_Login("3306", Store)
+        UAC_Module.Common = New SQL_Cls(Nothing)
+        UAC_Module.Error_List.Clear()
+    End Sub
+
+    Private Shared Sub Save_Login(Port As String, Store_ID As String)
+        Dim Auth As SQL_Cls.DBMS_Auth_Struc = UAC_Module.Common.Load_MySql_Auth()
+        Auth.Server = "127.0.0.1" : Auth.Port = Port : Auth.Store_ID = Store_ID
+        Auth.User = Env("ZENTAZA_DB_USER", "zentaza") : Auth.Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")
+        UAC_Module.Common.Save_Connection_Detail(Auth)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each Db In Query("SELECT SCHEMA_NAME FROM INFORMATION_SCHEMA.SCHEMATA WHERE SCHEMA_NAME LIKE '%\_" & Store.ToLower & "'")
+            Query("DROP DATABASE `" & Db & "`")
+        Next
+        SQLiteConnection.ClearAllPools()
+        If Directory.Exists(Dir) Then Directory.Delete(Dir, True)
+    End Sub
+
+    Private Shared Function Query(Sql As String) As List(Of String)
+        Dim Rows As New List(Of String)
+        Dim Csb As New MySqlConnectionStringBuilder With {.Server = "127.0.0.1", .Port = 3306,
+            .UserID = Env("ZENTAZA_DB_USER", "zentaza"), .Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")}
+        Using Conn As New MySqlConnection(Csb.ConnectionString)
+            Conn.Open()
+            Using Cmd As New MySqlCommand(Sql, Conn)
+                Using Rdr = Cmd.ExecuteReader
+                    While Rdr.Read
+                        Rows.Add(Rdr(0).ToString)
+                    End While
+                End Using
+            End Using
+        End Using
+        Return Rows
+    End Function
+
+    Private Sub SQLite(Db As String, Sql As String)
+        Using Conn As New SQLiteConnection("Data Source=" & Path.Combine(Dir, Db & ".DB3"))
+            Conn.Open()
+            Using Cmd As New SQLiteCommand(Sql, Conn)
+                Cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        SQLiteConnection.ClearAllPools()
+    End Sub
+
+    <Fact>
+    Public Sub Backup_Copies_DataDir_Files_Into_The_Old_Version_Folder_But_Print_Files()
+        File.WriteAllText(Path.Combine(Dir, "DISPCFG.DB3"), "cfg")
+        File.WriteAllText(Path.Combine(Dir, "PRT.0001"), "print")
+        UAC_Module.Config.Common.Version = "10.2.0.0"
+
+        Assert.True(UAC_Module.Do_Take_Backup_Copy())
+
+        Assert.Equal("cfg", File.ReadAllText(Path.Combine(Dir, "Backup 10.2.0.0", "DISPCFG.DB3")))
+        Assert.False(File.Exists(Path.Combine(Dir, "Backup 10.2.0.0", "PRT.0001")))
+    End Sub
+
+    <Fact>
+    Public Sub MySQL_Setup_Saves_The_Login_It_Tests()
+        Save_Login("1", Store)
+        Assert.NotEqual("", UAC_Module.Common.Test_DBMS_Connection(False))
+        Using F As New MySQL_Setup
+            F.Show()
+            F.Port_No.Text = "3306"
+            F.Test_Conn.PerformClick()
+            Assert.Equal(DialogResult.OK, F.DialogResult)
+        End Using
+        Assert.Equal("3306", UAC_Module.Common.Load_MySql_Auth().Port)
+        Assert.Equal("", UAC_Module.Common.Test_DBMS_Connection(False))
+    End Sub
+
+    <Fact>
+    Public Sub Old_MySQL_Login_In_The_SQLite_Config_Moves_Into_The_Saved_Login()
+        Save_Login("", "")
+        Dim Auth As SQL_Cls.DBMS_Auth_Struc = UAC_Module.Common.Load_MySql_Auth()
+        Auth.Password = "" : UAC_Module.Common.Save_Connection_Detail(Auth)
+        SQLite("DISPCFG", "CREATE TABLE CONFIG (ITEM VARCHAR, VALUECHAR TEXT, VALUEINT INTEGER, KEEP VARCHAR, CONFIG_NO INTEGER);" &
+               "INSERT INTO CONFIG VALUES ('MYSQL_PORT','3310',0,'N',0),('MYSQL_PW','Old-Pw',0,'N',0),('MYSQL_SERVER','dbhost',0,'N',0),('PRINTREPORT','Y',0,'N',0)")
+
+        Transfer_MySQL_Config()
+
+        Auth = UAC_Module.Common.Load_MySql_Auth()
+        Assert.Equal("dbhost|3310|Old-Pw", Auth.Server & "|" & Auth.Port & "|" & Auth.Password)
+        Using Conn As New SQLiteConnection("Data Source=" & Path.Combine(Dir, "DISPCFG.DB3"))
+            Conn.Open()
+            Assert.Equal(1L, New SQLiteCommand("SELECT COUNT(*) FROM CONFIG", Conn).ExecuteScalar())
+        End Using
+        SQLiteConnection.ClearAllPools()
+    End Sub
+
+    <Fact>
+    Public Sub SQLite_Rows_Go_Into_An_Empty_MySQL_Table_Once()
+        UAC_Module.Common.Create_Databases()
+        UAC_Module.Common.Validate_MySQL_Database(UAC_Module.Common.Manual_Interface_DataBase)
+        ' an old SQLite install's PATIENT table: the columns DDL_DEF gives the MySQL one, none NULL
+        Dim Cols As New List(Of String)
+        Using Conn As New SQLiteConnection("Data Source=" & Path.Combine(Dir, "DISPDDL.DB3"))
+            Conn.Open()
+            Using Rdr = New SQLiteCommand("SELECT COL_NAME, COL_TYPE FROM DDL_DEF WHERE DB_NAME='ZENTAZASA' AND TB_NAME='PATIENT' AND ENGINE='MYSQL'", Conn).ExecuteReader
+                While Rdr.Read
+                    Cols.Add(Rdr.GetString(0) & If(Rdr.GetString(1) = "DATETIME", " DEFAULT '2020-01-01 10:00:00'", If(Rdr.GetString(1) = "INT", " DEFAULT 0", " DEFAULT ''")))
+                End While
+            End Using
+        End Using
+        SQLite("ZENTAZASA", "CREATE TABLE PATIENT (" & String.Join(", ", Cols) & ");" &
+               "INSERT INTO PATIENT (IDNO, FIRSTNAME, LASTNAME, BIRTHDATE) VALUES (1,'John','Doe','1940-02-03'),(2,'Mary','Roe','1952-07-08')")
+
+        Dim F As New Form1
+        F.Migrate_DB_From_Sqlite_to_MySQL("ZENTAZASA", UAC_Module.Common.Manual_Interface_DataBase, "Zentaza Patient Profile")
+        F.Migrate_DB_From_Sqlite_to_MySQL("ZENTAZASA", UAC_Module.Common.Manual_Interface_DataBase, "Zentaza Patient Profile")
+
+        Assert.Empty(F.Error_Box.Items)
+        Assert.Equal({"Doe", "Roe"}, Query("SELECT LASTNAME FROM zentazasa_zt22.PATIENT ORDER BY IDNO"))
+    End Sub
+
+    <Fact>
+    Public Sub Security_Functions_And_Roles_Are_Seeded_Once()
+        UAC_Module.Common.Create_Databases()
+        UAC_Module.Common.Validate_MySQL_Database(SQL_Cls.SECURITY_DB)
+
+        UAC_Module.Add_Basic_Security_Entries()
+        UAC_Module.Add_Basic_Security_Entries()
+
+        Assert.Empty(UAC_Module.Error_List)
+        Assert.Equal({"9"}, Query("SELECT COUNT(*) FROM dispsecu_zt22.FUNCTIONS"))
+        Assert.Equal({"ZENTAZA ADMINISTRATOR", "SECURITY ADMINISTRATOR", "PUBLIC"}, Query("SELECT ROLE_NAME FROM dispsecu_zt22.ROLES ORDER BY ROLE_ID"))
+    End Sub
+
+End Class
