@@ -350,7 +350,8 @@ Module Reprint_Module
                     If Line_Content.Substring(0, 1).ToUpper = "F" Then
                         F_Line_Read = False
                         If is_PRN = False And Line.Count > 0 Then
-                            If Line(Line.Count - 1).StartsWith("F") Or Line(Line.Count - 1).StartsWith("T") Then
+                            If Line(Line.Count - 1).StartsWith("I") Then      ' the patient's F, T and I lines, no M line after them
+                                Line.RemoveAt(Line.Count - 1)
                                 Line.RemoveAt(Line.Count - 1)
                                 Line.RemoveAt(Line.Count - 1)
                             End If
@@ -374,7 +375,8 @@ Module Reprint_Module
                 End While
                 SQL_Conn1.Rdr.Close()
                 If is_PRN = False And Line.Count > 0 Then
-                    If Line(Line.Count - 1).StartsWith("F") Or Line(Line.Count - 1).StartsWith("T") Then
+                    If Line(Line.Count - 1).StartsWith("I") Then      ' the patient's F, T and I lines, no M line after them
+                        Line.RemoveAt(Line.Count - 1)
                         Line.RemoveAt(Line.Count - 1)
                         Line.RemoveAt(Line.Count - 1)
                     End If

@@ -267,6 +267,15 @@ Public Class ReprintTests
     End Sub
 
     <Fact>
+    Public Sub Controlled_Drug_Report_Of_A_Pack_Without_Controlled_Meds_Requests_Nothing()
+        Select_Only("RPTEST, JOHN")
+        F.Ctrl_Drug_Button.PerformClick()
+        Pump(1000, Function() Messages.Count > 0)
+        Assert.Contains("No Controlled Meds in the Selection", Messages.Single)
+        Assert.False(File.Exists(Global.Common.SQL_Cls.DataDir & "\DSPREPRINT.TXT"))
+    End Sub
+
+    <Fact>
     Public Sub Print_All_Requests_Every_Print_Of_The_Selected_Packs()
         Select_Only("RPTEST, JOHN")
         F.Printall_Btn.PerformClick()
