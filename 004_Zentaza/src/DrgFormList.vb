@@ -21,7 +21,7 @@ Public Class DrgFormList
 
         Dim SQL As New SQL_Connectors(1)
 
-        If OpenConnection2(SQL.Conn, Main_Module.Common.Manual_Interface_DataBase, True, True) Then
+        If Common.OpenConnection2(SQL.Conn, Main_Module.Common.Manual_Interface_DataBase, True, True) Then
 
             SQL.Cmd = SQL.Conn.CreateCommand
             ' Doubling single quotes keeps an apostrophe in the abbreviation from ending the SQL
@@ -108,7 +108,7 @@ Public Class DrgFormList
 
         Dim SQL As New SQL_Connectors(1)
 
-        If OpenConnection2(SQL.Conn, Main_Module.Common.Manual_Interface_DataBase, True, True) Then
+        If Common.OpenConnection2(SQL.Conn, Main_Module.Common.Manual_Interface_DataBase, True, True) Then
 
             SQL.Cmd = SQL.Conn.CreateCommand
             SQL.Cmd.CommandText = "INSERT INTO FORMS (DRUG_FORM, DRUG_DESC) VALUES (@Form, @Desc)"
@@ -144,7 +144,7 @@ Public Class DrgFormList
 
         Dim SQL As New SQL_Connectors(1)
 
-        If OpenConnection2(SQL.Conn, Main_Module.Common.Manual_Interface_DataBase, True, True) Then
+        If Common.OpenConnection2(SQL.Conn, Main_Module.Common.Manual_Interface_DataBase, True, True) Then
 
             SQL.Cmd = SQL.Conn.CreateCommand
             SQL.Cmd.CommandText = "SELECT DRUG_FORM, DRUG_DESC FROM FORMS "

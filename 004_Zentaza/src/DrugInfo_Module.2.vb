@@ -3,9 +3,6 @@ Imports System.Threading, System.Text.RegularExpressions, Common
 Imports System.ComponentModel, System.IO, System.Text
 
 Partial Module DrugInfo_Module
-    Public Cur_Intake_No As Integer                            'Current Intake number
-    Public Const Chk_Wed As Integer = 11                       'Max length of input NDC
-    Public Other_Text_Error As String                          'Intake message (By intake number in the indicated area)
 
     ''' <summary>
     ''' PRN types get no "Standard Processing" and no group entries, so the same SelectedIndex means

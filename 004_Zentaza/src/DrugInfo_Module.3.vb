@@ -2,23 +2,6 @@ Partial Module DrugInfo_Module
 
 #Region "Globals"
 
-    ''' <summary>
-    ''' The parentheses are part of each code. The weekday parser wraps two characters in
-    ''' parentheses before comparing.
-    ''' </summary>
-    Public Const Mon_Abbrev As String = "(MO)"
-    Public Const Tue_Abbrev As String = "(TU)"
-    Public Const Wed_Abbrev As String = "(WE)"
-    Public Const Thu_Abbrev As String = "(TH)"
-    Public Const Fri_Abbrev As String = "(FR)"
-    Public Const Sat_Abbrev As String = "(SA)"
-    Public Const Sun_Abbrev As String = "(SU)"
-
-    ''' <summary>
-    ''' These are AM_ListBox item positions. Sunday is 8, Monday 9, Tuesday to Friday 10 to 13, and
-    ''' Saturday 14.
-    ''' </summary>
-    Public Const Chk_Tue As Integer = 10, Chk_Wed As Integer = 11, Chk_Thu As Integer = 12, Chk_Fri As Integer = 13
 
 #End Region
 
@@ -65,7 +48,7 @@ Partial Module DrugInfo_Module
 
         ' eMAR patients get the time pickers in place of the read-only description boxes, so the
         ' description lookup below only runs for other patients.
-        eMAR_Patient = Cmn_NonSQL.Is_eMAR_Patient(PatientInfo.Fac_ID.Text, Config.Common.Facilities, Common.Run_In_LTC_Mode)
+        eMAR_Patient = Cmn_NonSQL.Is_eMAR_Patient(PatientInfo.Fac_ID.Text, Config.Common.Facilities, Common.Run_In_LTC_Mode, False)
 
         Int_No = -1
         For i = 0 To Config.Common.Intake_Times.Count - 1

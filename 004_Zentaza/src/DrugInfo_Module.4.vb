@@ -1,21 +1,6 @@
 Partial Module DrugInfo_Module
 
     ''' <summary>
-    ''' The parentheses are part of each marker, so a weekday search cannot match the same two
-    ''' letters inside another marker, such as the TH in MTH.
-    ''' </summary>
-    Public Const Mon_Abbrev As String = "(MO)"
-    Public Const Fri_Abbrev As String = "(FR)"
-
-    ''' <summary>
-    ''' List indexes of the Tuesday to Friday boxes. Sunday (8), Monday (9) and Saturday (14) are
-    ''' written as literals below.
-    ''' </summary>
-    Public Const Chk_Tue As Integer = 10
-    Public Const Chk_Thu As Integer = 12
-    Public Const Chk_Fri As Integer = 13
-
-    ''' <summary>
     ''' Unticks all fifteen schedule boxes and resets the defaults, then decodes the code. Only the
     ''' first marker found is used. Whatever text is left in Int_Time at the end becomes the
     ''' quantity.

@@ -1,16 +1,5 @@
 Partial Module DrugInfo_Module
 
-    ''' <summary>
-    ''' The brackets keep weekday tags distinct from the two-letter day inside "MTH(nXX)" codes.
-    ''' </summary>
-    Public Const Mon_Abbrev As String = "(MO)"
-    Public Const Fri_Abbrev As String = "(FR)"
-
-    ''' <summary>
-    ''' Bed_ListBox indexes for the weekday items; Sunday is 8, Monday 9, Saturday 14.
-    ''' </summary>
-    Public Const Chk_Tue As Integer = 10
-
     Public Sub Show_HS_Intake_Time(ByVal Int_Time As String)
 
 

@@ -1,8 +1,4 @@
 Partial Module DrugInfo_Module
-    Public AM_HOA_Full As String
-    Public PM_HOA_Full As String
-    Public SP_HOA_Full As String
-    Public HS_HOA_Full As String
 
 
     ''' <summary>

@@ -2,7 +2,6 @@ Imports Common
 Imports Common.Non_SQL
 
 Partial Module DrugInfo_Module
-    Public Const Chk_Tue As Integer = 10
 
     Public Sub Update_Batch_Expiry(ByVal NDCNO As String)
 

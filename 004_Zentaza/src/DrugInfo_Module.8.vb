@@ -12,7 +12,6 @@ Partial Module DrugInfo_Module
 
 #Region "Public Variables"
 
-    Public Last_Scrolling_Index As Integer
 
 #End Region ' Public Variables
 

@@ -19,7 +19,7 @@ Public Class Import_A
     ''' </summary>
     Public Function Convert_CSV_to_ExportFormat() As Boolean
         Dim CSV_File As System.IO.StreamReader = New System.IO.StreamReader(Me.Import_File.Text)
-        Dim tmp_File As String = Common.SQL_Cls.DataDir & "\" & "IMPORT_CSV" & ".DAT"
+        Dim tmp_File As String = Global.Common.SQL_Cls.DataDir & "\" & "IMPORT_CSV" & ".DAT"
         Dim CSV_Line_array() As String
         Dim CSV_Line_String As String
         Dim CSV_Line_Index As Integer
@@ -171,7 +171,7 @@ Public Class Import_A
         End If
         ' This preset name acts as a wildcard pattern in the file box, in every mode.
         OpenFileDialog1.FileName = "EXPORT ZENTAZA*.dat"
-        OpenFileDialog1.InitialDirectory = Common.SQL_Cls.DataDir
+        OpenFileDialog1.InitialDirectory = Global.Common.SQL_Cls.DataDir
         OpenFileDialog1.Title = "Select an Export File...."
         OpenFileDialog1.Multiselect = False
         If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then

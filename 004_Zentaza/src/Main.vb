@@ -247,7 +247,7 @@ Partial Public Class Main
                         ' and is refused below.
                         If Resp.Trim.Length <= 1 And Resp <> "1" Then
                             ' OK not locked so we can proceed with the purging
-                            If Cmn_NonSQL.Is_eMAR_Patient(DataGridView2.SelectedRows(K).Cells(Facility_Loc).Value.ToString, Config.Common.Facilities, Common.Run_In_LTC_Mode) Then Common.Read_Current_Meds(DataGridView2.SelectedRows(K).Cells(IDNO_Loc).Value.ToString, Old_Meds_Info)
+                            If Cmn_NonSQL.Is_eMAR_Patient(DataGridView2.SelectedRows(K).Cells(Facility_Loc).Value.ToString, Config.Common.Facilities, Common.Run_In_LTC_Mode, False) Then Common.Read_Current_Meds(DataGridView2.SelectedRows(K).Cells(IDNO_Loc).Value.ToString, Old_Meds_Info)
                             Dialog.Trx = Dialog.Conn.BeginTransaction()
                             Dialog.Cmd.Transaction = Dialog.Trx
                             ' The command object is reused for each patient, so the parameters
@@ -277,7 +277,7 @@ Partial Public Class Main
                             End Try
                             ' The "DP" event is written only outside LTC mode. The timestamp
                             ' carries hundredths of a second ("ss.ff").
-                            If Cmn_NonSQL.Is_eMAR_Patient(DataGridView2.SelectedRows(K).Cells(Facility_Loc).Value, Config.Common.Facilities, Common.Run_In_LTC_Mode) And Not Common.Run_In_LTC_Mode Then
+                            If Cmn_NonSQL.Is_eMAR_Patient(DataGridView2.SelectedRows(K).Cells(Facility_Loc).Value, Config.Common.Facilities, Common.Run_In_LTC_Mode, False) And Not Common.Run_In_LTC_Mode Then
                                 Dialog.Cmd.CommandText = " INSERT INTO EMAR_EVENT ( IDNO, EVENT, EVENT_TSTMP, FACILITY_ID ) VALUES ("
                                 Dialog.Cmd.CommandText += "@IDNO,'DP','"
                                 Dialog.Cmd.CommandText += Format(Now, "yyyy-MM-dd HH:mm:ss.ff") + "',"
@@ -306,7 +306,7 @@ Partial Public Class Main
                                 Common.Insert_Log_Details(LastLog, "DELETE MED", "", Summary, Summary, Config.Common.Manual_Int_Log)
                             Next
                             ' Insert eMAR Event if needed 
-                            If Cmn_NonSQL.Is_eMAR_Patient(DataGridView2.SelectedRows(K).Cells(Facility_Loc).Value.ToString, Config.Common.Facilities, Common.Run_In_LTC_Mode) Then
+                            If Cmn_NonSQL.Is_eMAR_Patient(DataGridView2.SelectedRows(K).Cells(Facility_Loc).Value.ToString, Config.Common.Facilities, Common.Run_In_LTC_Mode, False) Then
                                 Dim In_Box_GUID As String = ""
                                 ' The facility ID match ignores case and trailing spaces in the
                                 ' configuration. The last match wins, and In_Box_GUID stays ""
@@ -392,7 +392,7 @@ Partial Public Class Main
     End Sub
     Private Sub PostImportMaintenanceToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PostImportMaintenanceToolStripMenuItem.Click
         Reset_Auto_Logoff_Timer()
-        Dialog5.ShowDialog()
+        Post_Import.ShowDialog()
     End Sub
     Private Sub Suspend_Patient_Click(sender As Object, e As EventArgs) Handles SuspendToolStripMenuItem.Click
         Reset_Auto_Logoff_Timer()

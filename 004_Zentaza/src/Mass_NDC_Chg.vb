@@ -61,7 +61,7 @@ Public Class Mass_NDC_Chg
     ''' DESCRIPTION, and the handlers rely on those indexes.
     ''' </summary>
     Public Sub Fill_Grid()
-        Dim SQL_con As New SQL_Connectors(1)
+        Dim SQL_con As New Common.SQL_Cls.SQL_Connectors(1)
         DataGridView1.Rows.Clear()
         If Main_Module.Common.OpenConnection2(SQL_con.Conn, Main_Module.Common.Manual_Interface_DataBase, True, False) Then
             SQL_con.Cmd = SQL_con.Conn.CreateCommand
@@ -119,7 +119,7 @@ Public Class Mass_NDC_Chg
     ''' </summary>
     Private Sub Apply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Apply.Click
         Reset_Auto_Logoff_Timer()
-        Dim SQL_con As New SQL_Connectors(1)
+        Dim SQL_con As New Common.SQL_Cls.SQL_Connectors(1)
         Dim CellStyle As New DataGridViewCellStyle
         Dim F2 As New Font("Arial Narrow", 8, FontStyle.Bold)
         Dim LogID As Integer

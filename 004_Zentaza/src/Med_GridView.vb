@@ -45,7 +45,7 @@ Public Class Med_GridView
                 PatientInfo.Med_GridView.Rows(TempCount).Cells(Loc_RxName).Value = Me.DataGrid1.Rows(e.RowIndex()).Cells(1).Value Then
                 PatientInfo.Med_GridView.Rows(TempCount).Selected = True
             End If
-            DoEvents()
+            Common.DoEvents()
         Next TempCount
 
         Me.Close()

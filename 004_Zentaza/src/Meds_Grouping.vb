@@ -925,7 +925,7 @@ Close_Form:
                 End Try
                 ' eMAR patients get a placeholder GROUPS row with an empty process and empty
                 ' intake times.
-                If Cmn_NonSQL.Is_eMAR_Patient(PatientInfo.Fac_ID.Text, Config.Common.Facilities, Common.Run_In_LTC_Mode) Then
+                If Cmn_NonSQL.Is_eMAR_Patient(PatientInfo.Fac_ID.Text, Config.Common.Facilities, Common.Run_In_LTC_Mode, False) Then
                     My_Db.Cmd.CommandText = "INSERT INTO GROUPS (IDNO, SPC_PROCESS, INTAKE_TIMES, LAST_TSTMP) VALUES ( "
                     My_Db.Cmd.CommandText &= IDNO.ToString & ",'" & "" & "','" & "" & "',"
                     My_Db.Cmd.CommandText &= "'" & Format(Now, "yyyy-MM-dd HH:mm:ss.ff") & "')"

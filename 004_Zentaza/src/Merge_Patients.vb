@@ -385,10 +385,10 @@ Public Class Merge_Patients
             If del_Result.Success = True And del_Result.Meds_Affected = 1 Then
                 'Removed Expired med
                 If Old_IDNO <> IDNO_List(j) Then
-                    Log_ID = Main_Module.Common.Insert_Log_Reuse(IDNO_List(j), LastName_List(j), "Zentaza", "QS1 HL7")
+                    Log_ID = Main_Module.Common.Insert_Log_Reuse(IDNO_List(j), LastName_List(j), "Zentaza", Config.Common.Manual_Int_Log, "QS1 HL7")
                     Old_IDNO = IDNO_List(j)
                 End If
-                Main_Module.Common.Insert_Log_Details(Log_ID, "DELETE EXPIRED MED", "", Med_Name_List(j), "")
+                Main_Module.Common.Insert_Log_Details(Log_ID, "DELETE EXPIRED MED", "", Med_Name_List(j), "", Config.Common.Manual_Int_Log)
             End If
             ProgressBar1.Value = (j / IDNO_List.Count) * 100
             Main_Module.Common.DoEvents()
@@ -522,8 +522,8 @@ Public Class Merge_Patients
                     Dim Med_Description As String = "Rx:" & Current_Med(0) & "  Med:" & Current_Med(1)
                     If del_Result.Success = True And del_Result.Meds_Affected = 1 Then
                         'Removed Duplicate Expired med
-                        Log_ID = Main_Module.Common.Insert_Log_Reuse(IDNO_List(i), LastName_List(i), "Zentaza", "Merge Cleanup")
-                        Main_Module.Common.Insert_Log_Details(Log_ID, "DELETE DUPLICATE MED", "", Med_Description, "")
+                        Log_ID = Main_Module.Common.Insert_Log_Reuse(IDNO_List(i), LastName_List(i), "Zentaza", Config.Common.Manual_Int_Log, "Merge Cleanup")
+                        Main_Module.Common.Insert_Log_Details(Log_ID, "DELETE DUPLICATE MED", "", Med_Description, "", Config.Common.Manual_Int_Log)
                     End If
 
                 Next

@@ -34,7 +34,7 @@ Partial Module Patient_Info_Module
 
         ' No editor is shown when the spreadsheet for this IDNO cannot be opened.
         If Common.Open_SpreadSheet(IDNO) = False Then Return
-        Dim RE As New unvell.ReoGrid.Editor.ReoGridEditor(Common.SQL_Cls.DataDir & "\SS" & IDNO.ToString & ".xlsx",
+        Dim RE As New unvell.ReoGrid.Editor.ReoGridEditor(Global.Common.SQL_Cls.DataDir & "\SS" & IDNO.ToString & ".xlsx",
                                                         PatientInfo.FirstNameTextBox.Text & " " & PatientInfo.LastNameTextBox.Text)
         RE.ShowDialog()
         ' Runs after the editor closes, whichever way it was closed.

@@ -656,7 +656,7 @@ Partial Module Patient_Info_Module
                 End If
                 ' This block runs for every row. Rows with no status match none of the branches
                 ' below and raise no event.
-                If Cmn_NonSQL.Is_eMAR_Patient(PatientInfo.Fac_ID.Text, Config.Common.Facilities, Common.Run_In_LTC_Mode) Then
+                If Cmn_NonSQL.Is_eMAR_Patient(PatientInfo.Fac_ID.Text, Config.Common.Facilities, Common.Run_In_LTC_Mode, False) Then
                     Dim This_GUID As String = ""
                     Dim Med_Data As Common.Non_SQL.Med_Info_Struc
                     ' The facility ID is matched trimmed and case-insensitive, and the last match

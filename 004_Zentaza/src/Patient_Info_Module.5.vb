@@ -311,7 +311,7 @@ Partial Module Patient_Info_Module
             'Not Profiles nor LTC
 
             '14609
-            If Cmn_NonSQL.Is_eMAR_Patient(PatientInfo.Fac_ID.Text, Config.Common.Facilities, Common.Run_In_LTC_Mode) And Not Common.Run_In_LTC_Mode Then
+            If Cmn_NonSQL.Is_eMAR_Patient(PatientInfo.Fac_ID.Text, Config.Common.Facilities, Common.Run_In_LTC_Mode, False) And Not Common.Run_In_LTC_Mode Then
 
                 ' Only rows that pass Valid_Line are checked against the facility schedule.
                 If Valid_Line(PatientInfo.Med_GridView.Rows(R)) Then

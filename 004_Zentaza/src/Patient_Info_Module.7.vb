@@ -117,7 +117,7 @@ Partial Module Patient_Info_Module
             ' Selected as the highest possible flag, so ">= Selected" is true only for a selected
             ' row. A hidden row goes negative and is skipped.
             If PatientInfo.Med_GridView.Rows.GetRowState(r - 1) - DataGridViewElementStates.Visible >= DataGridViewElementStates.Selected Then
-                If Cmn_NonSQL.Is_eMAR_Patient(PatientInfo.Fac_ID.Text, Config.Common.Facilities, Common.Run_In_LTC_Mode) Then
+                If Cmn_NonSQL.Is_eMAR_Patient(PatientInfo.Fac_ID.Text, Config.Common.Facilities, Common.Run_In_LTC_Mode, False) Then
                     If Delete_Discontinue.ShowDialog() = DialogResult.OK Then
                         If Delete_Discontinue.CheckBox1.Checked Then
                             PatientInfo.Med_GridView.Rows(r - 1).Cells(Loc_Status).Value = "DELETE_"

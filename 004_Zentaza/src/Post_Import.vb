@@ -29,7 +29,7 @@ Public Class Post_Import
         '
         '   delete meds
         '
-        If OpenConnection2(SQLc5.Conn, "ZENTAZASA", True, True) Then
+        If Common.OpenConnection2(SQLc5.Conn, "ZENTAZASA", True, True) Then
             ' All deletes run in one transaction. An exception from a single delete is caught, the
             ' loop goes on, and the rest are committed.
             SQLc5.Trx = SQLc5.Conn.BeginTransaction
@@ -56,7 +56,7 @@ Public Class Post_Import
                             End Try
                             ' Example: deleting the 1st of 4 selected meds gives 1 / 4 * 100 = 25.
                             ProgressBar1.Value = Ctr / Total_Ctr * 100
-                            DoEvents()
+                            Common.DoEvents()
                         End If
                     Next
                 End If
@@ -128,7 +128,7 @@ Public Class Post_Import
         Dup_Atril = 0
         ' Three connections are needed because SQLc's reader stays open while SQLc2 and SQLc3 run
         ' their own readers inside its loop.
-        If OpenConnection2(SQLc.Conn, Manual_Interface_DataBase, True, True) And OpenConnection2(SQLc2.Conn, Manual_Interface_DataBase, True, True) And OpenConnection2(SQLc3.Conn, Manual_Interface_DataBase, True, True) Then
+        If Common.OpenConnection2(SQLc.Conn, Common.Manual_Interface_DataBase, True, True) And Common.OpenConnection2(SQLc2.Conn, Common.Manual_Interface_DataBase, True, True) And Common.OpenConnection2(SQLc3.Conn, Common.Manual_Interface_DataBase, True, True) Then
             TreeView1.Nodes.Clear()
             '
             '   look for dups
@@ -297,7 +297,7 @@ Public Class Post_Import
         '
         OK_Button.Enabled = False
         Me.Refresh()
-        DoEvents()
+        Common.DoEvents()
         AddHandler TreeView1.AfterCheck, AddressOf TreeView1_AfterCheck
     End Sub
 

@@ -2,17 +2,6 @@ Imports Common
 Partial Public Class PrintAll_Dialog
     Inherits System.Windows.Forms.Form
 
-    Private MAR_Loc As Integer
-    Private POS_Loc As Integer
-    Private MDC_Loc As Integer
-    Private MVR_Loc As Integer
-    Private RxList_Loc As Integer
-    Private Profile_Loc As Integer
-    Private Prn_Sheet_Loc As Integer
-    Private MFR_Loc As Integer
-    Private CDR_Loc As Integer
-    Private MOR_Loc As Integer
-    Private POC_Loc As Integer
 
 #Region "Printing Labels"
     ''' <summary>

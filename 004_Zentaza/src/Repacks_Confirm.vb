@@ -39,7 +39,7 @@ Public Class Repacks_Confirm
 
         Dim SQL_Sup As New SQL_Cls.SQL_Connectors(1)
 
-        If OpenConnection2(SQL_Sup.Conn, eMAR_DataBase, True, False) = False Then
+        If Common.OpenConnection2(SQL_Sup.Conn, Common.eMAR_DataBase, True, False) = False Then
             SQL_Sup.Dispose()
             Return Info
         End If
@@ -72,7 +72,7 @@ Public Class Repacks_Confirm
         SQL_Sup.Rdr = SQL_Sup.Cmd.ExecuteReader
 
         While SQL_Sup.Rdr.Read = True
-            Mi = Reset_Med_Info()
+            Mi = Cmn_NonSQL.Reset_Med_Info()
             Mi.RXNO = SQL_Sup.Rdr(0).ToString
             Mi.NAME = SQL_Sup.Rdr(1).ToString
             Mi.NDC = SQL_Sup.Rdr(2).ToString
@@ -99,7 +99,7 @@ Public Class Repacks_Confirm
 
         ' Pack_info must be read before Show_Curr_Pack runs, and New_PACK_Guid must be set by the
         ' caller before the form is shown.
-        Me.Icon = Get_App_Icon(False)
+        Me.Icon = Common.Get_App_Icon(False)
 
         ' Reading the Pack info for the Pack ID sent to this procedure
         Pack_info = Read_Pack_Info(New_PACK_Guid)
@@ -415,7 +415,7 @@ Public Class Repacks_Confirm
 
         ' If the connection cannot be opened, nothing is written, but the form still closes with
         ' OK.
-        If OpenConnection2(SQL_Sup.Conn, eMAR_DataBase, True, False) = False Then
+        If Common.OpenConnection2(SQL_Sup.Conn, Common.eMAR_DataBase, True, False) = False Then
             GoTo Exit_Click
         End If
         SQL_Sup.Cmd = SQL_Sup.Conn.CreateCommand
@@ -454,7 +454,7 @@ Exit_Click:
 
         Dim SQL_Sup As New SQL_Cls.SQL_Connectors(1)
 
-        If OpenConnection2(SQL_Sup.Conn, eMAR_DataBase, True, False) = False Then
+        If Common.OpenConnection2(SQL_Sup.Conn, Common.eMAR_DataBase, True, False) = False Then
             GoTo Exit_Click
         End If
         SQL_Sup.Cmd = SQL_Sup.Conn.CreateCommand
@@ -492,7 +492,7 @@ Exit_Click:
 
             Dim SQL_Sup As New SQL_Cls.SQL_Connectors(1)
 
-            If OpenConnection2(SQL_Sup.Conn, eMAR_DataBase, True, False) = False Then
+            If Common.OpenConnection2(SQL_Sup.Conn, Common.eMAR_DataBase, True, False) = False Then
                 GoTo Exit_Click
             End If
             SQL_Sup.Cmd = SQL_Sup.Conn.CreateCommand

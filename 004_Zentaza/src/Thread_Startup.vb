@@ -26,7 +26,7 @@ Public Class Thread_Startup : Implements IDisposable
         Dim Update_List As New List(Of DB_Updt_Struc)
 
 
-        If OpenConnection2(SQL.Conn, Manual_Interface_DataBase, True, True) = True Then
+        If Common.OpenConnection2(SQL.Conn, Common.Manual_Interface_DataBase, True, True) = True Then
             ' Blank NDCs are skipped. DISTINCT means each code is looked up once, no matter how
             ' many patients share it.
             SQL.Cmd.CommandText = "SELECT DISTINCT NDC FROM MEDS WHERE NDC <> ''"
@@ -38,7 +38,7 @@ Public Class Thread_Startup : Implements IDisposable
             Loop
             SQL.Rdr.Close()
             For I = 0 To NDC_List.Count - 1
-                Dim NDC_Info As NDCData_Struc = Read_NDC(NDC_List(I))
+                Dim NDC_Info As NDCData_Struc = Common.Read_NDC(NDC_List(I))
                 ' An NDC whose reference name is blank is skipped completely, so none of its other
                 ' fields are synchronised.
                 If NDC_Info.Name.Trim.Length > 0 Then
@@ -208,7 +208,7 @@ Public Class Thread_Startup : Implements IDisposable
                     ' A new header is opened whenever Ref differs from the previous row. LastRef
                     ' starts empty, so the first row always opens one.
                     If LastRef <> Update_List(I).Ref Then
-                        Log_Index = Insert_Log(Update_List(I).Old_Info.IDNO, Update_List(I).Ref, pUserProfile.Logon_User_Id, "MED SYNCHRO")
+                        Log_Index = Common.Insert_Log(Update_List(I).Old_Info.IDNO, Update_List(I).Ref, usrProfile.pUserProfile.Logon_User_Id, True, "MED SYNCHRO")
                         LastRef = Update_List(I).Ref
                     End If
                     ' Log_Index starts at -1, so no detail lines are written until a header index
@@ -217,15 +217,15 @@ Public Class Thread_Startup : Implements IDisposable
                         Dim Log_Desc = "Rx:" & Update_List(I).Old_Info.RXNO & "  Med:" & Update_List(I).Old_Info.NAME
                         ' All nine fields are logged for every row. Fields that did not change
                         ' keep the Reset_Med_Info values for both old and new.
-                        Insert_Log_Details(Log_Index, "RX NAME", Update_List(I).Old_Info.NAME, Update_List(I).New_Info.NAME, Log_Desc)
-                        Insert_Log_Details(Log_Index, "RX DESC", Update_List(I).Old_Info.DESCRIPTION, Update_List(I).New_Info.DESCRIPTION, Log_Desc)
-                        Insert_Log_Details(Log_Index, "RX MFG", Update_List(I).Old_Info.MANUFACTURER, Update_List(I).New_Info.MANUFACTURER, Log_Desc)
-                        Insert_Log_Details(Log_Index, "RX FORM", Update_List(I).Old_Info.DRUG_FORM, Update_List(I).New_Info.DRUG_FORM, Log_Desc)
-                        Insert_Log_Details(Log_Index, "RX SIDE EFF", Update_List(I).Old_Info.Side_Effects, Update_List(I).New_Info.Side_Effects, Log_Desc)
-                        Insert_Log_Details(Log_Index, "RX BRAND", Update_List(I).Old_Info.BRAND_NAME, Update_List(I).New_Info.BRAND_NAME, Log_Desc)
-                        Insert_Log_Details(Log_Index, "RX IMPRINT", Update_List(I).Old_Info.IMPRINT, Update_List(I).New_Info.IMPRINT, Log_Desc)
-                        Insert_Log_Details(Log_Index, "RX GENERIC", Update_List(I).Old_Info.GENERIC, Update_List(I).New_Info.GENERIC, Log_Desc)
-                        Insert_Log_Details(Log_Index, "RX CAUTION", Update_List(I).Old_Info.Cautionary_Statement, Update_List(I).New_Info.Cautionary_Statement, Log_Desc)
+                        Common.Insert_Log_Details(Log_Index, "RX NAME", Update_List(I).Old_Info.NAME, Update_List(I).New_Info.NAME, Log_Desc, Config.Common.Manual_Int_Log)
+                        Common.Insert_Log_Details(Log_Index, "RX DESC", Update_List(I).Old_Info.DESCRIPTION, Update_List(I).New_Info.DESCRIPTION, Log_Desc, Config.Common.Manual_Int_Log)
+                        Common.Insert_Log_Details(Log_Index, "RX MFG", Update_List(I).Old_Info.MANUFACTURER, Update_List(I).New_Info.MANUFACTURER, Log_Desc, Config.Common.Manual_Int_Log)
+                        Common.Insert_Log_Details(Log_Index, "RX FORM", Update_List(I).Old_Info.DRUG_FORM, Update_List(I).New_Info.DRUG_FORM, Log_Desc, Config.Common.Manual_Int_Log)
+                        Common.Insert_Log_Details(Log_Index, "RX SIDE EFF", Update_List(I).Old_Info.Side_Effects, Update_List(I).New_Info.Side_Effects, Log_Desc, Config.Common.Manual_Int_Log)
+                        Common.Insert_Log_Details(Log_Index, "RX BRAND", Update_List(I).Old_Info.BRAND_NAME, Update_List(I).New_Info.BRAND_NAME, Log_Desc, Config.Common.Manual_Int_Log)
+                        Common.Insert_Log_Details(Log_Index, "RX IMPRINT", Update_List(I).Old_Info.IMPRINT, Update_List(I).New_Info.IMPRINT, Log_Desc, Config.Common.Manual_Int_Log)
+                        Common.Insert_Log_Details(Log_Index, "RX GENERIC", Update_List(I).Old_Info.GENERIC, Update_List(I).New_Info.GENERIC, Log_Desc, Config.Common.Manual_Int_Log)
+                        Common.Insert_Log_Details(Log_Index, "RX CAUTION", Update_List(I).Old_Info.Cautionary_Statement, Update_List(I).New_Info.Cautionary_Statement, Log_Desc, Config.Common.Manual_Int_Log)
                     End If
 
                 Next
@@ -237,7 +237,7 @@ Public Class Thread_Startup : Implements IDisposable
     End Sub
     Private Sub Reset_Refills_Value()
         Dim SQL As New SQL_Cls.SQL_Connectors(1)
-        If OpenConnection2(SQL.Conn, Manual_Interface_DataBase, True, True) = True Then
+        If Common.OpenConnection2(SQL.Conn, Common.Manual_Interface_DataBase, True, True) = True Then
             ' Any value of 100 or more becomes 99, for example 150 becomes 99. Values of 99 or
             ' less are left unchanged.
             SQL.Cmd.CommandText = "UPDATE MEDS SET REPEATABILITY = 99 WHERE REPEATABILITY >= 100"

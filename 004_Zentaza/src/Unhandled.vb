@@ -104,7 +104,7 @@ Public Class Unhandled
 
     Public Sub Create_Error_File()
         ' This overwrites UNHANDLED.TXT, so only the latest crash is kept.
-        Dim File As New System.IO.StreamWriter(Common.SQL_Cls.DataDir & "\UNHANDLED.TXT")
+        Dim File As New System.IO.StreamWriter(Global.Common.SQL_Cls.DataDir & "\UNHANDLED.TXT")
         File.WriteLine("Zentaza Unhandled : " & Config.Common.Pharm_Name)
         ' WriteLine plus vbCrLf leaves a blank line after each entry.
         File.WriteLine("Pharmacy Name :  " & Config.Common.Pharm_Name & vbCrLf)

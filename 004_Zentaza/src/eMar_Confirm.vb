@@ -12,7 +12,7 @@ Public Class eMAR_Confirm
     Const Status_Loc As Integer = 9
 
 
-    Dim MySQL_Auth As Common.SQL_Cls.DBMS_Auth_Struc = Load_MySql_Auth()
+    Dim MySQL_Auth As Common.SQL_Cls.DBMS_Auth_Struc = Common.Load_MySql_Auth()
 
 
 
@@ -38,7 +38,7 @@ Public Class eMAR_Confirm
         DataGridView1.Rows.Clear()
 
         Dim FcID As String = ""
-        If OpenConnection2(MySql_Conn.Conn, eMAR_DataBase, True, False) Then
+        If Common.OpenConnection2(MySql_Conn.Conn, Common.eMAR_DataBase, True, False) Then
             MySql_Conn.Cmd = MySql_Conn.Conn.CreateCommand
             MySql_Conn.Cmd.CommandText = "  SELECT PACK_GUID, LASTNAME, FIRSTNAME, BIRTHDATE, DATE_DEBUT, DATE_FIN, PRINT_TYPE, CALL_TSTMP, STATUS, PACK_ID, IDNO, LTC "
             MySql_Conn.Cmd.CommandText += " FROM PACK "
@@ -49,10 +49,10 @@ Public Class eMAR_Confirm
                 While MySql_Conn.Rdr.Read
                     Dim St As String = "To Confirm"
                     FcID = ""
-                    For i As Integer = 0 To Config.Facilities.Count - 1
+                    For i As Integer = 0 To Config.Common.Facilities.Count - 1
                         ' This is a linear scan. The last facility with a matching GUID wins, and
                         ' the cell stays blank when none matches.
-                        If Facilities(i).Facility_GUID = MySql_Conn.Rdr(11).ToString Then FcID = Facilities(i).Facility_ID
+                        If Config.Common.Facilities(i).Facility_GUID = MySql_Conn.Rdr(11).ToString Then FcID = Config.Common.Facilities(i).Facility_ID
                     Next
                     ' The tick cell starts at integer 0, and the select, click and confirm code
                     ' compares it with 0 and 1.
@@ -78,7 +78,7 @@ Public Class eMAR_Confirm
         DataGridView2.Rows.Clear()
 
         Dim FcID As String = ""
-        If OpenConnection2(MySql_Conn.Conn, eMAR_DataBase, True, False) Then
+        If Common.OpenConnection2(MySql_Conn.Conn, Common.eMAR_DataBase, True, False) Then
             MySql_Conn.Cmd = MySql_Conn.Conn.CreateCommand
             MySql_Conn.Cmd.CommandText = "  SELECT PACK_GUID, LASTNAME, FIRSTNAME, BIRTHDATE, DATE_DEBUT, DATE_FIN, PRINT_TYPE, CALL_TSTMP, STATUS, PACK_ID, IDNO, LTC "
             MySql_Conn.Cmd.CommandText += " FROM PACK "
@@ -91,8 +91,8 @@ Public Class eMAR_Confirm
                 While MySql_Conn.Rdr.Read
                     Dim St As String = "Confirmed"
                     FcID = ""
-                    For i As Integer = 0 To Config.Facilities.Count - 1
-                        If Facilities(i).Facility_GUID = MySql_Conn.Rdr(11).ToString Then FcID = Facilities(i).Facility_ID
+                    For i As Integer = 0 To Config.Common.Facilities.Count - 1
+                        If Config.Common.Facilities(i).Facility_GUID = MySql_Conn.Rdr(11).ToString Then FcID = Config.Common.Facilities(i).Facility_ID
                     Next
                     DataGridView2.Rows.Add(0, CStr(MySql_Conn.Rdr(0).ToString).Trim, FcID, CStr(MySql_Conn.Rdr(1).ToString).Trim & "," & CStr(MySql_Conn.Rdr(2).ToString).Trim, MySql_Conn.Rdr(7).ToString.Trim, CStr(MySql_Conn.Rdr(6).ToString).Trim, Format(REturn_Date(CStr(MySql_Conn.Rdr(4).ToString), #12/31/2099#), "yyyy-MM-dd"), Format(REturn_Date(CStr(MySql_Conn.Rdr(5).ToString), #12/31/2099#), "yyyy-MM-dd"), CStr(MySql_Conn.Rdr(9).ToString), St, CStr(MySql_Conn.Rdr(LTC_Loc).ToString))
                 End While
@@ -115,7 +115,7 @@ Public Class eMAR_Confirm
         DataGridView3.Rows.Clear()
 
         Dim FcID As String = ""
-        If OpenConnection2(MySql_Conn.Conn, eMAR_DataBase, True, False) Then
+        If Common.OpenConnection2(MySql_Conn.Conn, Common.eMAR_DataBase, True, False) Then
             MySql_Conn.Cmd = MySql_Conn.Conn.CreateCommand
             MySql_Conn.Cmd.CommandText = "SELECT PACK_GUID, LASTNAME, FIRSTNAME, BIRTHDATE, DATE_DEBUT, DATE_FIN, PRINT_TYPE, CALL_TSTMP, STATUS, PACK_ID, IDNO, LTC "
             MySql_Conn.Cmd.CommandText += "FROM PACK "
@@ -131,8 +131,8 @@ Public Class eMAR_Confirm
                         St = "Not Confirmed"
                     End If
                     FcID = ""
-                    For i As Integer = 0 To Config.Facilities.Count - 1
-                        If Facilities(i).Facility_GUID = MySql_Conn.Rdr(11).ToString Then FcID = Facilities(i).Facility_ID
+                    For i As Integer = 0 To Config.Common.Facilities.Count - 1
+                        If Config.Common.Facilities(i).Facility_GUID = MySql_Conn.Rdr(11).ToString Then FcID = Config.Common.Facilities(i).Facility_ID
                     Next
                     ' The last cell takes LTC (reader column 11), which Delete_Execute reads back
                     ' through LTC_Loc for the event row.
@@ -171,7 +171,7 @@ Public Class eMAR_Confirm
                 ' repack dialog are not counted.
                 If Set_Pack_Confirmed(DataGridView1.Rows(i).Cells(1).Value.ToString, DataGridView1.Rows(i).Cells(Pack_id_Loc).Value.ToString) Then Count += 1
                 ProgressBar1.Value = (CDbl(i) / CDbl(DataGridView1.RowCount)) * 100
-                DoEvents()
+                Common.DoEvents()
             End If
         Next
         ProgressBar1.Value = 100
@@ -184,7 +184,7 @@ Public Class eMAR_Confirm
     Private Sub Set_Pack_Cancelled(ByVal PACK_Guid As String)
         Dim MySql_Conn As New Common.SQL_Cls.SQL_Connectors(1)
         Dim Count As Integer = 0
-        If OpenConnection2(MySql_Conn.Conn, eMAR_DataBase, True, False) Then
+        If Common.OpenConnection2(MySql_Conn.Conn, Common.eMAR_DataBase, True, False) Then
             MySql_Conn.Cmd = MySql_Conn.Conn.CreateCommand
             MySql_Conn.Cmd.Parameters.AddWithValue("@PACK_GUID", PACK_Guid)
             Try
@@ -248,7 +248,7 @@ Public Class eMAR_Confirm
         Dim Pack_Print_Tmst_DTe As Date = #1/1/2099#
         Dim Patient_ID As Integer = -1
         Dim old_Packs_Needing_Closure As Integer = 0
-        If OpenConnection2(MySql_Conn.Conn, eMAR_DataBase, True, False) Then
+        If Common.OpenConnection2(MySql_Conn.Conn, Common.eMAR_DataBase, True, False) Then
             MySql_Conn.Cmd = MySql_Conn.Conn.CreateCommand
             MySql_Conn.Cmd.Parameters.AddWithValue("@PACK_GUID", PACK_Guid)
 
@@ -267,7 +267,7 @@ Public Class eMAR_Confirm
                 Pack_End_Date = REturn_Date(CStr(MySql_Conn.Rdr(2).ToString), #12/31/2099#)
                 Pack_Print_Type = CStr(MySql_Conn.Rdr(3).ToString)
                 Pack_Print_Info = CStr(MySql_Conn.Rdr(4).ToString)
-                Pack_Print_Tmst = Return_TimeStamp(MySql_Conn.Rdr, 5)
+                Pack_Print_Tmst = Common.Return_TimeStamp(MySql_Conn.Rdr, 5)
                 Pack_Print_Tmst_DTe = REturn_Date(Pack_Print_Tmst, #12/31/2099#).AddHours(-1)     '            'Pack_Print_Tmst is set to one hours before, to allow confirmation of repacks....i.e. When repack is triggered from Zentaza Software to the Cloud, an inprocess pack will be created...it's Print_tmst should be < then current Pack_tmst
                 Pack_Print_Tmst_DTe = REturn_Date(Pack_Print_Tmst, #12/31/2099#)
             End If
@@ -681,7 +681,7 @@ Public Class eMAR_Confirm
         Dim MySql_Conn As New Common.SQL_Cls.SQL_Connectors(1)
         Dim Count As Integer = 0
         Reset_Auto_Logoff_Timer()
-        If OpenConnection2(MySql_Conn.Conn, eMAR_DataBase, True, False) Then
+        If Common.OpenConnection2(MySql_Conn.Conn, Common.eMAR_DataBase, True, False) Then
             MySql_Conn.Cmd = MySql_Conn.Conn.CreateCommand
             ProgressBar1.Visible = True
             ProgressBar1.Value = 0
@@ -747,7 +747,7 @@ Public Class eMAR_Confirm
                 ' (RowCount-1)/RowCount. With 4 rows the last step is 75, so it is set to 100
                 ' after the loop.
                 ProgressBar1.Value = (CDbl(i) / CDbl(DataGridView2.RowCount)) * 100
-                DoEvents()
+                Common.DoEvents()
             Next
             ProgressBar1.Value = 100
 
@@ -806,7 +806,7 @@ Public Class eMAR_Confirm
 
         Dim Count As Integer = 0
         Reset_Auto_Logoff_Timer()
-        If OpenConnection2(MySql_Conn.Conn, eMAR_DataBase, True, False) Then
+        If Common.OpenConnection2(MySql_Conn.Conn, Common.eMAR_DataBase, True, False) Then
             MySql_Conn.Cmd = MySql_Conn.Conn.CreateCommand
 
             ProgressBar1.Visible = True
@@ -860,7 +860,7 @@ Public Class eMAR_Confirm
 
                     End If
                     ProgressBar1.Value = (CDbl(i) / CDbl(DataGridView3.RowCount)) * 100
-                    DoEvents()
+                    Common.DoEvents()
 
                 Next
                 ' Commit runs only once the loop finishes. An exception on any row skips it, so
@@ -895,7 +895,7 @@ Public Class eMAR_Confirm
         Dim MySql_Conn As New Common.SQL_Cls.SQL_Connectors(1)
         Dim Count As Integer = 0
         Reset_Auto_Logoff_Timer()
-        If OpenConnection2(MySql_Conn.Conn, eMAR_DataBase, True, False) Then
+        If Common.OpenConnection2(MySql_Conn.Conn, Common.eMAR_DataBase, True, False) Then
             Try
                 MySql_Conn.Cmd = MySql_Conn.Conn.CreateCommand
                 MySql_Conn.Cmd.Parameters.AddWithValue("@PACK_GUID", Pack_GUID)
@@ -958,7 +958,7 @@ Public Class eMAR_Confirm
 
 
         ' If the connection does not open, both lists stay empty and the result is False.
-        If OpenConnection2(MySql_Conn.Conn, eMAR_DataBase, True, False) Then
+        If Common.OpenConnection2(MySql_Conn.Conn, Common.eMAR_DataBase, True, False) Then
             MySql_Conn.Cmd = MySql_Conn.Conn.CreateCommand
             MySql_Conn.Cmd.Parameters.AddWithValue("@PACK1", Pack1)
             MySql_Conn.Cmd.Parameters.AddWithValue("@PACK2", Pack2)
@@ -1087,15 +1087,15 @@ Public Class eMAR_Confirm
             Dim Q As New List(Of String)
             ' ADD replicates the pack row, its BLISTER2 rows and their BLISTER_DETAIL2 rows to the
             ' cloud database as one batch.
-            Q.Add(Build_Statements_to_Replicate_To_Cloud("PACK", eMAR_DataBase, " WHERE PACK_GUID = '" & Pack_Guid & "'"))
-            Q.Add(Build_Statements_to_Replicate_To_Cloud("BLISTER2", eMAR_DataBase, " WHERE PACK_GUID = '" & Pack_Guid & "'"))
+            Q.Add(Build_Statements_to_Replicate_To_Cloud("PACK", Common.eMAR_DataBase, " WHERE PACK_GUID = '" & Pack_Guid & "'"))
+            Q.Add(Build_Statements_to_Replicate_To_Cloud("BLISTER2", Common.eMAR_DataBase, " WHERE PACK_GUID = '" & Pack_Guid & "'"))
 
 
-            Q.Add(Build_Statements_to_Replicate_To_Cloud("BLISTER_DETAIL2", eMAR_DataBase, " WHERE BLISTER_GUID IN ( SELECT BLISTER_GUID FROM BLISTER2 WHERE PACK_GUID = '" & Pack_Guid & "')"))
-            Call Replicate_Data_To_Cloud(Q, Dispenser_DB)
+            Q.Add(Build_Statements_to_Replicate_To_Cloud("BLISTER_DETAIL2", Common.eMAR_DataBase, " WHERE BLISTER_GUID IN ( SELECT BLISTER_GUID FROM BLISTER2 WHERE PACK_GUID = '" & Pack_Guid & "')"))
+            Call Replicate_Data_To_Cloud(Q, Common.Dispenser_DB)
         Else
             Dim MySql_Conn As New Common.SQL_Cls.SQL_Connectors(1)
-            If Common.SQL_Cls.Open_eMAR_Cloud_Connection(MySql_Conn.Conn, Dispenser_DB) Then 'Connect to Cloud DataBase
+            If Global.Common.SQL_Cls.Open_eMAR_Cloud_Connection(MySql_Conn.Conn, Common.Dispenser_DB) Then 'Connect to Cloud DataBase
                 MySql_Conn.Cmd = MySql_Conn.Conn.CreateCommand      'Define a Connection Command
                 MySql_Conn.Cmd.Parameters.AddWithValue("@PACK_GUID", Pack_Guid)
                 MySql_Conn.Trx = MySql_Conn.Conn.BeginTransaction
@@ -1104,7 +1104,7 @@ Public Class eMAR_Confirm
                 Try
                     MySql_Conn.Cmd.ExecuteNonQuery()
                 Catch ex As Exception
-                    Send_Error(MethodBase.GetCurrentMethod().Name, MySql_Conn.Cmd.CommandText, ex.Message)
+                    Common.Send_Error(MethodBase.GetCurrentMethod().Name, MySql_Conn.Cmd.CommandText, ex.Message)
                     ' Any failed delete jumps past Commit, so none of the three deletes in this
                     ' transaction is committed.
                     GoTo Close_Connection
@@ -1116,7 +1116,7 @@ Public Class eMAR_Confirm
                 Try
                     MySql_Conn.Cmd.ExecuteNonQuery()
                 Catch ex As Exception
-                    Send_Error(MethodBase.GetCurrentMethod().Name, MySql_Conn.Cmd.CommandText, ex.Message)
+                    Common.Send_Error(MethodBase.GetCurrentMethod().Name, MySql_Conn.Cmd.CommandText, ex.Message)
                     GoTo Close_Connection
                 End Try
 
@@ -1124,7 +1124,7 @@ Public Class eMAR_Confirm
                 Try
                     MySql_Conn.Cmd.ExecuteNonQuery()
                 Catch ex As Exception
-                    Send_Error(MethodBase.GetCurrentMethod().Name, MySql_Conn.Cmd.CommandText, ex.Message)
+                    Common.Send_Error(MethodBase.GetCurrentMethod().Name, MySql_Conn.Cmd.CommandText, ex.Message)
                     GoTo Close_Connection
                 End Try
 
