@@ -115,7 +115,7 @@ Public Class EULA
             License_Accepted.Visible = False
             Cancel_Button.Visible = True
         End If
-        GetScrollRange(RichTextBox1.Handle, SBS_VERT, scrollMin, scrollMax)
+        If Type.GetType("Mono.Runtime") Is Nothing Then GetScrollRange(RichTextBox1.Handle, SBS_VERT, scrollMin, scrollMax)
 
         Set_Buttons()
     End Sub
@@ -146,7 +146,9 @@ Public Class EULA
 
     Private Sub RichTextBox1_Leave(sender As Object, e As EventArgs) Handles RichTextBox1.Leave, RichTextBox1.VScroll
         ' Keeping the maximum means scrolling back up does not lock Submit again.
-        Max_USer_Scroll = Math.Max(Max_USer_Scroll, GetScrollPos(RichTextBox1.Handle, SBS_VERT))
+        ' Mono has no user32: there the same position is read from how far the first line has
+        ' scrolled up (pixels), and the rule stays.
+        Max_USer_Scroll = Math.Max(Max_USer_Scroll, If(Type.GetType("Mono.Runtime") Is Nothing, GetScrollPos(RichTextBox1.Handle, SBS_VERT), -RichTextBox1.GetPositionFromCharIndex(0).Y))
         Set_Buttons()
     End Sub
 

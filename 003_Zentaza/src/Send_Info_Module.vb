@@ -93,7 +93,7 @@ Module Send_Info_Module
 
         Dim smtp As New System.Net.Mail.SmtpClient("smtp.gmail.com", Cmn_NonSQL.Port_eMail)
 
-        smtp.UseDefaultCredentials = True
+        If Type.GetType("Mono.Runtime") Is Nothing Then smtp.UseDefaultCredentials = True
         smtp.EnableSsl = True
         message.Subject = "Zentaza Info : " & Config.Common.Pharm_Name
         ' This must follow the UseDefaultCredentials line, because setting that property replaces

@@ -105,7 +105,7 @@ Module Send_Info_eMAR_Module
         Common.DoEvents()
 
         Dim smtp As New System.Net.Mail.SmtpClient("smtp.gmail.com", Cmn_NonSQL.Port_eMail)
-        smtp.UseDefaultCredentials = True
+        If Type.GetType("Mono.Runtime") Is Nothing Then smtp.UseDefaultCredentials = True
         smtp.EnableSsl = True
         message.Subject = "Zentaza Info eMAR : " & Config.Common.Pharm_Name
 

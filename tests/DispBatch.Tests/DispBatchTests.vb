@@ -1,0 +1,180 @@
+Imports System.IO
+Imports System.Reflection
+Imports MySql.Data.MySqlClient
+Imports Xunit
+Imports Zentaza
+Imports Zentaza.Main_Module
+
+''' <summary>
+''' DispBatch's tray jobs on this machine: the suite's tables in MariaDB (Common's Create_* and
+''' Validate_* code), two pharmacists of each test in CMN_CONFIG, the web stand-in of scripts/env.sh
+''' as the key server. No LICENSE row exists: the tests begin behind the licence check.
+''' </summary>
+Public Class DispBatchTests
+    Implements IDisposable
+
+    Private Shared ReadOnly Pharmacists As String() = {"T. Pharm One", "T. Pharm Two"}
+    ' A 16x16 icon, laid into DataDir as the installer lays AppIcon.ico.
+    Private Const Icon_B64 As String = "AAABAAEAEBAAAAEAIABUAAAAFgAAAIlQTkcNChoKAAAADUlIRFIAAAAQAAAAEAgGAAAAH/P/YQAAABtJREFUeJxj+P//PwMlmCLNowaMGjBqwGAyAADFrf0fVPp5iwAAAABJRU5ErkJggg=="
+    Private ReadOnly Temp_Dir As String = Path.Combine(Path.GetTempPath(), "DispBatchTests")
+
+    Public Sub New()
+        Main_Module.Common.Create_Databases()
+        Main_Module.Common.Validate_All_Databases(Nothing)
+        Dim Icon_File As String = Path.Combine("/usr/share/Zentaza", "AppIcon.ico")
+        If Not File.Exists(Icon_File) Then File.WriteAllBytes(Icon_File, Convert.FromBase64String(Icon_B64))
+        Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'PHARMACIST' AND VALUECHAR LIKE 'T. Pharm%'")
+        For Each P As String In Pharmacists
+            Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMACIST', @VALUE, 0, 'Y')", P)
+        Next
+        Directory.CreateDirectory(Temp_Dir)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        With Zentaza.My.MyProject.Forms
+            .Menu_Dialog = Nothing : .EULA = Nothing : .License_Details = Nothing
+        End With
+        If NotifyIcon1 IsNot Nothing Then NotifyIcon1.Visible = False : NotifyIcon1.Dispose() : NotifyIcon1 = Nothing
+        If Timer1 IsNot Nothing Then Timer1.Dispose() : Timer1 = Nothing
+        Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'PHARMACIST' AND VALUECHAR LIKE 'T. Pharm%'")
+        Main_Module.Common.Save_Local_Config_Element("ACTIVE PHARMACIST", "", 0, "Y")
+        Global.Common.SQL_Cls.ProgramDir = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\Zentaza"
+        Directory.Delete(Temp_Dir, True)
+    End Sub
+
+    Private Shared Function Sql(Text As String, Optional Value As String = "", Optional DB As String = "DISPCFG") As Object
+        Dim Conn As MySqlConnection = Nothing
+        Assert.True(Main_Module.Common.OpenConnection2(Conn, DB, False, False))
+        Using Cmd As MySqlCommand = Conn.CreateCommand
+            Cmd.CommandText = Text
+            Cmd.Parameters.AddWithValue("@VALUE", Value)
+            Sql = Cmd.ExecuteScalar
+        End Using
+        Conn.Close()
+    End Function
+
+    ''' <summary>Runs the form's own handler, as a click or a key press on it would.</summary>
+    Private Shared Sub Run_Handler(Target As Object, Name As String, ParamArray Args As Object())
+        Target.GetType.GetMethod(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(Target, Args)
+    End Sub
+
+    ''' <summary>Answers each message box that opens while Act runs (Mono's is a form of its own) and keeps its text.</summary>
+    Private Shared Function Answer_Message_Boxes(Act As Action, Optional Wait_Ms As Integer = 0) As List(Of String)
+        Dim Texts As New List(Of String)
+        Dim Tm As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler Tm.Tick, Sub()
+                                For Each F As Form In Application.OpenForms.Cast(Of Form).ToList
+                                    If F.GetType.Name = "MessageBoxForm" Then
+                                        Texts.Add(String.Join(" ", F.Controls.Cast(Of Control).Select(Function(C) C.Text)) & " " &
+                                                  F.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(F))
+                                        F.Close()
+                                    End If
+                                Next
+                            End Sub
+        Tm.Start()
+        Act()
+        Dim Until As Date = Now.AddMilliseconds(Wait_Ms)
+        Do While Now < Until
+            Application.DoEvents() : Threading.Thread.Sleep(50)
+        Loop
+        Tm.Stop()
+        Return Texts
+    End Function
+
+    <Fact>
+    Public Sub Tray_Start_Loads_Config_And_Licence_And_Menu_Hides_Licensed_Row()
+        Start_Tray()
+        Assert.True(Basic_Config_Loaded)
+        Assert.Equal("No License Found", License.Msg)
+        Assert.Contains("No License Found", License_Events(License_Events.Count - 1))
+        Assert.True(NotifyIcon1.Visible)
+        Assert.True(Timer1.Enabled)
+        Assert.Equal(Pharmacists.ToList, Config.Common.Pharmacist.FindAll(Function(P) P.StartsWith("T. Pharm")))
+
+        NotifyIcon1_MouseClick(NotifyIcon1, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        Dim M As Menu_Dialog = Zentaza.My.MyProject.Forms.Menu_Dialog
+        Application.DoEvents()
+        Assert.True(M.Visible)
+        Assert.Equal(17, M.DGV_Menu.Rows.Count)
+        Assert.False(M.DGV_Menu.Rows(0).Visible)   ' Patient Profile needs a licence with A or M
+        Assert.True(M.DGV_Menu.Rows(5).Visible)
+    End Sub
+
+    <Fact>
+    Public Sub Launch_Row_Starts_The_Program_From_ProgramDir()
+        Global.Common.SQL_Cls.ProgramDir = Temp_Dir
+        Dim Marker As String = Path.Combine(Temp_Dir, "started")
+        File.WriteAllText(Path.Combine(Temp_Dir, "RptConfig.exe"), "#!/bin/sh" & vbLf & "touch '" & Marker & "'" & vbLf)
+        Process.Start("chmod", "+x '" & Path.Combine(Temp_Dir, "RptConfig.exe") & "'").WaitForExit()
+        Load_Config(False)
+        Zentaza.My.MyProject.Forms.Menu_Dialog.ReportingMenuItem_Click()
+        Dim Until As Date = Now.AddSeconds(10)
+        Do Until File.Exists(Marker) OrElse Now > Until
+            Threading.Thread.Sleep(100)
+        Loop
+        Assert.True(File.Exists(Marker))
+    End Sub
+
+    <Fact>
+    Public Sub Launch_Row_Of_A_Missing_Program_Says_So()
+        Global.Common.SQL_Cls.ProgramDir = Temp_Dir
+        Load_Config(False)
+        Dim Texts = Answer_Message_Boxes(Sub() Zentaza.My.MyProject.Forms.Menu_Dialog.ReportingMenuItem_Click(), 500)
+        Assert.Contains(Texts, Function(T) T.Contains("Could Not find the Configuration Program"))
+    End Sub
+
+    <Fact>
+    Public Sub Utilities_Row_Opens_Its_Rows_And_Pharmacist_Choice_Is_Saved()
+        Start_Tray()
+        Dim M As Menu_Dialog = Zentaza.My.MyProject.Forms.Menu_Dialog
+        M.Menu_Dialog_Load()
+        M.Show()
+        Application.DoEvents()
+        Assert.False(M.DGV_Menu.Rows(Menu_Dialog.Menu_View_Stats).Visible)
+        Run_Handler(M, "Menu_Dialog_ItemClick", M.DGV_Menu, New DataGridViewCellEventArgs(1, 8))
+        Assert.True(M.DGV_Menu.Rows(9).Visible)
+        Assert.True(M.DGV_Menu.Rows(Menu_Dialog.Menu_View_Stats).Visible)
+        Assert.False(M.DGV_Menu.Rows(11).Visible)  ' Modify Password: security is off
+
+        Assert.True(M.Pharmacist_List.Visible)
+        M.Pharmacist_List.SelectedIndex = M.Pharmacist_List.Items.IndexOf("T. Pharm Two")
+        Load_Config(False)
+        Assert.Equal("T. Pharm Two", Config.Common.Active_Pharmacist)
+    End Sub
+
+    <Fact>
+    Public Sub EULA_Submit_Waits_For_Box_Signature_And_Reading_To_The_End()
+        Start_Tray()
+        Dim E As EULA = Zentaza.My.MyProject.Forms.EULA
+        E.Show()
+        Application.DoEvents()
+        Assert.False(E.OK_Button.Enabled)
+        Assert.Equal("Please check the 'I accept' checkbox", E.Errors.Text)
+        E.CheckBox1.Checked = True
+        E.E_SIGN.Text = "J. Signer"
+        Assert.Equal("Please read the entire agreement", E.Errors.Text)
+        Assert.False(E.OK_Button.Enabled)
+
+        E.RichTextBox1.Text = String.Join(vbLf, Enumerable.Range(1, 600).Select(Function(I) "Clause " & I))
+        E.RichTextBox1.SelectionStart = E.RichTextBox1.TextLength
+        E.RichTextBox1.ScrollToCaret()
+        Application.DoEvents()
+        Run_Handler(E, "RichTextBox1_Leave", E.RichTextBox1, EventArgs.Empty)
+        Assert.True(E.OK_Button.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub Licence_Details_Show_No_Licence_And_Trial_Request_Is_Refused()
+        Start_Tray()
+        Dim L As License_Details = Zentaza.My.MyProject.Forms.License_Details
+        L.WS_ID.Text = Machine_GUID
+        Dim Texts = Answer_Message_Boxes(Sub()
+                                             L.Show()
+                                             Application.DoEvents()
+                                             L.Send_New_Request.PerformClick()
+                                         End Sub, 8000)
+        Assert.Contains(Texts, Function(T) T.Contains("Error Sending Request"))
+        Assert.Null(Sql("SELECT LICENSE FROM LICENSE WHERE WS_ID = @VALUE", Machine_GUID, "DISPSTATS"))
+        Assert.Equal("No License Found", Main_Module.Common.Get_Current_License(Machine_GUID).Msg)
+    End Sub
+End Class
