@@ -219,6 +219,7 @@ Public Class ReprintTests
         Dim Stored = RM.Config.Common.Security_Auto_Logoff
         RM.Config.Common.Security_Auto_Logoff = 1
         RM.Auto_Timer_Count = 40
+        RM.Event_Count = 0                  ' no config change pending
         RM.Auto_Logoff_Timer_Tick()
         Assert.True(Global.Reprint.My.MyProject.Forms.Auto_Logoff.Visible)
         RM.Auto_Logoff_Timer_Tick()
