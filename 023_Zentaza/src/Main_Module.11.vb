@@ -11,6 +11,8 @@ Partial Module Main_Module
         Dim Buffer As String
         Dim Softfile_Detail As Boolean
         Dim RX As Common.Non_SQL.M_Line_Struc
+        ' Under Mono a closing form's grids clear their selection as they are disposed.
+        If Form1.Disposing Then Exit Sub
 
         ' The tab control and patient grid stay disabled while the files are read, so DoEvents
         ' cannot start a second selection mid-load.
@@ -37,6 +39,7 @@ Partial Module Main_Module
             Common.DoEvents()
             Universal_MOT_Times_Cnt = -1
             ' A non-empty Universal cell selects V6 reading.
+            V6_Mode = False
             If Form1.DGV_Patient.SelectedRows(0).Cells(Pos_Universal).Value.ToString.Trim.Length > 0 Then
                 V6_Mode = True
                 If Config.Common.Debug_Active Then

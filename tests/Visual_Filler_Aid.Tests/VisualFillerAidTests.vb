@@ -1,0 +1,290 @@
+Imports System.IO
+Imports System.Threading
+Imports MySql.Data.MySqlClient
+Imports Xunit
+Imports MM = Zentaza.Main_Module
+
+''' <summary>
+''' The Visual Fill Board's jobs on this machine: history labels made the way DispBatch stores them
+''' (HISTORY, HIST_SOFTFILE with the F line at SEQ 0, HIST_SOFTFILE_DETAIL), printed in January 2014
+''' for patients named VFATEST*. Each test removes what it put in history, stats and config.
+''' </summary>
+Public Class VisualFillerAidTests
+    Implements IDisposable
+
+    Private Const T1 As String = "2014-01-10 09:00:00.10"  ' VFATEST, JOHN: standard, not filled
+    Private Const T2 As String = "2014-01-10 09:05:00.20"  ' VFATEST2, MARY: PRN label
+    Private Const T3 As String = "2014-01-10 09:10:00.30"  ' VFATEST3, ANN: filled
+    Private Const T4 As String = "2014-01-10 09:15:00.40"  ' VFATEST4, BOB: V6 label
+    Private Const T5 As String = "2014-01-10 09:20:00.50"  ' VFATEST5, EVE: compressed, from file data
+    Private Const F1 As String = "FF1,VFATEST,JOHN,,1950/01/01,,,,,,,2014/01/16,28"
+    Private ReadOnly Messages As New List(Of String)
+    Private ReadOnly Boxes As Windows.Forms.Timer
+    Private ReadOnly Lcl_Saved As New List(Of Object())
+    Private ReadOnly Stats_Auto As Object
+
+    Private Shared Function F() As Zentaza.Form1
+        Return Zentaza.My.MyProject.Forms.Form1
+    End Function
+
+    Public Sub New()
+        MM.Common.Create_Databases()
+        MM.Common.Validate_All_Databases(Nothing)
+        Clean_Up()
+        Hist("INSERT INTO HISTORY (CALL_TSTMP, NAME, DATERANGE, LABEL_TYPE, RESULT, FILENAME, F_LINE, FACILITY, CALLER, PAPERTYPE, PAPERSIZE, CONFIG, NBMEDS, PTL_FILLED, VERSION) VALUES " &
+             "('" & T1 & "', 'VFATEST, JOHN', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F1.TXT', '" & F1 & "', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 2, 'N', ''), " &
+             "('" & T2 & "', 'VFATEST2, MARY', '2014/01/16 - 2014/02/12', 'PRN', 'Success', 'VFA_F2.TXT', 'FF2,VFATEST2,MARY,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', ''), " &
+             "('" & T3 & "', 'VFATEST3, ANN', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F3.TXT', 'FF3,VFATEST3,ANN,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'Y', ''), " &
+             "('" & T4 & "', 'VFATEST4, BOB', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F4.TXT', 'FF4,VFATEST4,BOB,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', '6'), " &
+             "('" & T5 & "', 'VFATEST5, EVE', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F5.TXT', 'FF5,VFATEST5,EVE,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', '')")
+        Hist("INSERT INTO HIST_SOFTFILE (CALL_TSTAMP, SEQ, LINE) VALUES " &
+             "('" & T1 & "', 0, '" & F1 & "'), " &
+             "('" & T1 & "', 1, 'M101,ASPIRIN,TAB,81MG,28,TAKE ONE DAILY,DR WHO,1;0;0;0,00000000001,2'), " &
+             "('" & T1 & "', 2, 'M102,METFORMIN,TAB,500MG,56,TAKE ONE TWICE DAILY,DR WHO,1;0;1;0,00000000002,2'), " &
+             "('" & T2 & "', 0, 'FF2,VFATEST2,MARY,,1950/01/01,,,,,,,2014/01/16,28'), ('" & T2 & "', 1, 'M201,TYLENOL,TAB,500MG,10,AS NEEDED,DR WHO,PRN2,00000000003,0'), " &
+             "('" & T3 & "', 0, 'FF3,VFATEST3,ANN,,1950/01/01,,,,,,,2014/01/16,28'), ('" & T3 & "', 1, 'M301,LISINOPRIL,TAB,10MG,28,TAKE ONE DAILY,DR WHO,0;0;0;1,00000000004,2'), " &
+             "('" & T4 & "', 0, 'FF4,VFATEST4,BOB,,1950/01/01,,,,,,,2014/01/16,28'), " &
+             "('" & T5 & "', 0, 'FF5,VFATEST5,EVE,,1950/01/01,,,,,,,2014/01/16,28')")
+        Hist("INSERT INTO HIST_SOFTFILE_DETAIL (CALL_TSTAMP, NB_CELLS, PRINT_DETAIL) VALUES ('" & T1 & "', 28, 'Standard'), ('" & T2 & "', 28, 'PRN'), " &
+             "('" & T3 & "', 28, 'Standard'), ('" & T4 & "', 28, 'Standard'), ('" & T5 & "', 28, 'Compressed - Morning 4:1 Column')")
+        ' The file behind EVE's compressed label holds another patient first and a PRN line.
+        Hist("INSERT INTO HIST_FILEDATA_ROOT (FILE_SEQ, FILENAME) VALUES (990501, 'VFA_F5.TXT')")
+        Hist("INSERT INTO HIST_FILEDATA (FILE_SEQ, SEQ, DATA) VALUES (990501, 1, 'FF9,VFAOTHER,JIM,,1950/01/01,,,,,,,2014/01/16,28'), " &
+             "(990501, 2, 'M901,WARFARIN,TAB,5MG,28,DAILY,DR WHO,1;0;0;0,00000000009,2'), (990501, 3, 'FF5,VFATEST5,EVE,,1950/01/01,,,,,,,2014/01/16,28'), " &
+             "(990501, 4, 'M501,DIGOXIN,TAB,125MCG,28,DAILY,DR WHO,1;0;0;0,00000000005,2'), (990501, 5, 'M502,ZOFRAN,TAB,4MG,10,AS NEEDED,DR WHO,PRN1,00000000006,0')")
+        Using Lite As New SQLite.SQLiteConnection("Data Source=" & Global.Common.SQL_Cls.DataDir & "/DISPCFG.DB3")
+            Lite.Open()
+            Using Cmd = Lite.CreateCommand
+                Cmd.CommandText = "SELECT ITEM, VALUECHAR, VALUEINT, KEEP, CONFIG_NO FROM LCL_CONFIG WHERE ITEM LIKE 'VFA_%'"
+                Using Rdr = Cmd.ExecuteReader
+                    While Rdr.Read
+                        Lcl_Saved.Add({Rdr(0), Rdr(1), Rdr(2), Rdr(3), Rdr(4)})
+                    End While
+                End Using
+            End Using
+        End Using
+        Stats_Auto = Hist("SELECT AUTO FROM STATS2 WHERE PRINT_TYPE = 'VFA' AND MOIS = @MOIS", "DISPSTATS")
+        Boxes = Answer_Message_Boxes(Messages)
+        F.Show()
+        Application.DoEvents()
+        MM.Qty_To_Color.Clear()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        MM.Config.Common.Debug_Active = False
+        MM.Meds_Flashed = 0
+        F.Close()
+        Boxes.Stop()
+        Zentaza.My.MyProject.Forms.Form1 = Nothing
+        Clean_Up()
+        Using Lite As New SQLite.SQLiteConnection("Data Source=" & Global.Common.SQL_Cls.DataDir & "/DISPCFG.DB3")
+            Lite.Open()
+            Using Cmd = Lite.CreateCommand
+                Cmd.CommandText = "DELETE FROM LCL_CONFIG WHERE ITEM LIKE 'VFA_%'"
+                Cmd.ExecuteNonQuery()
+                Cmd.CommandText = "INSERT INTO LCL_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP, CONFIG_NO) VALUES (@I, @C, @V, @K, @N)"
+                For Each Saved In Lcl_Saved
+                    Cmd.Parameters.Clear()
+                    Cmd.Parameters.AddWithValue("@I", Saved(0)) : Cmd.Parameters.AddWithValue("@C", Saved(1)) : Cmd.Parameters.AddWithValue("@V", Saved(2))
+                    Cmd.Parameters.AddWithValue("@K", Saved(3)) : Cmd.Parameters.AddWithValue("@N", Saved(4))
+                    Cmd.ExecuteNonQuery()
+                Next
+            End Using
+        End Using
+        If Stats_Auto Is Nothing Then
+            Hist("DELETE FROM STATS2 WHERE PRINT_TYPE = 'VFA' AND MOIS = @MOIS", "DISPSTATS")
+        Else
+            Hist("UPDATE STATS2 SET AUTO = " & CInt(Stats_Auto) & " WHERE PRINT_TYPE = 'VFA' AND MOIS = @MOIS", "DISPSTATS")
+        End If
+        File.Delete(Global.Common.SQL_Cls.DataDir & "/VFB.LOG")
+    End Sub
+
+    Private Shared Sub Clean_Up()
+        Hist("DELETE FROM HISTORY WHERE CALL_TSTMP >= '2014-01-10' AND CALL_TSTMP < '2014-01-11'")
+        Hist("DELETE FROM HIST_SOFTFILE WHERE CALL_TSTAMP >= '2014-01-10' AND CALL_TSTAMP < '2014-01-11'")
+        Hist("DELETE FROM HIST_SOFTFILE_DETAIL WHERE CALL_TSTAMP >= '2014-01-10' AND CALL_TSTAMP < '2014-01-11'")
+        Hist("DELETE FROM HIST_FILEDATA WHERE FILE_SEQ = 990501")
+        Hist("DELETE FROM HIST_FILEDATA_ROOT WHERE FILE_SEQ = 990501")
+        Hist("DELETE FROM PTL_RACK_STATS WHERE PATIENT_NAME LIKE 'VFATEST%'", "DISPSTATS")
+    End Sub
+
+    Private Shared Function Hist(Text As String, Optional DB As String = "ZENTAZAHIST") As Object
+        Dim Conn As MySqlConnection = Nothing
+        Assert.True(MM.Common.OpenConnection2(Conn, DB, False, False))
+        Using Cmd As MySqlCommand = Conn.CreateCommand
+            Cmd.CommandText = Text
+            Cmd.Parameters.AddWithValue("@MOIS", Now.Year.ToString & ":" & Now.Month.ToString("00"))
+            Hist = Cmd.ExecuteScalar
+        End Using
+        Conn.Close()
+    End Function
+
+    Private Shared Function Row(Name As String) As DataGridViewRow
+        Return F.DGV_Patient.Rows.Cast(Of DataGridViewRow).First(Function(R) R.Cells(0).Value.ToString = Name)
+    End Function
+
+    Private Shared Sub Select_Label(Name As String)
+        F.DGV_Patient.ClearSelection()
+        Row(Name).Selected = True
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Select_Med(Index As Integer)
+        F.DGV_Med.ClearSelection()
+        F.DGV_Med.Rows(Index).Selected = True
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Meds() As String
+        Return String.Join("|", F.DGV_Med.Rows.Cast(Of DataGridViewRow).Select(Function(R) R.Cells(0).Value.ToString))
+    End Function
+
+    ''' <summary>Answers each message box that opens (Mono's is a form of its own) with OK, keeping its text.</summary>
+    Private Shared Function Answer_Message_Boxes(Texts As List(Of String)) As Windows.Forms.Timer
+        Dim Tm As New Windows.Forms.Timer With {.Interval = 300}
+        AddHandler Tm.Tick, Sub()
+                                For Each Fm As Form In Application.OpenForms.Cast(Of Form).ToList
+                                    If Fm.GetType.Name = "MessageBoxForm" Then
+                                        Texts.Add(String.Join(" ", Fm.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Select(Function(Fi) TryCast(Fi.GetValue(Fm), String))))
+                                        Fm.Close()
+                                    End If
+                                Next
+                            End Sub
+        Tm.Start()
+        Return Tm
+    End Function
+
+    ''' <summary>Runs Act when a form of type T is open, from inside the modal loop.</summary>
+    Private Shared Function When_Open(Of T As Form)(Act As Action(Of T)) As Windows.Forms.Timer
+        Dim Tm As New Windows.Forms.Timer With {.Interval = 300}
+        AddHandler Tm.Tick, Sub()
+                                For Each Fm As Form In Application.OpenForms
+                                    If TypeOf Fm Is T AndAlso Fm.Visible Then Tm.Stop() : Act(DirectCast(Fm, T)) : Exit For
+                                Next
+                            End Sub
+        Tm.Start()
+        Return Tm
+    End Function
+
+    <Fact>
+    Public Sub Patient_List_Shows_Labels_Green_When_Filled_And_Yellow_For_PRN()
+        F.Refresh_List.PerformClick()
+        Assert.Equal(Color.LightGreen, Row("VFATEST3, ANN").Cells(1).Style.BackColor)
+        Assert.Equal(Color.Yellow, Row("VFATEST2, MARY").Cells(1).Style.BackColor)
+        Assert.Equal(Color.Empty, Row("VFATEST, JOHN").Cells(1).Style.BackColor)
+        Assert.Equal("VFA_F1.TXT", Row("VFATEST, JOHN").Cells(MM.Pos_File).Value)
+    End Sub
+
+    <Fact>
+    Public Sub Selecting_A_Label_Lists_Its_Medications()
+        Select_Label("VFATEST, JOHN")
+        Assert.Equal("ASPIRIN|METFORMIN", Meds())
+        Assert.Equal("Standard", F.Hist_Print_Detail.Text)
+        Assert.Equal("28", F.Num_Days.Text)
+        Assert.True(F.Pack_filled.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub A_Compressed_Label_Lists_Its_Own_Patient_From_File_Data_Without_PRN_Lines()
+        Select_Label("VFATEST5, EVE")
+        Assert.Equal("DIGOXIN", Meds())
+        Assert.Equal("Compressed - Morning 4:1 Column", F.Hist_Print_Detail.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Selecting_A_Medication_Colours_Its_Cells()
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 1, .Color = "Green"})
+        Select_Label("VFATEST, JOHN")
+        Select_Med(1)                                   ' METFORMIN: morning and evening, every day
+        Assert.Contains("Morning : Qty = 1, Every Day", F.Result.Text)
+        Assert.Contains("Evening : Qty = 1, Every Day", F.Result.Text)
+        ' Day 1 (row 0): the morning and evening cells lit green (green plane only), noon and bedtime dark.
+        For Col = 0 To 3
+            Dim Lit As Boolean = (Col = 0 Or Col = 2)
+            Assert.False(MM.PTL_Matrix(0, Col))
+            Assert.Equal(Lit, MM.PTL_Matrix(0, Col + 16))
+            Assert.False(MM.PTL_Matrix(0, Col + 32))
+        Next
+        Assert.NotNull(F.CB_1_1_1.Image)                ' week 1, morning column, day 1
+        Assert.Null(F.CB_1_2_1.Image)
+        Assert.NotNull(F.CB_1_3_1.Image)
+        Assert.Null(F.CB_1_4_1.Image)
+        Assert.Equal(Color.LightGreen, F.DGV_Med.Rows(1).Cells(0).Style.BackColor)
+        Assert.Equal("56", F.DGV_Med.Rows(1).Cells(2).Value.ToString)
+        F.Clr_Button.PerformClick()
+        Assert.Null(F.CB_1_1_1.Image)
+        Assert.Equal("", F.Result.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Pack_Filled_Marks_The_Label_And_Records_Each_Medication()
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 1, .Color = "Green"})
+        Select_Label("VFATEST, JOHN")
+        F.Pack_filled.PerformClick()
+        Assert.Contains(Messages, Function(M) M.Contains("Not all Meds have been selected"))
+        Assert.Equal("N", Hist("SELECT PTL_FILLED FROM HISTORY WHERE CALL_TSTMP = '" & T1 & "'"))
+        Select_Med(0)
+        Select_Med(1)
+        F.Pack_filled.PerformClick()
+        Assert.Equal("Y", Hist("SELECT PTL_FILLED FROM HISTORY WHERE CALL_TSTMP = '" & T1 & "'"))
+        Assert.Equal(84D, CDec(Hist("SELECT SUM(QTY) FROM PTL_RACK_STATS WHERE PATIENT_NAME = 'VFATEST, JOHN' AND DRAWER_NO = -1", "DISPSTATS")))
+        Assert.Equal(2L, CLng(Hist("SELECT COUNT(*) FROM PTL_RACK_STATS WHERE PATIENT_NAME = 'VFATEST, JOHN'", "DISPSTATS")))
+        Assert.False(F.Pack_filled.Visible)
+        ' Closing the board adds the medications shown to this month's VFA count.
+        Dim Before As Integer = If(Stats_Auto Is Nothing, 0, CInt(Stats_Auto))
+        F.Close()
+        Assert.Equal(Before + 2, CInt(Hist("SELECT AUTO FROM STATS2 WHERE PRINT_TYPE = 'VFA' AND MOIS = @MOIS", "DISPSTATS")))
+    End Sub
+
+    <Fact>
+    Public Sub Qty_To_Colour_Configuration_Is_Saved_And_Used_By_The_Board()
+        Using Tm = When_Open(Of Zentaza.Qty_Color_Cfg)(Sub(D)
+                                                              D.NumericUpDown1.Value = 1
+                                                              D.ComboBox1.SelectedIndex = D.ComboBox1.Items.IndexOf("Blue")
+                                                              D.RB_C.Checked = True
+                                                              D.OK_Button.PerformClick()
+                                                          End Sub)
+            F.QtyToColorConfigToolStripMenuItem.PerformClick()
+        End Using
+        Assert.Equal("C", MM.Config.Common.Visual_Filler_Color_Use)
+        Assert.Contains(MM.Qty_To_Color, Function(Q) Q.Qty = 1 And Q.Color = "Blue")
+        Select_Label("VFATEST, JOHN")
+        Select_Med(0)                                   ' ASPIRIN, one in the morning: blue plane only
+        Assert.True(MM.PTL_Matrix(0, 32))
+        Assert.False(MM.PTL_Matrix(0, 16))
+    End Sub
+
+    <Fact>
+    Public Sub View_Med_Shows_The_Selected_Medication()
+        Select_Label("VFATEST, JOHN")
+        Select_Med(1)
+        Dim Shown As String = ""
+        Using Tm = When_Open(Of Zentaza.DrugInfo)(Sub(D)
+                                                         Shown = D.Drug_Name.Text & "|" & D.NDC_COde.Text & "|" & D.MonthCalendar_AM.Visible
+                                                         D.Close()
+                                                     End Sub)
+            F.Hist_View_Med.PerformClick()
+        End Using
+        Assert.StartsWith("METFORMIN|00000000002", Shown)
+    End Sub
+
+    <Fact>
+    Public Sub Debug_Log_Records_A_V6_Label_Read()
+        MM.Config.Common.Debug_Active = True
+        Select_Label("VFATEST4, BOB")
+        Dim Log As String = File.ReadAllText(Global.Common.SQL_Cls.DataDir & "/VFB.LOG")
+        Assert.Contains("Reading File Number VFA_F4.TXT for Patient VFATEST4, BOB in V6 Mode", Log)
+        Assert.Contains("Softfile Result from FileData", Log)
+        Assert.True(MM.V6_Mode)
+    End Sub
+
+    <Fact>
+    Public Sub A_Label_Read_After_A_V6_Label_Shows_Its_Own_Print_Detail()
+        Select_Label("VFATEST4, BOB")
+        Select_Label("VFATEST5, EVE")
+        Select_Label("VFATEST, JOHN")
+        Assert.False(MM.V6_Mode)
+        Assert.Equal("Standard", F.Hist_Print_Detail.Text)
+    End Sub
+
+End Class
