@@ -302,6 +302,7 @@ Partial Public Class SQL_Cls
 
         Cmn.Facilities = Load_Indexed_List(Of Facility_Struc)(Read_Config_Rows("FACILITIES", "VALUEINT", False, False), Facility_Cfg_Items, "Fac_No")
         Cmn.Prescribers = Load_Indexed_List(Of Prescribers_Struc)(Read_Config_Rows("PRESCRIBERS", "VALUEINT", False, False), Prescriber_Cfg_Items, "Presc_ID")
+        Cmn.Prescribers.Sort() ' in the order 009 lists and keeps them ("Last, First")
         Cmn.Intake_Times = Load_Indexed_List(Of Int_Times_Struc)(Read_Config_Rows("INT_TIMES", "VALUEINT", False, False), Int_Times_Cfg_Items, "")
 
         Dim Sig As SIGS_Struc

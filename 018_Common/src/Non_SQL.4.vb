@@ -518,6 +518,7 @@ Partial Public Class Non_SQL
         Dim HS_Custom_Shrt_Desc As String
     End Structure
     Public Structure Prescribers_Struc
+        Implements IComparable(Of Prescribers_Struc)
         Dim Presc_ID As Integer
         Dim Prescriber_Title As Integer
         Dim Prescriber_FirstName As String
@@ -530,6 +531,13 @@ Partial Public Class Non_SQL
         Dim Prescriber_Phone As String
         Dim Prescriber_Fax As String
         Dim Prescriber_eMail As String
+
+        ''' <summary>
+        ''' Prescribers sort as the configuration lists them, "Last, First" (Prescribers.Sort()).
+        ''' </summary>
+        Public Function CompareTo(Other As Prescribers_Struc) As Integer Implements IComparable(Of Prescribers_Struc).CompareTo
+            Return String.Compare(Prescriber_LastName & ", " & Prescriber_FirstName, Other.Prescriber_LastName & ", " & Other.Prescriber_FirstName)
+        End Function
     End Structure
     Public Structure Prescriber_Info_Struc
         Dim Presc_ID As Integer
