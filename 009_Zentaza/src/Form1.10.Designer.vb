@@ -5,6 +5,7 @@ Partial Class Form1
     Private Sub Layout_Prescribers(p As FlowLayoutPanel)
         Me.Presc_FullName = Cbo("Presc_FullName", 250)
         Me.Presc_FullName.DropDownStyle = ComboBoxStyle.DropDownList
+        Me.Presc_FullName.Sorted = True
         Me.Presc_NewBtn = Btn("Presc_NewBtn", "New")
         Me.Presc_RmvBtn = Btn("Presc_RmvBtn", "Remove")
         Me.Presc_ID = Lbl("Presc_ID", "")

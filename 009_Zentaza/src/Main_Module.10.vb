@@ -283,6 +283,9 @@ Partial Module Main_Module
         ' The combo position is used directly as an index into Config.Common.Prescribers. The
         ' combo items must therefore stay in the same order as that list.
         Dim Prescribers_Item As Integer = Form1.Presc_FullName.SelectedIndex
+        ' Under Mono, Items.RemoveAt of the selected entry (Prescribers_TextChanged) raises this
+        ' with no selection; Windows raises nothing there.
+        If Prescribers_Item = -1 Then Exit Sub
         Dim Prescribers_Struc As Prescribers_Struc
         Dim Name As Prescriber_Info_Struc
 
