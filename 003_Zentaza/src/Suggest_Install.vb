@@ -30,7 +30,7 @@ Public NotInheritable Class Suggest_Install
 
     Sub Download_Package(Version As String)
         Try
-            DoEvents()
+            Common.DoEvents()
             If Common.Run_In_LTC_Mode Then
                 _Downloader.DownloadFileWithProgress("http://www.vendor-updates.example/download/Zentaza_eMAR_Installer_" & Version & ".exe", SQL_Cls.DataDir & "\" & "Zentaza_Installer_" & Version & ".exe")
             Else
@@ -45,7 +45,7 @@ Public NotInheritable Class Suggest_Install
 
     Private Sub _Downloader_AmountDownloadedChanged(iNewProgress As Long) Handles _Downloader.AmountDownloadedChanged
         ProgressBar1.Value = iNewProgress
-        DoEvents()
+        Common.DoEvents()
     End Sub
 
     Private Sub Suggest_Install_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
@@ -56,7 +56,7 @@ Public NotInheritable Class Suggest_Install
     Private Sub Suggest_Install_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         My_Version.Text = My.Application.Info.Version.ToString
         Max_Version.Text = Config.Common.MAX_Version
-        LogoPictureBox.Image = Get_App_Logo("")
+        LogoPictureBox.Image = Common.Get_App_Logo("")
     End Sub
 
     Private Sub TeamViewer_PictureBox_Click(sender As System.Object, e As System.EventArgs) Handles TeamViewer_PictureBox.Click

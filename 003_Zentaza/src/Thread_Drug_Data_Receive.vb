@@ -53,14 +53,14 @@ Public Class Thread_Drug_Data_Receive
         Try
             Spin_Data = Strings.Split(Xmit_Drug.Return_Key, "^^")
             If Spin_Data.Length <= 1 Then
-                Save_Last_Refresh(Now, "LAST DRUG REFRESH")
+                Common.Save_Last_Refresh(Now, "LAST DRUG REFRESH")
                 ' An empty Return_Key splits into one element, so nothing came back. The GoTo
                 ' skips opening the connection. The run returns True, and the caller then
                 ' overwrites this Now stamp with the newest LAST_UPDT.
                 Result = True : GoTo NoNewDrugs
             End If
 
-            If OpenConnection2(SQL.Conn, Drug_DataBase, True, False) Then
+            If Common.OpenConnection2(SQL.Conn, Common.Drug_DataBase, True, False) Then
                 SQL.Cmd = SQL.Conn.CreateCommand
                 NDC_Upd = 0 : NDC_Cnt = 0
                 Hold_Brand = "" : Hold_CSA = "N" : Hold_desc = "" : Hold_Gen = ""
@@ -418,7 +418,7 @@ Get_Next:
                         Try
                             SQL.Cmd.ExecuteNonQuery()
                         Catch sqlex As Exception
-                            Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name, UpDt_SQL, sqlex.Message)
+                            Common.Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name, UpDt_SQL, sqlex.Message)
                         End Try
                     Next
                     SQL.Trx.Commit()
@@ -426,7 +426,7 @@ Get_Next:
                     ' There is nothing to write, so the function returns False. The Now stamp
                     ' stays, and the caller does not restamp it from the database.
                     Result = False
-                    Save_Last_Refresh(Now, "LAST DRUG REFRESH")
+                    Common.Save_Last_Refresh(Now, "LAST DRUG REFRESH")
                 End If
                 SQL.Conn.Close()
             Else
@@ -437,7 +437,7 @@ NoNewDrugs:
         Catch ex As Exception
             ' Result starts True and neither Catch resets it. So an exception during the run still
             ' returns True, and the caller records a refresh from the database date.
-            Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name, UpDt_SQL, ex.Message)
+            Common.Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name, UpDt_SQL, ex.Message)
         End Try
         SQL.Dispose()
         Return Result
@@ -450,7 +450,7 @@ NoNewDrugs:
         ' This falls back to midnight today if the connection cannot be opened, and to 90 days
         ' back if the query fails.
         MaxDate = Format(Today, "yyyy-MM-dd HH:mm:ss")
-        If OpenConnection2(SQL.Conn, Drug_DataBase, True, False) Then
+        If Common.OpenConnection2(SQL.Conn, Common.Drug_DataBase, True, False) Then
             SQL.Cmd = SQL.Conn.CreateCommand
             ' Manual rows, 'ZZ' status rows and the one fixed stamp are left out, so they cannot
             ' move the start date of the next request.
@@ -484,17 +484,17 @@ NoNewDrugs:
             Response.Close()
             Request.Abort()
 
-            Xmit_Drug = Return_HTTP_Key_Response(Return_Msg)
+            Xmit_Drug = Cmn_NonSQL.Return_HTTP_Key_Response(Return_Msg)
             If Xmit_Drug.Valid_Call Then
                 ' A valid reply clears the stored DRUG_DATA_RCV error, and failures record one
                 ' under the same key.
-                Delete_Local_Web_Error("DRUG_DATA_RCV")
+                Common.Delete_Local_Web_Error("DRUG_DATA_RCV")
                 ' True from Replicate_Master_DB replaces the refresh stamp with the newest
                 ' LAST_UPDT now in the table.
-                If Replicate_Master_DB() Then Save_Last_Refresh(REturn_Date(Get_Last_DB_Date(), #12/31/2099#), "LAST DRUG REFRESH")
+                If Replicate_Master_DB() Then Common.Save_Last_Refresh(REturn_Date(Get_Last_DB_Date(), #12/31/2099#), "LAST DRUG REFRESH")
             End If
         Catch ex As Exception
-            Save_Local_Web_Error("DRUG_DATA_RCV", System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, "End Drug Receive WebService at " & Zentaza_Service_URL)
+            Common.Save_Local_Web_Error("DRUG_DATA_RCV", System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, "End Drug Receive WebService at " & Zentaza_Service_URL)
         End Try
 
         Me.Dispose()
@@ -505,7 +505,7 @@ NoNewDrugs:
         Dim Xmit_msg As String
 
         Try
-            Xmit_msg = Return_HTTP_Key_Msg(Xmit_Drug)
+            Xmit_msg = Cmn_NonSQL.Return_HTTP_Key_Msg(Xmit_Drug)
             Dim byteArray As Byte() = Encoding.UTF8.GetBytes(Xmit_msg)
             Request = WebRequest.Create(Zentaza_Service_URL)
             Request.ContentType = "text/xml; charset=utf-8"
@@ -523,7 +523,7 @@ NoNewDrugs:
             ' work and disposes this instance.
             Request.BeginGetResponse(AddressOf DrugDataRcv_Completed, AsyncState)
         Catch ex As Exception
-            Save_Local_Web_Error("DRUG_DATA_RCV", System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, "Start Drug Receive WebService at " & Zentaza_Service_URL)
+            Common.Save_Local_Web_Error("DRUG_DATA_RCV", System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, "Start Drug Receive WebService at " & Zentaza_Service_URL)
             Dispose()
         End Try
     End Sub
@@ -544,7 +544,7 @@ NoNewDrugs:
     End Sub
 
     Private Sub Drug_Receive_Session_Rejected() Handles Key_Client.OnSessionRejected
-        Save_Local_Web_Error("DRUG_DATA_RCV", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "Drug Receive Socket Service")
+        Common.Save_Local_Web_Error("DRUG_DATA_RCV", System.Reflection.MethodBase.GetCurrentMethod().Name, "", "Drug Receive Socket Service")
         Key_Client.CloseSession()
         Me.Dispose()
     End Sub
@@ -554,17 +554,17 @@ NoNewDrugs:
         ' before the database work, and the instance is disposed either way.
         If Key_Client.SessionState = ESessionState.ssOpen Then
             Key_Client.CloseSession()
-            Xmit_Drug = Return_Key_Response(return_msg)
+            Xmit_Drug = Cmn_NonSQL.Return_Key_Response(return_msg)
             If Xmit_Drug.Valid_Call Then
-                Delete_Local_Web_Error("DRUG_DATA_RCV")
-                If Replicate_Master_DB() Then Save_Last_Refresh(REturn_Date(Get_Last_DB_Date(), #12/31/2099#), "LAST DRUG REFRESH")
+                Common.Delete_Local_Web_Error("DRUG_DATA_RCV")
+                If Replicate_Master_DB() Then Common.Save_Last_Refresh(REturn_Date(Get_Last_DB_Date(), #12/31/2099#), "LAST DRUG REFRESH")
             End If
         End If
         Me.Dispose()
     End Sub
 
     Private Sub Send_it_Key() Handles Key_Client.OnSessionOpen
-        Dim return_msg As Byte() = System.Text.Encoding.ASCII.GetBytes(Return_Key_Response(Xmit_Drug))
+        Dim return_msg As Byte() = System.Text.Encoding.ASCII.GetBytes(Cmn_NonSQL.Return_Key_Response(Xmit_Drug))
         ' A failed send is handled the same way as a rejected session.
         If Not Key_Client.SendBinaryMessage(return_msg) Then Drug_Receive_Session_Rejected()
     End Sub

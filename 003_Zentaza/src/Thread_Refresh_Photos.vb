@@ -30,7 +30,7 @@ Public Class Thread_Refresh_Photos
 
             If Records.Length <= 1 Then
                 Replicate_Master_Photos = True
-            ElseIf OpenConnection2(Tmp_Cmd.Conn, Pill_Photo_DataBase, True, False) = False Then
+            ElseIf Common.OpenConnection2(Tmp_Cmd.Conn, Common.Pill_Photo_DataBase, True, False) = False Then
                 Replicate_Master_Photos = False
             Else
                 Dim Ctr1 As Integer = 0
@@ -97,7 +97,7 @@ Public Class Thread_Refresh_Photos
                             Tmp_Cmd.Cmd.ExecuteNonQuery()
                             ctr += 1
                         Catch ex As Exception
-                            Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name, _
+                            Common.Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name, _
                                        Tmp_Cmd.Cmd.CommandText, ex.Message)
                         End Try
                     Next
@@ -109,7 +109,7 @@ Public Class Thread_Refresh_Photos
             End If
 
         Catch ex As Exception
-            Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name, _
+            Common.Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name, _
                         Tmp_Cmd.Cmd.CommandText, ex.Message)
         End Try
 
@@ -130,7 +130,7 @@ Public Class Thread_Refresh_Photos
             End If
         End If
 
-        If OpenConnection2(Tmp_Cmd.Conn, Pill_Photo_DataBase, True, False) = True Then
+        If Common.OpenConnection2(Tmp_Cmd.Conn, Common.Pill_Photo_DataBase, True, False) = True Then
             Tmp_Cmd.Cmd = Tmp_Cmd.Conn.CreateCommand
 
             'Get the highest last refresh recorded
@@ -166,18 +166,18 @@ Public Class Thread_Refresh_Photos
             Response.Close()
             Request.Abort()
 
-            Xmit_Drug = Return_HTTP_Key_Response(ReturnString)
+            Xmit_Drug = Cmn_NonSQL.Return_HTTP_Key_Response(ReturnString)
 
             ' Photos are written and the refresh time is saved only for a valid call. The stored
             ' web error is cleared whenever the response is read and parsed without an exception.
             If Xmit_Drug.Valid_Call Then
                 Replicate_Master_Photos()
-                Save_Last_Refresh(Now, "LAST PHOTO REFRESH")
+                Common.Save_Last_Refresh(Now, "LAST PHOTO REFRESH")
             End If
 
-            Delete_Local_Web_Error(ThreadName)
+            Common.Delete_Local_Web_Error(ThreadName)
         Catch ex As Exception
-            Save_Local_Web_Error(ThreadName, System.Reflection.MethodBase.GetCurrentMethod().Name,
+            Common.Save_Local_Web_Error(ThreadName, System.Reflection.MethodBase.GetCurrentMethod().Name,
                                 ex.Message, Zentaza_Service_URL)
         End Try
 
@@ -188,7 +188,7 @@ Public Class Thread_Refresh_Photos
 
         Try
             'Prepare the string to send
-            Dim Msg As String = Return_HTTP_Key_Msg(Xmit_Drug)
+            Dim Msg As String = Cmn_NonSQL.Return_HTTP_Key_Msg(Xmit_Drug)
 
             'Encasulates the message into a UTF-8-coded byte array
             Dim EncodedArray() As Byte = System.Text.Encoding.UTF8.GetBytes(Msg)
@@ -225,7 +225,7 @@ Public Class Thread_Refresh_Photos
             'the completion of the thread when the response is received.
             Request.BeginGetResponse(AddressOf Pill_Photo_Completed, AsyncState)
         Catch ex As Exception
-            Save_Local_Web_Error(ThreadName, System.Reflection.MethodBase.GetCurrentMethod().Name,
+            Common.Save_Local_Web_Error(ThreadName, System.Reflection.MethodBase.GetCurrentMethod().Name,
                                ex.Message, Zentaza_Service_URL)
             ' Pill_Photo_Completed never runs after a send failure, so disposal has to happen
             ' here.
@@ -248,7 +248,7 @@ Public Class Thread_Refresh_Photos
     End Sub
     Private Sub Pill_Photo_Session_Rejected() Handles Key_Client.OnSessionRejected
         Key_Client.CloseSession()
-        Save_Local_Web_Error(ThreadName, System.Reflection.MethodBase.GetCurrentMethod().Name, "", "End Pill Photo Socket Service")
+        Common.Save_Local_Web_Error(ThreadName, System.Reflection.MethodBase.GetCurrentMethod().Name, "", "End Pill Photo Socket Service")
         Dispose()
     End Sub
     Private Sub Receive_Key_Response(ByRef return_msg() As Byte) Handles Key_Client.OnBinaryMessage
@@ -256,11 +256,11 @@ Public Class Thread_Refresh_Photos
         Select Case Key_Client.SessionState
             Case 2
                 Key_Client.CloseSession()       ' CLIENT CLOSES SESSION
-                Delete_Local_Web_Error(ThreadName)
-                Xmit_Drug = Return_Key_Response(return_msg)
+                Common.Delete_Local_Web_Error(ThreadName)
+                Xmit_Drug = Cmn_NonSQL.Return_Key_Response(return_msg)
                 If Xmit_Drug.Valid_Call Then
                     Replicate_Master_Photos()
-                    Save_Last_Refresh(Now, "LAST PHOTO REFRESH")
+                    Common.Save_Last_Refresh(Now, "LAST PHOTO REFRESH")
                 End If
         End Select
         ' Disposal runs after every message, whatever the session state.
@@ -269,7 +269,7 @@ Public Class Thread_Refresh_Photos
 
     Private Sub Send_it_Key() Handles Key_Client.OnSessionOpen
         Dim MSG() As Byte
-        MSG = System.Text.Encoding.ASCII.GetBytes(Return_Key_Response(Xmit_Drug))
+        MSG = System.Text.Encoding.ASCII.GetBytes(Cmn_NonSQL.Return_Key_Response(Xmit_Drug))
         If Key_Client.SendBinaryMessage(MSG) = False Then
             Pill_Photo_Session_Rejected()
         End If
