@@ -31,6 +31,7 @@ Public Class Scratch_Store
         Main_Module.Common.Create_Databases()
         Main_Module.Common.Validate_SQlite_Config_DB(False)
         Main_Module.Common.Validate_Config_DB(False)
+        Main_Module.Common.Validate_Image_DB()
     End Sub
 
     Public Shared Function Env(Name As String, Dflt As String) As String
@@ -167,6 +168,30 @@ Public Class RptConfigTests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Picks File in the next file dialog; message boxes that open meanwhile are closed and kept in Messages.</summary>
+    Private Shared Function Choose_File(File_Name As String, Messages As List(Of String)) As Timer
+        Dim Tm As New Timer With {.Interval = 300}
+        AddHandler Tm.Tick, Sub()
+                                For Each Frm As Form In Application.OpenForms.Cast(Of Form).ToList
+                                    If Frm.GetType.Name = "MessageBoxForm" Then
+                                        Messages.Add(String.Join(" ", Frm.GetType.GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Select(Function(Fi) TryCast(Fi.GetValue(Frm), String))))
+                                        Frm.Close()
+                                    ElseIf Frm.GetType.Name = "DialogForm" AndAlso Frm.Visible AndAlso File_Name IsNot Nothing Then
+                                        Dim Ctls = All_Controls(Frm)
+                                        Ctls.OfType(Of ComboBox).First(Function(C) C.Text = "OpenFileDialog1" OrElse C.Text.Contains("logo")).Text = File_Name
+                                        Ctls.OfType(Of Button).First(Function(B) B.Text = "Open").PerformClick()
+                                        File_Name = Nothing
+                                    End If
+                                Next
+                            End Sub
+        Tm.Start()
+        Return Tm
+    End Function
+
+    Private Shared Function All_Controls(C As Control) As IEnumerable(Of Control)
+        Return C.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(All_Controls(X)))
+    End Function
+
     Private Sub Login_When_Asked()
         When_Open(Of LoginForm1)(Sub(L)
                                      L.UsernameTextBox.Text = User
@@ -287,6 +312,33 @@ Public Class RptConfigTests
                                   End Sub)
         Wait_Until(Function() F.IsDisposed)
         Assert.Equal("Saved", Rpt("MAR TITLE"))
+    End Sub
+
+    <Fact>
+    Public Sub Header_Image_Over_1_MB_Is_Refused_A_Smaller_One_Is_Kept()
+        Dim Big As String = Path.Combine(Global.Common.SQL_Cls.DataDir, "logo_big.bmp")
+        Dim Small As String = Path.Combine(Global.Common.SQL_Cls.DataDir, "logo_small.png")
+        Using B As New Bitmap(600, 600) : B.Save(Big, Imaging.ImageFormat.Bmp) : End Using
+        Using B As New Bitmap(20, 20) : B.Save(Small, Imaging.ImageFormat.Png) : End Using
+        Assert.True(New FileInfo(Big).Length > 1000000)
+        Open_Form()
+        Show(F.MAr_Top_Image_Choose)
+        Dim Messages As New List(Of String)
+
+        Dim Tm = Choose_File(Big, Messages)
+        F.MAr_Top_Image_Choose.PerformClick()
+        Wait_Until(Function() Messages.Count > 0)
+        Tm.Dispose()
+        Assert.Contains(Messages, Function(M) M.Contains("Maximum file Size for Images Is 1 MegaByte"))
+        Assert.Equal("", F.MAR_Top_Image.Text)
+
+        Tm = Choose_File(Small, Messages)
+        F.MAr_Top_Image_Choose.PerformClick()
+        Tm.Dispose()
+        Assert.Equal(Small, F.MAR_Top_Image.Text)
+        Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM IMAGES WHERE FILENAME = @VALUE", "DISPIMG", Small)))
+        F.Save_Btn.PerformClick()
+        Assert.Equal(Small, Rpt("MAR TOP1 IMAGE"))
     End Sub
 
 End Class
