@@ -76,6 +76,9 @@ install_programs() {
   for d in "$ROOT"/0*/src/bin/Debug; do
     ls "$d"/*.exe >/dev/null 2>&1 && cp -ru "$d"/. "$PROGRAMDIR"/
   done
+  # Custom Set Maker's barcode fonts for this user: Mono draws a private font's text blank, so its
+  # CustomFont takes the family by name from the machine's fonts
+  mkdir -p ~/.local/share/fonts && cp -u "$ROOT"/001_Zentaza/src/Resources/*.ttf ~/.local/share/fonts/ && fc-cache >/dev/null 2>&1
   return 0
 }
 

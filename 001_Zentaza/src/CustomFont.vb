@@ -16,7 +16,9 @@ Module CustomFont
                     LoadFont()
                 End If
             End If
-            ' Each call returns a new Font, which the caller owns.
+            ' Each call returns a new Font, which the caller owns. Under Mono a private family's text
+            ' is drawn blank, so the family is taken by name from the machine's fonts.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then Return New Drawing.Font(_pfc.Families(0).Name, Size, style)
             Return New Drawing.Font(_pfc.Families(0), Size, style)
         End Get
     End Property
