@@ -217,6 +217,40 @@ Public Class VisualFillerAidTests
     End Sub
 
     <Fact>
+    Public Sub With_The_Bottle_Scan_Preferred_A_Medication_Fills_Once_Its_Bottle_Matches()
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 1, .Color = "Green"})
+        Using Tm = When_Open(Of Zentaza.Preferences)(Sub(D)
+                                                            D.NDC_Chk.Checked = True
+                                                            D.OK_Button.PerformClick()
+                                                        End Sub)
+            F.PreferencesToolStripMenuItem.PerformClick()
+        End Using
+        Assert.True(MM.Config.Common.Visual_Filler_NDC_Chk)
+        Select_Label("VFATEST, JOHN")
+        Dim Asked As String = ""
+        Using Tm = When_Open(Of Zentaza.NDC_Validation)(Sub(D)
+                                                               Asked = D.Lookup_NDC
+                                                               D.Pill_Bottle.Text = "312345678906"     ' another drug's bottle
+                                                               Asked &= "|" & D.Msg2.Text
+                                                               D.Pill_Bottle.Text = "300000000001"     ' UPC of NDC 0000000000(1)
+                                                           End Sub)
+            Select_Med(0)
+        End Using
+        Assert.Equal("000000000|Invalid Pill Bottle Barcode Scanned !", Asked)
+        Assert.True(MM.PTL_Matrix(0, 16))
+        Assert.Equal(Color.LightGreen, F.DGV_Med.Rows(0).Cells(0).Style.BackColor)
+    End Sub
+
+    <Fact>
+    Public Sub A_Configuration_Changed_Elsewhere_Is_Reloaded_At_The_Next_Label()
+        MM.Config.Common.Visual_Filler_Color_Use = "CHANGED"
+        MM.Config_Change = True
+        Select_Label("VFATEST, JOHN")
+        Assert.False(MM.Config_Change)
+        Assert.NotEqual("CHANGED", MM.Config.Common.Visual_Filler_Color_Use)
+    End Sub
+
+    <Fact>
     Public Sub Pack_Filled_Marks_The_Label_And_Records_Each_Medication()
         MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 1, .Color = "Green"})
         Select_Label("VFATEST, JOHN")
