@@ -99,8 +99,9 @@ Partial Public Class Main
     Private Sub Active_Only_Checkchanged(sender As Object, e As EventArgs)
         Reset_Auto_Logoff_Timer()
         Manual_Config.Show_Active_Only = Show_Active_Only.Checked
-        Dim SQL As New Global.Common.SQL_Cls.SQL_Connectors(1)
-        If Common.OpenConnection2(SQL.Conn, Common.Manual_Interface_DataBase, True, False) Then
+        ' MAN_CONFIG is the local (SQLite) table Common.Load_Manual_Config reads.
+        Dim SQL As New Global.Common.SQL_Cls.SQLite_Connectors(1)
+        If Common.OpenConnection2(SQL.Conn, Common.Manual_Interface_DataBase, True, True) Then
             SQL.Cmd = SQL.Conn.CreateCommand
             SQL.Cmd.Parameters.AddWithValue("@VALUECHAR", Show_Active_Only.Checked.ToString)
             Try
