@@ -143,7 +143,7 @@ Public Class DispBatchTests
     End Sub
 
     <Fact>
-    Public Sub EULA_Submit_Waits_For_Box_Signature_And_Reading_To_The_End()
+    Public Sub EULA_Submit_Waits_For_Box_Signature_And_Reading_To_The_End_Then_Sends()
         Start_Tray()
         Dim E As EULA = Zentaza.My.MyProject.Forms.EULA
         E.Show()
@@ -161,6 +161,12 @@ Public Class DispBatchTests
         Application.DoEvents()
         Run_Handler(E, "RichTextBox1_Leave", E.RichTextBox1, EventArgs.Empty)
         Assert.True(E.OK_Button.Enabled)
+
+        ' Submit sends the agreement to the vendor (the web stand-in acknowledges it; the setting
+        ' names its service over http, so no certificate for the service's host is needed).
+        Config.Common.Zentaza_Service_URL = "http://zentaza.ngrok.example/Service1.asmx"
+        Dim Texts = Answer_Message_Boxes(Sub() E.OK_Button.PerformClick(), 8000)
+        Assert.Contains(Texts, Function(T) T.Contains("License Agreement successfully sent"))
     End Sub
 
     <Fact>
