@@ -22,7 +22,7 @@ Public Class ZentazaConfigTests
         ' Other suites' tests may leave security or pill photos on; these jobs start without the
         ' logon (job 1 turns it on) and without the pill-photo download prompt.
         For Each Item In {"SECURITY USE", "USE PILL PHOTOS"}
-            Saved(Item) = Sql("SELECT VALUECHAR FROM CMN_CONFIG WHERE ITEM = @VALUE", Item)
+            Saved(Item) = Sql("SELECT CONCAT(KEEP, VALUECHAR) FROM CMN_CONFIG WHERE ITEM = @VALUE", Item)
             Set_Cmn(Item, "False")
         Next
         ' The screen needs one intake-time set; a fresh install gets the Zentaza set.
@@ -34,13 +34,16 @@ Public Class ZentazaConfigTests
         F.Close()
         Zentaza.My.MyProject.Forms.Form1 = Nothing
         For Each Item In Saved.Keys
-            If Saved(Item) IsNot Nothing Then Set_Cmn(Item, Saved(Item).ToString)
+            Dim Row As String = If(Saved(Item), "").ToString
+            If Row.Length > 0 Then Set_Cmn(Item, Row.Substring(1), Row.Substring(0, 1))
         Next
     End Sub
 
-    Private Shared Sub Set_Cmn(Item As String, Value As String)
+    ''' <summary>One CMN_CONFIG setting; KEEP as its writer gives it (SecurityCenter 'Y', Save_Config 'N').</summary>
+    Private Shared Sub Set_Cmn(Item As String, Value As String, Optional Keep As String = "")
+        If Keep = "" Then Keep = If(Item = "SECURITY USE", "Y", "N")
         Sql("DELETE FROM CMN_CONFIG WHERE ITEM = '" & Item & "'")
-        Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('" & Item & "', @VALUE, 0, 'Y')", Value)
+        Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('" & Item & "', @VALUE, 0, '" & Keep & "')", Value)
     End Sub
 
     ''' <summary>Form1 as the program starts it: a new instance, shown, so Form1_Load runs.</summary>
