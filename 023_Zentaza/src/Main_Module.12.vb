@@ -42,7 +42,7 @@ Partial Module Main_Module
         Dim Min_Day As Integer
         Dim Max_Day As Integer
     End Structure
-    Private Sub Next_Btn_Click(sender As Object, e As MouseEventArgs)
+    Private Sub Next_Btn_Click(sender As Object, e As EventArgs)
         ' The pass number is not bounded here; VFA_DATA must be assigned, and when it holds pages
         ' the UNIVERSAL layout is used.
         Flash_Pass_Number += 1
@@ -53,7 +53,7 @@ Partial Module Main_Module
         End If
     End Sub
 
-    Private Sub Prev_Btn_Click(sender As Object, e As MouseEventArgs)
+    Private Sub Prev_Btn_Click(sender As Object, e As EventArgs)
         Flash_Pass_Number -= 1
         If VFA_DATA.Count > 0 Then
             Build_Pick_To_Light_Matrix("UNIVERSAL", Form1.Hist_Nb_Cells.Text, Flash_Pass_Number)

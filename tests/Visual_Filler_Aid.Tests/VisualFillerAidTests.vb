@@ -17,6 +17,7 @@ Public Class VisualFillerAidTests
     Private Const T3 As String = "2014-01-10 09:10:00.30"  ' VFATEST3, ANN: filled
     Private Const T4 As String = "2014-01-10 09:15:00.40"  ' VFATEST4, BOB: V6 label
     Private Const T5 As String = "2014-01-10 09:20:00.50"  ' VFATEST5, EVE: compressed, from file data
+    Private Const T6 As String = "2014-01-10 09:25:00.60"  ' VFATEST6, SAM: 56 days, two passes
     Private Const F1 As String = "FF1,VFATEST,JOHN,,1950/01/01,,,,,,,2014/01/16,28"
     Private ReadOnly Messages As New List(Of String)
     Private ReadOnly Boxes As Windows.Forms.Timer
@@ -36,7 +37,8 @@ Public Class VisualFillerAidTests
              "('" & T2 & "', 'VFATEST2, MARY', '2014/01/16 - 2014/02/12', 'PRN', 'Success', 'VFA_F2.TXT', 'FF2,VFATEST2,MARY,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', ''), " &
              "('" & T3 & "', 'VFATEST3, ANN', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F3.TXT', 'FF3,VFATEST3,ANN,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'Y', ''), " &
              "('" & T4 & "', 'VFATEST4, BOB', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F4.TXT', 'FF4,VFATEST4,BOB,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', '6'), " &
-             "('" & T5 & "', 'VFATEST5, EVE', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F5.TXT', 'FF5,VFATEST5,EVE,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', '')")
+             "('" & T5 & "', 'VFATEST5, EVE', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F5.TXT', 'FF5,VFATEST5,EVE,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', ''), " &
+             "('" & T6 & "', 'VFATEST6, SAM', '2014/01/16 - 2014/03/12', 'STD', 'Success', 'VFA_F6.TXT', 'FF6,VFATEST6,SAM,,1950/01/01,,,,,,,2014/01/16,56', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', '')")
         Hist("INSERT INTO HIST_SOFTFILE (CALL_TSTAMP, SEQ, LINE) VALUES " &
              "('" & T1 & "', 0, '" & F1 & "'), " &
              "('" & T1 & "', 1, 'M101,ASPIRIN,TAB,81MG,28,TAKE ONE DAILY,DR WHO,1;0;0;0,00000000001,2'), " &
@@ -44,9 +46,11 @@ Public Class VisualFillerAidTests
              "('" & T2 & "', 0, 'FF2,VFATEST2,MARY,,1950/01/01,,,,,,,2014/01/16,28'), ('" & T2 & "', 1, 'M201,TYLENOL,TAB,500MG,10,AS NEEDED,DR WHO,PRN2,00000000003,0'), " &
              "('" & T3 & "', 0, 'FF3,VFATEST3,ANN,,1950/01/01,,,,,,,2014/01/16,28'), ('" & T3 & "', 1, 'M301,LISINOPRIL,TAB,10MG,28,TAKE ONE DAILY,DR WHO,0;0;0;1,00000000004,2'), " &
              "('" & T4 & "', 0, 'FF4,VFATEST4,BOB,,1950/01/01,,,,,,,2014/01/16,28'), " &
-             "('" & T5 & "', 0, 'FF5,VFATEST5,EVE,,1950/01/01,,,,,,,2014/01/16,28')")
-        Hist("INSERT INTO HIST_SOFTFILE_DETAIL (CALL_TSTAMP, NB_CELLS, PRINT_DETAIL) VALUES ('" & T1 & "', 28, 'Standard'), ('" & T2 & "', 28, 'PRN'), " &
-             "('" & T3 & "', 28, 'Standard'), ('" & T4 & "', 28, 'Standard'), ('" & T5 & "', 28, 'Compressed - Morning 4:1 Column')")
+             "('" & T5 & "', 0, 'FF5,VFATEST5,EVE,,1950/01/01,,,,,,,2014/01/16,28'), " &
+             "('" & T6 & "', 0, 'FF6,VFATEST6,SAM,,1950/01/01,,,,,,,2014/01/16,56'), ('" & T6 & "', 1, 'M601,ASPIRIN,TAB,81MG,56,TAKE ONE DAILY,DR WHO,0;0;0;1,00000000001,2')")
+        Hist("INSERT INTO HIST_SOFTFILE_DETAIL (CALL_TSTAMP, NB_CELLS, PRINT_DETAIL) VALUES ('" & T1 & "', 28, 'Standard'), ('" & T2 & "', 28, 'PRN - LRB'), " &
+             "('" & T3 & "', 28, 'Standard'), ('" & T4 & "', 28, 'Standard'), ('" & T5 & "', 28, 'Compressed - Morning 4:1 Column'), ('" & T6 & "', 28, 'Standard')")
+        Hist("INSERT INTO HIST_DETAIL (CALL_TSTMP, DATERANGE, SERIAL, PRN_DRUG_NAME, PRN_NB_CELLS) VALUES ('" & T2 & "', '', 'SNVFA1', 'TYLENOL', 6), ('" & T2 & "', '', 'SNVFA2', 'TYLENOL', 4)")
         ' The file behind EVE's compressed label holds another patient first and a PRN line.
         Hist("INSERT INTO HIST_FILEDATA_ROOT (FILE_SEQ, FILENAME) VALUES (990501, 'VFA_F5.TXT')")
         Hist("INSERT INTO HIST_FILEDATA (FILE_SEQ, SEQ, DATA) VALUES (990501, 1, 'FF9,VFAOTHER,JIM,,1950/01/01,,,,,,,2014/01/16,28'), " &
@@ -103,6 +107,7 @@ Public Class VisualFillerAidTests
         Hist("DELETE FROM HISTORY WHERE CALL_TSTMP >= '2014-01-10' AND CALL_TSTMP < '2014-01-11'")
         Hist("DELETE FROM HIST_SOFTFILE WHERE CALL_TSTAMP >= '2014-01-10' AND CALL_TSTAMP < '2014-01-11'")
         Hist("DELETE FROM HIST_SOFTFILE_DETAIL WHERE CALL_TSTAMP >= '2014-01-10' AND CALL_TSTAMP < '2014-01-11'")
+        Hist("DELETE FROM HIST_DETAIL WHERE CALL_TSTMP >= '2014-01-10' AND CALL_TSTMP < '2014-01-11'")
         Hist("DELETE FROM HIST_FILEDATA WHERE FILE_SEQ = 990501")
         Hist("DELETE FROM HIST_FILEDATA_ROOT WHERE FILE_SEQ = 990501")
         Hist("DELETE FROM PTL_RACK_STATS WHERE PATIENT_NAME LIKE 'VFATEST%'", "DISPSTATS")
@@ -214,6 +219,39 @@ Public Class VisualFillerAidTests
         F.Clr_Button.PerformClick()
         Assert.Null(F.CB_1_1_1.Image)
         Assert.Equal("", F.Result.Text)
+    End Sub
+
+    <Fact>
+    Public Sub A_56_Day_Label_Is_Shown_In_Two_Passes()
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 1, .Color = "Green"})
+        Select_Label("VFATEST6, SAM")
+        Select_Med(0)
+        Assert.True(F.Next_Btn.Visible)
+        Assert.False(F.Prev_Btn.Visible)
+        Assert.Equal("Days 1-7", F.GroupBox_AM_8.Text)
+        F.Next_Btn.PerformClick()
+        Assert.Equal(2, MM.Flash_Pass_Number)
+        Assert.Equal("Days 29-35", F.GroupBox_AM_8.Text)
+        Assert.True(F.Prev_Btn.Visible)
+        Assert.False(F.Next_Btn.Visible)
+        Assert.True(MM.PTL_Matrix(0, 3 + 16))                   ' day 29, bedtime
+        F.Prev_Btn.PerformClick()
+        Assert.Equal(1, MM.Flash_Pass_Number)
+    End Sub
+
+    <Fact>
+    Public Sub A_PRN_Medication_Lights_As_Many_Cells_As_Its_Label_Printed()
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 2, .Color = "Red"})
+        Select_Label("VFATEST2, MARY")
+        Select_Med(0)
+        Assert.Equal("10", F.Num_Days.Text)                     ' 6 + 4 cells in HIST_DETAIL
+        Assert.Equal("PRN", MM.Matrix_Function)
+        Assert.Contains("PRN Qty of 2 for 10 cells", F.Result.Text)
+        Dim Found As New List(Of Control)
+        For Each Gb In {F.GroupBox_AM_8, F.GroupBox_PM_8, F.GroupBox_SP_8, F.GroupBox_HS}
+            MM.FindControlRecursive(Found, Gb, GetType(PictureBox))
+        Next
+        Assert.Equal(10, Found.Cast(Of PictureBox).Count(Function(P) P.Image IsNot Nothing))
     End Sub
 
     <Fact>
