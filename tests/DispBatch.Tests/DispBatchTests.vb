@@ -32,7 +32,7 @@ Public Class DispBatchTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         With Zentaza.My.MyProject.Forms
-            .Menu_Dialog = Nothing : .EULA = Nothing : .License_Details = Nothing
+            .Menu_Dialog = Nothing : .EULA = Nothing : .License_Details = Nothing : .Stats_View2 = Nothing
         End With
         If NotifyIcon1 IsNot Nothing Then NotifyIcon1.Visible = False : NotifyIcon1.Dispose() : NotifyIcon1 = Nothing
         If Timer1 IsNot Nothing Then Timer1.Dispose() : Timer1 = Nothing
@@ -140,6 +140,23 @@ Public Class DispBatchTests
         M.Pharmacist_List.SelectedIndex = M.Pharmacist_List.Items.IndexOf("T. Pharm Two")
         Load_Config(False)
         Assert.Equal("T. Pharm Two", Config.Common.Active_Pharmacist)
+    End Sub
+
+    <Fact>
+    Public Sub Print_Statistics_List_The_STATS2_Counters()
+        Sql("DELETE FROM STATS2 WHERE PRINT_TYPE = 'TEST_PT'", "", "DISPSTATS")
+        Sql("INSERT INTO STATS2 (MOIS, PRINT_TYPE, AUTO, MANUAL, REPRINT, LAST_TSTMP) VALUES ('2026-12', 'TEST_PT', 3, 2, 1, NOW())", "", "DISPSTATS")
+        Try
+            Load_Config(False)
+            Dim S As Stats_View2 = Zentaza.My.MyProject.Forms.Stats_View2
+            S.Show()
+            Application.DoEvents()
+            Dim Row As DataGridViewRow = S.Stats_DGV.Rows.Cast(Of DataGridViewRow).Single(Function(R) CStr(R.Cells(1).Value) = "TEST_PT")
+            Assert.Equal({"2026-12", "3", "2", "1"}, {CStr(Row.Cells(0).Value), CStr(Row.Cells(2).Value), CStr(Row.Cells(3).Value), CStr(Row.Cells(4).Value)})
+            S.Close()
+        Finally
+            Sql("DELETE FROM STATS2 WHERE PRINT_TYPE = 'TEST_PT'", "", "DISPSTATS")
+        End Try
     End Sub
 
     <Fact>
