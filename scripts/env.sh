@@ -66,6 +66,11 @@ lay_datadir() {
       ('MYSQL_USER', '$DB_USER', 0, 'Y', 0), ('MYSQL_PW', '$DB_PASS', 0, 'Y', 0),
       ('MYSQL_STORE_ID', '', 0, 'Y', 0), ('MYSQL_NEW_INSTALL', 'False', 0, 'Y', 0);"
   fi
+  # the installer's STDSETS.DB3 (Custom Set Maker's built-in sets): table STD_SETS from DISPDDL, no rows
+  if [ ! -s "$DATADIR/STDSETS.DB3" ] && [ -f "$DATADIR/DISPDDL.DB3" ]; then
+    sqlite3 "$DATADIR/STDSETS.DB3" "CREATE TABLE STD_SETS ($(sqlite3 "$DATADIR/DISPDDL.DB3" "SELECT group_concat(COL_NAME || ' ' ||
+      COL_TYPE, ', ') FROM DDL_DEF WHERE DB_NAME='STDSETS' AND TB_NAME='STD_SETS' AND ENGINE='SQLITE'"));"
+  fi
 }
 
 install_programs() {
