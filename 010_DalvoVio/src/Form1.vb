@@ -3,7 +3,10 @@ Imports UAC_Module.Error_Handling
 
 Public Class Form1
 
-    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Long)
+    ' The pause kernel32's Sleep gave, taken through the runtime (kernel32 is not there under Mono).
+    Public Shared Sub Sleep(ByVal dwMilliseconds As Long)
+        Threading.Thread.Sleep(CInt(dwMilliseconds))
+    End Sub
 
     ''' <summary>
     ''' Button1 stays disabled so the form cannot be closed before Execute_Tasks has finished.

@@ -26,7 +26,7 @@ Public Class Unhandled
    ''' </summary>
    Private Sub Send_Data()
         Dim client As New SmtpClient("smtp.gmail.com", Cmn_NonSQL.Port_eMail)
-        client.UseDefaultCredentials = True
+        If Type.GetType("Mono.Runtime") Is Nothing Then client.UseDefaultCredentials = True
         client.EnableSsl = True
 
         message.Subject = "Zentaza Unhandled : " & config.Common.Pharm_Name
