@@ -55,6 +55,8 @@ lay_datadir() {
       rm -f "$DATADIR/DISPDDL.DB3"; sqlite3 "$DATADIR/DISPDDL.DB3" < "$ROOT/schema/DISPDDL.sql"
     fi
   fi
+  # the files the installer lays into DataDir (tray icon, agreement texts: placeholders here)
+  cp -n "$ROOT"/install/DataDir/* "$DATADIR"/ 2>/dev/null
   # the saved server login (Common's Load_MySql_Auth), as 022's MySQL setup would save it
   if [ ! -f "$DATADIR/MYSQLCFG.DB3" ] && [ -f "$DATADIR/DISPDDL.DB3" ]; then
     local cols
