@@ -177,6 +177,9 @@ Partial Module Main_Module
 
     Public Sub Facility_ID_SelectedIndexChanged(sender As Object, e As EventArgs)
         Dim i As Integer
+        ' Under Mono, Items.RemoveAt of the selected ID (Facility_Remove_Btn_Click) raises this
+        ' with no selection; Windows raises nothing there.
+        If Form1.Fac_ID.SelectedIndex = -1 Then Exit Sub
 
         ' An empty list is treated like pressing Remove, with Form1 as sender.
         If Config.Common.Facilities.Count = 0 Then

@@ -109,7 +109,12 @@ Public Class ZentazaConfigTests
 
     ''' <summary>Leave, as when the user tabs out of a field (the facility and prescriber fields save on Leave).</summary>
     Private Shared Sub Leave(C As Control)
-        GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, {EventArgs.Empty})
+        Raise(C, "OnLeave", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>An event that only the user's gesture raises (Leave, a grid row deleted with the Delete key ...).</summary>
+    Private Shared Sub Raise(C As Control, Method As String, Args As EventArgs)
+        C.GetType.GetMethod(Method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, {Args})
     End Sub
 
     Private Sub Fill_Pharmacy()
@@ -199,14 +204,21 @@ Public Class ZentazaConfigTests
         F.Archive_Period.SelectedIndex = 4
         F.Reprint_Retention.Value = 30
         F.FTP_Port.Value = 2222
-        F.SIG_Codes.Rows.Add("ZBID", "Twice a day")
+        Dim Sig As String = "Z" & Now.ToString("HHmmssfff")
+        F.SIG_Codes.Rows.Add(Sig, "Twice a day")
+        Raise(F.SIG_Codes, "OnUserAddedRow", New DataGridViewRowEventArgs(F.SIG_Codes.Rows(F.SIG_Codes.Rows.Count - 1)))
         Main_Module.Save_Config()
         Reopen()
         Assert.Equal(7D, F.Backup_Copies.Value)
         Assert.Equal("4 Years", F.Archive_Period.Text)
         Assert.Equal(30D, F.Reprint_Retention.Value)
         Assert.Equal(2222D, F.FTP_Port.Value)
-        Assert.Contains(F.SIG_Codes.Rows.Cast(Of DataGridViewRow), Function(R) "" & R.Cells(0).Value = "ZBID" And "" & R.Cells(1).Value = "Twice a day")
+        Dim Row = F.SIG_Codes.Rows.Cast(Of DataGridViewRow).First(Function(R) "" & R.Cells(0).Value = Sig)
+        Assert.Equal("Twice a day", Row.Cells(1).Value)
+        F.SIG_Codes.Rows.Remove(Row)
+        Raise(F.SIG_Codes, "OnUserDeletedRow", New DataGridViewRowEventArgs(Row))
+        Main_Module.Save_Config()
+        Assert.Equal(0L, Sql("SELECT COUNT(*) FROM SIGS WHERE SIG = @VALUE", Sig))
     End Sub
 
     <Fact>
@@ -244,9 +256,14 @@ Public Class ZentazaConfigTests
         Leave(F.Presc_City)
         Main_Module.Save_Config()
         Reopen()
+        F.TabControl1.SelectedIndex = 6
         F.Presc_FullName.SelectedItem = Last & ", John"
         Assert.Equal("Springfield", F.Presc_City.Text)
         Assert.Equal("John", F.Presc_FN.Text)
+        F.Presc_RmvBtn.PerformClick()
+        Main_Module.Save_Config()
+        Reopen()
+        Assert.DoesNotContain(Last & ", John", F.Presc_FullName.Items.Cast(Of String))
     End Sub
 
     <Fact>
