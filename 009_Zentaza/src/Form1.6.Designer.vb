@@ -3,7 +3,8 @@ Partial Class Form1
 
     ' Page 2: printer trays (28-cell or 32-cell labels), offsets and print options.
     Private Sub Layout_Printing(p As FlowLayoutPanel)
-        Me.Tray_TabControl = New TabControl With {.Name = "Tray_TabControl", .Size = New Size(520, 250), .ItemSize = New Size(100, 22), .SizeMode = TabSizeMode.Fixed}
+        ' One page shows at a time (Date_Format_CheckedChanged), so the owner-drawn headers are kept flat.
+        Me.Tray_TabControl = New TabControl With {.Name = "Tray_TabControl", .Size = New Size(520, 230), .ItemSize = New Size(0, 1), .SizeMode = TabSizeMode.Fixed}
         Me.Cell_28 = New TabPage
         Dim t28 = Page(Me.Tray_TabControl, Me.Cell_28, "Cell_28", "28 Cells")
         Me.Plain_Tray1 = Cbo("Plain_Tray1", 60, Trays)
@@ -41,7 +42,7 @@ Partial Class Form1
         Me.Validate_8day_YB = Btn("Validate_8day_YB", "Validate")
         Row(t32, "8 Day Yellow/Blue Tray", Me.Days8_YB_tray, Me.Validate_8day_YB)
         Me.QM_Tray_Selection = QM("QM_Tray_Selection")
-        Row(p, "Printer Trays", Me.QM_Tray_Selection)
+        Row(p, "Printer Trays (28 or 32 cells labels)", Me.QM_Tray_Selection)
         p.Controls.Add(Me.Tray_TabControl)
 
         Me.Offset_Right = Num("Offset_Right", 0, 25)
