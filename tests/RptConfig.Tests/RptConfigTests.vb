@@ -177,10 +177,12 @@ Public Class RptConfigTests
                                         Messages.Add(String.Join(" ", Frm.GetType.GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Select(Function(Fi) TryCast(Fi.GetValue(Frm), String))))
                                         Frm.Close()
                                     ElseIf Frm.GetType.Name = "DialogForm" AndAlso Frm.Visible AndAlso File_Name IsNot Nothing Then
-                                        Dim Ctls = All_Controls(Frm)
-                                        Ctls.OfType(Of ComboBox).First(Function(C) C.Text = "OpenFileDialog1" OrElse C.Text.Contains("logo")).Text = File_Name
-                                        Ctls.OfType(Of Button).First(Function(B) B.Text = "Open").PerformClick()
+                                        ' Mono's dialog: the file name box is the last plain ComboBox, then its Open button
+                                        ' (clicked after this tick, so a message it raises is answered by the next one).
+                                        Dim Ctls = All_Controls(Frm).ToList
+                                        Ctls.OfType(Of ComboBox).Last(Function(C) C.GetType Is GetType(ComboBox)).Text = File_Name
                                         File_Name = Nothing
+                                        Frm.BeginInvoke(New Action(AddressOf Ctls.OfType(Of Button).First(Function(B) B.Text = "Open").PerformClick))
                                     End If
                                 Next
                             End Sub
@@ -323,6 +325,7 @@ Public Class RptConfigTests
         Assert.True(New FileInfo(Big).Length > 1000000)
         Open_Form()
         Show(F.MAr_Top_Image_Choose)
+        F.OpenFileDialog1.InitialDirectory = Global.Common.SQL_Cls.DataDir
         Dim Messages As New List(Of String)
 
         Dim Tm = Choose_File(Big, Messages)
