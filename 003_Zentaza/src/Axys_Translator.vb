@@ -173,7 +173,7 @@ Public Class Axys_Translator
     ''' </summary>
     Public Sub New()
         ' Fill HOA Times structure with default values
-        HOA_Times = Common.Find_Intake_Time_To_Use(, , , , Config.Common, , ,)
+        HOA_Times = Common.Find_Intake_Time_To_Use("", "", "", "", Config.Common, "", "", "")
     End Sub
 
 
@@ -1421,9 +1421,9 @@ clot_split:
         ' With Debug_Active the text is written readable. Otherwise the whole text goes through
         ' AES_Encrypt.
         If Config.Common.Debug_Active Then
-            strWrite.Write(StrBuild.ToString.TrimEnd({vbCr}))
+            strWrite.Write(StrBuild.ToString.TrimEnd(vbCr.ToCharArray))
         Else
-            strWrite.Write(Cmn_NonSQL.AES_Encrypt(StrBuild.ToString.TrimEnd({vbCr})))
+            strWrite.Write(Cmn_NonSQL.AES_Encrypt(StrBuild.ToString.TrimEnd(vbCr.ToCharArray)))
         End If
         strWrite.Close()
 

@@ -107,6 +107,7 @@ Public Module Main_Module
         Dim Frozen As Boolean
         Dim Pill_No As Integer
         Dim Not_In_File As Boolean
+        Dim Differences As String
     End Structure
 
     ''' <summary>A patient under review in Import_A (IDNO below 0: not in the database).</summary>
@@ -117,6 +118,7 @@ Public Module Main_Module
         Dim Result As String
         Dim Frozen As Boolean
         Dim IDNO As Integer
+        Dim Differences As String
     End Structure
 
     Public Structure MVR_Struc_New
@@ -215,6 +217,7 @@ Public Module Main_Module
 
         NotifyIcon1 = New NotifyIcon With {.Icon = Common.Get_App_Icon(False), .Text = "Zentaza", .Visible = True}
         Timer1 = New Timer With {.Interval = 1000, .Enabled = True}
+        AddHandler Timer1.Tick, AddressOf Timer1_Tick
     End Sub
 
     Public Sub NotifyIcon1_MouseClick(sender As Object, e As MouseEventArgs) Handles NotifyIcon1.MouseClick
@@ -237,6 +240,33 @@ Public Module Main_Module
     ''' </summary>
     Public Sub pd_PrintPage(sender As Object, ev As Printing.PrintPageEventArgs)
         ev.HasMorePages = False
+    End Sub
+
+    ''' <summary>
+    ''' The facility of F_Line: its index in Config.Common.Facilities (-1: none) and configuration.
+    ''' </summary>
+    Public Facility_No As Integer = -1
+    Public Facil_Config As String = "-- Standard --"
+    Public Sub Set_Facility_Info(ByVal Facility As String)
+        Facility_No = Config.Common.Facilities.FindIndex(Function(F) F.Facility_ID.ToUpper.Trim = Facility.ToUpper.Trim)
+        Facil_Config = If(Facility_No >= 0, Config.Common.Facilities(Facility_No).Facility_Config, "-- Standard --")
+    End Sub
+
+    ''' <summary>
+    ''' Config.Std for F_Line: the patient's own configuration, else its facility's, else standard.
+    ''' </summary>
+    Public Sub Load_Required_Config()
+        Set_Facility_Info(F_Line.Facility)
+        Dim My_Config As String = "-- Standard --"
+        If F_Line.Specific_Config IsNot Nothing AndAlso F_Line.Specific_Config.Trim.Length > 0 AndAlso F_Line.Specific_Config.ToUpper <> "-- STANDARD --" Then
+            My_Config = F_Line.Specific_Config.Trim
+        ElseIf Facility_No >= 0 AndAlso Facil_Config IsNot Nothing AndAlso Facil_Config.Trim.Length > 0 Then
+            My_Config = Facil_Config.Trim
+        End If
+        Config.Std = Full_Config.Std(0)
+        For Each Std In Full_Config.Std
+            If Std.Config_Name.Trim.ToUpper = My_Config.ToUpper Then Config.Std = Std
+        Next
     End Sub
 
     Public Function Get_File_Info(FileName As String) As IO.FileInfo

@@ -242,7 +242,7 @@ Public Class MicroMerchant_Cloud
             inFStream.Dispose()
             If Config.Common.Debug_Active Then
 
-                Dim outstream As New IO.StreamWriter(Common.SQL_Cls.DataDir & "\MMC_Decrypted.Dat", False)
+                Dim outstream As New IO.StreamWriter(SQL_Cls.DataDir & "\MMC_Decrypted.Dat", False)
                 outstream.Write(DecryptedFile)
                 outstream.Close()
                 outstream.Dispose()

@@ -304,7 +304,7 @@ Public Class PacMed_Generic_NDC
         s.Close()
         s.Dispose()
         P_TDos_New.Clear()
-        RX_Lists.Clear()
+        S_Line.Clear()
         Instructions.Clear()
         P_TDos_Pos_NewRXNo.Clear()
     End Sub
@@ -1252,7 +1252,7 @@ Public Class PacMed_Generic_NDC
             If disposing Then
                 ReDim currentRow(0)
                 ReDim lastRow(0)
-                Patient_List.Clear()
+                patientLst.Clear()
             End If
 
         End If

@@ -221,7 +221,7 @@ Public Class Pharmaserv : Implements IDisposable
     ''' </summary>
     Public Sub Sort_File(ByVal infile As String)
         Dim Sortedlist As New List(Of String)
-        outfile = Common.SQL_Cls.DataDir & "\PhServ_Sorted.DAT"
+        outfile = SQL_Cls.DataDir & "\PhServ_Sorted.DAT"
 
         Dim Line As String
         Dim strSplit() As String
@@ -269,7 +269,7 @@ Public Class Pharmaserv : Implements IDisposable
         ret_Struc.Valid = True
         ret_Struc.Warnings = New List(Of Interface_Conversion_Message)
         ret_Struc.Field_List = New List(Of Interface_Fields)
-        ret_Struc.Field_List().AddRange(Build_Field_List)
+        ret_Struc.Field_List.AddRange(Build_Field_List)
 
         ' Optional pass that drops superseded orders: an order number "base-n" removes every
         ' earlier-read line with the same base and a lower n. Kept lines go to PhServ_Out.DAT,
@@ -281,7 +281,7 @@ Public Class Pharmaserv : Implements IDisposable
             '**************************************************************************************************
             Dim BufferList As New List(Of String)
             Dim Output As System.IO.StreamWriter
-            outfile = Common.SQL_Cls.DataDir & "\PhServ_Out.DAT"
+            outfile = SQL_Cls.DataDir & "\PhServ_Out.DAT"
 
             Dim FileInput = New StreamReader(infile)
             BufferList.Clear()

@@ -60,7 +60,7 @@ Public Class pharmacyRX
     ''' Defaults from the common configuration. validateLine's time parse uses them until the first
     ''' per-row lookup replaces them.
     ''' </summary>
-    Dim HOA_Times As HOA_Times = Find_Intake_Time_To_Use("", "", "", "", Config.Common, "", "", "")
+    Dim HOA_Times As HOA_Times = Common.Find_Intake_Time_To_Use("", "", "", "", Config.Common, "", "", "")
     Dim patient As patientStrc
     Dim currentRow() As String
     Dim FN As String
@@ -231,7 +231,7 @@ Public Class pharmacyRX
                         medicament.qtyTotal += intakeTime.qty
                         ' The first row always looks up its intake times and re-parses its time
                         ' with them.
-                        HOA_Times = Find_Intake_Time_To_Use(currentRow(10), FN, LN, "", Cfg.Common, medicament.NDC, "", medicament.orderNumber)
+                        HOA_Times = Common.Find_Intake_Time_To_Use(currentRow(10), FN, LN, "", Cfg.Common, medicament.NDC, "", medicament.orderNumber)
                         medTimeRead = Date.ParseExact(currentRow(7).ToString & Return_Military_Time(currentRow(8), "HHmm", HOA_Times), "MMddyyyyHHmm", Nothing)
                         If medTimeRead.TimeOfDay >= HOA_Times.Morning_Time.TimeOfDay And medTimeRead.TimeOfDay < HOA_Times.Noon_Time.TimeOfDay Then
                             medicament.morningLst.Add(intakeTime)
@@ -363,7 +363,7 @@ Public Class pharmacyRX
                             ' block does not set tempIntake, so the second row always looks up
                             ' again.
                             If tempIntake <> FN & LN & medicament.NDC & medicament.orderNumber Then
-                                HOA_Times = Find_Intake_Time_To_Use(currentRow(10), FN, LN, "", Cfg.Common, medicament.NDC, "", medicament.orderNumber)
+                                HOA_Times = Common.Find_Intake_Time_To_Use(currentRow(10), FN, LN, "", Cfg.Common, medicament.NDC, "", medicament.orderNumber)
                                 tempIntake = FN & LN & medicament.NDC & medicament.orderNumber
                             End If
                             ' The lookup above must come first, because Return_Military_Time gets
@@ -552,7 +552,7 @@ Public Class pharmacyRX
         Dim errordelivery As String = "XXXX"
         Dim instruction As String
         fileTarget = My.Computer.FileSystem.OpenTextFileWriter(outputFile, False)
-        fileTarget.WriteLine(AES_Encrypt(dosageformText & ",,,,,,"))
+        fileTarget.WriteLine(Cmn_NonSQL.AES_Encrypt(dosageformText & ",,,,,,"))
         If liste.Count > 0 Then
             For patientIndex As Integer = 0 To liste.Count - 1
 
@@ -566,10 +566,10 @@ Public Class pharmacyRX
                     line &= Format(liste(patientIndex).startDate, "yyyy-MM-dd") & separator & liste(patientIndex).nbDays.ToString & separator
                 End If
                 line &= dosageform & separator & liste(patientIndex).patientLocation & separator & liste(patientIndex).Facility_ID
-                fileTarget.WriteLine(AES_Encrypt(line))
+                fileTarget.WriteLine(Cmn_NonSQL.AES_Encrypt(line))
                 ' The T line summarises the patient's medications and is written before their M
                 ' lines.
-                fileTarget.WriteLine(AES_Encrypt(Create_T_Line(liste(patientIndex).medicamentLst, liste(patientIndex).startDate)))
+                fileTarget.WriteLine(Cmn_NonSQL.AES_Encrypt(Create_T_Line(liste(patientIndex).medicamentLst, liste(patientIndex).startDate)))
                 '------------------------------------------------------------------------------------------------
                 '   medicament
                 '------------------------------------------------------------------------------------------------
@@ -608,11 +608,11 @@ Public Class pharmacyRX
                     line &= liste(patientIndex).medicamentLst(medicamentIndex).SP_Time & separator
                     line &= liste(patientIndex).medicamentLst(medicamentIndex).HS_Time & separator
 
-                    fileTarget.WriteLine(AES_Encrypt(line))
+                    fileTarget.WriteLine(Cmn_NonSQL.AES_Encrypt(line))
                 Next
             Next
         Else
-            fileTarget.WriteLine(AES_Encrypt(line))
+            fileTarget.WriteLine(Cmn_NonSQL.AES_Encrypt(line))
         End If
         fileTarget.Close()
 
