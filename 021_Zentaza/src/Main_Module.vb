@@ -72,7 +72,7 @@ Partial Module Main_Module
 
     Public Sub Start_Auto_Logoff()
         Reset_Auto_Logoff_Timer()
-        Auto_Logoff_Timer.Enabled = Config.Common.Security And Config.Common.Security_Auto_Logoff > 0
+        Auto_Logoff_Timer.Enabled = Config.Common.Security And Config.Common.Security_Auto_Logoff > 0 And usrProfile.pUserProfile.Function_Authorized
     End Sub
 
     Private Sub Auto_Logoff_Timer_Tick(sender As Object, e As EventArgs) Handles Auto_Logoff_Timer.Tick

@@ -168,7 +168,7 @@ Public Class RptConfigTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>Picks File in the next file dialog; message boxes that open meanwhile are closed and kept in Messages.</summary>
+    ''' <summary>Picks File_Name in the next file dialog (Nothing: none); message boxes that open are closed and kept in Messages.</summary>
     Private Shared Function Choose_File(File_Name As String, Messages As List(Of String)) As Timer
         Dim Tm As New Timer With {.Interval = 300}
         AddHandler Tm.Tick, Sub()
@@ -342,6 +342,19 @@ Public Class RptConfigTests
         Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM IMAGES WHERE FILENAME = @VALUE", "DISPIMG", Small)))
         F.Save_Btn.PerformClick()
         Assert.Equal(Small, Rpt("MAR TOP1 IMAGE"))
+    End Sub
+
+    <Fact>
+    Public Sub Cancelled_Login_Closes_The_Form_Before_Any_Configuration_Loads()
+        Add_User("REPORT SETTINGS")
+        Dim Messages As New List(Of String)
+        Dim Boxes = Choose_File(Nothing, Messages)
+        When_Open(Of LoginForm1)(Sub(L) L.Cancel.PerformClick())
+        Open_Form()
+        Wait_Until(Function() F.IsDisposed OrElse Not F.Visible)
+        Boxes.Dispose()
+        Assert.Contains(Messages, Function(M) M.Contains("You are not authorized to this function"))
+        Assert.Equal(0, F.Config_List.Items.Count)
     End Sub
 
 End Class
