@@ -77,7 +77,7 @@ Public Class Mail_LTC_Code
 
         client = New System.Net.Mail.SmtpClient("smtp.gmail.com", Main_Module.Cmn_NonSQL.Port_eMail)
 
-        client.UseDefaultCredentials = True
+        If Type.GetType("Mono.Runtime") Is Nothing Then client.UseDefaultCredentials = True
         client.EnableSsl = True
 
         message.Subject = "Zentaza : eMAR Facility Code"

@@ -12,7 +12,7 @@ Partial Public Class Main
         Icon = Common.Get_App_Icon(False)
         Load_Config()
         If Config.Common.Security = True Then
-            usrProfile = LoginForm1.Execute_Authentification("MANUAL INTERFACE", Config.Common.Security_Chars)
+            usrProfile = LoginForm1.Execute_Authentification("MANUAL_INTERFACE", Config.Common.Security_Chars)
             If usrProfile.pUserProfile.Function_Authorized = False Then
                 MsgBox("You are not authorized to this function. Please Logon with a valid userid.")
                 Return False

@@ -42,6 +42,8 @@ Module Main_Module
     ''' <summary>Cell indexes of the patient grid (Main.DataGridView2), set by Datagrid_Load.</summary>
     Public IDNO_Loc, Facility_Loc, Loc_LastName, Loc_FirstName, Loc_Locked As Integer
     Public Loc_AddInfo As Integer = -10
+    ''' <summary>The picture of an icon cell without icon (Mono paints a cell holding Nothing as an error cross).</summary>
+    Public ReadOnly No_Icon As Image = New Bitmap(1, 1)
 
     ''' <summary>Header text of each column name a view may hold.</summary>
     Private ReadOnly Header_Names As New Dictionary(Of String, String) From {
@@ -274,12 +276,12 @@ Module Main_Module
         For Each Row As DataGridViewRow In Grid.Rows
             If L_Lock >= 0 Then
                 Dim Lock As String = If(Row.Tag Is Nothing, "", Row.Tag.ToString.Trim)
-                Row.Cells(L_Lock).Value = If(Lock.Length > 0 And Lock <> "0" And Lock.ToUpper <> "N", CType(SystemIcons.Shield.ToBitmap, Image), Nothing)
+                Row.Cells(L_Lock).Value = If(Lock.Length > 0 And Lock <> "0" And Lock.ToUpper <> "N", CType(SystemIcons.Shield.ToBitmap, Image), No_Icon)
                 Row.Cells(L_Lock).ToolTipText = If(Lock.Length > 1, Lock.Replace("|", " @ "), "")
             End If
             If L_Add >= 0 Then
                 Dim File As String = Global.Common.SQL_Cls.DataDir & "\SS" & CStr(Row.Cells(L_ID).Value) & ".xlsx"
-                Row.Cells(L_Add).Value = If(My.Computer.FileSystem.FileExists(File), CType(My.Resources.Resources.info, Image), Nothing)
+                Row.Cells(L_Add).Value = If(My.Computer.FileSystem.FileExists(File), CType(My.Resources.Resources.info, Image), No_Icon)
             End If
         Next
     End Sub

@@ -81,6 +81,13 @@ Public Class PatientInfo
         Set_buttons()
     End Sub
 
+    ''' <summary>Placing the window on the screen is no change of the patient.</summary>
+    Private Sub PatientInfo_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        Updates_Made = False
+        PatientInfo_Resize = False
+        Set_buttons()
+    End Sub
+
     ''' <summary>The patient's MEDS rows, one grid row each, cells in Meds_Cols order.</summary>
     Private Sub Load_Meds()
         Med_GridView.Rows.Clear()

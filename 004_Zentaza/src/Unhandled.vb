@@ -12,7 +12,7 @@ Public Class Unhandled
     Private Sub Send_Data()
 
         Dim client As New SmtpClient("smtp.gmail.com", Cmn_NonSQL.Port_eMail)
-        client.UseDefaultCredentials = True
+        If Type.GetType("Mono.Runtime") Is Nothing Then client.UseDefaultCredentials = True
         client.EnableSsl = True
 
         message.Subject = "Patient Profile Unhandled : " & Config.Common.Pharm_Name

@@ -32,6 +32,10 @@ Public Class ManualInterfaceTests
         SA("INSERT INTO PATIENT_EXTRA (IDNO, S_SHEET) VALUES (99101, '')")
         SA("INSERT INTO PATIENT_PHOTOS (IDNO, PHOTO) VALUES (99101, '')")
         Boxes = Answer_Message_Boxes(Messages)
+    End Sub
+
+    ''' <summary>The program's start: its main window shown.</summary>
+    Private Shared Sub Start()
         F.Show()
         Windows.Forms.Application.DoEvents()
     End Sub
@@ -52,7 +56,7 @@ Public Class ManualInterfaceTests
         Next
         DB("DELETE FROM MANUAL_LOG_DETAILS WHERE CHANGE_ID IN (SELECT CHANGE_ID FROM MANUAL_LOG WHERE IDNO BETWEEN 99101 AND 99103)", "ZENTAZAHIST")
         DB("DELETE FROM MANUAL_LOG WHERE IDNO BETWEEN 99101 AND 99103", "ZENTAZAHIST")
-        Man_Config("DELETE FROM MAN_CONFIG WHERE ITEM IN ('SHOW_ACTIVE', 'MAN INT VIEW MAIN')")
+        Man_Config("DELETE FROM MAN_CONFIG WHERE ITEM IN ('SHOW_ACTIVE', 'MAN INT VIEW MAIN', 'MAIN')")
     End Sub
 
     Private Shared Function SA(Text As String) As Object
@@ -122,13 +126,15 @@ Public Class ManualInterfaceTests
 
     <Fact>
     Public Sub Start_Lists_The_Patients_Suspended_In_Coral_In_Use_With_A_Lock_And_The_Active_Filter_Is_Kept()
+        Start()
         Assert.True(F.Form_Loaded)
         Assert.StartsWith("Zentaza Patient Profile  v11.", F.Text)
         Assert.Equal("MITEST|MITEST2|MITEST3", Listed())
         Assert.Equal(Color.Coral, Row("MITEST2").Cells(1).Style.BackColor)
         Assert.NotEqual(Color.Coral, Row("MITEST").Cells(1).Style.BackColor)
-        Assert.NotNull(Row("MITEST3").Cells(Col("LOCKED")).Value)
-        Assert.Null(Row("MITEST").Cells(Col("LOCKED")).Value)
+        Assert.NotSame(MM.No_Icon, Row("MITEST3").Cells(Col("LOCKED")).Value)
+        Assert.Equal("NU1 @ WS7", Row("MITEST3").Cells(Col("LOCKED")).ToolTipText)
+        Assert.Same(MM.No_Icon, Row("MITEST").Cells(Col("LOCKED")).Value)
         F.Show_Active_Only.Checked = True
         Assert.Equal("MITEST|MITEST3", Listed())
         Assert.Equal("True", Man_Config("SELECT VALUECHAR FROM MAN_CONFIG WHERE ITEM = 'SHOW_ACTIVE'"))
@@ -138,6 +144,7 @@ Public Class ManualInterfaceTests
 
     <Fact>
     Public Sub Column_Selection_Is_Saved_In_MAN_CONFIG_And_Reshapes_The_Grid()
+        Start()
         Assert.DoesNotContain(F.DataGridView2.Columns.Cast(Of DataGridViewColumn), Function(C) C.Visible And C.HeaderText = "City")
         Dialog_Actions("SelectColumnView") = Sub(Dlg)
                                                  Dim S = CType(Dlg, Zentaza.SelectColumnView)
@@ -153,6 +160,7 @@ Public Class ManualInterfaceTests
 
     <Fact>
     Public Sub Search_Narrows_The_List_And_Show_All_And_Refresh_Bring_Back_Everyone()
+        Start()
         Dialog_Actions("Search_Dlg") = Sub(Dlg)
                                            Dim S = CType(Dlg, Zentaza.Search_Dlg)
                                            S.Drug_Name.Text = "MITESTOL"
@@ -170,6 +178,7 @@ Public Class ManualInterfaceTests
 
     <Fact>
     Public Sub Delete_Removes_A_Free_Patient_With_Its_Data_And_Refuses_One_In_Use()
+        Start()
         MM.Config.Common.Manual_Int_Log = True
         Select_Only("MITEST")
         F.DeleteButton.PerformClick()
@@ -188,6 +197,7 @@ Public Class ManualInterfaceTests
 
     <Fact>
     Public Sub Suspend_Toggles_The_Patient_And_Its_Colour()
+        Start()
         Select_Only("MITEST")
         F.Suspend_Patient.Show(F, New Point(10, 10))
         Assert.False(F.SuspendToolStripMenuItem.Checked)
@@ -204,6 +214,7 @@ Public Class ManualInterfaceTests
 
     <Fact>
     Public Sub View_Logs_Shows_The_Log_Lines_The_Search_Finds()
+        Start()
         Dim Id As Integer = MM.Common.Insert_Log(99102, "MITEST2, BOB", "MIUSER", True, "MANUAL INT")
         MM.Common.Insert_Log_Details(Id, "ADDRESS", "1 OLD ST", "2 NEW ST", "MITEST2, BOB", True)
         Dim Shown As String = ""
@@ -223,6 +234,7 @@ Public Class ManualInterfaceTests
 
     <Fact>
     Public Sub Auto_Logoff_Counts_Idle_Seconds_And_Warns_In_The_Last_Thirty_And_A_Change_Notice_Reloads_The_Config()
+        Start()
         MM.Config.Common.Security_Auto_Logoff = 1
         MM.Auto_Timer_Count = 28
         F.Auto_Logoff_Timer.Stop()
