@@ -29,7 +29,7 @@ Public Class Mail_Inbox
     ''' </summary>
     Public Sub Remove_Mail(Tstamp As String, WS_ID As String)
         Dim Local_SQL As New SQL_Cls.SQL_Connectors(1)
-        If Not Common.OpenConnection2(Local_SQL.Conn, Stats_DataBase, True, True) Then
+        If Not Common.OpenConnection2(Local_SQL.Conn, Common.Stats_DataBase, True, True) Then
             Exit Sub
         End If
 

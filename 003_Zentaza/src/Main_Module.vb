@@ -218,6 +218,7 @@ Public Module Main_Module
         NotifyIcon1 = New NotifyIcon With {.Icon = Common.Get_App_Icon(False), .Text = "Zentaza", .Visible = True}
         Timer1 = New Timer With {.Interval = 1000, .Enabled = True}
         AddHandler Timer1.Tick, AddressOf Timer1_Tick
+        Start_Server_Threads()
     End Sub
 
     Public Sub NotifyIcon1_MouseClick(sender As Object, e As MouseEventArgs) Handles NotifyIcon1.MouseClick

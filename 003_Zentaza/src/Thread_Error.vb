@@ -210,7 +210,7 @@ Public Class Thread_Error
          Dim smtp As New System.Net.Mail.SmtpClient("smtp.gmail.com", Cmn_NonSQL.Port_eMail)
 
          ' STEP 8: Set the Smtp Use Default Credentials (not really sure about this step)
-         smtp.UseDefaultCredentials = True
+         If Type.GetType("Mono.Runtime") Is Nothing Then smtp.UseDefaultCredentials = True
 
          ' STEP 9: Set EnableSsl to true, gmail.com accepts only SSL connections
          smtp.EnableSsl = True

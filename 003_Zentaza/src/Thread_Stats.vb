@@ -64,7 +64,7 @@ Public Class Thread_Stats
             message = New MailMessage(Fm, To_clinic)
             Dim SMTP As New SmtpClient("smtp.gmail.com", Cmn_NonSQL.Port_eMail)
 
-            SMTP.UseDefaultCredentials = True
+            If Type.GetType("Mono.Runtime") Is Nothing Then SMTP.UseDefaultCredentials = True
             SMTP.EnableSsl = True
 
             message.Subject = "ZENTAZA STATS"

@@ -294,6 +294,7 @@ Not_Optimal:
         A_Key.Acquired_Date = #1/1/2000#
         A_Key.Duration = 0
         A_Key.Fonctions = ""
+        A_Key.Support_Type = ""
         A_Key.Location = "L"
         A_Key.Msg = "No License Found"
         A_Key.Start_Date = Today
@@ -403,6 +404,7 @@ Not_Optimal:
             End If
         End If
         Connect.Dispose()
+        A_Key.Mail = Get_WS_Mail(WS_ID)
         Log_Debug(MethodBase.GetCurrentMethod.Name, S_Time, "")
         Return A_Key
     End Function

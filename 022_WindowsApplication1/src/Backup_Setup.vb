@@ -8,6 +8,8 @@ Public Class Backup_Setup
     Friend WithEvents Browse_Button As Button
     Friend WithEvents OK_Button As Button
     Friend WithEvents Cancel_Button As Button
+    ''' <summary>Who opens the setup (DispBatch's Backups_Error_Dlg sets it).</summary>
+    Public Logon_User_ID As String = ""
 
     Public Sub New()
         InitializeComponent()
