@@ -128,7 +128,7 @@ Partial Public Class Main
         Datagrid_Load(DataGridView2, Patient_Cols, "PATIENT", "", False)
     End Sub
 
-    Private Sub EditButton_Click(sender As Object, e As EventArgs) Handles EditButton.Click, EditToolStripMenuItem.Click, DataGridView2.CellDoubleClick
+    Private Sub EditButton_Click(sender As Object, e As EventArgs) Handles EditButton.Click, EditToolStripMenuItem.Click
         Reset_Auto_Logoff_Timer()
         If DataGridView2.SelectedRows.Count <> 1 Then Exit Sub
         Dim Resp As String = is_Locked_By(DataGridView2.SelectedRows(0).Cells(IDNO_Loc).Value.ToString)

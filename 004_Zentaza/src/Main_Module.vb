@@ -54,7 +54,7 @@ Module Main_Module
         {"ALLERGIES", "Allergies"}, {"SEX", "Gender"}, {"DIAGNOSIS", "Diagnosis"}, {"PATIENT_DOCTOR", "Doctor"},
         {"LAST_DISP_DATE", "Last Disp. Date"}, {"INTAKE_TIMES", "Intake Times"}, {"CUSTOM_SET", "Custom Set"},
         {"SUSPEND", "Suspended"}, {"CONFIG_NAME", "Configuration"}, {"ADDINFO", "Add. Info"}, {"IDNO", "IDNO"},
-        {"NDC", "NDC"}, {"RXNAME", "Rx Name"}, {"NAME", "Rx Name"}, {"DRUG_FORM", "Form"}, {"DESCRIPTION", "Description"},
+        {"NDC", "NDC"}, {"RXNAME", "Rx Name"}, {"DRUG_FORM", "Form"}, {"DESCRIPTION", "Description"},
         {"RXNO", "Rx #"}, {"PRESCRIBER", "Prescriber"}, {"INSTRUCTIONS", "Instructions"}, {"ON_HOLD", "On Hold"},
         {"MANUFACTURER", "Manufacturer"}, {"REPEATABILITY", "Refills"}, {"INTAKE_TIME", "Intake Time"},
         {"BRAND_NAME", "Brand Name"}, {"PRN_QTY", "PRN Qty"}, {"HOLD_DATE", "Hold Date"}, {"IMPRINT", "Imprint"},
@@ -104,8 +104,9 @@ Module Main_Module
         For Each G As GridView_Struc In View
             If G.Colname Is Nothing OrElse G.Colname.Trim.Length = 0 OrElse Names.Contains(G.Colname) Then Continue For
             G.View_Name = If(Header_Names.ContainsKey(G.Colname), Header_Names(G.Colname), G.Colname)
-            ' IDNO is read by the code, never picked: it stays hidden.
-            G.Viewable = G.Colname <> "IDNO"
+            ' Only the columns a view offers can be picked; IDNO and the columns the code alone
+            ' reads (saved back hidden by SelectColumnView) stay hidden.
+            G.Viewable = Header_Names.ContainsKey(G.Colname) And G.Colname <> "IDNO"
             Cols.Add(G)
             Names.Add(G.Colname)
         Next

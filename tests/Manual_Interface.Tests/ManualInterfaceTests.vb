@@ -56,7 +56,7 @@ Public Class ManualInterfaceTests
         Next
         DB("DELETE FROM MANUAL_LOG_DETAILS WHERE CHANGE_ID IN (SELECT CHANGE_ID FROM MANUAL_LOG WHERE IDNO BETWEEN 99101 AND 99103)", "ZENTAZAHIST")
         DB("DELETE FROM MANUAL_LOG WHERE IDNO BETWEEN 99101 AND 99103", "ZENTAZAHIST")
-        Man_Config("DELETE FROM MAN_CONFIG WHERE ITEM IN ('SHOW_ACTIVE', 'MAN INT VIEW MAIN', 'MAIN')")
+        Man_Config("DELETE FROM MAN_CONFIG WHERE ITEM IN ('SHOW_ACTIVE', 'MAN INT VIEW MAIN', 'MAN INT VIEW MEDS', 'MAIN')")
     End Sub
 
     Private Shared Function SA(Text As String) As Object
@@ -156,6 +156,20 @@ Public Class ManualInterfaceTests
         Assert.Equal("CITY##-1", Man_Config("SELECT VALUECHAR FROM MAN_CONFIG WHERE ITEM = 'MAN INT VIEW MAIN' AND VALUEINT > 0 AND VALUECHAR LIKE 'CITY%'"))
         Assert.Contains(F.DataGridView2.Columns.Cast(Of DataGridViewColumn), Function(C) C.Visible And C.HeaderText = "City")
         Assert.Equal("MITEST|MITEST2|MITEST3", Listed())
+        ' the medication columns the code alone reads, saved back hidden, are not offered afterwards
+        Dialog_Actions("SelectColumnView") = Sub(Dlg) CType(Dlg, Zentaza.SelectColumnView).saveBtn.PerformClick()
+        F.PatientInfo_ColSelect_ToolStripMenuItem.PerformClick()
+        Assert.Equal("AM_HOA##-1", Man_Config("SELECT VALUECHAR FROM MAN_CONFIG WHERE ITEM = 'MAN INT VIEW MEDS' AND VALUECHAR LIKE 'AM_HOA%'"))
+        Dim Offered As String = ""
+        Dialog_Actions("SelectColumnView") = Sub(Dlg)
+                                                 Dim S = CType(Dlg, Zentaza.SelectColumnView)
+                                                 Offered = String.Join("|", S.sourcelst.Rows.Cast(Of DataGridViewRow).Select(Function(R) R.Cells(1).Value.ToString).
+                                                                                Concat(S.targetlst.Rows.Cast(Of DataGridViewRow).Select(Function(R) R.Cells(1).Value.ToString)))
+                                                 S.CancelBtn.PerformClick()
+                                             End Sub
+        F.PatientInfo_ColSelect_ToolStripMenuItem.PerformClick()
+        Assert.Contains("Rx Name", Offered)
+        Assert.DoesNotContain("AM_HOA", Offered)
     End Sub
 
     <Fact>
