@@ -10,6 +10,7 @@ Public Module Extract_Module
     Public Ret_Struc As Return_Convert_Struc_V2
 
     Public Sub Timer1_Tick(sender As Object, e As EventArgs)
+        Check_Print_Requests()
         If Event_Count <= 0 Or DataFile Is Nothing Then Exit Sub
         Timer1.Enabled = False
         Event_Count = 0

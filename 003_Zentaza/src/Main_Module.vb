@@ -236,14 +236,6 @@ Public Module Main_Module
     End Sub
 
     ''' <summary>
-    ''' The host's page handler for the Print_Type being printed. No drawing code for any type is
-    ''' joined yet (the print requests, issue 25): the page stays blank and the document ends.
-    ''' </summary>
-    Public Sub pd_PrintPage(sender As Object, ev As Printing.PrintPageEventArgs)
-        ev.HasMorePages = False
-    End Sub
-
-    ''' <summary>
     ''' The facility of F_Line: its index in Config.Common.Facilities (-1: none) and configuration.
     ''' </summary>
     Public Facility_No As Integer = -1
