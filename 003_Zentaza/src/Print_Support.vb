@@ -185,19 +185,29 @@ Public Module Print_Support
         Return Lines.ToArray
     End Function
 
-    ''' <summary>Draws the recorded steps of one page.</summary>
+    ''' <summary>
+    ''' Draws the recorded steps of one page. Under Mono the printer's text ignores the page unit
+    ''' (positions and measures are points) and text in a layout box is not drawn: the page is
+    ''' drawn in points, positions and fonts scaled from hundredths of an inch (0.72), so the
+    ''' layout measured in points keeps its proportions.
+    ''' </summary>
     Public Sub Draw_Report_Page(ev As PrintPageEventArgs, Page As Integer)
         Dim g As Graphics = ev.Graphics
+        Dim K As Single = 1
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then g.PageUnit = GraphicsUnit.Point : K = 0.72F
+        Dim R = Function(B As RectangleF) New RectangleF(B.X * K, B.Y * K, B.Width * K, B.Height * K)
+        Dim P = Function(Pt As PointF) New PointF(Pt.X * K, Pt.Y * K)
+        Dim Fnt = Function(F As Font) If(K = 1, F, New Font(F.FontFamily, F.Size * K, F.Style))
         For Each Cell In Label_Cells_Infos
             If Cell.Page <> Page OrElse Cell.Print_Info Is Nothing Then Continue For
             For Each S In Cell.Print_Info
                 Select Case S.Print_Type
-                    Case "I" : g.DrawString(S.Line_Info, S.Font_Info, Brushes.Black, S.Line_Loc.X, S.Line_Loc.Y, S.LineFormat)
-                    Case "F" : g.DrawString(S.Line_Info, S.Font_Info, Brushes.Black, S.BoxLoc, S.LineFormat)
-                    Case "DR" : g.DrawRectangle(Pens.Black, S.BoxLoc.X, S.BoxLoc.Y, S.BoxLoc.Width, S.BoxLoc.Height)
-                    Case "DL" : g.DrawLine(Pens.Black, S.Point1, S.Point2)
-                    Case "FR" : g.FillRectangle(S.Color, S.BoxLoc)
-                    Case "IM" : g.DrawImage(S.Image, S.BoxLoc)
+                    Case "I" : g.DrawString(S.Line_Info, Fnt(S.Font_Info), Brushes.Black, P(S.Line_Loc), S.LineFormat)
+                    Case "F" : g.DrawString(S.Line_Info, Fnt(S.Font_Info), Brushes.Black, R(S.BoxLoc), S.LineFormat)
+                    Case "DR" : g.DrawRectangles(Pens.Black, {R(S.BoxLoc)})
+                    Case "DL" : g.DrawLine(Pens.Black, P(S.Point1), P(S.Point2))
+                    Case "FR" : g.FillRectangle(S.Color, R(S.BoxLoc))
+                    Case "IM" : g.DrawImage(S.Image, R(S.BoxLoc))
                 End Select
             Next
         Next
