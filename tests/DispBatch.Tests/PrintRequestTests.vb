@@ -1,4 +1,5 @@
 Imports System.IO
+Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports Zentaza
 Imports Zentaza.Main_Module
@@ -48,5 +49,51 @@ Public Class PrintRequestTests
         Assert.Contains("MARTA QUILLBY", Text)
         Assert.Contains("OXYCODONE 5MG", Text)
         Assert.Contains("LORAZEPAM 1MG", Text)
+    End Sub
+    <Fact>
+    Public Sub MVR_Request_Of_Common_Generator_Prints_The_Pack_Medications()
+        Dim Stamp As String = "2026-12-01 10:00:00"
+        Hist("INSERT INTO HISTORY (CALL_TSTMP, NAME, LABEL_TYPE, F_LINE) VALUES (@T, 'QUILLBY, MARTA', 'MAR', @L)", Stamp, F_Text)
+        For Seq As Integer = 0 To M_Texts.Length
+            Hist("INSERT INTO HIST_SOFTFILE (CALL_TSTAMP, SEQ, LINE) VALUES (@T, " & Seq & ", @L)", Stamp, If(Seq = 0, F_Text, M_Texts(Seq - 1)))
+        Next
+        Try
+            Dim Request As String = Global.Common.SQL_Cls.DataDir & "\ZENTAZA_MVR.TXT"
+            Main_Module.Common.MVR_File_Generate_New(New List(Of String) From {Stamp}, Config, Main_Module.Common.History_DataBase, Nothing, "ALL")
+            Dim Text As String = Print_And_Read(Request)
+            Assert.Contains("Medication Verification Record", Text)
+            Assert.Contains("QUILLBY, MARTA", Text)
+            Assert.Contains("OXYCODONE 5MG", Text)
+            Assert.Contains("2026-Dec-01 to 2026-Dec-28", Text)
+        Finally
+            Hist("DELETE FROM HISTORY WHERE CALL_TSTMP = @T", Stamp, "")
+            Hist("DELETE FROM HIST_SOFTFILE WHERE CALL_TSTAMP = @T", Stamp, "")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Calendar_Request_Prints_Due_Patients_By_Date()
+        Dim Request As String = Global.Common.SQL_Cls.DataDir & "\DSPCALENDAR.TXT"
+        File.WriteAllText(Request, Cmn_NonSQL.AES_Encrypt("True|False" & vbCrLf &
+            "QUILLBY|MARTA|Call the family first|2026-12-20|Elm Court|17|Blister pack" & vbCrLf &
+            "ABERNATHY|COLE||2026-12-22|Elm Court|18|"))
+        Dim Text As String = Print_And_Read(Request)
+        Assert.Contains("Zentaza Patient Profile Calendar", Text)
+        Assert.Contains("QUILLBY, MARTA", Text)
+        Assert.Contains("Call the family first", Text)
+        Assert.Contains("ABERNATHY, COLE", Text)
+        Assert.Contains(Format(#12/22/2026#, "dddd, MMM dd yyyy"), Text)
+    End Sub
+
+    Private Shared Sub Hist(Text As String, Stamp As String, Line As String)
+        Dim Conn As MySqlConnection = Nothing
+        Assert.True(Main_Module.Common.OpenConnection2(Conn, Main_Module.Common.History_DataBase, True, False))
+        Using Cmd As MySqlCommand = Conn.CreateCommand
+            Cmd.CommandText = Text
+            Cmd.Parameters.AddWithValue("@T", Stamp)
+            Cmd.Parameters.AddWithValue("@L", Line)
+            Cmd.ExecuteNonQuery()
+        End Using
+        Conn.Close()
     End Sub
 End Class
