@@ -303,17 +303,6 @@ Module Main_Module
     End Function
 
     ''' <summary>
-    ''' Fills the medication screen's schedule controls; the medication editing is issue 21's.
-    ''' </summary>
-    Public Sub Load_Form()
-    End Sub
-
-    ''' <summary>Colours the medication screen's intake group with the current intake's colour.</summary>
-    Public Sub Set_Intake_Times_buttons()
-        DrugInfo.GroupBox1.BackColor = ListBox_Color(DrugInfo_Module.Cur_Intake_No)
-    End Sub
-
-    ''' <summary>
     ''' The configuration a patient prints with: its own (Patient_Config) over its facility's, over
     ''' the standard one (Full_Config.Std(0)); Facility_Info becomes the patient's facility.
     ''' </summary>
