@@ -73,11 +73,12 @@ Public Module Main_Module
     End Sub
 
     ''' <summary>
-    ''' Timer2 stays off until Thread_Wait has seen DispBackup end, so no two backups overlap.
+    ''' Timer2 stays off until Thread_Wait has seen DispBackup end, so no two backups overlap. The path
+    ''' takes this system's separator: Mono starts no program named with "\" (unchanged on Windows).
     ''' </summary>
     Private Sub Start_DispBackup(Argument As String)
         Timer2.Enabled = False
-        Process.Start(IO.Path.Combine(Global.Common.SQL_Cls.ProgramDir, "DispBackup.exe"), """" & Argument & """")
+        Process.Start((Global.Common.SQL_Cls.ProgramDir & "\DispBackup.exe").Replace("\", IO.Path.DirectorySeparatorChar), """" & Argument & """")
         UI_Context = Threading.SynchronizationContext.Current
         Backup_Wait = New Thread_Wait
         Backup_Wait.Wait_For_Backup_to_Complete()
