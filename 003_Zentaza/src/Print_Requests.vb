@@ -11,7 +11,7 @@ Module Print_Requests
     ''' <summary>The request files, in the order they are taken.</summary>
     Public ReadOnly Request_Files As String() = {"\DSPREPRINT.TXT", "\DSPORIG.TXT", "\ZENTAZA_MVR.TXT", "\ZENTAZA_MDC.TXT", "\DSPCALENDAR.TXT"}
     ''' <summary>The types of a reprint request whose pages DispBatch draws (MVR has its own).</summary>
-    Public ReadOnly Printed_Types As String() = {"CSMDR"}
+    Public ReadOnly Printed_Types As String() = {"QOH", "CSMDR"}
     ''' <summary>What each request printed, or why it did not ("time|file|type|result").</summary>
     Public Print_Events As New List(Of String)
 
@@ -121,6 +121,7 @@ Module Print_Requests
                     If Array.IndexOf(Printed_Types, Kind) >= 0 Then
                         Load_Request_Patient(FLine, MLines)
                         CSMDR_Pos = 1
+                        QOH_Rx_Start = 1
                         Print_Report(Kind, True, Req)
                     Else
                         Print_Events.Add(Format(Now, "yyyy-MM-dd HH:mm:ss") & "|" & Req & "|" & Kind & "|no drawing code")
@@ -169,7 +170,10 @@ Module Print_Requests
             Exit Sub
         End If
         If Print_Page = 0 Then
+            Label_Cells_Infos.Clear()
+            Label_Cell_Info_Indiv.Print_Info = New List(Of Label_Cell_Print_Struc)
             Select Case Print_Type
+                Case "QOH" : CalcPage_QOH(sender, ev)
                 Case "CSMDR" : CalcPage_CSMDR(sender, ev)
                 Case "CALENDAR" : Print_Calendar(sender, ev)
                 Case "MVR"

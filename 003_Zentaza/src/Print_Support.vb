@@ -97,6 +97,7 @@ Public Module Print_Support
 
     Public Structure Intake_Code_Return_Struc
         Dim Code As String
+        Dim Valid As Boolean
     End Structure
 
     ''' <summary>Opens a new page: its number is the count of pages defined.</summary>
@@ -296,7 +297,11 @@ Public Module Print_Support
         Birth_Date = F_Line.BirthDate
         Rx_Num = MLines.Count
         ReDim RxNo(Rx_Num), RxName(Rx_Num), Orig_Instr(Rx_Num), Rx_Doctor(Rx_Num), Rx_Expiry(Rx_Num), Rx_Rep(Rx_Num),
-              Tot_Rx_Qty(Rx_Num), Pill_qty(Rx_Num), Rx_Start(Rx_Num), Rx_End(Rx_Num), Rx_Intake_Code(Rx_Num), Orig_Int_Code(Rx_Num)
+              Tot_Rx_Qty(Rx_Num), Pill_qty(Rx_Num), Rx_Start(Rx_Num), Rx_End(Rx_Num), Rx_Intake_Code(Rx_Num), Orig_Int_Code(Rx_Num),
+              CSA_Schedule(Rx_Num), RX_NDC(Rx_Num), Rx_Desc(Rx_Num), Rx_Instr(Rx_Num), RX_Profile_Only(Rx_Num), Rx_HoldUntil(Rx_Num),
+              Rx_Add_Int_Code(Rx_Num), Rx_Add_Int_Times(Rx_Num), Rx_Custom_Intake_Time(Rx_Num)
+        Qty_Days = Empty_Qty_Days()
+        Qty_Days2 = Empty_Qty_Days()
         For i As Integer = 1 To Rx_Num
             Dim L As String = MLines(i - 1)
             If L.StartsWith("M") Then L = L.Substring(1)
@@ -312,6 +317,15 @@ Public Module Print_Support
             Rx_End(i) = M_Line.Rx_EndDate
             Rx_Intake_Code(i) = M_Line.RX_Intake_Code
             Orig_Int_Code(i) = M_Line.RX_Intake_Code
+            CSA_Schedule(i) = M_Line.CSA_Schedule
+            RX_NDC(i) = M_Line.Rx_NDCNo
+            Rx_Desc(i) = M_Line.RX_Desc
+            Rx_Instr(i) = M_Line.Rx_Instr
+            RX_Profile_Only(i) = M_Line.Profile_Only
+            Rx_HoldUntil(i) = M_Line.HoldUntil_Date
+            Rx_Add_Int_Code(i) = ""
+            Rx_Add_Int_Times(i) = ""
+            Rx_Custom_Intake_Time(i) = If(M_Line.Custom_Intake_Time Is Nothing OrElse M_Line.Custom_Intake_Time.Trim.Length = 0, "-- Standard --", M_Line.Custom_Intake_Time)
         Next
     End Sub
 
@@ -321,13 +335,6 @@ Public Module Print_Support
             Tot_Rx_Qty(i) = Pill_qty(i)
         Next
     End Sub
-
-    ''' <summary>
-    ''' The intake code a medication is packed with (the code as given).
-    ''' </summary>
-    Public Function Manage_Intake_Code(Pill_No As Integer, F As Non_SQL.F_Line_Struc, Intake_Code As String, Start_Date As Date, End_Date As Date, HoldUntil As Date, Profile_Only As String) As Intake_Code_Return_Struc
-        Return New Intake_Code_Return_Struc With {.Code = Intake_Code}
-    End Function
 
     ''' <summary>
     ''' The last day of medication Pill_No in a pack of NbDays from FirstDay: the pack's last day, or
@@ -397,5 +404,147 @@ Public Module Print_Support
             Next
         End If
         Return Y
+    End Function
+
+    ' The quantity-on-hand sheet: its boxes (one per medication, with their page), the pages' day
+    ' range, and each medication's doses by slot (0-3: AM, PM, SP, HS) and day (0: F_Line.FirstDay)
+    ' for its intake code (Qty_Days) and additional code (Qty_Days2).
+    Public QOH_Box_Infos As New List(Of MAR_Box_Info_Struc)
+    Public QOH_Rx_Start As Integer = 1
+    Public QOH_Start_Day As Integer
+    Public QOH_Max_Days As Integer
+    Public Current_QOH_Page As Integer
+    Public Qty_Days As Single()()() = {}
+    Public Qty_Days2 As Single()()() = {}
+    Public Printer_Supports_Color As Boolean() = {False, False, False, False}
+    Public Color_AM As New SolidBrush(Color.Yellow)
+    Public Color_PM As New SolidBrush(Color.White)
+    Public Color_SP As New SolidBrush(Color.Orange)
+    Public Color_HS As New SolidBrush(Color.LightBlue)
+    Public Color_PRN As New SolidBrush(Color.LightGray)
+    Public CSA_Schedule(1) As String
+    Public RX_NDC(1) As String
+    Public Rx_Desc(1) As String
+    Public Rx_Instr(1) As String
+    Public RX_Profile_Only(1) As String
+    Public Rx_HoldUntil(1) As Date
+    Public Rx_Add_Int_Code(1) As String
+    Public Rx_Add_Int_Times(1) As String
+    Public Rx_Custom_Intake_Time(1) As String
+
+    ''' <summary>The standard configuration in use, in Config.Common.Printer_List.</summary>
+    Public ReadOnly Property Current_Printer As Integer
+        Get
+            Return Math.Max(0, Config.Common.Printer_List.FindIndex(Function(P) P.Config_Name = Config.Std.Config_Name))
+        End Get
+    End Property
+
+    ''' <summary>One page a box page (NbPages), each over the days of the pack.</summary>
+    Public Sub Set_Label_Page_Def_QOH()
+        Label_Page_Definition.Clear()
+        For Pg As Integer = 1 To NbPages
+            Label_Page_Definition.Add(New Label_Page_Def_Struc With {.Page = Pg, .Date_Start = F_Line.FirstDay, .Date_end = F_Line.FirstDay.AddDays(Math.Max(F_Line.NbDays, 1) - 1)})
+        Next
+        QOH_Rx_Start = 1
+    End Sub
+
+    ''' <summary>Zero doses for every medication and slot over the pack's days.</summary>
+    Private Function Empty_Qty_Days() As Single()()()
+        Dim Q As Single()()() = New Single(Rx_Num)()() {}
+        For Y As Integer = 0 To Rx_Num
+            Q(Y) = New Single(3)() {}
+            For S As Integer = 0 To 3
+                Q(Y)(S) = New Single(Math.Max(F_Line.NbDays, 1) - 1) {}
+            Next
+        Next
+        Return Q
+    End Function
+
+    ''' <summary>
+    ''' Reads an intake code "AM;PM;SP;HS" (each slot's quantity first) into Qty(Pill_No): the slot's
+    ''' quantity on each day of the pack from the medication's start, after its hold and up to its
+    ''' end; none for a profile-only medication. Valid: the code has its four slots (a PRN code has not).
+    ''' </summary>
+    Public Function Manage_Intake_Code(Pill_No As Integer, F As Non_SQL.F_Line_Struc, Intake_Code As String, Start_Date As Date, End_Date As Date, HoldUntil As Date, Profile_Only As String, Optional ByRef Qty As Single()()() = Nothing) As Intake_Code_Return_Struc
+        Dim Slots() As String = Split(If(Intake_Code, ""), ";")
+        Dim Ret As New Intake_Code_Return_Struc With {.Code = Intake_Code, .Valid = Slots.Length = 4}
+        If Qty Is Nothing Then Return Ret
+        For S As Integer = 0 To 3
+            Array.Clear(Qty(Pill_No)(S), 0, Qty(Pill_No)(S).Length)
+            If Not Ret.Valid Or Profile_Only = "Y" Then Continue For
+            Dim Dose As Single = CSng(Val(Slots(S)))
+            For D As Integer = 0 To Qty(Pill_No)(S).Length - 1
+                Dim Day As Date = F.FirstDay.AddDays(D)
+                If Day >= Start_Date.Date And Day <= End_Date.Date And Day >= HoldUntil.Date Then Qty(Pill_No)(S)(D) = Dose
+            Next
+        Next
+        Return Ret
+    End Function
+
+    ''' <summary>True when medication Pill_No has a dose in slot Int_Time on some day (Qty_Days).</summary>
+    Public Function Pill_That_Rx_Time(Pill_No As Integer, Int_Time As Integer) As Boolean
+        Return Qty_Days(Pill_No)(Int_Time).Any(Function(Q) Q > 0)
+    End Function
+
+    ''' <summary>The slot's label, as the QOH sheet names it (and loads its colours).</summary>
+    Public Function Get_MAR_Intake(Int_Time As Integer, Pill_No As Integer, Is_PRN As Boolean, Use_Additional As Boolean) As String
+        Return Get_QOH_Intake(Int_Time, Pill_No, Is_PRN, Use_Additional)
+    End Function
+
+    ''' <summary>Loads Color_AM ... Color_PRN for the medication's intake set (Box above 0: its additional set).</summary>
+    Public Sub Get_MAR_Color(Pill_No As Integer, Box As Integer, Is_PRN As Boolean)
+        Get_QOH_Intake(0, Pill_No, Is_PRN, Box > 0)
+    End Sub
+
+    ''' <summary>Slot Int_Time's description in intake set Key (its custom text when set); 4: as needed.</summary>
+    Public Function Return_Int_Time_Desc(Int_Time As Integer, Pill_No As Integer, Key As Integer) As String
+        Dim T As Non_SQL.Int_Times_Struc = Config.Common.Intake_Times(Key)
+        Dim Desc() As String = {If(T.AM_Custom_Desc, T.AM_Long_Desc), If(T.PM_Custom_Desc, T.PM_Long_Desc), If(T.SP_Custom_Desc, T.SP_Long_Desc), If(T.HS_Custom_Desc, T.HS_Long_Desc)}
+        Dim Longs() As String = {T.AM_Long_Desc, T.PM_Long_Desc, T.SP_Long_Desc, T.HS_Long_Desc}
+        If Int_Time < 0 Or Int_Time > 3 Then Return As_Needed(Pill_No, False)
+        Return If(Desc(Int_Time).Trim.Length > 0, Desc(Int_Time), If(Longs(Int_Time), ""))
+    End Function
+
+    ''' <summary>The as-needed text: the medication's instruction (PRN_Asis_Desc), else the patient's language's.</summary>
+    Public Function As_Needed(Pill_No As Integer, Unused As Object) As String
+        Dim PRN_Str As String = ""
+        If Config.Std.PRN_Asis_Desc AndAlso Pill_No < Orig_Instr.Length Then
+            PRN_Str = If(Orig_Instr(Pill_No), "")
+        Else
+            For Each L In Config.Common.Languages
+                If L.Abbrev.ToUpper = F_Line.Language.ToUpper Then PRN_Str = If(L.PRN_Text, "")
+            Next
+        End If
+        If PRN_Str.Trim.Length = 0 Then PRN_Str = "Take as Needed"
+        Return PRN_Str.Trim
+    End Function
+
+    Public Function Printer_SupportsColor(ev As PrintPageEventArgs) As Boolean()
+        Dim C As Boolean = ev.PageSettings.Color
+        Return {C, C, C, C}
+    End Function
+
+    Public Function Font_Height(ev As PrintPageEventArgs, LeFont As Font, Unused As Boolean) As Single
+        Return ev.Graphics.MeasureString("W", LeFont).Height
+    End Function
+
+    Public Function Valid_Birth_Date(BirthDate As String) As Boolean
+        Return Non_SQL.REturn_Date(BirthDate, #1/1/1800#) > #1/1/1800#
+    End Function
+
+    Public Function Format_RxName_According_To_Caps(Name As String) As String
+        Return Reformat_According_to_Caps(Name, Config.Std.Grid_Hdr_Caps)
+    End Function
+
+    ''' <summary>A date in the patient's language (its culture), cut to Max_Lenth (-1: whole).</summary>
+    Public Function Format_NLS(Date_In As DateTime, Formatting As String, Max_Lenth As Integer) As String
+        Dim Culture As Globalization.CultureInfo = Globalization.CultureInfo.CurrentCulture
+        Try
+            If F_Line.Language IsNot Nothing AndAlso F_Line.Language.Trim.Length = 2 Then Culture = New Globalization.CultureInfo(F_Line.Language.Trim.ToLower)
+        Catch ex As Exception
+        End Try
+        Dim TmpStr As String = Date_In.ToString(Formatting, Culture)
+        If TmpStr.Length > Max_Lenth And Max_Lenth > -1 Then TmpStr = TmpStr.Substring(0, Max_Lenth)
+        Return TmpStr
     End Function
 End Module

@@ -41,6 +41,21 @@ Public Class PrintRequestTests
     End Function
 
     <Fact>
+    Public Sub QOH_Request_Prints_The_Quantities_Still_Due()
+        Dim Request As String = Global.Common.SQL_Cls.DataDir & "\DSPREPRINT.TXT"
+        File.WriteAllText(Request, Cmn_NonSQL.AES_Encrypt(F_Text & vbCrLf & "T QOH" & vbCrLf & "IPR_TEST.DAT|20261201120000" & vbCrLf & String.Join(vbCrLf, M_Texts)))
+        Dim Text As String = Print_And_Read(Request)
+        Assert.Contains("Quantity On-Hand Report", Text)
+        Assert.Contains("QUILLBY, MARTA", Text)
+        ' Twice a day for 28 days: 56 due from the first morning, 55 from the first bedtime; once
+        ' a day: 28 from the first bedtime.
+        Assert.Matches("OXYCODONE 5MG\s+Morning\s+56\s+54", Text)
+        Assert.Matches("BedTime\s+55\s+53", Text)
+        Assert.Matches("BedTime\s+28\s+27", Text)
+        Assert.DoesNotContain("Calendar", Text)
+    End Sub
+
+    <Fact>
     Public Sub CSMDR_Request_Prints_The_Patients_Controlled_Medications()
         Dim Request As String = Global.Common.SQL_Cls.DataDir & "\DSPREPRINT.TXT"
         File.WriteAllText(Request, Cmn_NonSQL.AES_Encrypt(F_Text & vbCrLf & "T CSMDR" & vbCrLf & "IPR_TEST.DAT|20261201120000" & vbCrLf & String.Join(vbCrLf, M_Texts)))
