@@ -157,4 +157,69 @@ Public Class InstallationTests
         Assert.Equal({"ZENTAZA ADMINISTRATOR", "SECURITY ADMINISTRATOR", "PUBLIC"}, Query("SELECT ROLE_NAME FROM dispsecu_zt22.ROLES ORDER BY ROLE_ID"))
     End Sub
 
+    <Fact>
+    Public Sub Basic_Config_Saves_The_Pharmacy_Details()
+        UAC_Module.Common.Create_Databases()
+        UAC_Module.Common.Validate_Config_DB(False)
+        UAC_Module.Config.Common = UAC_Module.Common.Exec_Load_Config(False, True, False, False).Common
+        Using F As New Basic_Config
+            F.Show()
+            F.Dflt_ph_name.Text = "Corner Pharmacy" : F.Dflt_Ph_Adr1.Text = "12 Elm Street" : F.Dflt_ph_City.Text = "Salem"
+            F.Dflt_Ph_State.SelectedIndex = 1 : F.Dflt_ph_Zip.Text = "97301" : F.Dflt_Ph_Phone.Text = "5035550123"
+            F.Pharm_NPI.Text = "1234567890" : F.Pharmacist.Text = "Ann Smith" : F.Dflt_Ph_Email.Text = "rx@corner.com"
+            Assert.True(F.Button1.Enabled)
+            F.Button1.PerformClick()
+        End Using
+        Assert.Equal({"Corner Pharmacy"}, Query("SELECT VALUECHAR FROM dispcfg_zt22.CMN_CONFIG WHERE ITEM = 'PHARMNAME'"))
+        Assert.Equal({"Ann Smith"}, Query("SELECT VALUECHAR FROM dispcfg_zt22.CMN_CONFIG WHERE ITEM = 'PHARMACIST'"))
+    End Sub
+
+    <Fact>
+    Public Sub UTF8_Converts_A_Latin1_Database()
+        Query("CREATE DATABASE dispzt22utf CHARACTER SET latin1")
+        Try
+            Query("CREATE TABLE dispzt22utf.T (NAME VARCHAR(20)) CHARACTER SET latin1")
+            Using F As New UTF8
+                F.Show()
+            End Using
+            Assert.Equal({"utf8mb3"}, Query("SELECT DEFAULT_CHARACTER_SET_NAME FROM INFORMATION_SCHEMA.SCHEMATA WHERE SCHEMA_NAME = 'dispzt22utf'"))
+            Assert.Equal({"utf8mb4"}, Query("SELECT CHARACTER_SET_NAME FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = 'dispzt22utf'"))
+        Finally
+            Query("DROP DATABASE dispzt22utf")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub eMAR_Setup_Saves_A_Pharmacy_Server_That_Answers()
+        UAC_Module.Common.Create_Databases()
+        Using F As New MySQL_eMAR_Setup
+            F.Show()
+            F.Server_Name.Text = "127.0.0.1"
+            F.Test_Conn.PerformClick()
+            Assert.True(F.Button1.Enabled)
+        End Using
+        Assert.Equal("127.0.0.1", UAC_Module.Common.Load_MySql_Auth().Pharm_Server)
+    End Sub
+
+    <Fact>
+    Public Sub Terminal_Install_Lays_The_Local_Databases()
+        ' the server's databases, which the terminal joins
+        UAC_Module.Common.Create_Databases()
+        UAC_Module.Common.Validate_Config_DB(False)
+        Using F As New Form_Terminal
+            F.Show()
+            Dim Until As Date = Now.AddSeconds(60)
+            While Not F.IsDisposed AndAlso Not F.Button1.Enabled AndAlso Now < Until
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            End While
+            ' under Mono the folder rights (Windows ACLs) are the one step that fails
+            Assert.Equal({"Security Error = Operation is not supported on this platform."}, F.Error_Box.Items.Cast(Of String))
+        End Using
+        For Each Db In {"ZENTAZASA", "DISPERR", "DISPCFG"}
+            Assert.True(File.Exists(Path.Combine(Dir, Db & ".DB3")), Db)
+        Next
+        Assert.True(Directory.Exists(Path.Combine(Dir, "Photos")))
+    End Sub
+
 End Class
