@@ -17,6 +17,7 @@ Public Class Scratch
     Public ReadOnly Saved_DataDir As String = SQL_Cls.DataDir
     Public ReadOnly Dir As String = Path.Combine(Path.GetTempPath, "dalvovio_" & Guid.NewGuid.ToString("N"))
     Private ReadOnly Had_Photos As Boolean
+    Public ReadOnly Auth As SQL_Cls.DBMS_Auth_Struc
 
     Public Shared Function Env(Name As String, Dflt As String) As String
         Dim V As String = Environment.GetEnvironmentVariable(Name)
@@ -30,7 +31,7 @@ Public Class Scratch
         SQL_Cls.DataDir = Dir
         Dim Setup As New SQL_Cls(Nothing)
         Setup.Validate_SQlite_Database("MYSQLCFG")
-        Dim Auth As SQL_Cls.DBMS_Auth_Struc = Setup.Load_MySql_Auth()
+        Auth = Setup.Load_MySql_Auth()
         Auth.Server = "127.0.0.1" : Auth.Port = "3306" : Auth.Store_ID = Store
         Auth.User = Env("ZENTAZA_DB_USER", "zentaza") : Auth.Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")
         Setup.Save_Connection_Detail(Auth)
@@ -245,8 +246,14 @@ Public Class DalvoVioTests
         Assert.Equal("127.0.0.1", D.Server_Name.Text)
         Assert.False(D.Button1.Enabled)
         Dim Tm As Timer = Message_Box_Closer(Texts)
-        D.Test_Conn.PerformClick()
-        Tm.Stop()
+        Try
+            D.Test_Conn.PerformClick()
+        Finally
+            Tm.Stop()
+            ' The dialog saves the login with no store ID (one store): the scratch one is put back.
+            Main_Module.Common.Save_Connection_Detail(S.Auth)
+            Main_Module.Common = New SQL_Cls(Nothing)
+        End Try
 
         Assert.Equal({"Valid Connection !"}, Texts)
         Assert.True(D.Button1.Enabled)
