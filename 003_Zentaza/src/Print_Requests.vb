@@ -17,7 +17,6 @@ Module Print_Requests
 
     Private Preview_On_Since As Date = Date.MinValue
     Private Print_Page As Integer = 0
-    Private Err_Row As Integer = 0
 
     Public Sub Check_Print_Requests()
         If Print_In_Progress Then Exit Sub
@@ -162,17 +161,14 @@ Module Print_Requests
 
     ''' <summary>
     ''' The host's page handler for the Print_Type being printed: on the first page the report lays
-    ''' out all its pages, then each call draws one; "ERR" prints the conversion warnings.
+    ''' out all its pages, then each call draws one ("ERR": the conversion warnings).
     ''' </summary>
     Public Sub pd_PrintPage(sender As Object, ev As PrintPageEventArgs)
-        If Print_Type = "ERR" Then
-            Print_Conversion_Errors(ev)
-            Exit Sub
-        End If
         If Print_Page = 0 Then
             Label_Cells_Infos.Clear()
             Label_Cell_Info_Indiv.Print_Info = New List(Of Label_Cell_Print_Struc)
             Select Case Print_Type
+                Case "ERR" : CalcPage_Conversion_Errors(ev)
                 Case "QOH" : CalcPage_QOH(sender, ev)
                 Case "CSMDR" : CalcPage_CSMDR(sender, ev)
                 Case "CALENDAR" : Print_Calendar(sender, ev)
@@ -194,30 +190,34 @@ Module Print_Requests
     End Sub
 
     ''' <summary>The conversion warnings of Conversion_Zentaza_Error_Dlg, one row a line.</summary>
-    Private Sub Print_Conversion_Errors(ev As PrintPageEventArgs)
+    Private Sub CalcPage_Conversion_Errors(ev As PrintPageEventArgs)
         Dim Grid As DataGridView = Conversion_Zentaza_Error_Dlg.DataGridView2
-        Dim Y As Single = Margin_Top
-        If Err_Row = 0 Then
-            ev.Graphics.DrawString("Conversion Warnings - " & Format(Now, "yyyy-MM-dd HH:mm"), ArialNarrow14Bold, Brushes.Black, Margin_Left, Y)
-            Y += ev.Graphics.MeasureString("W", ArialNarrow14Bold).Height + 10
-        End If
         Dim Widths() As Single = {40, 60, 480, 170}
-        Do While Err_Row < Grid.Rows.Count
+        Dim Line_H As Single = ev.Graphics.MeasureString("W", ArialNarrow10Reg).Height
+        Label_Page_Definition.Clear()
+        Label_Cell_Info_Indiv.Page = 1
+        Add_Report_Page()
+        Print_Information_Soft(ev, "Conversion Warnings - " & Format(Now, "yyyy-MM-dd HH:mm"), ArialNarrow14Bold, Margin_Left, Margin_Top, Generic_Orient)
+        Dim Y As Single = Margin_Top + ev.Graphics.MeasureString("W", ArialNarrow14Bold).Height + 10
+        For Each Row As DataGridViewRow In Grid.Rows
             Dim X As Single = Margin_Left
-            Dim H As Single = ev.Graphics.MeasureString("W", ArialNarrow10Reg).Height
+            Dim H As Single = Line_H
             For C As Integer = 0 To Math.Min(Grid.Columns.Count, Widths.Length) - 1
-                Dim Cell As Object = Grid.Rows(Err_Row).Cells(C).Value
-                Dim Box As New RectangleF(X, Y, Widths(C), 200)
-                Dim Text As String = If(Cell Is Nothing, "", Cell.ToString)
-                H = Math.Max(H, ev.Graphics.MeasureString(Text, ArialNarrow10Reg, CInt(Widths(C))).Height)
-                ev.Graphics.DrawString(Text, ArialNarrow10Reg, Brushes.Black, Box)
+                Dim Lines() As String = Split_Lines(If(Row.Cells(C).Value, "").ToString, Widths(C) - 4, ev, ArialNarrow10Reg)
+                For L As Integer = 0 To Lines.Length - 1
+                    Print_Information_Soft(ev, Lines(L), ArialNarrow10Reg, X, Y + L * Line_H, Generic_Orient)
+                Next
+                H = Math.Max(H, Lines.Length * Line_H)
                 X += Widths(C)
             Next
             Y += H + 4
-            Err_Row += 1
-            If Y > ev.MarginBounds.Bottom Then Exit Do
-        Loop
-        ev.HasMorePages = Err_Row < Grid.Rows.Count
-        If Not ev.HasMorePages Then Err_Row = 0
+            If Y > 1100 - Margin_Bottom - Margin_Top Then
+                Insert_Label_Cell_Info()
+                Add_Report_Page()
+                Label_Cell_Info_Indiv.Page = Label_Page_Definition.Count
+                Y = Margin_Top
+            End If
+        Next
+        Insert_Label_Cell_Info()
     End Sub
 End Module

@@ -23,9 +23,13 @@ Public Class PrintRequestTests
 
     ''' <summary>Runs the pickup as Timer1 does, and returns the text of the PDF it printed.</summary>
     Private Function Print_And_Read(Request As String) As String
-        Dim Before As New HashSet(Of String)(Directory.GetFiles(PDF_Dir))
-        Check_Print_Requests()
+        Print_And_Read = Printed_Text(AddressOf Check_Print_Requests)
         Assert.False(File.Exists(Request), "request file left in DataDir")
+    End Function
+
+    Private Function Printed_Text(Print As Action) As String
+        Dim Before As New HashSet(Of String)(Directory.GetFiles(PDF_Dir))
+        Print()
         Dim PDF As String = Nothing
         For i As Integer = 1 To 60
             PDF = Directory.GetFiles(PDF_Dir, "*.pdf").FirstOrDefault(Function(F) Not Before.Contains(F) AndAlso New FileInfo(F).Length > 0)
@@ -35,9 +39,8 @@ Public Class PrintRequestTests
         Assert.NotNull(PDF)
         Threading.Thread.Sleep(1000)
         Dim P As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & PDF & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim Text As String = P.StandardOutput.ReadToEnd
+        Printed_Text = P.StandardOutput.ReadToEnd
         P.WaitForExit()
-        Return Text
     End Function
 
     <Fact>
@@ -98,6 +101,16 @@ Public Class PrintRequestTests
         Assert.Contains("Call the family first", Text)
         Assert.Contains("ABERNATHY, COLE", Text)
         Assert.Contains(Format(#12/22/2026#, "dddd, MMM dd yyyy"), Text)
+    End Sub
+
+    <Fact>
+    Public Sub Conversion_Warnings_Print_Their_Messages()
+        Dim Grid As DataGridView = Zentaza.My.MyProject.Forms.Conversion_Zentaza_Error_Dlg.DataGridView2
+        Grid.Rows.Clear()
+        Grid.Rows.Add("1", "2", "Unknown NDC 00406055262 for OXYCODONE 5MG", "NDC")
+        Dim Text As String = Printed_Text(Sub() Print_Report("ERR", False, ""))
+        Assert.Contains("Conversion Warnings", Text)
+        Assert.Contains("Unknown NDC 00406055262 for OXYCODONE 5MG", Text)
     End Sub
 
     Private Shared Sub Hist(Text As String, Stamp As String, Line As String)
