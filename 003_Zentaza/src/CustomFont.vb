@@ -17,7 +17,9 @@ Module CustomFont
                 End If
             End If
 
-            ' If loading failed, the collection is empty and Families(0) throws.
+            ' If loading failed, the collection is empty and Families(0) throws. Under Mono a private
+            ' family's text is drawn blank, so the family is taken by name from the machine's fonts.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then Return New Font(_pfc.Families(0).Name, Size, style)
             Return New Font(_pfc.Families(0), Size, style)
         End Get
     End Property
