@@ -9,7 +9,7 @@ Imports System.Drawing.Printing
 Module Print_Requests
 
     ''' <summary>The request files, in the order they are taken.</summary>
-    Public ReadOnly Request_Files As String() = {"\DSPREPRINT.TXT", "\DSPORIG.TXT", "\ZENTAZA_MVR.TXT", "\ZENTAZA_MDC.TXT", "\DSPCALENDAR.TXT"}
+    Public ReadOnly Request_Files As String() = {"\DSPREPRINT.TXT", "\DSPORIG.TXT", "\DISPMANUAL.TXT", "\ZENTAZA_MVR.TXT", "\ZENTAZA_MDC.TXT", "\DSPCALENDAR.TXT"}
     ''' <summary>The types of a reprint request whose pages DispBatch draws (MVR has its own).</summary>
     Public ReadOnly Printed_Types As String() = {"QOH", "CSMDR"}
     ''' <summary>What each request printed, or why it did not ("time|file|type|result").</summary>
@@ -97,8 +97,8 @@ Module Print_Requests
     End Function
 
     ''' <summary>
-    ''' A reprint/original request: blocks of F line, "T type", "I file|time" and M lines (Reprint,
-    ''' Manual Interface, tray validation), or "T MVR" and V lines (the MVR generators).
+    ''' A reprint/original/manual request: blocks of F line, "T type", "I file|time" and M lines
+    ''' (Reprint, Manual Interface, tray validation), or "T MVR" and V lines (the MVR generators).
     ''' </summary>
     Private Sub Print_Request(FileName As String)
         Dim Lines As List(Of String) = Read_Request(FileName)
