@@ -497,13 +497,14 @@ Module Common_Module
     ''' <summary>
     ''' Replaces the built-in intake set with factory values, behind the secure access dialog. The
     ''' rows are deleted and reinserted rather than updated, so any rows of the old set that are
-    ''' missing are recreated too.
+    ''' missing are recreated too. Called with no sender when the database holds no set yet (a
+    ''' fresh install): the set is then laid without the dialog.
     ''' </summary>
-    Private Sub Reset_Zentaza_Int_Time_Click(sender As Object, e As EventArgs)
+    Public Sub Reset_Zentaza_Int_Time_Click(sender As Object, e As EventArgs)
         Dim Item As String
         Dim HadError As Boolean = False
 
-        If Secure_Access.ShowDialog = DialogResult.OK Then
+        If sender Is Nothing OrElse Secure_Access.ShowDialog = DialogResult.OK Then
 
             Item = "INSERT INTO INT_TIMES (ITEM, VALUECHAR, VALUEINT) VALUES ('"
             Dim Delete_List As New List(Of String)
@@ -735,6 +736,17 @@ Module Common_Module
         AddHandler Form1.Timer2.Tick, AddressOf Wait_For_Preview_to_Appear
         AddHandler Form1.Validate_Plain_Paper.Click, AddressOf Validate_Plain_Paper_Click
         AddHandler Form1.Validate_Printer.Click, AddressOf Button1_Click
+        AddHandler Form1.Validate_7_day_White.Click, AddressOf Validate_Tray_Click
+        AddHandler Form1.Validate_7_day_Color.Click, AddressOf Validate_Tray_Click
+        AddHandler Form1.Validate_7_day_Yellow_Blue.Click, AddressOf Validate_Tray_Click
+        AddHandler Form1.Validate_8_day_White.Click, AddressOf Validate_Tray_Click
+        AddHandler Form1.Validate_8_day_Yellow.Click, AddressOf Validate_Tray_Click
+        AddHandler Form1.Validate_8_day_Color.Click, AddressOf Validate_Tray_Click
+        AddHandler Form1.Validate_8_day_Blue.Click, AddressOf Validate_Tray_Click
+        AddHandler Form1.Validate_8_day_Orange.Click, AddressOf Validate_Tray_Click
+        AddHandler Form1.Validate_8day_YB.Click, AddressOf Validate_Tray_Click
+        AddHandler Form1.Timer1.Tick, AddressOf Wait_For_Preview_to_Be_Closed
+        AddHandler Form1.Customizer_MenuItem.Click, AddressOf Customizer_MenuItem_Click
 
         AddHandler Form1.TabControl1.DrawItem, AddressOf TabControl_DrawItem_ControlTab1
         AddHandler Form1.TabControl2.DrawItem, AddressOf TabControl_DrawItem
@@ -785,6 +797,17 @@ Module Common_Module
         RemoveHandler Form1.Timer2.Tick, AddressOf Wait_For_Preview_to_Appear
         RemoveHandler Form1.Validate_Plain_Paper.Click, AddressOf Validate_Plain_Paper_Click
         RemoveHandler Form1.Validate_Printer.Click, AddressOf Button1_Click
+        RemoveHandler Form1.Validate_7_day_White.Click, AddressOf Validate_Tray_Click
+        RemoveHandler Form1.Validate_7_day_Color.Click, AddressOf Validate_Tray_Click
+        RemoveHandler Form1.Validate_7_day_Yellow_Blue.Click, AddressOf Validate_Tray_Click
+        RemoveHandler Form1.Validate_8_day_White.Click, AddressOf Validate_Tray_Click
+        RemoveHandler Form1.Validate_8_day_Yellow.Click, AddressOf Validate_Tray_Click
+        RemoveHandler Form1.Validate_8_day_Color.Click, AddressOf Validate_Tray_Click
+        RemoveHandler Form1.Validate_8_day_Blue.Click, AddressOf Validate_Tray_Click
+        RemoveHandler Form1.Validate_8_day_Orange.Click, AddressOf Validate_Tray_Click
+        RemoveHandler Form1.Validate_8day_YB.Click, AddressOf Validate_Tray_Click
+        RemoveHandler Form1.Timer1.Tick, AddressOf Wait_For_Preview_to_Be_Closed
+        RemoveHandler Form1.Customizer_MenuItem.Click, AddressOf Customizer_MenuItem_Click
         RemoveHandler Form1.TabControl1.DrawItem, AddressOf TabControl_DrawItem_ControlTab1
         RemoveHandler Form1.TabControl2.DrawItem, AddressOf TabControl_DrawItem
         RemoveHandler Form1.RestoreIndividualBackupToolStripMenuItem.Click, AddressOf RestoreIndividualBackupToolStripMenuItem_Click
@@ -899,6 +922,10 @@ Module Common_Module
         End If
 
         If Proceed Then
+            ' Shown until DispBatch opens the preview; the settings return when it closes.
+            Generate_Preview.Show()
+            Set_Preview_Config()
+            Wait_For_Preview_to_Appear(Form1, Nothing)
 
             ' The request file is overwritten with three encrypted lines: "P", a fixed sample
             ' patient record and the "T OFFSETS" command.
@@ -1140,6 +1167,20 @@ Module Common_Module
     ''' Save_Config must come first so the stored configuration matches the screen. Only then are
     ''' the original values captured and the preview overrides applied.
     ''' </summary>
+    ''' <summary>
+    ''' Timer1 tick once the preview has appeared: when PREVIEW_ON.TXT is gone again the preview is
+    ''' closed, Timer1 stops and the settings changed for it are put back.
+    ''' </summary>
+    Public Sub Wait_For_Preview_to_Be_Closed(sender As Object, e As EventArgs)
+        If My.Computer.FileSystem.FileExists(SQL_Cls.DataDir & "\" & "PREVIEW_ON.TXT") Then Exit Sub
+        Form1.Timer1.Enabled = False
+        Restore_Original_Config()
+    End Sub
+
+    Public Sub Customizer_MenuItem_Click(sender As Object, e As EventArgs)
+        Customizer_Loader.ShowDialog()
+    End Sub
+
     Public Sub Set_Preview_Config()
         Save_Config()
         Original_Preview_Values.Clear()
@@ -1171,6 +1212,24 @@ Module Common_Module
 
     Public Sub Validate_Plain_Paper_Click(sender As Object, e As EventArgs)
         Send_Tray_Validate(Form1.Plain_Tray1.Text, "Plain White Paper", "Letter")
+    End Sub
+
+    ''' <summary>
+    ''' The tray page's other Validate buttons: the tray chosen beside the button, with the paper
+    ''' its row names as the use.
+    ''' </summary>
+    Public Sub Validate_Tray_Click(sender As Object, e As EventArgs)
+        Select Case sender.Name
+            Case "Validate_7_day_White" : Send_Tray_Validate(Form1.Prn_Tray1.Text, "7 Day White", "Letter")
+            Case "Validate_7_day_Color" : Send_Tray_Validate(Form1.Color_Tray1.Text, "7 Day Color", "Letter")
+            Case "Validate_7_day_Yellow_Blue" : Send_Tray_Validate(Form1.Compress_Yellow_Blue_Tray.Text, "7 Day Yellow/Blue", "Letter")
+            Case "Validate_8_day_White" : Send_Tray_Validate(Form1.Days8_White_Tray.Text, "8 Day White", "Letter")
+            Case "Validate_8_day_Yellow" : Send_Tray_Validate(Form1.Days8_Yellow_Tray.Text, "8 Day Yellow", "Letter")
+            Case "Validate_8_day_Color" : Send_Tray_Validate(Form1.Days8_Color_Tray.Text, "8 Day Color", "Letter")
+            Case "Validate_8_day_Blue" : Send_Tray_Validate(Form1.Days8_Blue_Tray.Text, "8 Day Blue", "Letter")
+            Case "Validate_8_day_Orange" : Send_Tray_Validate(Form1.Days8_Orange_Tray.Text, "8 Day Orange", "Letter")
+            Case "Validate_8day_YB" : Send_Tray_Validate(Form1.Days8_YB_tray.Text, "8 Day Yellow/Blue", "Letter")
+        End Select
     End Sub
 
     ''' <summary>

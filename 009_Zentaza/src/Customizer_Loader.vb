@@ -12,7 +12,7 @@ Public Class Customizer_Loader
         Me.Close()
     End Sub
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.Icon = Get_App_Icon(False)
+        Me.Icon = Common.Get_App_Icon(False)
         Config_DB_Icon.Visible = False
         Config_DB_Txt.Visible = False
         Custom_Select_Icon.Visible = False
@@ -29,7 +29,7 @@ Public Class Customizer_Loader
     Public Sub Delete_Set(Set_Name As String)
         Dim SetNo As Integer
         Dim Cnx As New SQL_Cls.SQL_Connectors(1)
-        If OpenConnection2(Cnx.Conn, Custom_DataBase, True, False) Then
+        If Common.OpenConnection2(Cnx.Conn, Common.Custom_DataBase, True, False) Then
             Cnx.Cmd = Cnx.Conn.CreateCommand
             Cnx.Cmd.CommandText = "SELECT SET_NO FROM SETS WHERE UPPER(LTRIM(RTRIM(SET_NAME))) = @SetName"
             Cnx.Cmd.Parameters.AddWithValue("@SetName", Set_Name.ToUpper.Trim)
@@ -57,7 +57,7 @@ Public Class Customizer_Loader
     Public Function Set_Already_Exists(Set_Name As String) As Boolean
         Dim Result As Integer = 0
         Dim Cnx As New SQL_Cls.SQL_Connectors(1)
-        If OpenConnection2(Cnx.Conn, Custom_DataBase, True, False) Then
+        If Common.OpenConnection2(Cnx.Conn, Common.Custom_DataBase, True, False) Then
             Cnx.Cmd = Cnx.Conn.CreateCommand
             Cnx.Cmd.CommandText = "SELECT COUNT(*) FROM SETS WHERE SET_NAME = @SetName"
             Cnx.Cmd.Parameters.AddWithValue("@SetName", Set_Name)
@@ -77,7 +77,7 @@ Public Class Customizer_Loader
         Dim Result As Boolean = True
         Dim SetNo As Integer = 1
 
-        If OpenConnection2(Cnx.Conn, Custom_DataBase, True, False) Then
+        If Common.OpenConnection2(Cnx.Conn, Common.Custom_DataBase, True, False) Then
             Cnx.Cmd = Cnx.Conn.CreateCommand
             Cnx.Cmd.CommandText = "SELECT MAX(SET_NO) FROM SETS"
             Try

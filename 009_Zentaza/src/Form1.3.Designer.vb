@@ -27,7 +27,7 @@ Partial Class Form1
         Me.RestoreIndividualBackupToolStripMenuItem = Mnu("RestoreIndividualBackupToolStripMenuItem", "Restore Individual Backup")
         Me.ManualCredentialsToolStripMenuItem = Mnu("ManualCredentialsToolStripMenuItem", "Manual Credentials")
         Me.MultiUserToolStripMenuItem = Mnu("MultiUserToolStripMenuItem", "Multi User")
-        Me.Customizer_MenuItem = Mnu("Customizer_MenuItem", "Custom Set Maker")
+        Me.Customizer_MenuItem = Mnu("Customizer_MenuItem", "Zentaza Customizer")
         Me.AdjustCustomSetToolStripMenuItem = Mnu("AdjustCustomSetToolStripMenuItem", "Adjust Custom Set")
         Me.ManualExtractFileToolStripMenuItem = Mnu("ManualExtractFileToolStripMenuItem", "Unlock Extract File Fields")
         Me.ToolStripSeparator2 = New ToolStripSeparator()

@@ -238,6 +238,8 @@ Partial Module Main_Module
         End If
         Cfg_Mgr = Common.Get_Config_Mgr(-1)
         Curr_Cfg_No = Cfg_Mgr.Cfg_No
+        ' The screen shows one intake-time set; a fresh database gets the Zentaza set first.
+        If Config.Common.Intake_Times.Count = 0 Then Reset_Zentaza_Int_Time_Click(Nothing, Nothing)
 
         ' Load_Config must run before the handler calls below, which set the dependent controls
         ' from the loaded values.
