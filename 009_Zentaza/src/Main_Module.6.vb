@@ -7,7 +7,7 @@ Imports System.IO.Compression
 Imports Microsoft.VisualBasic.ApplicationServices
 
 Partial Module Main_Module
-    Public Yandex As Common.Yandex
+    Public Yandex As New Common.Yandex
 
 
     Public Sub Remove_eMAR_Handlers()
