@@ -161,9 +161,9 @@ Public Class Customizer_Loader
         CustomSets.Clear()
         Try
             _Downloader.DownloadFile("https://www.vendor-site.example/Customization/CustomList.txt", SQL_Cls.DataDir & "\CustomList.txt")
-            If My.Computer.FileSystem.FileExists(SQL_Cls.DataDir & "\CUSTOMLIST.TXT") Then
+            If My.Computer.FileSystem.FileExists(SQL_Cls.DataDir & "\CustomList.txt") Then
                 Dim myReader As New Microsoft.VisualBasic.FileIO.
-                  TextFieldParser((SQL_Cls.DataDir & "\CUSTOMLIST.TXT"))
+                  TextFieldParser((SQL_Cls.DataDir & "\CustomList.txt"))
                 myReader.TextFieldType = FileIO.FieldType.Delimited
                 myReader.Delimiters = New String() {","}
                 Try

@@ -554,4 +554,29 @@ Public Class ZentazaConfigDialogTests
         F.Pharmacist.Items.Remove(Name)
         Main_Module.Save_Config()
     End Sub
+
+    <Fact>
+    Public Sub Customizer_Applies_A_Custom_Set_From_The_Vendor_List()
+        Dim Www As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.run/www/Customization"))
+        Dim Name As String = "Test Pharmacy, Springfield, IL"
+        Directory.CreateDirectory(Www)
+        File.WriteAllText(Path.Combine(Www, "CustomList.txt"), Name & ",TestSet19.txt" & vbLf)
+        File.WriteAllText(Path.Combine(Www, "TestSet19.txt"), "(0,""TOP"",""FILE_ID"",""Barcode"",""Arial"",""Regular"",10,5,5,100,""LEFT"","""")" & vbLf)
+        Try
+            Answer(Of Customizer_Loader)(Sub(D)
+                                             Pump_Until(Function() D.Select_Button.Visible)
+                                             D.Select_Button.PerformClick()
+                                             D.Button1.PerformClick()
+                                         End Sub)
+            F.Customizer_MenuItem.PerformClick()
+            Assert.Empty(Answers)
+            Assert.True(Common_Module.Customizer)
+            Assert.Equal(1L, Sql("SELECT COUNT(*) FROM CUSTOMSET WHERE SET_NO = (SELECT SET_NO FROM SETS WHERE SET_NAME = @VALUE) AND INFO = 'FILE_ID'", Name, "DISPCUST"))
+        Finally
+            Sql("DELETE FROM CUSTOMSET WHERE SET_NO = (SELECT SET_NO FROM SETS WHERE SET_NAME = @VALUE)", Name, "DISPCUST")
+            Sql("DELETE FROM SETS WHERE SET_NAME = @VALUE", Name, "DISPCUST")
+            Directory.Delete(Www, True)
+            File.Delete(Global.Common.SQL_Cls.DataDir & "\CustomList.txt") : File.Delete(Global.Common.SQL_Cls.DataDir & "\CustomInstr.txt")
+        End Try
+    End Sub
 End Class
