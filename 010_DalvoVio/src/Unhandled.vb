@@ -5,7 +5,7 @@ Imports System.Net.Mail
 Public Class Unhandled
 
     Dim toAddr As New MailAddress("support.desk@mail.example", "Support Desk")
-    Dim fromAddr As New MailAddress(config.Common.MAil_Userid, "Zentaza Unhandled Exception")
+    Dim fromAddr As New MailAddress(UAC_Module.Config.Common.MAil_Userid, "Zentaza Unhandled Exception")
     Dim message As New MailMessage(fromAddr, toAddr)
 
     Dim UserState As String = "Async Mail"

@@ -262,6 +262,18 @@ Public Class DalvoVioTests
     End Sub
 
     <Fact>
+    Public Sub Unhandled_Exception_Form_Opens_And_Writes_Its_Report()
+        Dim F As New Unhandled
+        F.Ex = New ApplicationServices.UnhandledExceptionEventArgs(False, New InvalidOperationException("Tray timer failed"))
+        F.Show()
+        Try
+            Assert.Contains("Exception : Tray timer failed", File.ReadAllText(Path.Combine(S.Dir, "UNHANDLED.TXT")))
+        Finally
+            F.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Weekly_And_Monthly_Backups_Fall_On_Their_Day()
         Dim Saved As Non_SQL.Common_Config_Struc = UAC_Module.Config.Common
         Try
