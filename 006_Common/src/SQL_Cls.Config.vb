@@ -39,7 +39,7 @@ Partial Public Class SQL_Cls
         {"CANNOT DOWNLOAD", "Cannot_Download"}, {"STATIC WS_ID", "Static_Machine_GUID"}, {"ACTIVE PHARMACIST", "Active_Pharmacist"},
         {"INSTALL_INFO", "Installation_Info"}, {"LAST INSTALLATION INFO", "Last_Installation_Info"}, {"PATCHES TO INSTALL", "Patches_Info"},
         {"VFA_COLOR_USE", "Visual_Filler_Color_Use"}, {"VFA_NDC_CHK", "Visual_Filler_NDC_Chk"}, {"ACTIVE STORE", "Active_Store"},
-        {"COMM METHOD DISABLED", "Comm_Method_Disabled"}, {"PTL PHOTO", "PTL_Photo"}, {"PTL DELAY", "PTL_Delay"}, {"CAMERA GUID", "Camera_GUID"},
+        {"COMM METHOD DISABLED", "Comm_Method_Disabled"}, {"PTL PHOTO", "PTL_Photo"}, {"PTL DELAY", "PTL_Delay"}, {"PTL BRIGHTNESS", "PTL_Brightness"}, {"PTL NDC LEVEL", "PTL_NDC_Level"}, {"CAMERA GUID", "Camera_GUID"},
         {"NO PING", "No_Ping"}, {"HISTORY ERRORS", "History_Errors"}, {"ARCHIVE ERRORS", "Archive_Errors"}, {"ARCHIVE CLEANUP", "Archive_Cleanup"},
         {"BACKUP ALERT", "Backup_Alert"}, {"ALERT PILL PHOTOS", "Alert_Pill_Photos"}, {"ALERT DRUG DB", "Alert_Drug_DB"}}
 

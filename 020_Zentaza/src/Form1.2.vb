@@ -177,7 +177,7 @@ Partial Public Class Form1
 
     End Function
 
-    Sub Stopped_Flash()
+    Sub Stopped_Flash() Handles BGW.PTL_Stopped_Flashing
 
         Blinking = False
         Blink_Timer.Enabled = False
@@ -407,7 +407,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Fan_Speed_ValueChanged(sender As Object, value As Decimal)
+    Private Sub Fan_Speed_ValueChanged(sender As Object, value As Decimal) Handles Fan_Speed.ValueChanged
 
         Pump_On_Off.Enabled = False
         Fan_Speed.Enabled = False
@@ -523,7 +523,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub TestPillRackToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub TestPillRackToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TestPillRackToolStripMenuItem.Click
 
         Rack_Tester.ShowDialog()
 
@@ -577,7 +577,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         Clear_Devices()
 

@@ -270,7 +270,7 @@ Partial Public Class Form1
     End Sub
 
     ' ReSize Function
-    Private Sub Form1_Resize(sender As Object, e As EventArgs)
+    Private Sub Form1_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         Dim Font_Size As Integer = 9
         TabControl1.Location = New Point(10, 30)
         ' The tab area takes 55% of the form height. For example, a height of 900 gives 495, the
@@ -430,12 +430,12 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Close_Btn_Click(sender As Object, e As EventArgs)
+    Private Sub Close_Btn_Click(sender As Object, e As EventArgs) Handles Close_Btn.Click
         Save_ScreenSize()
         Me.Close()
     End Sub
 
-    Private Sub AdjustBrightnessToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub AdjustBrightnessToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AdjustBrightnessToolStripMenuItem.Click
         Dim FormRtn As DialogResult = Brightness.ShowDialog
 
         ' Any dialog result other than DialogResult.None (0) converts to True, so config reload
@@ -448,16 +448,16 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Show_Pump_Status_Btn.Click
         Pump_Status_Dlg.ShowDialog()
     End Sub
 
-    Private Sub ReportingToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ReportingToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ReportingToolStripMenuItem.Click
         Reports_PTL.ShowDialog()
     End Sub
 
 
-    Private Sub DGV_Med_CellContentDoubleClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub DGV_Med_CellContentDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGV_Med.CellContentDoubleClick
         Dim Medtex() As String, Item_Detail As M_Line_Struc, DrawerFound As New List(Of Byte)
 
 

@@ -36,7 +36,7 @@ Public Class MedInfo
         Rx_NDC.Clear()
 
         'Open the Drug database
-        If OpenConnection2(MedLookup.Conn, Drug_DataBase, True, False) = True Then
+        If Common.OpenConnection2(MedLookup.Conn, Common.Drug_DataBase, True, False) = True Then
 
             'Build CMD to check if drug is in the database
             MedLookup.Cmd = MedLookup.Conn.CreateCommand
@@ -150,8 +150,8 @@ Public Class MedInfo
 
     Private Sub Dialog4_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        Me.Icon = Get_App_Icon(False)
-        Get_Config_Mgr(-1)
+        Me.Icon = Common.Get_App_Icon(False)
+        Common.Get_Config_Mgr(-1)
 
         Reset_Buttons()
 
@@ -199,7 +199,7 @@ Public Class MedInfo
         Rx_Name.Clear()
         Rx_NDC.Clear()
 
-        If OpenConnection2(MedLookup.Conn, Drug_DataBase, True, False) = True Then
+        If Common.OpenConnection2(MedLookup.Conn, Common.Drug_DataBase, True, False) = True Then
 
             MedLookup.Cmd = MedLookup.Conn.CreateCommand
 

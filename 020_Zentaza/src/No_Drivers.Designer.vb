@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class No_Drivers
+Partial Class PTL_Error
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -29,6 +29,8 @@ Partial Class No_Drivers
         Me.Label4 = New System.Windows.Forms.Label()
         Me.Label5 = New System.Windows.Forms.Label()
         Me.Retry = New System.Windows.Forms.Button()
+        Me.Device_Index = New System.Windows.Forms.Label()
+        Me.Status_Error = New System.Windows.Forms.Label()
         Me.SuspendLayout()
         '
         'OK_Button
@@ -107,6 +109,20 @@ Partial Class No_Drivers
         Me.Retry.Text = "Retry to Connect"
         Me.Retry.UseVisualStyleBackColor = False
         '
+        'Device_Index
+        '
+        Me.Device_Index.AutoSize = True
+        Me.Device_Index.Location = New System.Drawing.Point(12, 250)
+        Me.Device_Index.Name = "Device_Index"
+        Me.Device_Index.TabIndex = 7
+        '
+        'Status_Error
+        '
+        Me.Status_Error.AutoSize = True
+        Me.Status_Error.Location = New System.Drawing.Point(12, 102)
+        Me.Status_Error.Name = "Status_Error"
+        Me.Status_Error.TabIndex = 8
+        '
         'No_Drivers
         '
         Me.AcceptButton = Me.OK_Button
@@ -115,6 +131,8 @@ Partial Class No_Drivers
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(233, Byte), Integer), CType(CType(239, Byte), Integer), CType(CType(244, Byte), Integer))
         Me.ClientSize = New System.Drawing.Size(445, 315)
         Me.ControlBox = False
+        Me.Controls.Add(Me.Status_Error)
+        Me.Controls.Add(Me.Device_Index)
         Me.Controls.Add(Me.Retry)
         Me.Controls.Add(Me.OK_Button)
         Me.Controls.Add(Me.Label5)
@@ -141,5 +159,7 @@ Partial Class No_Drivers
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents Retry As System.Windows.Forms.Button
+    Friend WithEvents Device_Index As System.Windows.Forms.Label
+    Friend WithEvents Status_Error As System.Windows.Forms.Label
 
 End Class

@@ -1,4 +1,4 @@
-Public Class No_Drivers
+Public Class PTL_Error
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
@@ -13,6 +13,11 @@ Public Class No_Drivers
         Retry.Visible = True
 
         Label1.Text = "Pick-To-Light Device Error"
+    End Sub
+
+    Private Sub Retry_Click(sender As Object, e As EventArgs) Handles Retry.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Close()
     End Sub
 
 End Class

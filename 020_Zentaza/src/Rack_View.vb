@@ -27,4 +27,8 @@ Partial Public Class Rack_View
 		' drawer when this window goes away.
 		Me.Close()
 	End Sub
+
+	Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
+		Me.Close()
+	End Sub
 End Class

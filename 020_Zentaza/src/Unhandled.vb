@@ -28,7 +28,7 @@ Public Class Unhandled
   End Sub
   Public Sub Create_Error_File()
     ' This overwrites any earlier UNHANDLED.TXT, so only the latest report is kept.
-    Dim Text As System.IO.StreamWriter = New System.IO.StreamWriter(Common.SQL_Cls.DataDir & "\UNHANDLED.TXT")
+    Dim Text As System.IO.StreamWriter = New System.IO.StreamWriter(SQL_Cls.DataDir & "\UNHANDLED.TXT")
 
     Text.WriteLine("Zentaza Unhandled : " & Config.Common.Pharm_Info(Store_No).Pharm_Name)
     Text.WriteLine("Pharmacy Name :  " & Config.Common.Pharm_Info(Store_No).Pharm_Name & vbCrLf)

@@ -192,7 +192,7 @@ Partial Module Main_Module
 
     End Structure
 
-    Private Sub QM_Debug_MouseHover(sender As Object, e As EventArgs)
+    Sub QM_Debug_MouseHover(sender As Object, e As EventArgs)
         ' Matrix_Function must be assigned before hovering.
         If Matrix_Function.Trim.Length > 0 Then
             MsgBox(Matrix_Function)
