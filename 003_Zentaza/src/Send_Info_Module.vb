@@ -240,8 +240,9 @@ Module Send_Info_Module
     Private Sub DataGridView1_SelectionChanged(sender As Object, e As EventArgs)
         If Send_Info_2.DataGridView1.SelectedRows.Count > 0 Then
             ' A row whose name contains ZENTAZA_INF.ZIPPED cannot be deleted from the context
-            ' menu. The match ignores case because the name is uppercased first.
-            If (Send_Info_2.DataGridView1.SelectedRows(0).Cells(0).Value.ToString.ToUpper.Contains("ZENTAZA_INF.ZIPPED")) Then
+            ' menu. The match ignores case because the name is uppercased first. Mono raises this
+            ' while a new row's values are still unset (read as "").
+            If (Convert.ToString(Send_Info_2.DataGridView1.SelectedRows(0).Cells(0).Value).ToUpper.Contains("ZENTAZA_INF.ZIPPED")) Then
                 Send_Info_2.ContextMenuStrip1.Enabled = False
             Else
                 Send_Info_2.ContextMenuStrip1.Enabled = True

@@ -237,8 +237,9 @@ Module Send_Info_eMAR_Module
     Private Sub DataGridView1_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If Send_Info_eMAR.DataGridView1.SelectedRows.Count > 0 Then
             ' The upper-case comparison makes this check case-insensitive. Rows whose name
-            ' contains ZENTAZA_INF.ZIPPED cannot be removed through the context menu.
-            If Send_Info_eMAR.DataGridView1.SelectedRows(0).Cells(0).Value.ToString.ToUpper.Contains("ZENTAZA_INF.ZIPPED") Then
+            ' contains ZENTAZA_INF.ZIPPED cannot be removed through the context menu. Mono raises
+            ' this while a new row's values are still unset (read as "").
+            If Convert.ToString(Send_Info_eMAR.DataGridView1.SelectedRows(0).Cells(0).Value).ToUpper.Contains("ZENTAZA_INF.ZIPPED") Then
                 Send_Info_eMAR.ContextMenuStrip1.Enabled = False
             Else
                 Send_Info_eMAR.ContextMenuStrip1.Enabled = True

@@ -20,7 +20,8 @@ Public Module Server_Exchanges
 
     ''' <summary>
     ''' The tray's exchanges with the vendor: statistics, stored errors, configuration and
-    ''' installation info (each sends by Comm_Method and disposes itself).
+    ''' installation info, and the drug data and pill photo refresh (each goes by Comm_Method and
+    ''' disposes itself).
     ''' </summary>
     Public Sub Start_Server_Threads()
         Dim Stats As New Thread_Stats
@@ -33,6 +34,12 @@ Public Module Server_Exchanges
         Install_Info.Send_Install_Info(Config)
         Dim MySQL_Info As New Thread_MySQL_Info
         MySQL_Info.Send_MySQL_info(Config.Common)
+        Dim Drug_Data As New Thread_Drug_Data_Receive
+        Drug_Data.Receive_New_Drugs()
+        If Config.Common.Use_Pill_Photos Then
+            Dim Photos As New Thread_Refresh_Photos
+            Photos.Receive_New_Photos()
+        End If
     End Sub
 End Module
 

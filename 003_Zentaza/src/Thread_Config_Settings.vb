@@ -21,7 +21,7 @@ Public Class Thread_Config_Settings
     Dim Log_Events As New List(Of String)
 
     Public Function Get_Settings() As String
-        Dim L_SQL_Connector As New SQL_Cls.SQL_Connectors
+        Dim L_SQL_Connector As New SQL_Cls.SQL_Connectors(1)
         ' Stays empty if the connection fails, so only the header part of Parameters is sent.
         Get_Settings = ""
         If Common.OpenConnection2(L_SQL_Connector.Conn, Common.Config_DataBase, True, True) Then

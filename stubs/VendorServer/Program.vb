@@ -171,9 +171,10 @@ Module Program
         Return s.Equals("True", StringComparison.OrdinalIgnoreCase) Or s.Equals("False", StringComparison.OrdinalIgnoreCase)
     End Function
 
+    ''' <summary>A version as the threads send it: "11.0.0.0", or with the patch, "11.0.0.0 Rev.3".</summary>
     Private Function Is_Version(ByVal s As String) As Boolean
         Dim v As Version = Nothing
-        Return Version.TryParse(s, v)
+        Return Version.TryParse(s.Split(" "c)(0), v)
     End Function
 
     ''' <summary>The newest of the versions held (folders of files/patches), or the sender's own.</summary>

@@ -1,0 +1,212 @@
+Imports System.IO
+Imports System.Reflection
+Imports MySql.Data.MySqlClient
+Imports Xunit
+Imports Zentaza
+Imports Zentaza.Main_Module
+
+''' <summary>
+''' DispBatch's exchanges with the vendor and its utilities, against the stand-ins scripts/env.sh
+''' starts: the vendor socket server (stores under VENDOR_DIR/store, serves VENDOR_DIR/files), the
+''' web stand-in as http_proxy (serves .run/www) and the mail stand-in (.run/mail). Each test puts
+''' back what it adds.
+''' </summary>
+Public Class ServerExchangeTests
+    Implements IDisposable
+
+    Private Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
+    Private Shared ReadOnly Vendor_Dir As String = If(Environment.GetEnvironmentVariable("VENDOR_DIR"), Path.Combine(Root, ".run", "vendor"))
+    Private ReadOnly Temp_Dir As String = Path.Combine(Path.GetTempPath(), "DispBatchExchangeTests")
+
+    Public Sub New()
+        Main_Module.Common.Create_Databases()
+        Main_Module.Common.Validate_All_Databases(Nothing)
+        Directory.CreateDirectory(Temp_Dir)
+        Load_Config(False)
+        Machine_GUID = Cmn_NonSQL.MachineGuid(Config.Common.Force_GUID)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Global.Common.SQL_Cls.ProgramDir = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\Zentaza"
+        Directory.Delete(Temp_Dir, True)
+    End Sub
+
+    Private Shared Function Sql(Text As String, Optional Value As String = "", Optional DB As String = "DISPSTATS") As Object
+        Dim Conn As MySqlConnection = Nothing
+        Assert.True(Main_Module.Common.OpenConnection2(Conn, DB, False, False))
+        Using Cmd As MySqlCommand = Conn.CreateCommand
+            Cmd.CommandText = Text
+            Cmd.Parameters.AddWithValue("@VALUE", Value)
+            Sql = Cmd.ExecuteScalar
+        End Using
+        Conn.Close()
+    End Function
+
+    ''' <summary>Lets the tray's message loop run until Done holds or Seconds pass.</summary>
+    Private Shared Function Wait_For(Done As Func(Of Boolean), Optional Seconds As Integer = 20) As Boolean
+        Dim Until As Date = Now.AddSeconds(Seconds)
+        Do Until Done() OrElse Now > Until
+            Application.DoEvents() : Threading.Thread.Sleep(100)
+        Loop
+        Return Done()
+    End Function
+
+    ''' <summary>Closes each message box (Mono's is a form of its own) that opens while Done is awaited; keeps their texts.</summary>
+    Private Shared Function Wait_Answering(Done As Func(Of Boolean), Texts As List(Of String)) As Boolean
+        Return Wait_For(Function()
+                            For Each F As Form In Application.OpenForms.Cast(Of Form).ToList
+                                If F.GetType.Name = "MessageBoxForm" Then
+                                    Texts.Add(CStr(F.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(F)))
+                                    F.Close()
+                                End If
+                            Next
+                            Return Done()
+                        End Function)
+    End Function
+
+    Private Shared Function Stored(Task As String) As String()
+        Dim Dir As String = Path.Combine(Vendor_Dir, "store", Task)
+        Return If(Directory.Exists(Dir), Directory.GetFiles(Dir), New String() {})
+    End Function
+
+    ''' <summary>Job 1: the configuration settings go through Stats_Client to the vendor, which keeps them.</summary>
+    <Fact>
+    Public Sub Config_Settings_Reach_The_Vendor_By_Socket()
+        Dim Before As Integer = Stored("CONFIG_SETTINGS").Length
+        Config.Common.Comm_Method = "S"
+        Main_Module.Common.MySQL_Auth.Server = "LOCALHOST"
+        Dim T As New Thread_Config_Settings
+        T.Send_Config_Settings(Config.Common)
+        Assert.True(Wait_For(Function() Stored("CONFIG_SETTINGS").Length > Before))
+        Dim Sent As String = File.ReadAllText(Stored("CONFIG_SETTINGS").OrderBy(Function(F) F).Last)
+        Assert.Contains(Config.Common.Pharm_ID & "|" & Environment.MachineName & "{/}", Sent)
+        Assert.Contains("{?}", Sent)
+    End Sub
+
+    ''' <summary>Job 2: the patcher row finds the patch on the vendor, downloads it and puts it in ProgramDir.</summary>
+    <Fact>
+    Public Sub Patch_Patcher_Downloads_And_Installs_The_Patcher()
+        Dim Patch_Dir As String = Path.Combine(Vendor_Dir, "files", "patches", GetType(Main_Module).Assembly.GetName.Version.ToString)
+        Directory.CreateDirectory(Patch_Dir)
+        Dim Patch As String = Path.Combine(Patch_Dir, "Zentaza_Patcher.exe")
+        File.WriteAllText(Patch, "new patcher " & Now.Ticks)
+        Try
+            Global.Common.SQL_Cls.ProgramDir = Temp_Dir
+            Config.Common.Comm_Method = "S"
+            Zentaza.My.MyProject.Forms.Patch_Patcher.ShowDialog()
+            Assert.Equal(File.ReadAllText(Patch), File.ReadAllText(Path.Combine(Temp_Dir, "Zentaza_Patcher.exe")))
+        Finally
+            File.Delete(Patch)
+        End Try
+    End Sub
+
+    ''' <summary>Job 3: the vendor's newer drug records are replicated into ZENTAZA.NDC.</summary>
+    <Fact>
+    Public Sub Drug_Data_Is_Replicated_Into_NDC()
+        Const NDC As String = "99999000101"
+        Dim Drug_File As String = Path.Combine(Vendor_Dir, "files", "drug_data.txt")
+        Dim Kept As String = If(File.Exists(Drug_File), File.ReadAllText(Drug_File), Nothing)
+        Dim Since As Date = Cmn_NonSQL.REturn_Date(New Thread_Drug_Data_Receive().Get_Last_DB_Date(), Now)
+        Dim Line As String = NDC & "|TAB|TESTDRUGUM 10MG|WHITE ROUND|TEST MFG|T10|TESTDRUGUM|Y|TESTBRAND|N||" & Format(Since.AddMinutes(1), "yyyy-MM-dd HH:mm:ss") & "|-1|Y"
+        File.AppendAllText(Drug_File, Line & vbLf)
+        Try
+            Config.Common.Comm_Method = "S"
+            Dim T As New Thread_Drug_Data_Receive
+            T.Receive_New_Drugs()
+            Assert.True(Wait_For(Function() Sql("SELECT COUNT(*) FROM NDC WHERE NDC_NO = @VALUE", NDC, "ZENTAZA") > 0))
+            Assert.Equal("TESTDRUGUM 10MG", Sql("SELECT DRUG_NAME FROM NDC WHERE NDC_NO = @VALUE", NDC, "ZENTAZA"))
+        Finally
+            If Kept Is Nothing Then File.Delete(Drug_File) Else File.WriteAllText(Drug_File, Kept)
+            Sql("DELETE FROM NDC WHERE NDC_NO = @VALUE", NDC, "ZENTAZA")
+        End Try
+    End Sub
+
+    ''' <summary>Job 4: the installer and its change notes are downloaded; the update screen lists the changes.</summary>
+    <Fact>
+    Public Sub New_Version_Is_Downloaded_And_Its_Changes_Shown()
+        Const Version As String = "11.9.0.0"
+        Dim Www As String = Path.Combine(If(Environment.GetEnvironmentVariable("ZENTAZA_WWW"), Path.Combine(Root, ".run", "www")), "download")
+        Dim Served As String() = {Path.Combine(Www, "Zentaza_Installer_" & Version & ".exe"), Path.Combine(Www, "Changes_" & Version & ".txt")}
+        Dim Local As String() = {Global.Common.SQL_Cls.DataDir & "/Zentaza_Installer_" & Version & ".exe", Global.Common.SQL_Cls.DataDir & "/Changes_" & Version & ".txt"}
+        File.WriteAllText(Served(0), "installer")
+        File.WriteAllText(Served(1), "##Labels" & vbCrLf & "Faster printing" & vbCrLf & "##Import" & vbCrLf & "New interface" & vbCrLf)
+        Try
+            Dim T As New Thread_Download
+            T.Download(Version)
+            Assert.True(Wait_For(Function() File.Exists(Local(0)) AndAlso File.Exists(Local(1)) AndAlso New FileInfo(Local(0)).Length = 9))
+            Dim F As Install_Update = Zentaza.My.MyProject.Forms.Install_Update
+            F.New_Version.Text = Version
+            F.Show()
+            Application.DoEvents()
+            Assert.Contains("Labels", F.TreeView1.Nodes.Cast(Of TreeNode).Select(Function(N) N.Text))
+            Assert.Contains("New interface", F.TreeView1.Nodes.Cast(Of TreeNode).SelectMany(Function(N) N.Nodes.Cast(Of TreeNode)).Select(Function(N) N.Text))
+            F.Close()
+        Finally
+            For Each Fn In Served.Concat(Local)
+                If File.Exists(Fn) Then File.Delete(Fn)
+            Next
+        End Try
+    End Sub
+
+    ''' <summary>Job 5: an intake code is built from the morning column and its SIG saved to SIG_CONVERT.</summary>
+    <Fact>
+    Public Sub Intake_Code_Is_Generated_And_Its_SIG_Saved()
+        Const SIG As String = "TAKE ONE TESTDRUGUM EVERY MONDAY MORNING"
+        Dim F As Intake_Code_Gen = Zentaza.My.MyProject.Forms.Intake_Code_Gen
+        F.Instr_txt.Text = SIG
+        F.CheckBox1.Checked = True
+        F.Show()
+        F.AM_Qty.Value = 1
+        F.AM_ListBox.SetItemChecked(Intake_Code_Gen.Chk_Mon, True)
+        F.GetType.GetMethod("Set_buttons", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(F, Nothing)
+        Assert.Matches("^1(\.0*)?\(MO\);0;0;0$", F.Int_Code.Text)
+        Try
+            F.Cancel_Button.PerformClick()
+            Assert.Equal(F.Int_Code.Text, Sql("SELECT INTAKE_CODE FROM SIG_CONVERT WHERE SIG = @VALUE", Cmn_NonSQL.Cleanup_SIG(SIG)))
+        Finally
+            Sql("DELETE FROM SIG_CONVERT WHERE SIG = @VALUE", Cmn_NonSQL.Cleanup_SIG(SIG))
+        End Try
+    End Sub
+
+    ''' <summary>Job 6: contact us sends its mail with the attachment to the mail stand-in.</summary>
+    <Fact>
+    Public Sub Contact_Us_Mail_Arrives_With_Its_Attachment()
+        Dim Mail_Dir As String = Path.Combine(Root, ".run", "mail")
+        Dim Before As Integer = If(Directory.Exists(Mail_Dir), Directory.GetFiles(Mail_Dir).Length, 0)
+        Dim Attachment As String = Path.Combine(Temp_Dir, "screen_note.txt")
+        File.WriteAllText(Attachment, "what the screen showed")
+        Dim Comment As String = "Labels print blank since " & Now.Ticks
+        Dim F As Send_Info_2 = Zentaza.My.MyProject.Forms.Send_Info_2
+        F.Show()
+        Application.DoEvents()
+        F.email.Text = "pharmacist@pharmacy.example"
+        F.Telno.Text = "(555) 123-4567"
+        F.Contact.Text = "T. Pharm One"
+        F.Problem_Area.SelectedIndex = 1
+        F.Comment_Box.Text = Comment
+        Send_Info_Module.Add_Attachment(Attachment)
+        Assert.True(F.Send_Info_Button.Enabled)
+        Dim Boxes As New List(Of String)
+        F.Send_Info_Button.PerformClick()
+        Assert.True(Wait_Answering(Function() Directory.Exists(Mail_Dir) AndAlso Directory.GetFiles(Mail_Dir).Length > Before, Boxes), String.Join(" / ", Boxes))
+        Dim Eml As String = File.ReadAllText(Directory.GetFiles(Mail_Dir).OrderBy(Function(M) File.GetLastWriteTime(M)).Last)
+        Assert.Contains("screen_note.txt", Eml)
+        Assert.Contains("T. Pharm One", Eml)
+    End Sub
+
+    ''' <summary>Job 7: a message waiting for this workstation is shown by Mail_Inbox and removed when read.</summary>
+    <Fact>
+    Public Sub Mail_Inbox_Shows_And_Removes_This_Workstations_Message()
+        Sql("DELETE FROM MAIL WHERE WS_ID = @VALUE", Machine_GUID)
+        Sql("INSERT INTO MAIL (WS_ID, TSTMP, MESSAGE) VALUES (@VALUE, '2026-01-02 03:04:05.06', 'Please call support')", Machine_GUID)
+        License = Main_Module.Common.Get_Current_License(Machine_GUID)
+        Assert.Equal("Please call support^2026-01-02 03:04:05.06", License.Mail)
+        Dim F As Mail_Inbox = Zentaza.My.MyProject.Forms.Mail_Inbox
+        F.Show()
+        Application.DoEvents()
+        Assert.Equal("Please call support", F.RichTextBox1.Text)
+        Assert.Equal("1 Message", F.Nb_Messages.Text)
+        F.Button1.PerformClick()
+        Assert.Equal(0L, CLng(Sql("SELECT COUNT(*) FROM MAIL WHERE WS_ID = @VALUE", Machine_GUID)))
+    End Sub
+End Class
