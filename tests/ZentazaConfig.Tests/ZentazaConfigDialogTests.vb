@@ -27,7 +27,7 @@ Public Class ZentazaConfigDialogTests
         Common_Module.Common.Validate_All_Databases(Nothing)
         Common_Module.Common.Validate_Config_DB(False)
         Common_Module.Common.Validate_SQlite_Config_DB(False)
-        For Each Item In {"SECURITY USE", "USE PILL PHOTOS", "MAIL_USERID", "MAIL_PASSWORD", "MULTI USER"}
+        For Each Item In {"SECURITY USE", "USE PILL PHOTOS", "MAIL_USERID", "MAIL_PASSWORD", "MULTI USER", "ICON AM", "ICON PM", "ICON SP", "ICON HS", "ICON PRN"}
             Saved(Item) = Sql("SELECT CONCAT(KEEP, VALUECHAR) FROM CMN_CONFIG WHERE ITEM = @VALUE", Item)
         Next
         Set_Cmn("SECURITY USE", "False", "Y") : Set_Cmn("USE PILL PHOTOS", "False", "N")
@@ -409,6 +409,7 @@ Public Class ZentazaConfigDialogTests
     Public Sub Static_Workstation_Id_Is_Kept_And_Mailed_To_Support()
         Dim Since As Date = Now.AddSeconds(-1)
         Dim Id As String = ""
+        Dim Kept As String = Local_Value("STATIC WS_ID", "VALUECHAR")
         Secure()
         Answer(Of Static_WSID)(Sub(D)
                                    Id = D.WS_ID.Text
@@ -422,6 +423,7 @@ Public Class ZentazaConfigDialogTests
         F.SetStaticWorkStationIDToolStripMenuItem.PerformClick()
         Assert.Equal(32, Id.Length)
         Assert.Equal(Id, Local_Value("STATIC WS_ID", "VALUECHAR"))
+        If Kept = "" Then Common_Module.Common.Save_Local_Config_Element("STATIC WS_ID", "", 0, "Y")
         Dim Mail As String = Mail_With(Id, Since)
         Assert.NotNull(Mail)
         Assert.Contains("owner@pharmacy.test", Mail)
@@ -578,5 +580,15 @@ Public Class ZentazaConfigDialogTests
             Directory.Delete(Www, True)
             File.Delete(Global.Common.SQL_Cls.DataDir & "\CustomList.txt") : File.Delete(Global.Common.SQL_Cls.DataDir & "\CustomInstr.txt")
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Intake_Icons_Are_Saved_In_CMN_CONFIG()
+        Sql("DELETE FROM CMN_CONFIG WHERE ITEM LIKE 'ICON %'")
+        Answer(Of Icon_Chooser)(Sub(D) D.OK_Button.PerformClick())
+        Press(F.Choose_Icons)
+        Assert.Empty(Answers)
+        Assert.Equal(4L, Sql("SELECT COUNT(*) FROM CMN_CONFIG WHERE ITEM IN ('ICON AM', 'ICON PM', 'ICON SP', 'ICON HS') AND VALUECHAR = '' AND KEEP = 'Y'"))
+        Assert.Equal("N", Sql("SELECT KEEP FROM CMN_CONFIG WHERE ITEM = 'ICON PRN'"))
     End Sub
 End Class
