@@ -234,7 +234,8 @@ Public Class Thread_Installation_Info
         Catch ex As Exception
         End Try
 
-        mc.Dispose()
+        ' WMI is not there under Mono: mc stays Nothing.
+        If mc IsNot Nothing Then mc.Dispose()
 
         ' This runs over the whole string, config values included, so the saved copy holds
         ' collapsed spacing and later comparisons stay consistent.

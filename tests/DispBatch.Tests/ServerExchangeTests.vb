@@ -21,6 +21,7 @@ Public Class ServerExchangeTests
     Public Sub New()
         Main_Module.Common.Create_Databases()
         Main_Module.Common.Validate_All_Databases(Nothing)
+        Main_Module.Common.Validate_SQlite_Database("DISPERR")    ' the installer lays the local error tables
         Directory.CreateDirectory(Temp_Dir)
         Load_Config(False)
         Machine_GUID = Cmn_NonSQL.MachineGuid(Config.Common.Force_GUID)
