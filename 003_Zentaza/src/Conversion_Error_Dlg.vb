@@ -52,7 +52,7 @@ Public Class Conversion_Error_Dlg
         If Not Error_List.Warnings(Error_No).Error_Row Is Nothing Then
 
 
-            Dim RowArr(Me.DataGridView1.ColumnCount) As Object
+            Dim RowArr(Me.DataGridView1.ColumnCount - 1) As Object
             For i As Integer = 0 To Error_List.Warnings(Error_No).Error_Row.Count - 1
                 If i < RowArr.Length Then
                     ' Stored text has &comma in place of commas; it is turned back for display.

@@ -50,31 +50,32 @@ Public Module Extract_Module
 
     ''' <summary>
     ''' Runs the translator that Config.Common.Interface_Name names; any other interface's extract
-    ''' is already in the native format and is taken as it is.
+    ''' is already in the native format and is taken as it is. The translator is not disposed: its
+    ''' Dispose empties the warning list it returned.
     ''' </summary>
     Public Function Convert_Extract(ByVal Extract As String, ByVal OutFile As String) As Return_Convert_Struc_V2
         Dim Ret As New Return_Convert_Struc_V2 With {.Valid = True, .Field_List = New List(Of Interface_Fields), .Warnings = New List(Of Interface_Conversion_Message)}
         Select Case Config.Common.Interface_Name
             Case "McKesson", "Enterprise Rx"
-                Using T As New McKesson : Ret = T.executeTranslate(Extract, OutFile, Config) : End Using
+                Ret = New McKesson().executeTranslate(Extract, OutFile, Config)
             Case "PioneerRx"
-                Using T As New Pioneer_Rx : Ret = T.Translate_Pioneer(Extract, OutFile, Config) : End Using
+                Ret = New Pioneer_Rx().Translate_Pioneer(Extract, OutFile, Config)
             Case "Prism"
-                Using T As New Prism : Ret = T.executeTranslate(Extract, OutFile, Config) : End Using
+                Ret = New Prism().executeTranslate(Extract, OutFile, Config)
             Case "Pharmaserv"
-                Using T As New Pharmaserv : Ret = T.executeTranslate(Extract, OutFile, Config) : End Using
+                Ret = New Pharmaserv().executeTranslate(Extract, OutFile, Config)
             Case "Axys"
-                Using T As New Axys_Translator : Ret = T.Translate_Axys(Extract, OutFile, Config) : End Using
+                Ret = New Axys_Translator().Translate_Axys(Extract, OutFile, Config)
             Case "PacMed Generic with NDC"
-                Using T As New PacMed_Generic_NDC : Ret = T.executeTranslate(Extract, OutFile, Config) : End Using
+                Ret = New PacMed_Generic_NDC().executeTranslate(Extract, OutFile, Config)
             Case "PharmacyRx"
-                Using T As New pharmacyRX : Ret = T.executeTranslate(Extract, OutFile, Config) : End Using
+                Ret = New pharmacyRX().executeTranslate(Extract, OutFile, Config)
             Case "Liberty"
-                Using T As New Liberty : Ret = T.executeTranslate(Extract, OutFile, Config) : End Using
+                Ret = New Liberty().executeTranslate(Extract, OutFile, Config)
             Case "RxGenesys"
-                Using T As New RxGenesys : Ret.Valid = T.executeTranslate(Extract, OutFile) : End Using
+                Ret.Valid = New RxGenesys().executeTranslate(Extract, OutFile)
             Case "MicroMerchant"
-                Using T As New MicroMerchant_Cloud : Ret = T.Translate_MMerchant_Cloud(Extract, OutFile) : End Using
+                Ret = New MicroMerchant_Cloud().Translate_MMerchant_Cloud(Extract, OutFile)
             Case Else
                 IO.File.Copy(Extract, OutFile, True)
         End Select
@@ -179,6 +180,8 @@ Public Module Extract_Module
             Dim P As Patient_Import_Struc = Patient_Import_List(x)
             Dim Info As Non_SQL.Patient_Info_Struc = Patient_Info_List(x)
             Dim Ret As New Non_SQL.Import_Return_Struc With {.Success = True, .Warning_Msg = ""}
+            ' Common's patient update reads the first letter of SEX: an extract without one gives "?".
+            If Info.SEX Is Nothing OrElse Info.SEX.Trim.Length = 0 Then Info.SEX = "?"
             Select Case P.Action
                 Case "NEW"
                     Info.IDNO = Common.Get_Next_IDNO()

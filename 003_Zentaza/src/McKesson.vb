@@ -378,6 +378,8 @@ Public Class McKesson
         Dim currentPatient As patientStrc
 
         Result.Valid = False
+        Result.Field_List = New List(Of Interface_Fields)
+        Result.Warnings = New List(Of Interface_Conversion_Message)
         Result.Field_List.AddRange(Build_Field_List)
 
         Using parser As New Microsoft.VisualBasic.FileIO.TextFieldParser(infile)

@@ -269,7 +269,7 @@ Public Class MicroMerchant_Cloud
                                 'M_line Conversion
                                 Reset_Struc()
                                 DispFile = Reformat_M_Line(DispFile)
-                                M_Line = Common.Read_M_Line(DispFile, False)
+                                M_Line = Common.Read_M_Line(DispFile.Substring(1), False)
                                 Try
                                     Ary_SIG = Strings.Split(M_Line.RX_Intake_Code, ";")
                                     For I1 = 0 To Ary_SIG.Length - 1

@@ -404,7 +404,7 @@ Public Class RxGenesys
                     If ln.Substring(0, 1).ToUpper = "M" Then
                         ' Parses with the configured Force_Db_Desc setting; a parse failure ends
                         ' the whole conversion through the Catch below.
-                        M_Line = Common.Read_M_Line(ln, Config.Std.Force_Db_Desc)
+                        M_Line = Common.Read_M_Line(ln.Substring(1), Config.Std.Force_Db_Desc)
                         ' The form must be replaced before the line is rebuilt, otherwise the
                         ' original code is what gets encrypted.
                         M_Line.RX_Form = Replace_Form(M_Line.RX_Form)
