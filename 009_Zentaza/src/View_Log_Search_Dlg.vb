@@ -44,7 +44,7 @@ Public Class View_Log_Search_Dlg
 
         Dim Con2 As New SQL_Cls.SQL_Connectors(1)
 
-        If OpenConnection2(Con2.Conn, History_DataBase, True, True) Then
+        If Common.OpenConnection2(Con2.Conn, Common.History_DataBase, True, True) Then
 
             With Con2.Cmd
                 ' Appends, so the command text must start empty.
@@ -93,7 +93,7 @@ Public Class View_Log_Search_Dlg
 
     Private Sub Search_Dlg_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        Me.Icon = Get_App_Icon(False)
+        Me.Icon = Common.Get_App_Icon(False)
 
         Config_CB.Items.Clear()
         Config_CB.Items.Add("Any Config")
@@ -102,7 +102,7 @@ Public Class View_Log_Search_Dlg
         Component_CB.Items.Add("Any Component")
 
         Dim Con2 As New SQL_Cls.SQL_Connectors(1)
-        If OpenConnection2(Con2.Conn, History_DataBase, True, True) Then
+        If Common.OpenConnection2(Con2.Conn, Common.History_DataBase, True, True) Then
             Dim Sql As String
             With Con2
                 Sql = " SELECT DISTINCT CONFIG_NAME FROM CFG_LOG"
@@ -160,7 +160,7 @@ Public Class View_Log_Search_Dlg
             ' Raises SubComponent_CB's handler, which reloads Field_CB.
             SubComponent_CB.SelectedIndex = 0
 
-            If OpenConnection2(Con2.Conn, History_DataBase, True, True) Then
+            If Common.OpenConnection2(Con2.Conn, Common.History_DataBase, True, True) Then
 
                 Con2.Cmd.CommandText = " SELECT DISTINCT FIELD FROM CFG_LOG_DETAILS"
                 With Con2.Cmd
@@ -207,7 +207,7 @@ Public Class View_Log_Search_Dlg
         Field_CB.Items.Add("Any Field")
         Field_CB.SelectedIndex = 0
 
-        If OpenConnection2(Con1.Conn, History_DataBase, True, True) Then
+        If Common.OpenConnection2(Con1.Conn, Common.History_DataBase, True, True) Then
 
             Con1.Cmd.CommandText = " SELECT DISTINCT FIELD FROM CFG_LOG_DETAILS"
             With Con1.Cmd
