@@ -391,16 +391,20 @@ Public Class ZentazaConfigDialogTests
     <Fact>
     Public Sub Communication_Method_Test_Reaches_The_Vendor_Stand_In_And_Sets_The_Method()
         Dim Before As String = Local_Value("COMM METHOD", "VALUECHAR")
-        Dim Result As String = ""
+        Dim Result As String = "", Socket As String = ""
         Answer(Of Comm_Method)(Sub(D)
                                    D.Try_Ngrok.PerformClick()
                                    Pump_Until(Function() D.Ngrok_Result.Text.Length > 0)
                                    Result = D.Ngrok_Result.Text
                                    If D.Set_NGrok.Visible Then D.Set_NGrok.PerformClick()
+                                   D.Try_Socket.PerformClick()
+                                   Pump_Until(Function() D.Socket_Result.Text.Length > 0)
+                                   Socket = D.Socket_Result.Text
                                    D.Button5.PerformClick()
                                End Sub)
         F.SwitchWebServiceProviderToolStripMenuItem.PerformClick()
         Assert.StartsWith("Valid Connection", Result)
+        Assert.StartsWith("Valid Socket Connection", Socket)
         Assert.Equal("WG", Local_Value("COMM METHOD", "VALUECHAR"))
         Common_Module.Common.Save_Local_Config_Element("COMM METHOD", Before, 0, "Y")
     End Sub
