@@ -39,16 +39,18 @@ Public Class PatientInfo
         If Action = "New" Then
             IDNO = Common.Get_Next_IDNO()
             Suspended = False
+            Orig_Facility = ""
             For Each T As TextBox In {LastNameTextBox, FirstNameTextBox, BirthNameTextBox, FileIdTextBox, Adress1TxtBox, Adress2TextBox,
                                       City_TextBox, State_TextBox, ZipCode_TextBox, phone_TextBox, Location_Txt, Patient_Doctor, Patient_Dr_ID,
                                       FAC_MI, Next_Due_Date, Allergies, Diagnosis, Other_Info, Patient_Comment}
                 T.Text = ""
             Next
+            Patient_Dr_ID.Text = "-1"
             BirthDateDateTimePicker.Value = Today
-            Sex_CB.SelectedIndex = 2 : Language_Box.SelectedIndex = 0
+            Sex_CB.SelectedIndex = 2 : Language_Box.SelectedIndex = Dflt_Language_Index
             Fac_ID.Text = "" : Config_List.Text = "" : Custom_Set.SelectedIndex = 0 : Intake_Times.Text = ""
             Import_Freeze.Checked = False
-            Picture.Image = Nothing
+            PictureBox1.Image = My.Resources.No_image
         Else
             IDNO = CInt(Main.DataGridView2.SelectedRows(0).Cells(IDNO_Loc).Value)
             Dim P As Patient_Info_Struc = Common.Read_Current_Patient_Info(IDNO)
@@ -62,6 +64,8 @@ Public Class PatientInfo
             AM_Received.Text = P.AM_Rcv_Time : PM_Received.Text = P.PM_Rcv_Time : SP_Received.Text = P.SP_Rcv_Time : HS_Received.Text = P.HS_Rcv_Time
             Dim B As Date
             If Date.TryParse(P.BIRTHDATE, B) AndAlso B >= BirthDateDateTimePicker.MinDate Then BirthDateDateTimePicker.Value = B
+            ' A patient without gender or language shows Unknown and the default language.
+            Sex_CB.SelectedIndex = 2 : Language_Box.SelectedIndex = Dflt_Language_Index
             For I As Integer = 0 To Sex_CB.Items.Count - 1
                 If P.SEX IsNot Nothing AndAlso P.SEX.Length > 0 AndAlso Sex_CB.Items(I).ToString.StartsWith(P.SEX.ToUpper) Then Sex_CB.SelectedIndex = I
             Next
@@ -69,6 +73,9 @@ Public Class PatientInfo
                 If P.LANGUAGE IsNot Nothing AndAlso P.LANGUAGE.Length > 0 AndAlso Language_Box.Items(I).ToString.StartsWith(P.LANGUAGE.ToUpper) Then Language_Box.SelectedIndex = I
             Next
             Suspended = (P.SUSPEND = "Y")
+            Orig_Facility = P.FACILITY_ID
+            Set_Lock(usrProfile.pUserProfile.Logon_User_Id & "|" & Environment.MachineName)
+            PictureBox1.Image = If(Common.Find_Patient_Image_In_DB(IDNO), My.Resources.No_image)
             Load_Meds()
             Log_Patient_View()
         End If
@@ -86,6 +93,31 @@ Public Class PatientInfo
         Updates_Made = False
         PatientInfo_Resize = False
         Set_buttons()
+    End Sub
+
+    ''' <summary>
+    ''' PATIENT.LOCKED: "user|workstation" while the patient is open here (Main's Edit refuses
+    ''' it to others), "0" again once the screen closes.
+    ''' </summary>
+    Private Sub Set_Lock(Value As String)
+        Dim SQL As New Common.SQL_Cls.SQL_Connectors(1)
+        If Common.OpenConnection2(SQL.Conn, Common.Manual_Interface_DataBase, True, False) Then
+            SQL.Cmd = SQL.Conn.CreateCommand
+            SQL.Cmd.CommandText = "UPDATE PATIENT SET LOCKED = @LOCKED WHERE IDNO = @IDNO"
+            SQL.Cmd.Parameters.AddWithValue("@LOCKED", Value)
+            SQL.Cmd.Parameters.AddWithValue("@IDNO", IDNO)
+            Try
+                SQL.Cmd.ExecuteNonQuery()
+            Catch ex As Exception
+                Common.Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name, SQL.Cmd.CommandText, ex.Message)
+            End Try
+            SQL.Conn.Close()
+        End If
+        SQL.Dispose()
+    End Sub
+
+    Private Sub PatientInfo_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If Action = "Edit" Then Set_Lock("0")
     End Sub
 
     ''' <summary>The patient's MEDS rows, one grid row each, cells in Meds_Cols order.</summary>
@@ -152,14 +184,23 @@ Public Class PatientInfo
         End If
     End Sub
 
-    ''' <summary>A photo file picked for the patient.</summary>
+    ''' <summary>
+    ''' A photo file picked for the patient: shown (fitted to the photo box) and stored at once in
+    ''' PATIENT_PHOTOS as hex text of its PNG, as the photo's removal (Clear Picture) is.
+    ''' </summary>
     Public Sub Picture_Choose(sender As Object, e As EventArgs)
         Dim Dlg As New OpenFileDialog
         Dlg.Filter = "Images|*.jpg;*.jpeg;*.png;*.bmp;*.gif"
         If Dlg.ShowDialog() = DialogResult.OK Then
-            Picture.Image = Image.FromFile(Dlg.FileName)
-            Updates_Made = True
-            Set_buttons()
+            Dim Img As Image = ResizeImage(Image.FromFile(Dlg.FileName), PictureBox1.Size)
+            Dim Facility_GUID As String = Guid.NewGuid().ToString()
+            For Each F As Facility_Struc In Config.Common.Facilities
+                If F.Facility_ID.Trim.ToUpper = Fac_ID.Text.Trim.ToUpper Then Facility_GUID = F.Facility_GUID
+            Next
+            Using Ms As New IO.MemoryStream
+                Img.Save(Ms, Imaging.ImageFormat.Png)
+                If Common.Save_Patient_Photo(BitConverter.ToString(Ms.ToArray).Replace("-", ""), IDNO, Facility_GUID) Then PictureBox1.Image = Img
+            End Using
         End If
         Dlg.Dispose()
     End Sub

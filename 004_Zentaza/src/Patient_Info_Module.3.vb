@@ -368,9 +368,9 @@ Partial Module Patient_Info_Module
             Audit_Record = Main_Module.Common.Insert_Log(IDNO, Audit_Info, usrProfile.pUserProfile.Logon_User_Id, Config.Common.Manual_Int_Log, "MANUAL INT")
             If Audit_Record <> -1 Then
 
-                ' A LastName of Nothing is taken to mean no stored patient was read. One NEW
+                ' An IDNO of -1 (the reset record) means no stored patient was read. One NEW
                 ' PATIENT line is written instead of field-by-field details.
-                If Old_Patient_Info.LastName Is Nothing Then
+                If Old_Patient_Info.IDNO = -1 Then
                     Common.Insert_Log_Details(Audit_Record, "NEW PATIENT", "", Audit_Info, Audit_Info, Config.Common.Manual_Int_Log)
                 ElseIf Num_changes > 0 Then
                     Common.Insert_Log_Details(Audit_Record, "LASTNAME", Old_Patient_Info.LastName, PatientInfo.LastNameTextBox.Text, Audit_Info, Config.Common.Manual_Int_Log)
