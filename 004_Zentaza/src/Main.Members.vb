@@ -21,6 +21,9 @@ Partial Public Class Main
             usrProfile.Authenticate_User("Public", "Public", "", Config.Common)
         End If
         Load_ManualConfig()
+        ' MEDS brought in line with the drug database and refills capped, in the background.
+        Dim Startup As New Thread_Startup
+        Startup.Run_Startup_Tasks()
         If Manual_Config.Main_Size.Width > 0 Then Size = Manual_Config.Main_Size
         Show_Active_Only.Checked = Manual_Config.Show_Active_Only
         Datagrid_Create(DataGridView2, Patient_Cols, "PATIENT")
@@ -221,6 +224,37 @@ Partial Public Class Main
         End If
         SQL.Dispose()
         Datagrid_Load(DataGridView2, Patient_Cols, "PATIENT", "", True)
+    End Sub
+
+    ''' <summary>
+    ''' Calendar: the listed patients' due dates (LAST_DISP_DATE) go to DispBatch's calendar print,
+    ''' DataDir\DSPCALENDAR.TXT encrypted: "facility column|page per facility", then
+    ''' "Last|First|Comments|Due|Facility|IDNO|Other" a patient.
+    ''' </summary>
+    Private Sub Calendar_Click(sender As Object, e As EventArgs) Handles CalendarToolStripMenuItem.Click
+        Reset_Auto_Logoff_Timer()
+        Dim By_Facility As Boolean = Not Common.Run_In_LTC_Mode AndAlso Config.Common.Facilities.Count > 0
+        Dim Lines As New List(Of String) From {By_Facility.ToString & "|" &
+            (By_Facility AndAlso MsgBox("Print one page per facility ?", MsgBoxStyle.YesNo, "Calendar") = MsgBoxResult.Yes).ToString}
+        Dim SQL As New Global.Common.SQL_Cls.SQL_Connectors(1)
+        If Common.OpenConnection2(SQL.Conn, Common.Manual_Interface_DataBase, True, False) Then
+            SQL.Cmd = SQL.Conn.CreateCommand
+            SQL.Cmd.CommandText = "SELECT LASTNAME, FIRSTNAME, COMMENT, LAST_DISP_DATE, FACILITY_ID, IDNO, OTHER_INFO FROM PATIENT WHERE IDNO = @IDNO"
+            For Each Row As DataGridViewRow In DataGridView2.Rows
+                SQL.Cmd.Parameters.Clear()
+                SQL.Cmd.Parameters.AddWithValue("@IDNO", Row.Cells(IDNO_Loc).Value.ToString)
+                SQL.Rdr = SQL.Cmd.ExecuteReader
+                If SQL.Rdr.Read Then
+                    Lines.Add(String.Join("|", Enumerable.Range(0, 7).Select(Function(I) If(I = 3 And Not IsDBNull(SQL.Rdr(3)), Format(SQL.Rdr(3), "yyyy-MM-dd"),
+                                                                                         SQL.Rdr(I).ToString.Replace("|", " ").Replace(vbCrLf, " ")))))
+                End If
+                SQL.Rdr.Close()
+            Next
+            SQL.Conn.Close()
+        End If
+        SQL.Dispose()
+        Dim W As New IO.StreamWriter(Global.Common.SQL_Cls.DataDir & "\DSPCALENDAR.TXT", False)
+        W.Write(Cmn_NonSQL.AES_Encrypt(String.Join(vbCrLf, Lines))) : W.Close() : W.Dispose()
     End Sub
 
     Private Sub Column_Select(View As String)
