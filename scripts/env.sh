@@ -68,11 +68,16 @@ lay_datadir() {
       ('MYSQL_USER', '$DB_USER', 0, 'Y', 0), ('MYSQL_PW', '$DB_PASS', 0, 'Y', 0),
       ('MYSQL_STORE_ID', '', 0, 'Y', 0), ('MYSQL_NEW_INSTALL', 'False', 0, 'Y', 0);"
   fi
-  # the installer's STDSETS.DB3 (Custom Set Maker's built-in sets): table STD_SETS from DISPDDL, no rows
-  if [ ! -s "$DATADIR/STDSETS.DB3" ] && [ -f "$DATADIR/DISPDDL.DB3" ]; then
-    sqlite3 "$DATADIR/STDSETS.DB3" "CREATE TABLE STD_SETS ($(sqlite3 "$DATADIR/DISPDDL.DB3" "SELECT group_concat(COL_NAME || ' ' ||
-      COL_TYPE, ', ') FROM DDL_DEF WHERE DB_NAME='STDSETS' AND TB_NAME='STD_SETS' AND ENGINE='SQLITE'"));"
-  fi
+  # local files the installer lays, their tables from DISPDDL and no rows: STDSETS.DB3 (Custom Set
+  # Maker's built-in sets), DISPERR.DB3 (the error tables the tray start reads)
+  local db tb
+  for db in STDSETS DISPERR; do
+    [ -s "$DATADIR/$db.DB3" ] || [ ! -f "$DATADIR/DISPDDL.DB3" ] && continue
+    for tb in $(sqlite3 "$DATADIR/DISPDDL.DB3" "SELECT DISTINCT TB_NAME FROM DDL_DEF WHERE DB_NAME='$db' AND ENGINE='SQLITE'"); do
+      sqlite3 "$DATADIR/$db.DB3" "CREATE TABLE $tb ($(sqlite3 "$DATADIR/DISPDDL.DB3" "SELECT group_concat(COL_NAME || ' ' ||
+        COL_TYPE, ', ') FROM DDL_DEF WHERE DB_NAME='$db' AND TB_NAME='$tb' AND ENGINE='SQLITE'"));"
+    done
+  done
 }
 
 install_programs() {
