@@ -12,4 +12,6 @@ fi
 exe="$PROGRAMDIR/$prog.exe"
 [ -f "$exe" ] || { echo "no program named $prog"; exit 1; }
 cd "$PROGRAMDIR"
+# on a display of your own (DISPLAY set, e.g. an Xvfb with a tray host such as trayer) or a fresh Xvfb
+[ -n "${DISPLAY:-}" ] && exec mono "$exe" "$@"
 exec xvfb-run -a -s "-screen 0 1600x1000x24" mono "$exe" "$@"
