@@ -1,0 +1,179 @@
+Imports System.IO
+Imports MySql.Data.MySqlClient
+Imports Xunit
+Imports MM = Zentaza.Main_Module
+
+''' <summary>
+''' Pick-To-Light's jobs on this machine, against the FTDI stand-in's devices (state files in a
+''' folder of this test run) and a history label made the way DispBatch stores it: PTLTEST, JOHN,
+''' printed 2014-01-11, ASPIRIN (one in the morning, NDC 00000000001, in drawer 5 of the rack) and
+''' METFORMIN (morning and evening, in no drawer). Each test removes what it put in history, stats
+''' and config.
+''' </summary>
+Public Class PickToLightTests
+    Implements IDisposable
+
+    Private Const T1 As String = "2014-01-11 09:00:00.10"
+    Private Const F1 As String = "FF1,PTLTEST,JOHN,,1950/01/01,,,,,,,2014/01/16,28"
+    ' The stand-in keeps its devices for the whole run, each writing to the folder it started in.
+    Private Shared ReadOnly Devices As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ftdi")
+    Private ReadOnly Messages As New List(Of String)
+    Private ReadOnly Boxes As Windows.Forms.Timer
+    Private ReadOnly Lcl_Saved As New List(Of Object())
+
+    Private Shared Function F() As Zentaza.Form1
+        Return Zentaza.My.MyProject.Forms.Form1
+    End Function
+
+    Public Sub New()
+        Environment.SetEnvironmentVariable("ZENTAZA_FTDI_DIR", Devices)
+        MM.Common.Create_Databases()
+        MM.Common.Validate_All_Databases(Nothing)
+        Clean_Up()
+        Hist("INSERT INTO HISTORY (CALL_TSTMP, NAME, DATERANGE, LABEL_TYPE, RESULT, FILENAME, F_LINE, FACILITY, CALLER, PAPERTYPE, PAPERSIZE, CONFIG, NBMEDS, PTL_FILLED, VERSION) VALUES " &
+             "('" & T1 & "', 'PTLTEST, JOHN', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'PTL_F1.TXT', '" & F1 & "', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 2, 'N', '')")
+        Hist("INSERT INTO HIST_SOFTFILE (CALL_TSTAMP, SEQ, LINE) VALUES ('" & T1 & "', 0, '" & F1 & "'), " &
+             "('" & T1 & "', 1, 'M101,ASPIRIN,TAB,81MG,28,TAKE ONE DAILY,DR WHO,1;0;0;0,00000000001,2'), " &
+             "('" & T1 & "', 2, 'M102,METFORMIN,TAB,500MG,56,TAKE ONE TWICE DAILY,DR WHO,1;0;1;0,00000000002,2')")
+        Hist("INSERT INTO HIST_SOFTFILE_DETAIL (CALL_TSTAMP, NB_CELLS, PRINT_DETAIL) VALUES ('" & T1 & "', 28, 'Standard')")
+        Lcl("SELECT ITEM, VALUECHAR, VALUEINT, KEEP, CONFIG_NO FROM LCL_CONFIG WHERE ITEM LIKE 'PTL%' OR ITEM LIKE 'VFA_%'", Lcl_Saved)
+        Lcl("DELETE FROM LCL_CONFIG WHERE ITEM LIKE 'PTL%' OR ITEM LIKE 'VFA_%'")
+        Lcl("INSERT INTO LCL_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP, CONFIG_NO) VALUES ('VFA_QTY_COLOR', '1^^Green', 1, 'Y', -1), ('PTL NDC LEVEL', '', 11, 'Y', -1), " &
+            "('PTL_RACK_NDC', '00000000001|4|F|DRAWER5|B1|12/2030|', 5, 'Y', 0)")
+        Boxes = Answer_Message_Boxes(Messages)
+        F.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        MM.Meds_Flashed = 0
+        F.Close()
+        Boxes.Stop()
+        Zentaza.My.MyProject.Forms.Form1 = Nothing
+        Clean_Up()
+        Lcl("DELETE FROM LCL_CONFIG WHERE ITEM LIKE 'PTL%' OR ITEM LIKE 'VFA_%'")
+        For Each Saved In Lcl_Saved
+            Lcl("INSERT INTO LCL_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP, CONFIG_NO) VALUES (@P0, @P1, @P2, @P3, @P4)", Nothing, Saved)
+        Next
+        Hist("DELETE FROM STATS2 WHERE PRINT_TYPE = 'PTL' AND AUTO = 0", "DISPSTATS")
+    End Sub
+
+    Private Shared Sub Clean_Up()
+        Hist("DELETE FROM HISTORY WHERE CALL_TSTMP >= '2014-01-11' AND CALL_TSTMP < '2014-01-12'")
+        Hist("DELETE FROM HIST_SOFTFILE WHERE CALL_TSTAMP >= '2014-01-11' AND CALL_TSTAMP < '2014-01-12'")
+        Hist("DELETE FROM HIST_SOFTFILE_DETAIL WHERE CALL_TSTAMP >= '2014-01-11' AND CALL_TSTAMP < '2014-01-12'")
+        Hist("DELETE FROM PTL_RACK_STATS WHERE PATIENT_NAME LIKE 'PTLTEST%'", "DISPSTATS")
+    End Sub
+
+    Private Shared Function Hist(Text As String, Optional DB As String = "ZENTAZAHIST") As Object
+        Dim Conn As MySqlConnection = Nothing
+        Assert.True(MM.Common.OpenConnection2(Conn, DB, False, False))
+        Using Cmd As MySqlCommand = Conn.CreateCommand
+            Cmd.CommandText = Text
+            Hist = Cmd.ExecuteScalar
+        End Using
+        Conn.Close()
+    End Function
+
+    ''' <summary>Runs Text on this machine's DISPCFG.DB3 (parameters @P0.. from Values), rows into Into.</summary>
+    Private Shared Function Lcl(Text As String, Optional Into As List(Of Object()) = Nothing, Optional Values As Object() = Nothing) As Object
+        Using Lite As New SQLite.SQLiteConnection("Data Source=" & Global.Common.SQL_Cls.DataDir & "/DISPCFG.DB3")
+            Lite.Open()
+            Using Cmd = Lite.CreateCommand
+                Cmd.CommandText = Text
+                If Values IsNot Nothing Then
+                    For I = 0 To Values.Length - 1
+                        Cmd.Parameters.AddWithValue("@P" & I, Values(I))
+                    Next
+                End If
+                If Into Is Nothing Then Return Cmd.ExecuteScalar
+                Using Rdr = Cmd.ExecuteReader
+                    While Rdr.Read
+                        Dim Row(Rdr.FieldCount - 1) As Object
+                        Rdr.GetValues(Row)
+                        Into.Add(Row)
+                    End While
+                End Using
+            End Using
+        End Using
+        Return Nothing
+    End Function
+
+    ''' <summary>One value (key=value line) of a device's state file.</summary>
+    Private Shared Function Device(Name As String, Key As String) As String
+        For Each Line In File.ReadAllLines(Path.Combine(Devices, Name & ".txt"))
+            If Line.StartsWith(Key & "=") Then Return Line.Substring(Key.Length + 1)
+        Next
+        Return Nothing
+    End Function
+
+    Private Shared Sub Select_Label()
+        F.DGV_Patient.ClearSelection()
+        F.DGV_Patient.Rows.Cast(Of DataGridViewRow).First(Function(R) R.Cells(0).Value.ToString = "PTLTEST, JOHN").Selected = True
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Select_Med(Index As Integer)
+        F.DGV_Med.ClearSelection()
+        F.DGV_Med.Rows(Index).Selected = True
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Answers each message box that opens (Mono's is a form of its own) with OK, keeping its text.</summary>
+    Private Shared Function Answer_Message_Boxes(Texts As List(Of String)) As Windows.Forms.Timer
+        Dim Tm As New Windows.Forms.Timer With {.Interval = 300}
+        AddHandler Tm.Tick, Sub()
+                                For Each Fm As Form In Application.OpenForms.Cast(Of Form).ToList
+                                    If Fm.GetType.Name = "MessageBoxForm" Then
+                                        Texts.Add(String.Join(" ", Fm.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Select(Function(Fi) TryCast(Fi.GetValue(Fm), String))))
+                                        Fm.Close()
+                                    End If
+                                Next
+                            End Sub
+        Tm.Start()
+        Return Tm
+    End Function
+
+    ''' <summary>Runs Act each time a form of type T is open, from inside the modal loop.</summary>
+    Private Shared Function When_Open(Of T As Form)(Act As Action(Of T)) As Windows.Forms.Timer
+        Dim Tm As New Windows.Forms.Timer With {.Interval = 300}
+        AddHandler Tm.Tick, Sub()
+                                For Each Fm As Form In Application.OpenForms
+                                    If TypeOf Fm Is T AndAlso Fm.Visible Then Tm.Stop() : Act(DirectCast(Fm, T)) : Tm.Start() : Exit For
+                                Next
+                            End Sub
+        Tm.Start()
+        Return Tm
+    End Function
+
+    <Fact>
+    Public Sub A_Selected_Medication_Lights_The_Cells_The_Board_Shows()
+        Select_Label()
+        Select_Med(1)                                   ' METFORMIN: morning and evening, every day
+        Assert.NotNull(F.CB_1_1_1.Image)                ' week 1, morning, day 1
+        Assert.Null(F.CB_1_2_1.Image)
+        ' 28 days on the 28-cell board: four weeks of four intake columns, morning and evening lit green.
+        For Row = 1 To 7
+            Assert.Equal("G.G.G.G.G.G.G.G.", Device("board28", "row" & Row))
+        Next
+        Assert.Contains("Not found in any Drawer", F.Result.Text)
+        F.Clr_Button.PerformClick()
+        Assert.Equal("................", Device("board28", "row1"))
+    End Sub
+
+    <Fact>
+    Public Sub A_Medication_In_The_Rack_Lights_Its_Drawer_Once_Its_Barcode_Is_Scanned()
+        Select_Label()
+        Dim Asked As New List(Of String)
+        Using Tm = When_Open(Of Zentaza.Barcode_Validation)(Sub(D)
+                                                                   Asked.Add(D.Lookup_Barcode & "|" & Device("rack", "drawer"))
+                                                                   D.Drawer_Barcode.Text = "DRAWER5"
+                                                               End Sub)
+            Select_Med(0)                               ' ASPIRIN, drawer 5
+        End Using
+        Assert.Equal({"DRAWER5|5"}, Asked)
+        Assert.Contains("NDC : 00000000001 Found in Drawer #5", F.Result.Text)
+        Assert.Equal("5", Device("rack", "drawer"))
+        Assert.Equal("G...G...G...G...", Device("board28", "row1"))
+    End Sub
+End Class
