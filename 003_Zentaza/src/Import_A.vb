@@ -103,6 +103,9 @@ Public Class Import_A
                 Set_Color(Patient_DGV, Patient_DGV.RowCount - 1, "Action")
             End With
         Next
+        ' Mono selects the first row while it is added, before its name is set: its meds are
+        ' loaded here.
+        Patient_DGV_SelectionChanged(Patient_DGV, EventArgs.Empty)
 
         Common.DoEvents()
 

@@ -333,9 +333,9 @@ Next_Loop:
         End If
 
         ' A missing field becomes -1 and is then clamped to 0.
-        If Not Get_Info(WORK_STR, M_Record.Refills, -1) Then M_Record.Refills = -1
+        If Not Get_Info(WORK_STR, WORK_STR_2, -1) Then WORK_STR_2 = "-1"
         Try
-            Int_1 = M_Record.Refills
+            Int_1 = WORK_STR_2
             ' Values above 100 become 99, while 100 itself stays 100. A negative value gives 0,
             ' and a value that doesn't fit a Short gives 0.
             If Int_1 > 100 Then

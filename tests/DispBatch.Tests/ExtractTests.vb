@@ -15,6 +15,8 @@ Public Class ExtractTests
 
     Private Shared ReadOnly Samples As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Samples"))
     Private ReadOnly Saved_Config As Global.Common.Non_SQL.Config_Struc
+    ''' <summary>The meds the review listed for its selected patient when it opened.</summary>
+    Private Shared Review_Meds As Integer
 
     Public Sub New()
         Main_Module.Common.Create_Databases()
@@ -71,7 +73,12 @@ Public Class ExtractTests
                                         F.Close()
                                     ElseIf TypeOf F Is Import_A AndAlso F.Visible Then
                                         With CType(F, Import_A)
-                                            If .OK_Button.Visible Then .OK_Button.PerformClick() Else .Close_Button.PerformClick()
+                                            If .OK_Button.Visible Then
+                                                Review_Meds = .Meds_DGV.RowCount + .Other_Meds_DGV.RowCount
+                                                .OK_Button.PerformClick()
+                                            Else
+                                                .Close_Button.PerformClick()
+                                            End If
                                         End With
                                     End If
                                 Next
@@ -153,6 +160,7 @@ Public Class ExtractTests
         Import_Run_In_DB.Checked = True
         Assert.Empty(Run_Extract("Enterprise Rx", "McKesson_Order1.dat"))
         Assert.False(Import_Run_In_DB.Checked)
+        Assert.Equal(2, Review_Meds)
         Dim IDNO As Integer = CInt(Sql("SELECT IDNO FROM PATIENT WHERE LASTNAME = 'ZZTEST' AND FIRSTNAME = 'JANE'"))
         Assert.Equal("NEW", Patient_Import_List(0).Action)
         Assert.Equal("SUCCESS", Patient_Import_List(0).Result)
@@ -167,6 +175,7 @@ Public Class ExtractTests
             File.Delete(One_Med)
         End Try
         Assert.Equal("REPLACE", Patient_Import_List(0).Action)
+        Assert.Equal(2, Review_Meds)   ' the med in the file and the one missing from it
         Assert.Contains(Patient_Import_List(0).Meds, Function(M) M.Not_In_File And M.Action = "DELETE" And M.Result = "SUCCESS")
         Assert.Equal("ASPIRIN CA", CStr(Sql("SELECT GROUP_CONCAT(NAME) FROM MEDS WHERE IDNO = " & IDNO)))
     End Sub
