@@ -31,7 +31,10 @@ Public Class ExtractTests
         Config = Saved_Config
         Import_Run_In_DB.Checked = False
         Delete_Test_Patients()
-        If File.Exists(Global.Common.SQL_Cls.DataDir & "\ZENTAZA_CONVERTED.DAT") Then File.Delete(Global.Common.SQL_Cls.DataDir & "\ZENTAZA_CONVERTED.DAT")
+        ' The converted file and the translators' work files.
+        For Each Work As String In {"ZENTAZA_CONVERTED.DAT", "PACMED_Clean.DAT", "PhServ_Sorted.DAT", "PhServ_Out.DAT", "PRISM_SORTED.DAT"}
+            File.Delete(Path.Combine(Global.Common.SQL_Cls.DataDir, Work))
+        Next
     End Sub
 
     Private Shared Function Sql(Text As String) As Object
