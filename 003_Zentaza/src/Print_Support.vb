@@ -64,7 +64,11 @@ Public Module Print_Support
     Public Patient_Photo As Image
     Public PharmLogo As Image
     Public App_Logo As Image
-    Public Warning As Image = SystemIcons.Warning.ToBitmap
+    Public ReadOnly Property Warning As Image
+        Get
+            Return My.Resources.warning
+        End Get
+    End Property
 
     Public Structure Label_Cell_Print_Struc
         Dim Print_Type As String
