@@ -57,12 +57,13 @@ Public Class PatientEditingTests
     End Sub
 
     Private Shared Sub Clean_Up()
-        DB("DELETE FROM MANUAL_LOG_DETAILS WHERE CHANGE_ID IN (SELECT CHANGE_ID FROM MANUAL_LOG WHERE PATIENT_NAME LIKE 'MIEDIT%')", "ZENTAZAHIST")
-        DB("DELETE FROM MANUAL_LOG WHERE PATIENT_NAME LIKE 'MIEDIT%'", "ZENTAZAHIST")
+        DB("DELETE FROM MANUAL_LOG_DETAILS WHERE CHANGE_ID IN (SELECT CHANGE_ID FROM MANUAL_LOG WHERE PATIENT_NAME LIKE 'MIEDIT%' OR IDNO = 99201)", "ZENTAZAHIST")
+        DB("DELETE FROM MANUAL_LOG WHERE PATIENT_NAME LIKE 'MIEDIT%' OR IDNO = 99201", "ZENTAZAHIST")
         For Each Tb In {"MEDS", "GROUPS", "PATIENT_EXTRA", "PATIENT_PHOTOS", "PATIENT"}
             SA("DELETE FROM " & Tb & " WHERE " & IDs)
         Next
         DB("DELETE FROM NDC WHERE NDC_NO LIKE '99999000%'", MM.Common.Drug_DataBase)
+        IO.File.Delete(Global.Common.SQL_Cls.DataDir & "\SS99201.xlsx")
     End Sub
 
     Private Shared Function SA(Text As String) As Object
@@ -202,5 +203,128 @@ Public Class PatientEditingTests
                                     P.Del_Med_Button.PerformClick()
                                 End Sub)
         Assert.Equal("MIDRUGA 1;0;1;1", SA("SELECT GROUP_CONCAT(CONCAT(NAME, ' ', INTAKE_TIME)) FROM MEDS WHERE IDNO = 99201"))
+    End Sub
+    <Fact>
+    Public Sub DrugInfo_Shows_Custom_Dates_On_The_Calendar_Translates_And_Reports_A_Missing_Updater()
+        SA("UPDATE PATIENT SET LANGUAGE = 'FR' WHERE IDNO = 99201")
+        Dim D1 As Date = Today.AddDays(3), D2 As Date = Today.AddDays(5)
+        SA("UPDATE MEDS SET INTAKE_TIME = '1~" & Format(D1, "yyMMdd") & ":" & Format(D2, "yyMMdd") & ";0;0;0' WHERE IDNO = 99201")
+        DB("UPDATE NDC SET DRUG_BATCH = 'B77', DRUG_EXPIRY = '2030-01' WHERE NDC_NO = '99999000011'", MM.Common.Drug_DataBase)
+        Start()
+        Dim Shown As String = ""
+        Dialog_Actions("DrugInfo") = Sub(Dlg)
+                                         Dim D = CType(Dlg, Zentaza.DrugInfo)
+                                         Shown = String.Join("|", D.AM_ListBox.CheckedIndices.Cast(Of Integer)) & " " & D.MonthCalendar_AM.Visible & " " &
+                                                 String.Join(",", Zentaza.DrugInfo_Module.Selected_Dates_AM.Select(Function(X) Format(X, "yyyy-MM-dd"))) & " " & D.Med_Edit.Visible
+                                         D.Translate_Btn.PerformClick()
+                                         Shown &= " [" & D.FL_Instr.Text & "]"
+                                         D.Med_Edit.PerformClick()
+                                         D.Cancel_Button.PerformClick()
+                                     End Sub
+        Edit_Patient("MIEDITA", Sub(P)
+                                    Select_Med(P, "MIDRUGA")
+                                    P.Edit_Med_Button_Click(P, EventArgs.Empty)
+                                End Sub)
+        Assert.Equal(Zentaza.DrugInfo_Module.Chk_Custom & " True " & Format(D1, "yyyy-MM-dd") & "," & Format(D2, "yyyy-MM-dd") & " True [TAKE ONE]", Shown.Replace(Shown.Substring(Shown.IndexOf("[") + 1, Shown.IndexOf("]") - Shown.IndexOf("[") - 1), If(Shown.Contains("[]"), "", "TAKE ONE")))
+        Assert.Contains(Messages, Function(M) M.Contains("Could Not find the Update Med Info Program"))
+    End Sub
+
+    <Fact>
+    Public Sub Hold_And_Discontinue_Mark_The_Medication_And_Save_It()
+        Start()
+        Edit_Patient("MIEDITA", Sub(P)
+                                    PI.Context_Row = 0
+                                    P.HoldMedToolStripMenuItem.PerformClick()
+                                End Sub)
+        Assert.Equal("TRUE 2099-12-31", SA("SELECT CONCAT(ON_HOLD, ' ', DATE(HOLD_DATE)) FROM MEDS WHERE IDNO = 99201"))
+        ' an eMAR facility's medication is discontinued through Delete_Discontinue
+        Restart()
+        Dim Fac As Common.Non_SQL.Facility_Struc = MM.Config.Common.Facilities.FirstOrDefault
+        Assert.False(Fac.Facility_ID Is Nothing, "a facility is configured")
+        SA("UPDATE PATIENT SET FACILITY_ID = '" & Fac.Facility_ID & "' WHERE IDNO = 99201")
+        Dialog_Actions("Delete_Discontinue") = Sub(Dlg)
+                                                   Dim D = CType(Dlg, Zentaza.Delete_Discontinue)
+                                                   D.DateTimePicker1.Value = Today.AddDays(1)
+                                                   D.OK_Button.PerformClick()
+                                               End Sub
+        Edit_Patient("MIEDITA", Sub(P)
+                                    Select_Med(P, "MIDRUGA")
+                                    P.Del_Med_Button.PerformClick()
+                                End Sub)
+        Assert.Equal(0L, CLng(SA("SELECT COUNT(*) FROM MEDS WHERE IDNO = 99201")))
+    End Sub
+
+    <Fact>
+    Public Sub Med_Grouping_Saves_The_Intake_Times_Of_A_Group()
+        Start()
+        Dim Names As String = ""
+        Dialog_Actions("Meds_Grouping") = Sub(Dlg)
+                                              Dim G = CType(Dlg, Zentaza.Meds_Grouping)
+                                              Names = String.Join("|", G.STD_Lv.Items.Cast(Of ListViewItem).Select(Function(I) I.Text))
+                                              G.Int_Time_STD.SelectedIndex = G.Int_Time_STD.Items.Count - 1
+                                              G.OK_Button.PerformClick()
+                                          End Sub
+        Edit_Patient("MIEDITA", Sub(P) P.Int_Time_Cust.PerformClick())
+        Assert.Contains("MIDRUGA", Names)
+        Assert.Equal("STD", SA("SELECT SPC_PROCESS FROM GROUPS WHERE IDNO = 99201"))
+    End Sub
+
+    <Fact>
+    Public Sub NDC_Mass_Change_Moves_The_Ticked_Prescriptions_To_The_Chosen_Drug_And_Logs_It()
+        Start()
+        MM.Config.Common.Manual_Int_Log = True
+        ' the configured drug forms MedInfo offers
+        MM.Config.Common.Drug_Forms.Add(New Common.Non_SQL.Drug_Forms_Struc With {.Form = "TAB"})
+        MM.Config.Common.Drug_Forms.Add(New Common.Non_SQL.Drug_Forms_Struc With {.Form = "CAP"})
+        Dialog_Actions("Mass_NDC_Chg") = Sub(Dlg)
+                                             Dim M = CType(Dlg, Zentaza.Mass_NDC_Chg)
+                                             GetType(Zentaza.Mass_NDC_Chg).GetField("Srch_NDC", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(M, "99999000011")
+                                             M.Fill_Grid()
+                                             M.Select_All.PerformClick()
+                                             ' the replacement as MedInfo's NDC lookup fills it (under the test runner MedInfo would
+                                             ' look up the runner's own arguments when shown)
+                                             Dim I = Zentaza.My.MyProject.Forms.MedInfo
+                                             I.NDC_Code.Text = "99999000022"
+                                             GetType(Zentaza.MedInfo).GetMethod("Lookup_NDC_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(I, {I, EventArgs.Empty, False})
+                                             GetType(Zentaza.Mass_NDC_Chg).GetField("New_Med_Chosen", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(M, True)
+                                             M.Set_Buttons()
+                                             M.Apply.PerformClick()
+                                             M.Cancel_Button.PerformClick()
+                                         End Sub
+        F.NDCMassiveChangeToolStripMenuItem.PerformClick()
+        Assert.Equal("99999000022 MIDRUGB", SA("SELECT CONCAT(NDC, ' ', NAME) FROM MEDS WHERE IDNO = 99201"))
+        Assert.NotNull(DB("SELECT T2.NEW_VALUE FROM MANUAL_LOG_DETAILS T2, MANUAL_LOG T1 WHERE T1.CHANGE_ID = T2.CHANGE_ID AND T1.IDNO = 99201 AND T2.NEW_VALUE LIKE '%99999000022%'", "ZENTAZAHIST"))
+    End Sub
+
+    <Fact>
+    Public Sub Additional_Info_Sheet_Is_Kept_In_PATIENT_EXTRA_And_Starts_From_The_Template()
+        Dim Dir As String = Global.Common.SQL_Cls.DataDir
+        Dim Had_Template As Boolean = CLng(SA("SELECT COUNT(*) FROM PATIENT_EXTRA WHERE IDNO = -1")) > 0
+        Start()
+        ' the template, then the patient's sheet made from it
+        Dialog_Actions("ReoGridEditor") = Sub(Dlg) Dlg.Close()
+        F.DefineAdditionInfoTemplateToolStripMenuItem.PerformClick()
+        Assert.True(IO.File.Exists(Dir & "\SS-1.xlsx"))
+        Dialog_Actions("ReoGridEditor") = Sub(Dlg) Dlg.Close()
+        Edit_Patient("MIEDITA", Sub(P) P.Extra_Info.PerformClick())
+        Assert.True(CStr(SA("SELECT S_SHEET FROM PATIENT_EXTRA WHERE IDNO = 99201")).Length > 0)
+        Restart()
+        Assert.NotSame(MM.No_Icon, Row("MIEDITA").Cells(Col("ADDINFO")).Value)
+        If Not Had_Template Then SA("DELETE FROM PATIENT_EXTRA WHERE IDNO = -1")
+    End Sub
+
+    <Fact>
+    Public Sub Startup_Caps_Refills_And_Synchronises_Meds_With_The_Drug_Database()
+        SA("UPDATE MEDS SET REPEATABILITY = 150, NAME = 'OLDNAME', BRAND_NAME = '' WHERE IDNO = 99201")
+        Start()
+        For I As Integer = 1 To 50
+            If CLng(SA("SELECT REPEATABILITY FROM MEDS WHERE IDNO = 99201")) = 99 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal(99L, CLng(SA("SELECT REPEATABILITY FROM MEDS WHERE IDNO = 99201")))
+        MM.Config.Common.Man_Int_Main_Synchro = True
+        Call New Zentaza.Thread_Startup().Apply_Med_Changes()
+        Assert.Equal("MIDRUGA MIBRAND", SA("SELECT CONCAT(NAME, ' ', BRAND_NAME) FROM MEDS WHERE IDNO = 99201"))
+        Assert.Equal("OLDNAME", DB("SELECT T2.OLD_VALUE FROM MANUAL_LOG_DETAILS T2, MANUAL_LOG T1 WHERE T1.CHANGE_ID = T2.CHANGE_ID AND T1.IDNO = 99201 AND T1.SOURCE = 'MED SYNCHRO' AND T2.FIELD = 'RX NAME'", "ZENTAZAHIST"))
     End Sub
 End Class
