@@ -39,7 +39,7 @@ Partial Class Rack_View
             Box.Location = New System.Drawing.Point(12 + ((Drawer - 1) Mod 26) * 38, 12 + ((Drawer - 1) \ 26) * 26)
             Box.Size = New System.Drawing.Size(34, 20)
             Box.TabIndex = Drawer
-            CallByName(Me, Box.Name, CallType.Set, Box)
+            Me.GetType.GetProperty(Box.Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(Me, Box)
             Me.Controls.Add(Box)
         Next
         Me.OK_Button.Location = New System.Drawing.Point(910, 252)

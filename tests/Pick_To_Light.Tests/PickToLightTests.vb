@@ -176,4 +176,146 @@ Public Class PickToLightTests
         Assert.Equal("5", Device("rack", "drawer"))
         Assert.Equal("G...G...G...G...", Device("board28", "row1"))
     End Sub
+
+    ''' <summary>Waits (pumping messages) until Done holds or 15 seconds pass.</summary>
+    Private Shared Sub Wait_For(Done As Func(Of Boolean))
+        Dim Limit As Date = Now.AddSeconds(15)
+        While Not Done() And Now < Limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+    End Sub
+
+    Private Shared Sub Scan_Drawer_5_And_Select_Aspirin()
+        Using Tm = When_Open(Of Zentaza.Barcode_Validation)(Sub(D) D.Drawer_Barcode.Text = "DRAWER5")
+            Select_Med(0)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Device_Discovery_Shows_Which_Devices_Answer()
+        Assert.Equal("Connected", F.PTL32_Board_Status.Text)
+        File.WriteAllLines(Path.Combine(Devices, "devices"), {"C", "R"})
+        Try
+            F.Refresh_Btn.PerformClick()
+            Assert.Equal("Disconnected", F.PTL32_Board_Status.Text)
+            Assert.Equal("Connected", F.PTL28_Board_Status.Text)
+            Assert.Equal("Connected", F.PTL_Rack_Status.Text)
+            Assert.Equal("Disconnected", F.Pump_Status.Text)
+            Assert.Equal(0, F.PTL28.Device_No)
+            Assert.False(F.Test32CellsBoardToolStripMenuItem.Enabled)
+            Assert.False(F.Pump_GroupBox.Enabled)
+        Finally
+            File.Delete(Path.Combine(Devices, "devices"))
+            F.Refresh_Btn.PerformClick()
+        End Try
+        Assert.Equal("Connected", F.Pump_Status.Text)
+    End Sub
+
+    <Fact>
+    Public Sub The_Pump_Runs_At_The_Drawers_Strength_And_A_New_Speed_Is_Kept_For_The_Drawer()
+        F.Pump_On_Off.Value = 1
+        Assert.Equal("1", Device("pump", "on"))
+        Select_Label()
+        Scan_Drawer_5_And_Select_Aspirin()
+        Assert.Equal(4, F.Fan_Speed.Value)              ' the strength stored for drawer 5
+        Assert.Equal("4", Device("pump", "speed"))
+        F.Fan_Speed.Value = 2
+        Assert.Equal("2", Device("pump", "speed"))
+        Assert.Equal("00000000001|2|F|DRAWER5|B1|12/2030|", Lcl("SELECT VALUECHAR FROM LCL_CONFIG WHERE ITEM = 'PTL_RACK_NDC' AND VALUEINT = 5"))
+        F.Pump_On_Off.Value = 0
+        Assert.Equal("0", Device("pump", "on"))
+    End Sub
+
+    <Fact>
+    Public Sub The_Rack_Setup_Report_Prints_To_PDF()
+        Dim Pdf_Dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim Before As Integer = If(Directory.Exists(Pdf_Dir), Directory.GetFiles(Pdf_Dir).Length, 0)
+        Using Preview = When_Open(Of PrintPreviewDialog)(Sub(D) Zentaza.My.MyProject.Forms.Reports_PTL.PrintPreviewDialog1_PreviewKeyDown(D, EventArgs.Empty))
+            Using Tm = When_Open(Of Zentaza.Reports_PTL)(Sub(D)
+                                                                If D.Rpt_Rack_Setup.Checked Then D.Close() : Exit Sub
+                                                                D.Rpt_Rack_Setup.Checked = True
+                                                                D.Rpt_Show_Btn.PerformClick()
+                                                            End Sub)
+                F.ReportingToolStripMenuItem.PerformClick()
+            End Using
+        End Using
+        Wait_For(Function() Directory.Exists(Pdf_Dir) AndAlso Directory.GetFiles(Pdf_Dir).Length > Before)
+        Assert.True(Directory.GetFiles(Pdf_Dir).Length > Before)
+    End Sub
+
+    <Fact>
+    Public Sub The_Brightness_Chosen_Is_Kept_And_The_Board_Tests_Run_Until_Stopped()
+        Using Tm = When_Open(Of Zentaza.Brightness)(Sub(D)
+                                                           D.Level.Value = 100
+                                                           D.OK_Button.PerformClick()
+                                                       End Sub)
+            F.AdjustBrightnessToolStripMenuItem.PerformClick()
+        End Using
+        Assert.Equal(100, CInt(MM.Config.Common.PTL_Brightness))
+        Select_Label()
+        Select_Med(1)
+        Assert.Equal("100", Device("board28", "brightness"))
+        ' Test 28 Cells Board: one lit cell at a time until Stop.
+        Dim Frames As Integer = CInt(Device("board28", "frames"))
+        Using Tm = When_Open(Of Zentaza.Tester_7)(Sub(D)
+                                                         D.Only_1_Btn.PerformClick()
+                                                         Wait_For(Function() CInt(Device("board28", "frames")) > Frames + 2)
+                                                         D.Stop_Btn.PerformClick()
+                                                         D.Close()
+                                                     End Sub)
+            F.Test28CellsBoardToolStripMenuItem.PerformClick()
+        End Using
+        Assert.True(CInt(Device("board28", "frames")) > Frames + 2)
+        Assert.Equal("................", Device("board28", "row1"))
+    End Sub
+
+    <Fact>
+    Public Sub A_Drawer_Picked_On_The_Rack_View_Is_Set_Up_With_Its_Medication()
+        Dim Lit_Drawer As String = ""
+        Using Tm = When_Open(Of Zentaza.Pill_Rack)(Sub(D)
+                                                          If D.Drawer_No.SelectedIndex <> 11 Then
+                                                              ' Double-click drawer 12 on the rack view.
+                                                              Using View = When_Open(Of Zentaza.Rack_View)(Sub(V) V.GetType.GetMethod("TextBox151_DoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(V, {V.TextBox12, EventArgs.Empty}))
+                                                                  D.View_Btn.PerformClick()
+                                                              End Using
+                                                          Else
+                                                              Lit_Drawer = Device("rack", "drawer")
+                                                              D.NDC.Text = "00000000002"
+                                                              D.Barcode.Text = "DRAWER12"
+                                                              D.Save_Btn.PerformClick()
+                                                              D.Close()
+                                                          End If
+                                                      End Sub)
+            F.PillRackToolStripMenuItem.PerformClick()
+        End Using
+        Assert.Equal("12", Lit_Drawer)
+        Assert.Equal("00000000002|5|F|DRAWER12||12/2099|", Lcl("SELECT VALUECHAR FROM LCL_CONFIG WHERE ITEM = 'PTL_RACK_NDC' AND VALUEINT = 12"))
+        Assert.Contains(MM.NDC_Rack_List, Function(R) R.Drawer_No = 12 And R.NDC = "00000000002")
+    End Sub
+
+    <Fact>
+    Public Sub Qty_To_Colour_Configuration_Is_Used_By_The_Boards()
+        Using Tm = When_Open(Of Zentaza.Qty_Color_Cfg)(Sub(D)
+                                                              D.NumericUpDown1.Value = 1
+                                                              D.ComboBox1.SelectedIndex = D.ComboBox1.Items.IndexOf("Blue")
+                                                              D.RB_C.Checked = True
+                                                              D.OK_Button.PerformClick()
+                                                          End Sub)
+            F.QtyToColorConfigToolStripMenuItem.PerformClick()
+        End Using
+        Select_Label()
+        Select_Med(1)
+        Assert.Equal("B.B.B.B.B.B.B.B.", Device("board28", "row1"))
+    End Sub
+
+    <Fact>
+    Public Sub Close_Keeps_The_Window_Size_And_Stops_The_Pump()
+        F.Pump_On_Off.Value = 1
+        Assert.Equal("1", Device("pump", "on"))
+        F.Size = New Size(1200, 800)
+        F.Close_Btn.PerformClick()
+        Assert.StartsWith("1200|800|", CStr(Lcl("SELECT VALUECHAR FROM LCL_CONFIG WHERE ITEM = 'PTL_SIZE'")))
+        Assert.Equal("0", Device("pump", "on"))
+    End Sub
 End Class
