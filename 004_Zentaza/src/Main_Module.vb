@@ -267,13 +267,29 @@ Module Main_Module
 
     ''' <summary>
     ''' Puts the icons in the icon columns: on a patient grid the lock of a patient in use
-    ''' (LOCKED neither empty, "0" nor "N") and the additional-info sheet (SS&lt;IDNO&gt;.xlsx in DataDir).
+    ''' (LOCKED neither empty, "0" nor "N") and the additional-info sheet (a PATIENT_EXTRA row; the
+    ''' SS&lt;IDNO&gt;.xlsx file in DataDir exists only while the sheet is open).
     ''' </summary>
     Public Sub Grid_Add_Icons(Grid As DataGridView, Cols As List(Of GridView_Struc))
         Dim L_Lock As Integer = Cols.FindIndex(Function(G) G.Colname = "LOCKED")
         Dim L_Add As Integer = Cols.FindIndex(Function(G) G.Colname = "ADDINFO")
         Dim L_ID As Integer = Cols.FindIndex(Function(G) G.Colname = "IDNO")
         If L_ID < 0 Then Exit Sub
+        Dim Sheets As New HashSet(Of String)
+        If L_Add >= 0 Then
+            Dim SQL As New Common.SQL_Cls.SQL_Connectors(1)
+            If Common.OpenConnection2(SQL.Conn, Common.Manual_Interface_DataBase, True, False) Then
+                SQL.Cmd = SQL.Conn.CreateCommand
+                SQL.Cmd.CommandText = "SELECT IDNO FROM PATIENT_EXTRA"
+                SQL.Rdr = SQL.Cmd.ExecuteReader()
+                While SQL.Rdr.Read()
+                    Sheets.Add(SQL.Rdr(0).ToString)
+                End While
+                SQL.Rdr.Close()
+                SQL.Conn.Close()
+            End If
+            SQL.Dispose()
+        End If
         For Each Row As DataGridViewRow In Grid.Rows
             If L_Lock >= 0 Then
                 Dim Lock As String = If(Row.Tag Is Nothing, "", Row.Tag.ToString.Trim)
@@ -281,8 +297,7 @@ Module Main_Module
                 Row.Cells(L_Lock).ToolTipText = If(Lock.Length > 1, Lock.Replace("|", " @ "), "")
             End If
             If L_Add >= 0 Then
-                Dim File As String = Global.Common.SQL_Cls.DataDir & "\SS" & CStr(Row.Cells(L_ID).Value) & ".xlsx"
-                Row.Cells(L_Add).Value = If(My.Computer.FileSystem.FileExists(File), CType(My.Resources.Resources.info, Image), No_Icon)
+                Row.Cells(L_Add).Value = If(Sheets.Contains(CStr(Row.Cells(L_ID).Value)), CType(My.Resources.Resources.info, Image), No_Icon)
             End If
         Next
     End Sub

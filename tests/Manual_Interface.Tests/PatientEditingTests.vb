@@ -298,13 +298,12 @@ Public Class PatientEditingTests
 
     <Fact>
     Public Sub Additional_Info_Sheet_Is_Kept_In_PATIENT_EXTRA_And_Starts_From_The_Template()
-        Dim Dir As String = Global.Common.SQL_Cls.DataDir
         Dim Had_Template As Boolean = CLng(SA("SELECT COUNT(*) FROM PATIENT_EXTRA WHERE IDNO = -1")) > 0
         Start()
         ' the template, then the patient's sheet made from it
         Dialog_Actions("ReoGridEditor") = Sub(Dlg) Dlg.Close()
         F.DefineAdditionInfoTemplateToolStripMenuItem.PerformClick()
-        Assert.True(IO.File.Exists(Dir & "\SS-1.xlsx"))
+        Assert.True(CStr(SA("SELECT S_SHEET FROM PATIENT_EXTRA WHERE IDNO = -1")).StartsWith("504B"))
         Dialog_Actions("ReoGridEditor") = Sub(Dlg) Dlg.Close()
         Edit_Patient("MIEDITA", Sub(P) P.Extra_Info.PerformClick())
         Assert.True(CStr(SA("SELECT S_SHEET FROM PATIENT_EXTRA WHERE IDNO = 99201")).Length > 0)
@@ -323,6 +322,7 @@ Public Class PatientEditingTests
         Next
         Assert.Equal(99L, CLng(SA("SELECT REPEATABILITY FROM MEDS WHERE IDNO = 99201")))
         MM.Config.Common.Man_Int_Main_Synchro = True
+        MM.Config.Common.Manual_Int_Log = True
         Call New Zentaza.Thread_Startup().Apply_Med_Changes()
         Assert.Equal("MIDRUGA MIBRAND", SA("SELECT CONCAT(NAME, ' ', BRAND_NAME) FROM MEDS WHERE IDNO = 99201"))
         Assert.Equal("OLDNAME", DB("SELECT T2.OLD_VALUE FROM MANUAL_LOG_DETAILS T2, MANUAL_LOG T1 WHERE T1.CHANGE_ID = T2.CHANGE_ID AND T1.IDNO = 99201 AND T1.SOURCE = 'MED SYNCHRO' AND T2.FIELD = 'RX NAME'", "ZENTAZAHIST"))
