@@ -24,6 +24,10 @@ Partial Public Class Form1
 
         Set_Handlers()
         AddHandler QM_Debug.MouseHover, AddressOf QM_Debug_MouseHover
+        AddHandler PTL32.Device_Error, AddressOf PTL_Error_Handler
+        AddHandler PTL28.Device_Error, AddressOf PTL_Error_Handler
+        AddHandler PTL_Rack.Device_Error, AddressOf PTL_Error_Handler
+        AddHandler PTL_Pump.Device_Error, AddressOf PTL_Error_Handler
         Result.Text = ""
 
         ' Start with Next Day

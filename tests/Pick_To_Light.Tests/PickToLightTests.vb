@@ -318,4 +318,41 @@ Public Class PickToLightTests
         Assert.StartsWith("1200|800|", CStr(Lcl("SELECT VALUECHAR FROM LCL_CONFIG WHERE ITEM = 'PTL_SIZE'")))
         Assert.Equal("0", Device("pump", "on"))
     End Sub
+
+    <Fact>
+    Public Sub A_Wrong_Drawer_Barcode_Puts_The_Lights_Out_And_Warns()
+        Select_Label()
+        Using Tm = When_Open(Of Zentaza.Barcode_Validation)(Sub(D)
+                                                                   D.Drawer_Barcode.Text = "DRAWER9"
+                                                                   D.GetType.GetMethod("Drawer_Barcode_KeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(D, {D.Drawer_Barcode, New KeyEventArgs(Keys.Enter)})
+                                                               End Sub)
+            Select_Med(0)
+        End Using
+        Wait_For(Function() Messages.Count > 0)
+        Assert.Contains(Messages, Function(M) M.Contains("Invalid Barcode Scanning for Drawer / NDC"))
+        Assert.Equal("", F.Result.Text)
+        Assert.Equal("0", Device("rack", "drawer"))
+        Assert.Equal("................", Device("board28", "row1"))
+    End Sub
+
+    <Fact>
+    Public Sub Devices_That_Stop_Answering_Show_The_Device_Error_And_Retry_Finds_The_Devices_Left()
+        Select_Label()
+        File.WriteAllLines(Path.Combine(Devices, "devices"), {"B"})
+        Dim Shown As String = ""
+        Try
+            Using Tm = When_Open(Of Zentaza.PTL_Error)(Sub(D)
+                                                              Shown = D.Status_Error.Text & "|" & D.Device_Index.Text
+                                                              D.Retry.PerformClick()
+                                                          End Sub)
+                Select_Med(1)
+            End Using
+            Assert.Equal("DEVICE_NOT_FOUND|2", Shown)                ' the rack (index 2) is put out first
+            Assert.Equal("Disconnected", F.PTL_Rack_Status.Text)
+            Assert.Equal("Disconnected", F.PTL28_Board_Status.Text)
+            Assert.Equal("Connected", F.PTL32_Board_Status.Text)
+        Finally
+            File.Delete(Path.Combine(Devices, "devices"))
+        End Try
+    End Sub
 End Class
