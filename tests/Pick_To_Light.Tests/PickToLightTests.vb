@@ -7,7 +7,7 @@ Imports MM = Zentaza.Main_Module
 ''' Pick-To-Light's jobs on this machine, against the FTDI stand-in's devices (state files in a
 ''' folder of this test run) and a history label made the way DispBatch stores it: PTLTEST, JOHN,
 ''' printed 2014-01-11, ASPIRIN (one in the morning, NDC 00000000001, in drawer 5 of the rack) and
-''' METFORMIN (morning and evening, in no drawer). Each test removes what it put in history, stats
+''' METFORMIN (morning and evening, in no drawer) and ZINC (special instructions, XXXX). Each test removes what it put in history, stats
 ''' and config.
 ''' </summary>
 Public Class PickToLightTests
@@ -34,7 +34,8 @@ Public Class PickToLightTests
              "('" & T1 & "', 'PTLTEST, JOHN', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'PTL_F1.TXT', '" & F1 & "', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 2, 'N', '')")
         Hist("INSERT INTO HIST_SOFTFILE (CALL_TSTAMP, SEQ, LINE) VALUES ('" & T1 & "', 0, '" & F1 & "'), " &
              "('" & T1 & "', 1, 'M101,ASPIRIN,TAB,81MG,28,TAKE ONE DAILY,DR WHO,1;0;0;0,00000000001,2'), " &
-             "('" & T1 & "', 2, 'M102,METFORMIN,TAB,500MG,56,TAKE ONE TWICE DAILY,DR WHO,1;0;1;0,00000000002,2')")
+             "('" & T1 & "', 2, 'M102,METFORMIN,TAB,500MG,56,TAKE ONE TWICE DAILY,DR WHO,1;0;1;0,00000000002,2'), " &
+             "('" & T1 & "', 3, 'M103,ZINC,TAB,50MG,28,AS DIRECTED,DR WHO,XXXX,00000000003,2')")
         Hist("INSERT INTO HIST_SOFTFILE_DETAIL (CALL_TSTAMP, NB_CELLS, PRINT_DETAIL) VALUES ('" & T1 & "', 28, 'Standard')")
         Lcl("SELECT ITEM, VALUECHAR, VALUEINT, KEEP, CONFIG_NO FROM LCL_CONFIG WHERE ITEM LIKE 'PTL%' OR ITEM LIKE 'VFA_%'", Lcl_Saved)
         Lcl("DELETE FROM LCL_CONFIG WHERE ITEM LIKE 'PTL%' OR ITEM LIKE 'VFA_%'")
@@ -354,5 +355,18 @@ Public Class PickToLightTests
         Finally
             File.Delete(Path.Combine(Devices, "devices"))
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Special_Instructions_Flash_The_Board_Until_Another_Medication_Is_Selected()
+        Select_Label()
+        Select_Med(2)                                   ' ZINC: special instructions, every cell
+        Assert.True(MM.Blinking)
+        Assert.True(F.Blink_Timer.Enabled)
+        Wait_For(Function() Device("board28", "row1") = "CCCCCCCCCCCCCCCC")
+        Assert.Equal("CCCCCCCCCCCCCCCC", Device("board28", "row1"))
+        Select_Med(1)
+        Assert.False(MM.Blinking)
+        Assert.Equal("G.G.G.G.G.G.G.G.", Device("board28", "row1"))
     End Sub
 End Class
