@@ -194,4 +194,53 @@ Partial Public Class SQL_Cls
         Return ""
     End Function
 
+    ''' <summary>
+    ''' After a master drug replication (022's install): the special process of each drug that the run
+    ''' changed (NDC rows updated since SinceDate, "yyyy-MM-dd HH:mm:ss.ff", with a process set) is
+    ''' applied again to the patients' medications of that NDC. False when the databases can't be
+    ''' read or written.
+    ''' </summary>
+    Public Function ReApply_SPC_Process(ByVal SinceDate As String) As Boolean
+        Dim Changed As New Dictionary(Of String, String)
+        Dim SQLs As New SQL_Connectors(1)
+        Dim Result As Boolean = False
+        If OpenConnection2(SQLs.Conn, Drug_DataBase, True, False) Then
+            Try
+                SQLs.Cmd = SQLs.Conn.CreateCommand
+                SQLs.Cmd.CommandText = "SELECT NDC_NO, SPC_PROCESS FROM NDC WHERE LAST_UPDT >= @SINCE AND SPC_PROCESS <> ''"
+                SQLs.Cmd.Parameters.AddWithValue("@SINCE", SinceDate)
+                SQLs.Rdr = SQLs.Cmd.ExecuteReader
+                While SQLs.Rdr.Read
+                    Changed(SQLs.Rdr(0).ToString) = SQLs.Rdr(1).ToString
+                End While
+                SQLs.Rdr.Close()
+                Result = True
+            Catch ex As Exception
+                Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, SQLs.Cmd.CommandText, ex.Message)
+            End Try
+            SQLs.Conn.Close()
+        End If
+        If Result AndAlso Changed.Count > 0 Then
+            Result = False
+            If OpenConnection2(SQLs.Conn, Manual_Interface_DataBase, True, False) Then
+                Try
+                    SQLs.Cmd = SQLs.Conn.CreateCommand
+                    SQLs.Cmd.CommandText = "UPDATE MEDS SET SPC_PROCESS = @SPC WHERE NDC = @NDC"
+                    For Each Drug In Changed
+                        SQLs.Cmd.Parameters.Clear()
+                        SQLs.Cmd.Parameters.AddWithValue("@SPC", Drug.Value)
+                        SQLs.Cmd.Parameters.AddWithValue("@NDC", Drug.Key)
+                        SQLs.Cmd.ExecuteNonQuery()
+                    Next
+                    Result = True
+                Catch ex As Exception
+                    Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, SQLs.Cmd.CommandText, ex.Message)
+                End Try
+                SQLs.Conn.Close()
+            End If
+        End If
+        SQLs.Dispose()
+        Return Result
+    End Function
+
 End Class
