@@ -9,6 +9,11 @@ Public Class Export_B
         Me.Close()
     End Sub
 
+    ''' <summary>Under Mono the window, first shown while the export dialog was modal, stays disabled: enabled here so OK can be pressed.</summary>
+    Private Sub Export_B_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
+        If Visible And Not Enabled Then Enabled = True
+    End Sub
+
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         'Reset the Auto_logoff timer
         Reset_Auto_Logoff_Timer()

@@ -1,7 +1,71 @@
 Public Class Print_Suspended
+    ''' <summary>Prints the patients of the checked facilities to the default printer.</summary>
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Print.Click
+        Print_List()
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
+    End Sub
+
+    ''' <summary>The lines of the list, and the next one to print.</summary>
+    Private List_Lines As New List(Of String)
+    Private List_Pos As Integer
+
+    ''' <summary>
+    ''' The list: name, birth date, ID and facility of each patient of a checked facility ("-- Empty
+    ''' Facilities --": no facility; LTC mode: all), suspended ones only when asked, each with its
+    ''' comments when asked; sorted by facility and name.
+    ''' </summary>
+    Public Sub Print_List()
+        Dim Facs As New List(Of String)
+        Dim All As Boolean = Common.Run_In_LTC_Mode
+        For Each I As Integer In FacilityCListBox.CheckedIndices
+            Facs.Add(If(I = 0, "", Config.Common.Facilities(I - 1).Facility_ID))
+        Next
+        List_Lines.Clear()
+        Dim SQL As New Global.Common.SQL_Cls.SQL_Connectors(1)
+        If Common.OpenConnection2(SQL.Conn, Common.Manual_Interface_DataBase, True, False) Then
+            SQL.Cmd = SQL.Conn.CreateCommand
+            SQL.Cmd.CommandText = "SELECT LASTNAME, FIRSTNAME, BIRTHDATE, PID, FACILITY_ID, SUSPEND, COMMENT FROM PATIENT ORDER BY FACILITY_ID, LASTNAME, FIRSTNAME"
+            SQL.Rdr = SQL.Cmd.ExecuteReader
+            While SQL.Rdr.Read
+                If Not All AndAlso Not Facs.Contains(SQL.Rdr("FACILITY_ID").ToString.Trim) Then Continue While
+                If SQL.Rdr("SUSPEND").ToString = "Y" And Not CheckBox1.Checked Then Continue While
+                List_Lines.Add(SQL.Rdr("LASTNAME").ToString & ", " & SQL.Rdr("FIRSTNAME").ToString & "|" & SQL.Rdr("BIRTHDATE").ToString & "|" &
+                               SQL.Rdr("PID").ToString & "|" & SQL.Rdr("FACILITY_ID").ToString & If(SQL.Rdr("SUSPEND").ToString = "Y", " (Suspended)", ""))
+                If Include_Comments.Checked AndAlso SQL.Rdr("COMMENT").ToString.Trim.Length > 0 Then
+                    List_Lines.Add("    " & SQL.Rdr("COMMENT").ToString.Replace(vbCrLf, " "))
+                End If
+            End While
+            SQL.Rdr.Close()
+            SQL.Conn.Close()
+        End If
+        SQL.Dispose()
+        List_Pos = 0
+        Dim Doc As New Printing.PrintDocument With {.DocumentName = "Patient List"}
+        AddHandler Doc.PrintPage, AddressOf List_PrintPage
+        Doc.Print()
+        Doc.Dispose()
+    End Sub
+
+    Private Sub List_PrintPage(sender As Object, ev As Printing.PrintPageEventArgs)
+        Dim Title As New Font("Arial", 14, FontStyle.Bold)
+        Dim Body As New Font("Arial", 10)
+        Dim Cols As Single() = {0, 260, 360, 480}
+        Dim X As Single = ev.MarginBounds.Left
+        Dim Y As Single = ev.MarginBounds.Top
+        ev.Graphics.DrawString("Patient List - " & Format(Now, "yyyy-MM-dd HH:mm"), Title, Brushes.Black, X, Y)
+        Y += Title.GetHeight(ev.Graphics) * 2
+        While List_Pos < List_Lines.Count And Y + Body.GetHeight(ev.Graphics) < ev.MarginBounds.Bottom
+            Dim Fields As String() = Split(List_Lines(List_Pos), "|")
+            For I As Integer = 0 To Fields.Length - 1
+                ev.Graphics.DrawString(Fields(I), Body, Brushes.Black, X + Cols(I), Y)
+            Next
+            Y += Body.GetHeight(ev.Graphics)
+            List_Pos += 1
+        End While
+        ev.HasMorePages = List_Pos < List_Lines.Count
+        Title.Dispose()
+        Body.Dispose()
     End Sub
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel.Click

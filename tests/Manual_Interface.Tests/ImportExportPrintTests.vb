@@ -1,0 +1,258 @@
+Imports MySql.Data.MySqlClient
+Imports Xunit
+Imports MM = Zentaza.Main_Module
+
+''' <summary>
+''' The Patient Profile's part-3 jobs, each run from the main window's menus and buttons: the test
+''' patients (IDNO 99401-99402, last names starting with MIXP; the CSV one CSVMIXP) in ZENTAZASA,
+''' the files they write in DataDir; each test removes what it put there.
+''' </summary>
+Public Class ImportExportPrintTests
+    Implements IDisposable
+
+    ''' <summary>What to do with a dialog of a given type while it is open (True when done).</summary>
+    Private Shared ReadOnly Actions As New Dictionary(Of String, Func(Of Form, Boolean))
+    Private ReadOnly Boxes As New Windows.Forms.Timer With {.Interval = 200}
+    Private Shared ReadOnly DataDir As String = Global.Common.SQL_Cls.DataDir
+
+    Private Shared Function F() As Zentaza.Main
+        Return Zentaza.My.MyProject.Forms.Main
+    End Function
+
+    Public Sub New()
+        MM.Common.Create_Databases()
+        MM.Common.Validate_All_Databases(Nothing)
+        MM.Common.Validate_Sqlite_Tables(MM.Common.Manual_Interface_DataBase)
+        Clean_Up()
+        SA("INSERT INTO PATIENT (IDNO, FIRSTNAME, LASTNAME, PID, BIRTHDATE, FACILITY_ID, SUSPEND, LOCKED, COMMENT, LAST_DISP_DATE) VALUES " &
+           "(99401, 'ANNA', 'MIXP', 'X1', '1950-02-03', 'MIXP HOME', 'N', '0', CONCAT('Two lines^', CHAR(13), CHAR(10), 'of comment'), '2026-12-20'), " &
+           "(99402, 'BOB', 'MIXP2', 'X2', '1960-04-05', 'MIXP HOME', 'N', '0', '', '2026-12-22')")
+        SA("INSERT INTO MEDS (IDNO, PILL_NO, RXNO, NDC, NAME, DESCRIPTION, INTAKE_TIME, START_DATE, SPC_PROCESS) VALUES " &
+           "(99401, 1, 'RX4011', '00000009941', 'MIXPOL', '10 MG', '1000', '2026-12-01', 'STD'), (99401, 2, 'RX4012', '00000009942', 'MIXPAM', '5 MG', '0010', '2026-12-02', '')")
+        SA("INSERT INTO GROUPS (IDNO, SPC_PROCESS, INTAKE_TIMES, LAST_TSTMP) VALUES (99401, 'STD', '0800', 'T1')")
+        SA("INSERT INTO PATIENT_EXTRA (IDNO, S_SHEET) VALUES (99401, 'SHEET1')")
+        SA("INSERT INTO PATIENT_PHOTOS (IDNO, PHOTO) VALUES (99401, 'UEhPVE8=')")
+        AddHandler Boxes.Tick, Sub()
+                                   For Each Fm As Form In Application.OpenForms.Cast(Of Form).ToList
+                                       If Fm.GetType.Name = "MessageBoxForm" Then
+                                           Dim Yes = Fm.Controls.OfType(Of Button).FirstOrDefault(Function(B) B.Text.Replace("&", "") = "Yes")
+                                           If Yes IsNot Nothing Then Yes.PerformClick() Else Fm.Close()
+                                       ElseIf Fm.Visible AndAlso Actions.ContainsKey(Fm.GetType.Name) Then
+                                           If Actions(Fm.GetType.Name)(Fm) Then Actions.Remove(Fm.GetType.Name)
+                                       End If
+                                   Next
+                               End Sub
+        Boxes.Start()
+        F.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Boxes.Stop()
+        F.Auto_Logoff_Timer.Stop()
+        F.Close()
+        Zentaza.My.MyProject.Forms.Main = Nothing
+        Actions.Clear()
+        Clean_Up()
+    End Sub
+
+    Private Shared Sub Clean_Up()
+        For Each Tb In {"MEDS", "GROUPS", "PATIENT_EXTRA", "PATIENT_PHOTOS"}
+            SA("DELETE FROM " & Tb & " WHERE IDNO IN (SELECT IDNO FROM PATIENT WHERE LASTNAME LIKE '%MIXP%') OR IDNO BETWEEN 99401 AND 99402")
+        Next
+        SA("DELETE FROM PATIENT WHERE LASTNAME LIKE '%MIXP%' OR IDNO BETWEEN 99401 AND 99402")
+        For Each Fl In IO.Directory.GetFiles(DataDir, "EXPORT ZENTAZA *.dat").Concat({DataDir & "\DISPMANUAL.TXT", DataDir & "\DSPCALENDAR.TXT", DataDir & "\MIXP.CSV", DataDir & "\IMPORT_CSV.DAT"})
+            If IO.File.Exists(Fl) Then IO.File.Delete(Fl)
+        Next
+    End Sub
+
+    Private Shared Function SA(Text As String) As Object
+        Dim Conn As MySqlConnection = Nothing
+        Assert.True(MM.Common.OpenConnection2(Conn, MM.Common.Manual_Interface_DataBase, False, False))
+        Using Cmd As MySqlCommand = Conn.CreateCommand
+            Cmd.CommandText = Text
+            SA = Cmd.ExecuteScalar
+        End Using
+        Conn.Close()
+    End Function
+
+    ''' <summary>Every row of a query as one "|"-joined text, in order.</summary>
+    Private Shared Function Rows(Text As String) As String
+        Dim Res As New List(Of String)
+        Dim Conn As MySqlConnection = Nothing
+        Assert.True(MM.Common.OpenConnection2(Conn, MM.Common.Manual_Interface_DataBase, False, False))
+        Using Cmd As MySqlCommand = Conn.CreateCommand
+            Cmd.CommandText = Text
+            Using R = Cmd.ExecuteReader
+                While R.Read
+                    Res.Add(String.Join("|", Enumerable.Range(0, R.FieldCount).Select(Function(I) R(I).ToString)))
+                End While
+            End Using
+        End Using
+        Conn.Close()
+        Return String.Join(vbLf, Res)
+    End Function
+
+    Private Const Patient_Data As String = "SELECT IDNO, FIRSTNAME, LASTNAME, BIRTHDATE, FACILITY_ID, COMMENT, LAST_DISP_DATE FROM PATIENT WHERE IDNO BETWEEN 99401 AND 99402 ORDER BY IDNO"
+    Private Const Other_Data As String = "SELECT IDNO, PILL_NO, RXNO, NAME, INTAKE_TIME, START_DATE FROM MEDS WHERE IDNO BETWEEN 99401 AND 99402 UNION ALL " &
+        "SELECT IDNO, SPC_PROCESS, INTAKE_TIMES, LAST_TSTMP, '', NULL FROM GROUPS WHERE IDNO BETWEEN 99401 AND 99402 UNION ALL " &
+        "SELECT IDNO, S_SHEET, '', '', '', NULL FROM PATIENT_EXTRA WHERE IDNO BETWEEN 99401 AND 99402 UNION ALL " &
+        "SELECT IDNO, PHOTO, '', '', '', NULL FROM PATIENT_PHOTOS WHERE IDNO BETWEEN 99401 AND 99402 ORDER BY 1, 2, 3"
+
+    Private Shared Sub Select_Only(LastName As String)
+        Dim Col As Integer = MM.Patient_Cols.FindIndex(Function(G) G.Colname = "LASTNAME")
+        Dim Row = F.DataGridView2.Rows.Cast(Of DataGridViewRow).First(Function(R) R.Cells(Col).Value.ToString = LastName)
+        F.DataGridView2.CurrentCell = Row.Cells(Col)
+        F.DataGridView2.ClearSelection()
+        Row.Selected = True
+    End Sub
+
+    Private Shared Function All_Controls(C As Control) As IEnumerable(Of Control)
+        Return C.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(All_Controls(X)))
+    End Function
+
+    ''' <summary>Clicks the dialog's OK once it is enabled (after the timer's tick: what it opens is answered too).</summary>
+    Private Shared Function Click_OK(Fm As Form) As Boolean
+        Dim OK = Fm.Controls.Find("OK_Button", True).Cast(Of Button).First
+        If Not OK.Enabled Then Return False
+        Fm.BeginInvoke(Sub() OK.PerformClick())
+        Return True
+    End Function
+
+    Private Shared Function Import(File As String, Mode As String) As Zentaza.Import_Dialog
+        Actions("Import_A") = Function(Fm)
+                                  CType(Fm.Controls.Find(Mode, True)(0), RadioButton).Checked = True
+                                  CType(Fm, Zentaza.Import_A).Import_File.Text = File
+                                  Return Click_OK(Fm)
+                              End Function
+        Actions("Import_Dialog") = AddressOf Click_OK
+        F.Import_Data.PerformClick()
+        Return Zentaza.My.MyProject.Forms.Import_Dialog
+    End Function
+
+    <Fact>
+    Public Sub Export_Then_Import_Into_An_Emptied_Database_Gives_Back_The_Same_Patients()
+        Dim Before_P As String = Rows(Patient_Data), Before_O As String = Rows(Other_Data)
+        Actions("Export_Dialog") = Function(Fm)
+                                       Dim Grid = CType(Fm, Zentaza.Export_Dialog).DataGridView2
+                                       For Each R As DataGridViewRow In Grid.Rows
+                                           R.Selected = {"99401", "99402"}.Contains(R.Cells(6).Value.ToString)
+                                       Next
+                                       CType(Fm, Zentaza.Export_Dialog).OK_Button.Enabled = True
+                                       Fm.BeginInvoke(Sub() CType(Fm, Zentaza.Export_Dialog).OK_Button.PerformClick())
+                                       Return True
+                                   End Function
+        Actions("DialogForm") = Function(Fm)       ' the folder browser: DataDir is offered
+                                    Dim OK = All_Controls(Fm).OfType(Of Button).First(Function(B) B.Text = "OK")
+                                    Fm.BeginInvoke(Sub() OK.PerformClick())
+                                    Return True
+                                End Function
+        Actions("Export_B") = AddressOf Click_OK
+        F.Export_Data.PerformClick()
+        Dim Exported = IO.Directory.GetFiles(DataDir, "EXPORT ZENTAZA *.dat").Single
+        Assert.Matches("EXPORT ZENTAZA \d{4}-\d\d-\d\d \d\d\.\d\d\.\d\d\.dat$", Exported)
+
+        Clean_Up_Rows()
+        Dim Dlg = Import(Exported, "Imp_Standard")
+        Assert.Equal("2", Dlg.Rec_Insert.Text)
+        Assert.Equal("2", Dlg.Med_Insert.Text)
+        Assert.Equal(Before_P, Rows(Patient_Data))
+        Assert.Equal(Before_O, Rows(Other_Data))
+        Assert.Contains("MIXP2", F.DataGridView2.Rows.Cast(Of DataGridViewRow).SelectMany(Function(R) R.Cells.Cast(Of DataGridViewCell)).Select(Function(C) If(C.Value, "").ToString))
+
+        ' Again in "refresh meds": no patient is created, a med removed comes back, one added goes.
+        SA("DELETE FROM MEDS WHERE IDNO = 99401 AND PILL_NO = 2")
+        SA("INSERT INTO MEDS (IDNO, PILL_NO, RXNO) VALUES (99401, 3, 'RX4013')")
+        SA("DELETE FROM PATIENT WHERE IDNO = 99402")
+        Dlg = Import(Exported, "Imp_Refresh_Meds")
+        Assert.Equal("1", Dlg.Rec_Ignore.Text)
+        Assert.Equal("1", Dlg.Med_Insert.Text)
+        Assert.Equal("1", Dlg.Med_Delete.Text)
+        Assert.Equal("RX4011,RX4012", SA("SELECT GROUP_CONCAT(RXNO ORDER BY PILL_NO) FROM MEDS WHERE IDNO = 99401"))
+        Assert.Equal(0, CInt(SA("SELECT COUNT(*) FROM PATIENT WHERE IDNO = 99402")))
+    End Sub
+
+    Private Shared Sub Clean_Up_Rows()
+        For Each Tb In {"PATIENT", "MEDS", "GROUPS", "PATIENT_EXTRA", "PATIENT_PHOTOS"}
+            SA("DELETE FROM " & Tb & " WHERE IDNO BETWEEN 99401 AND 99402")
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub A_CSV_Import_Adds_Its_Patients()
+        Dim Csv As String = DataDir & "\MIXP.CSV"
+        IO.File.WriteAllText(Csv, """Carla"",""Csvmixp"",""1971-07-08"",""x3"",""555-0101"",""Jane"",""Doe"",""555-0202"",""House"",""Greg""" & vbCrLf &
+                                  """Dan"",""Csvmixp"",""1972-01-02"",""x4"",""555-0103"",""Jane"",""Doe"",""555-0202"",""House"",""Greg""" & vbCrLf)
+        Dim Dlg = Import(Csv, "Imp_CSV")
+        Assert.Equal("2", Dlg.Rec_Insert.Text)
+        Assert.Equal("CARLA|CSVMIXP|1971-07-08" & vbLf & "DAN|CSVMIXP|1972-01-02",
+                     Rows("SELECT FIRSTNAME, LASTNAME, BIRTHDATE FROM PATIENT WHERE LASTNAME = 'CSVMIXP' ORDER BY FIRSTNAME"))
+    End Sub
+
+    <Fact>
+    Public Sub Print_Current_Writes_A_Request_Of_The_Chosen_Documents()
+        Select_Only("MIXP")
+        Actions("PrintAll_Dialog") = Function(Fm)
+                                         Dim Grid = CType(Fm, Zentaza.PrintAll_Dialog).DataGridView2
+                                         ' The last twelve columns are the documents: Label, MAR, MOR, POS, POC ...
+                                         For C = Grid.ColumnCount - 12 To Grid.ColumnCount - 1
+                                             Grid.Rows(0).Cells(C).Value = False
+                                         Next
+                                         Grid.Rows(0).Cells(Grid.ColumnCount - 11).Value = True
+                                         Grid.Rows(0).Cells(Grid.ColumnCount - 9).Value = True
+                                         Return Click_OK(Fm)
+                                     End Function
+        F.PrintCurrent_Btn.PerformClick()
+        Dim Lines = Split(MM.Cmn_NonSQL.AES_Decrypt(IO.File.ReadAllText(DataDir & "\DISPMANUAL.TXT")), vbCrLf)
+        Assert.Equal({"T MAR", "T POS"}, Lines.Where(Function(L) L.StartsWith("T ")).ToArray)
+        Assert.Equal(2, Lines.Count(Function(L) L.StartsWith("FMANUAL,MIXP,ANNA,,1950-02-03,")))
+        Dim FL = MM.Common.Read_F_Line(Lines(0).Substring(1), False, 7)
+        Assert.Equal("MIXP HOME", FL.Facility)
+        Assert.Equal(99401, FL.MI_IDNO)
+        Dim M = MM.Common.Read_M_Line(Lines(3).Substring(1))
+        Assert.Equal("RX4011", M.Rx_No)
+        Assert.Equal("0800", M.Custom_Intake_Time)
+        Assert.Equal(4, Lines.Count(Function(L) L.StartsWith("M")))
+    End Sub
+
+    <Fact>
+    Public Sub Print_Patient_List_Prints_The_Facility_Patients_To_PDF()
+        Dim PDF As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim Before = If(IO.Directory.Exists(PDF), IO.Directory.GetFiles(PDF, "*.pdf"), {})
+        Actions("Print_Suspended") = Function(Fm)
+                                         Dim Ps = CType(Fm, Zentaza.Print_Suspended)
+                                         Ps.Include_Comments.Checked = True
+                                         Fm.BeginInvoke(Sub() Ps.Print.PerformClick())
+                                         Return True
+                                     End Function
+        MM.Config.Common.Facilities.Add(New Common.Non_SQL.Facility_Struc With {.Facility_ID = "MIXP HOME", .Facility_name = "Mixp Home"})
+        Try
+            F.PrintPatientListToolStripMenuItem1.PerformClick()
+        Finally
+            MM.Config.Common.Facilities.RemoveAt(MM.Config.Common.Facilities.Count - 1)
+        End Try
+        Dim Made As String = Nothing
+        For I = 1 To 100
+            Made = IO.Directory.GetFiles(PDF, "*.pdf").Except(Before).FirstOrDefault
+            If Made IsNot Nothing Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Assert.NotNull(Made)
+        Threading.Thread.Sleep(1000)
+        Dim P = Process.Start(New ProcessStartInfo("pdftotext", """" & Made & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim Text = P.StandardOutput.ReadToEnd
+        P.WaitForExit()
+        Assert.Contains("MIXP, ANNA", Text)
+        Assert.Contains("MIXP2, BOB", Text)
+        Assert.Contains("Two lines", Text)
+    End Sub
+
+    <Fact>
+    Public Sub Calendar_Writes_The_Listed_Patients_Due_Dates_For_DispBatch()
+        F.CalendarToolStripMenuItem.PerformClick()
+        Dim Lines = Split(MM.Cmn_NonSQL.AES_Decrypt(IO.File.ReadAllText(DataDir & "\DSPCALENDAR.TXT")), vbCrLf)
+        Assert.Matches("^(True|False)\|(True|False)$", Lines(0))
+        Assert.Contains("MIXP2|BOB||2026-12-22|MIXP HOME|99402|", Lines)
+        Assert.Contains("MIXP|ANNA|Two lines^ of comment|2026-12-20|MIXP HOME|99401|", Lines)
+    End Sub
+End Class
