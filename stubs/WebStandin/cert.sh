@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # STAND-IN support, not part of the suite: makes the certificate the stand-ins answer TLS with
 # (the web stand-in for https through the proxy, the mail stand-in for STARTTLS), signed by a local
-# "Zentaza Stand-in CA" that is added to Mono's trust store of this user (cert-sync --user), so the
+# "Zentaza Stand-in CA <random>" (its own name, so that CAs of other checkouts do not replace it) that is added to Mono's trust store of this user (cert-sync --user), so the
 # suite's unchanged TLS code (SmtpClient.EnableSsl, https WebClient/HttpClient) validates it.
 # Host names: the https hosts the code names, plus any in ZENTAZA_TLS_NAMES ("DNS:a.b,DNS:c.d").
 # Idempotent. Prints the .pfx path.
@@ -13,7 +13,7 @@ mkdir -p "$CERTS"
 cd "$CERTS"
 if [ ! -f ca.crt ]; then
   openssl req -x509 -newkey rsa:2048 -nodes -keyout ca.key -out ca.crt -days 3650 \
-    -subj "/CN=Zentaza Stand-in CA" -addext "basicConstraints=critical,CA:TRUE" \
+    -subj "/CN=Zentaza Stand-in CA $(openssl rand -hex 4)" -addext "basicConstraints=critical,CA:TRUE" \
     -addext "keyUsage=critical,keyCertSign,cRLSign" >/dev/null 2>&1
   rm -f trusted standin.pfx
 fi
