@@ -61,6 +61,7 @@ Public Class ImportExportPrintTests
             SA("DELETE FROM " & Tb & " WHERE IDNO IN (SELECT IDNO FROM PATIENT WHERE LASTNAME LIKE '%MIXP%') OR IDNO BETWEEN 99401 AND 99402")
         Next
         SA("DELETE FROM PATIENT WHERE LASTNAME LIKE '%MIXP%' OR IDNO BETWEEN 99401 AND 99402")
+        SA("DELETE FROM HL7 WHERE FILE LIKE 'MIXP%'")
         For Each Fl In IO.Directory.GetFiles(DataDir, "EXPORT ZENTAZA *.dat").Concat({DataDir & "\DISPMANUAL.TXT", DataDir & "\DSPCALENDAR.TXT", DataDir & "\MIXP.CSV", DataDir & "\IMPORT_CSV.DAT"})
             If IO.File.Exists(Fl) Then IO.File.Delete(Fl)
         Next
@@ -254,5 +255,49 @@ Public Class ImportExportPrintTests
         Assert.Matches("^(True|False)\|(True|False)$", Lines(0))
         Assert.Contains("MIXP2|BOB||2026-12-22|MIXP HOME|99402|", Lines)
         Assert.Contains("MIXP|ANNA|Two lines^ of comment|2026-12-20|MIXP HOME|99401|", Lines)
+    End Sub
+
+    <Fact>
+    Public Sub Post_Import_Maintenance_Deletes_The_Selected_Duplicate_Medication()
+        SA("INSERT INTO MEDS (IDNO, PILL_NO, RXNO, NDC, NAME, DESCRIPTION, START_DATE) VALUES (99401, 3, 'RX4013', '00000009943', 'MIXPOL', '10 MG', '2026-12-03')")
+        Actions("Post_Import") = Function(Fm)
+                                     Dim Pi = CType(Fm, Zentaza.Post_Import)
+                                     Pi.All_Meds_Btn.PerformClick()
+                                     ' Only this test's patient: the other duplicates in the base stay.
+                                     For Each N As TreeNode In Pi.TreeView1.Nodes
+                                         If Not N.Text.Contains("MIXP") Then
+                                             N.Checked = False
+                                             For Each Med As TreeNode In N.Nodes
+                                                 Med.Checked = False
+                                             Next
+                                         End If
+                                     Next
+                                     Fm.BeginInvoke(Sub()
+                                                        Pi.OK_Button.PerformClick()
+                                                        Pi.Cancel_Button.PerformClick()
+                                                    End Sub)
+                                     Return True
+                                 End Function
+        F.PostImportMaintenanceToolStripMenuItem.PerformClick()
+        Assert.Equal("1,2", SA("SELECT GROUP_CONCAT(PILL_NO ORDER BY PILL_NO) FROM MEDS WHERE IDNO = 99401"))
+    End Sub
+
+    <Fact>
+    Public Sub HL7_Errors_Marks_The_Ignored_Message_And_Leaves_The_Other()
+        SA("INSERT INTO HL7 (RXNO, NAME, PATIENT, ERROR, FILE, ACTION) VALUES ('RX1', 'MIXPOL', 'MIXP, ANNA', 'Unknown NDC', 'MIXP1.HL7', ''), " &
+           "('RX2', 'MIXPAM', 'MIXP, ANNA', 'Unknown NDC', 'MIXP2.HL7', '')")
+        F.Refresh_Btn.PerformClick()
+        Assert.True(F.HL7_Button.Visible)
+        Actions("HL7_Errors") = Function(Fm)
+                                    Dim Grid = CType(Fm, Zentaza.HL7_Errors).DataGridView1
+                                    Dim Row = Grid.Rows.Cast(Of DataGridViewRow).First(Function(R) R.Cells(5).Value.ToString = "MIXP1.HL7")
+                                    Grid.GetType.GetMethod("OnCellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                                        Invoke(Grid, {New DataGridViewCellEventArgs(0, Row.Index)})
+                                    Dim Apply = CType(Fm, Zentaza.HL7_Errors).Apply_Btn
+                                    Fm.BeginInvoke(Sub() Apply.PerformClick())
+                                    Return True
+                                End Function
+        F.HL7_Button.PerformClick()
+        Assert.Equal("MIXP1.HL7|I" & vbLf & "MIXP2.HL7|", Rows("SELECT FILE, ACTION FROM HL7 WHERE FILE LIKE 'MIXP%' ORDER BY FILE"))
     End Sub
 End Class
