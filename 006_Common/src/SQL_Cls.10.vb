@@ -546,7 +546,8 @@ Cleanup:    cnt.Dispose()
             ' in that order wins, not the newest file.
             If RTFs(Q).ToString.Trim.ToUpper > Highest_Ver Then
                 Highest_Ver = RTFs(Q).ToString.Trim.ToUpper
-                Full_Name = RTFs(Q).ToString.Trim.ToUpper
+                ' Under Mono the file system keeps case, so the name is kept as found there.
+                Full_Name = If(Type.GetType("Mono.Runtime") Is Nothing, RTFs(Q).ToString.Trim.ToUpper, RTFs(Q).ToString.Trim)
             End If
         Next
         ' The version is the two characters just before the four-character extension of the chosen
