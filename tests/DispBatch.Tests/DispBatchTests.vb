@@ -21,6 +21,7 @@ Public Class DispBatchTests
     Public Sub New()
         Main_Module.Common.Create_Databases()
         Main_Module.Common.Validate_All_Databases(Nothing)
+        Main_Module.Common.Validate_SQlite_Config_DB(False)   ' the local LCL_CONFIG the pharmacist choice is saved in
         Dim Icon_File As String = Path.Combine("/usr/share/Zentaza", "AppIcon.ico")
         If Not File.Exists(Icon_File) Then File.WriteAllBytes(Icon_File, Convert.FromBase64String(Icon_B64))
         Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'PHARMACIST' AND VALUECHAR LIKE 'T. Pharm%'")

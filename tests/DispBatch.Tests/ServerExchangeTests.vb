@@ -74,14 +74,20 @@ Public Class ServerExchangeTests
     <Fact>
     Public Sub Config_Settings_Reach_The_Vendor_By_Socket()
         Dim Before As Integer = Stored("CONFIG_SETTINGS").Length
-        Config.Common.Comm_Method = "S"
-        Main_Module.Common.MySQL_Auth.Server = "LOCALHOST"
-        Dim T As New Thread_Config_Settings
-        T.Send_Config_Settings(Config.Common)
-        Assert.True(Wait_For(Function() Stored("CONFIG_SETTINGS").Length > Before))
-        Dim Sent As String = File.ReadAllText(Stored("CONFIG_SETTINGS").OrderBy(Function(F) F).Last)
-        Assert.Contains(Config.Common.Pharm_ID & "|" & Environment.MachineName & "{/}", Sent)
-        Assert.Contains("{?}", Sent)
+        ' A setting that is not kept (KEEP 'N') is one the settings rows carry.
+        Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('TEST SETTING', @VALUE, 0, 'N')", "sent", "DISPCFG")
+        Try
+            Config.Common.Comm_Method = "S"
+            Main_Module.Common.MySQL_Auth.Server = "LOCALHOST"
+            Dim T As New Thread_Config_Settings
+            T.Send_Config_Settings(Config.Common)
+            Assert.True(Wait_For(Function() Stored("CONFIG_SETTINGS").Length > Before))
+            Dim Sent As String = File.ReadAllText(Stored("CONFIG_SETTINGS").OrderBy(Function(F) F).Last)
+            Assert.Contains(Config.Common.Pharm_ID & "|" & Environment.MachineName & "{/}", Sent)
+            Assert.Contains("{?}", Sent)
+        Finally
+            Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'TEST SETTING'", "", "DISPCFG")
+        End Try
     End Sub
 
     ''' <summary>Job 2: the patcher row finds the patch on the vendor, downloads it and puts it in ProgramDir.</summary>
@@ -177,22 +183,32 @@ Public Class ServerExchangeTests
         Dim Attachment As String = Path.Combine(Temp_Dir, "screen_note.txt")
         File.WriteAllText(Attachment, "what the screen showed")
         Dim Comment As String = "Labels print blank since " & Now.Ticks
-        Dim F As Send_Info_2 = Zentaza.My.MyProject.Forms.Send_Info_2
-        F.Show()
-        Application.DoEvents()
-        F.email.Text = "pharmacist@pharmacy.example"
-        F.Telno.Text = "(555) 123-4567"
-        F.Contact.Text = "T. Pharm One"
-        F.Problem_Area.SelectedIndex = 1
-        F.Comment_Box.Text = Comment
-        Send_Info_Module.Add_Attachment(Attachment)
-        Assert.True(F.Send_Info_Button.Enabled)
-        Dim Boxes As New List(Of String)
-        F.Send_Info_Button.PerformClick()
-        Assert.True(Wait_Answering(Function() Directory.Exists(Mail_Dir) AndAlso Directory.GetFiles(Mail_Dir).Length > Before, Boxes), String.Join(" / ", Boxes))
-        Dim Eml As String = File.ReadAllText(Directory.GetFiles(Mail_Dir).OrderBy(Function(M) File.GetLastWriteTime(M)).Last)
-        Assert.Contains("screen_note.txt", Eml)
-        Assert.Contains("T. Pharm One", Eml)
+        ' The form fills the contact from the configured pharmacists.
+        For Each P As String In {"T. Pharm One", "T. Pharm Two"}
+            Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMACIST', @VALUE, 0, 'Y')", P, "DISPCFG")
+        Next
+        Load_Config(False)
+        Try
+            Dim F As Send_Info_2 = Zentaza.My.MyProject.Forms.Send_Info_2
+            F.Show()
+            Application.DoEvents()
+            F.email.Text = "pharmacist@pharmacy.example"
+            F.Telno.Text = "(555) 123-4567"
+            F.Contact.Text = "T. Pharm One"
+            F.Problem_Area.SelectedIndex = 1
+            F.Comment_Box.Text = Comment
+            Send_Info_Module.Add_Attachment(Attachment)
+            Assert.True(F.Send_Info_Button.Enabled)
+            Dim Boxes As New List(Of String)
+            F.Send_Info_Button.PerformClick()
+            Assert.True(Wait_Answering(Function() Directory.Exists(Mail_Dir) AndAlso Directory.GetFiles(Mail_Dir).Length > Before, Boxes), String.Join(" / ", Boxes))
+            Dim Eml As String = File.ReadAllText(Directory.GetFiles(Mail_Dir).OrderBy(Function(M) File.GetLastWriteTime(M)).Last)
+            Assert.Contains("screen_note.txt", Eml)
+            Assert.Contains("T. Pharm One", Eml)
+        Finally
+            Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'PHARMACIST' AND VALUECHAR LIKE 'T. Pharm%'", "", "DISPCFG")
+            Load_Config(False)
+        End Try
     End Sub
 
     ''' <summary>Job 7: a message waiting for this workstation is shown by Mail_Inbox and removed when read.</summary>
