@@ -62,14 +62,16 @@ Public Class ImportExportPrintTests
         Next
         SA("DELETE FROM PATIENT WHERE LASTNAME LIKE '%MIXP%' OR IDNO BETWEEN 99401 AND 99402")
         SA("DELETE FROM HL7 WHERE FILE LIKE 'MIXP%'")
+        SA("DELETE FROM PACK WHERE PACK_GUID LIKE 'MIXP%'", MM.Common.eMAR_DataBase)
+        SA("DELETE FROM PACK_EVENT WHERE PACK_GUID LIKE 'MIXP%'", MM.Common.eMAR_DataBase)
         For Each Fl In IO.Directory.GetFiles(DataDir, "EXPORT ZENTAZA *.dat").Concat({DataDir & "\DISPMANUAL.TXT", DataDir & "\DSPCALENDAR.TXT", DataDir & "\MIXP.CSV", DataDir & "\IMPORT_CSV.DAT"})
             If IO.File.Exists(Fl) Then IO.File.Delete(Fl)
         Next
     End Sub
 
-    Private Shared Function SA(Text As String) As Object
+    Private Shared Function SA(Text As String, Optional Base As String = Nothing) As Object
         Dim Conn As MySqlConnection = Nothing
-        Assert.True(MM.Common.OpenConnection2(Conn, MM.Common.Manual_Interface_DataBase, False, False))
+        Assert.True(MM.Common.OpenConnection2(Conn, If(Base, MM.Common.Manual_Interface_DataBase), False, False))
         Using Cmd As MySqlCommand = Conn.CreateCommand
             Cmd.CommandText = Text
             SA = Cmd.ExecuteScalar
@@ -111,6 +113,11 @@ Public Class ImportExportPrintTests
     Private Shared Function All_Controls(C As Control) As IEnumerable(Of Control)
         Return C.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(All_Controls(X)))
     End Function
+
+    ''' <summary>A click on a grid cell, as the grid reports it to the form.</summary>
+    Private Shared Sub Click_Cell(Grid As DataGridView, Col As Integer, Row As Integer, Optional Handler As String = "OnCellClick")
+        GetType(DataGridView).GetMethod(Handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Grid, {New DataGridViewCellEventArgs(Col, Row)})
+    End Sub
 
     ''' <summary>Clicks the dialog's OK once it is enabled (after the timer's tick: what it opens is answered too).</summary>
     Private Shared Function Click_OK(Fm As Form) As Boolean
@@ -291,13 +298,31 @@ Public Class ImportExportPrintTests
         Actions("HL7_Errors") = Function(Fm)
                                     Dim Grid = CType(Fm, Zentaza.HL7_Errors).DataGridView1
                                     Dim Row = Grid.Rows.Cast(Of DataGridViewRow).First(Function(R) R.Cells(5).Value.ToString = "MIXP1.HL7")
-                                    Grid.GetType.GetMethod("OnCellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                                        Invoke(Grid, {New DataGridViewCellEventArgs(0, Row.Index)})
+                                    Click_Cell(Grid, 0, Row.Index, "OnCellContentClick")
                                     Dim Apply = CType(Fm, Zentaza.HL7_Errors).Apply_Btn
                                     Fm.BeginInvoke(Sub() Apply.PerformClick())
                                     Return True
                                 End Function
         F.HL7_Button.PerformClick()
         Assert.Equal("MIXP1.HL7|I" & vbLf & "MIXP2.HL7|", Rows("SELECT FILE, ACTION FROM HL7 WHERE FILE LIKE 'MIXP%' ORDER BY FILE"))
+    End Sub
+
+    <Fact>
+    Public Sub Confirm_Delivery_Confirms_The_Ticked_Pack()
+        SA("INSERT INTO PACK (PACK_GUID, PACK_ID, LTC, IDNO, FIRSTNAME, LASTNAME, BIRTHDATE, DATE_DEBUT, DATE_FIN, CALL_TSTMP, PRINT_TYPE, PRINT_TMST, PRINT_INFO, STATUS) VALUES " &
+           "('MIXP-PACK-1', '7', '', 99401, 'ANNA', 'MIXP', '1950-02-03', '2026-12-01', '2026-12-07', '2026-11-30', 'SCH', '2026-11-30', '', 'N'), " &
+           "('MIXP-PACK-2', '8', '', 99401, 'ANNA', 'MIXP', '1950-02-03', '2026-12-08', '2026-12-14', '2026-11-30', 'SCH', '2026-11-30', '', 'N')", MM.Common.eMAR_DataBase)
+        Actions("eMAR_Confirm") = Function(Fm)
+                                      Dim Ec = CType(Fm, Zentaza.eMAR_Confirm)
+                                      Dim Row = Ec.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(R) R.Cells(1).Value.ToString = "MIXP-PACK-1")
+                                      Click_Cell(Ec.DataGridView1, 0, Row.Index)
+                                      Fm.BeginInvoke(Sub()
+                                                         Ec.Confirm_Dlv_Btn.PerformClick()
+                                                         Ec.Cancel_Button.PerformClick()
+                                                     End Sub)
+                                      Return True
+                                  End Function
+        F.ConfirmDeliveryOfBlisterPacksToolStripMenuItem.PerformClick()
+        Assert.Equal("MIXP-PACK-1|C" & vbLf & "MIXP-PACK-2|N", Rows("SELECT PACK_GUID, STATUS FROM " & MM.Common.eMAR_DataBase & ".PACK WHERE PACK_GUID LIKE 'MIXP%' ORDER BY 1"))
     End Sub
 End Class
