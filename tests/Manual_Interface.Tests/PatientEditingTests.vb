@@ -124,12 +124,13 @@ Public Class PatientEditingTests
         Row(LastName).Selected = True
     End Sub
 
-    ''' <summary>Opens the patient screen of LastName (Edit), runs Act on it, then presses OK.</summary>
+    ''' <summary>Opens the patient screen of LastName (Edit), runs Act on it, then presses OK (Cancel when nothing changed).</summary>
     Private Shared Sub Edit_Patient(LastName As String, Act As Action(Of Zentaza.PatientInfo))
         Select_Only(LastName)
         Dialog_Actions("PatientInfo") = Sub(Dlg)
-                                            Act(CType(Dlg, Zentaza.PatientInfo))
-                                            CType(Dlg, Zentaza.PatientInfo).OK_Button.PerformClick()
+                                            Dim P = CType(Dlg, Zentaza.PatientInfo)
+                                            Act(P)
+                                            If P.OK_Button.Enabled Then P.OK_Button.PerformClick() Else P.Cancel_Button.PerformClick()
                                         End Sub
         F.EditButton.PerformClick()
     End Sub
@@ -225,7 +226,10 @@ Public Class PatientEditingTests
                                     Select_Med(P, "MIDRUGA")
                                     P.Edit_Med_Button_Click(P, EventArgs.Empty)
                                 End Sub)
-        Assert.Equal(Zentaza.DrugInfo_Module.Chk_Custom & " True " & Format(D1, "yyyy-MM-dd") & "," & Format(D2, "yyyy-MM-dd") & " True [TAKE ONE]", Shown.Replace(Shown.Substring(Shown.IndexOf("[") + 1, Shown.IndexOf("]") - Shown.IndexOf("[") - 1), If(Shown.Contains("[]"), "", "TAKE ONE")))
+        Assert.Equal(Zentaza.DrugInfo_Module.Chk_Custom & " True " & Format(D1, "yyyy-MM-dd") & "," & Format(D2, "yyyy-MM-dd") & " True", Shown.Substring(0, Shown.IndexOf(" [")))
+        ' the translation stand-in's French of the instructions
+        Assert.EndsWith("TAKE ONE]", Shown)
+        Assert.NotEqual(" []", Shown.Substring(Shown.IndexOf(" [")))
         Assert.Contains(Messages, Function(M) M.Contains("Could Not find the Update Med Info Program"))
     End Sub
 
