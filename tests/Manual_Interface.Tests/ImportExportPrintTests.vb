@@ -325,4 +325,40 @@ Public Class ImportExportPrintTests
         F.ConfirmDeliveryOfBlisterPacksToolStripMenuItem.PerformClick()
         Assert.Equal("MIXP-PACK-1|C" & vbLf & "MIXP-PACK-2|N", Rows("SELECT PACK_GUID, STATUS FROM " & MM.Common.eMAR_DataBase & ".PACK WHERE PACK_GUID LIKE 'MIXP%' ORDER BY 1"))
     End Sub
+
+    <Fact>
+    Public Sub Manage_Beacons_Associates_The_Pack_Here_And_In_The_Cloud_Database()
+        ' The cloud databases (the beacons' LORA and the dispenser's LTCDSPSR) are scratch ones on this machine.
+        Dim Store As String = MM.Common.Load_MySql_Auth().Store_ID
+        Dim Sfx As String = If(Store IsNot Nothing AndAlso Store.Trim.Length > 0, "_" & Store, "")
+        SA("CREATE DATABASE LORA" & Sfx)
+        Try
+            SA("CREATE DATABASE LTCDSPSR" & Sfx)
+            SA("CREATE TABLE LORA" & Sfx & ".LORA (DEVICE_SERIAL VARCHAR(50) PRIMARY KEY, BATTERY INT)")
+            SA("CREATE TABLE LTCDSPSR" & Sfx & ".LTCPACK (PACK_GUID VARCHAR(50), PACK_ID VARCHAR(50), FIRSTNAME VARCHAR(100), LASTNAME VARCHAR(100), LORA_BEACON VARCHAR(50))")
+            SA("INSERT INTO LORA" & Sfx & ".LORA VALUES ('MIXPBEACON000001', 90)")
+            SA("INSERT INTO LTCDSPSR" & Sfx & ".LTCPACK VALUES ('MIXP-PACK-3', '9', 'ANNA', 'MIXP', '')")
+            SA("INSERT INTO PACK (PACK_GUID, PACK_ID, LTC, IDNO, FIRSTNAME, LASTNAME, BIRTHDATE, DATE_DEBUT, DATE_FIN, CALL_TSTMP, PRINT_TYPE, PRINT_TMST, PRINT_INFO, STATUS, LORA_BEACON) VALUES " &
+               "('MIXP-PACK-3', '9', '', 99401, 'ANNA', 'MIXP', '1950-02-03', '" & Format(Today.AddDays(1), "yyyy-MM-dd") & "', '" & Format(Today.AddDays(8), "yyyy-MM-dd") &
+               "', NOW(), 'SCH', NOW(), '', 'C', '')", MM.Common.eMAR_DataBase)
+            Actions("eMAR_Beacons") = Function(Fm)
+                                          Dim Eb = CType(Fm, Zentaza.eMAR_Beacons)
+                                          Dim Row = Eb.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(R) R.Cells(1).Value.ToString = "MIXP-PACK-3")
+                                          Click_Cell(Eb.DataGridView1, 0, Row.Index)
+                                          Eb.Beacon_Guid.Text = "MIXPBEACON000001"
+                                          Assert.True(Eb.Assocaite_Beacon_Btn.Enabled)
+                                          Fm.BeginInvoke(Sub()
+                                                             Eb.Assocaite_Beacon_Btn.PerformClick()
+                                                             Eb.Cancel_Button.PerformClick()
+                                                         End Sub)
+                                          Return True
+                                      End Function
+            F.ManageBeaconsToolStripMenuItem.PerformClick()
+            Assert.Equal("MIXPBEACON000001", SA("SELECT LORA_BEACON FROM PACK WHERE PACK_GUID = 'MIXP-PACK-3'", MM.Common.eMAR_DataBase))
+            Assert.Equal("MIXPBEACON000001", SA("SELECT LORA_BEACON FROM LTCDSPSR" & Sfx & ".LTCPACK WHERE PACK_GUID = 'MIXP-PACK-3'"))
+        Finally
+            SA("DROP DATABASE IF EXISTS LTCDSPSR" & Sfx)
+            SA("DROP DATABASE LORA" & Sfx)
+        End Try
+    End Sub
 End Class
