@@ -15,7 +15,7 @@ for dll in tests/*/bin/Debug/*.Tests.dll; do
   [ -f "$dll" ] || continue
   name=$(basename "$dll" .dll)
   xml=".run/results/$name.xml"; rm -f "$xml"
-  (cd "$(dirname "$dll")" && timeout 1200 xvfb-run -a mono "$RUNNER" "$(basename "$dll")" -noshadow -parallel none -xml "$ROOT/$xml") || rc=1
+  (cd "$(dirname "$dll")" && timeout 600 xvfb-run -a mono "$RUNNER" "$(basename "$dll")" -noshadow -parallel none -xml "$ROOT/$xml") || rc=1
   if [ -f "$xml" ]; then
     p=$(grep -o '<assembly [^>]*' "$xml" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*' | head -1)
     f=$(grep -o '<assembly [^>]*' "$xml" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*' | head -1)
