@@ -557,7 +557,7 @@ Cleanup:    cnt.Dispose()
         ' When no file matches, or the two characters do not start with "V", the version is "V1".
         If Not Ver.StartsWith("V") Then Ver = "V1"
 
-        ' What = "V" returns only the version. Any other value returns the uppercased full path of
+        ' What = "V" returns only the version. Any other value returns the full path (uppercased off Mono) of
         ' the chosen file, which is empty when no file matched.
         If What = "V" Then Return Ver
 
