@@ -166,13 +166,29 @@ Public Class DalvoVioTests
 
     <Fact>
     Public Sub Backup_Now_Leaves_The_Zips_In_The_Folder_And_Timer2_Waits_For_DispBackup()
-        Backups_Into_Folder()
-        Assert.True(Timer2.Enabled)
-        Click_Menu_Row(0)
-        Assert.False(Timer2.Enabled)
+        ' The installed DispBackup backs up with the machine's saved login: its default databases.
+        Dim Had As List(Of String) = Scratch.Query("SHOW DATABASES")
+        SQL_Cls.DataDir = S.Saved_DataDir
+        Try
+            Dim Machine As New SQL_Cls(Nothing)
+            Machine.Create_Databases()
+            Machine.Validate_All_Databases(Nothing)
+        Finally
+            SQL_Cls.DataDir = S.Dir
+        End Try
+        Try
+            Backups_Into_Folder()
+            Assert.True(Timer2.Enabled)
+            Click_Menu_Row(0)
+            Assert.False(Timer2.Enabled)
 
-        Pump_Until(Function() Timer2.Enabled, 300)
-        Assert.Single(Directory.GetFiles(Folder, "BACKUP ZENTAZA *-V4.zip"))
+            Pump_Until(Function() Timer2.Enabled, 300)
+            Assert.Single(Directory.GetFiles(Folder, "BACKUP ZENTAZA *-V4.zip"))
+        Finally
+            For Each Db In Scratch.Query("SHOW DATABASES").Except(Had)
+                Scratch.Query("DROP DATABASE `" & Db & "`")
+            Next
+        End Try
     End Sub
 
     <Fact>
