@@ -1,0 +1,153 @@
+Imports System.IO
+Imports MySql.Data.MySqlClient
+Imports Xunit
+Imports MM = Zentaza.Main_Module
+
+''' <summary>
+''' A DataDir of its own whose saved login carries the store ID "MI4", so every database name
+''' carries its suffix (DISPCFG_MI4 ...): security is turned on there, not in the machine's
+''' configuration. The program's Common is made anew on it and put back, with the DataDir, after.
+''' </summary>
+Public Class Login_Scratch_Store
+    Implements IDisposable
+
+    Public Const Store As String = "MI4"
+    Private ReadOnly Saved_DataDir As String = Global.Common.SQL_Cls.DataDir
+    Private ReadOnly Saved_Common As Global.Common.SQL_Cls = MM.Common
+
+    Public Sub New()
+        Dim Dir As String = Path.Combine(Path.GetTempPath, "zentaza_mi_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(Dir)
+        File.Copy(Path.Combine(Saved_DataDir.Replace("\", "/"), "DISPDDL.DB3"), Path.Combine(Dir, "DISPDDL.DB3"))
+        Global.Common.SQL_Cls.DataDir = Dir
+        Dim Setup As New Global.Common.SQL_Cls(Nothing)
+        Setup.Validate_SQlite_Database("MYSQLCFG")
+        Dim Auth As Global.Common.SQL_Cls.DBMS_Auth_Struc = Setup.Load_MySql_Auth()
+        Auth.Server = "127.0.0.1" : Auth.Port = "3306" : Auth.Store_ID = Store
+        Auth.User = Env("ZENTAZA_DB_USER", "zentaza") : Auth.Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")
+        Setup.Save_Connection_Detail(Auth)
+        Drop()
+        MM.Common = New Global.Common.SQL_Cls(Nothing)
+        MM.Common.Create_Databases()
+        MM.Common.Validate_All_Databases(Nothing)
+        MM.Common.Validate_SQlite_Config_DB(False)
+        MM.Common.Validate_Sqlite_Tables(MM.Common.Manual_Interface_DataBase)
+    End Sub
+
+    Private Shared Function Env(Name As String, Dflt As String) As String
+        Dim V As String = Environment.GetEnvironmentVariable(Name)
+        Return If(String.IsNullOrEmpty(V), Dflt, V)
+    End Function
+
+    Private Shared Sub Drop()
+        Dim Csb As New MySqlConnectionStringBuilder With {.Server = "127.0.0.1", .Port = 3306,
+            .UserID = Env("ZENTAZA_DB_USER", "zentaza"), .Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")}
+        Using Conn As New MySqlConnection(Csb.ConnectionString)
+            Conn.Open()
+            Dim Dbs As New List(Of String)
+            Using Cmd As New MySqlCommand("SELECT SCHEMA_NAME FROM INFORMATION_SCHEMA.SCHEMATA WHERE SCHEMA_NAME LIKE '%\_" & Store.ToLower & "'", Conn)
+                Using Rdr = Cmd.ExecuteReader
+                    While Rdr.Read : Dbs.Add(Rdr.GetString(0)) : End While
+                End Using
+            End Using
+            For Each Db In Dbs
+                Using Cmd As New MySqlCommand("DROP DATABASE `" & Db & "`", Conn)
+                    Cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Drop()
+        Dim Dir As String = Global.Common.SQL_Cls.DataDir
+        Global.Common.SQL_Cls.DataDir = Saved_DataDir
+        MM.Common = Saved_Common
+        Try : Directory.Delete(Dir, True) : Catch : End Try
+    End Sub
+End Class
+
+''' <summary>Job 1's login: with security on, Main asks LoginForm1 for MANUAL_INTERFACE before the grid loads.</summary>
+Public Class LoginTests
+    Implements IClassFixture(Of Login_Scratch_Store), IDisposable
+
+    Private Const User As String = "MILOGIN4"
+    Private Const User_Id As Integer = 9904
+    Private Const Pw As String = "Mi4pass7"
+
+    Public Sub New(S As Login_Scratch_Store)
+        Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'SECURITY USE'", "DISPCFG")
+        Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('SECURITY USE', 'True', 0, 'Y')", "DISPCFG")
+        Sql("INSERT INTO USERS (USER_ID, LOGON_USER_ID, USER_NAME, PASSWORD, NEW_FLG, KEEP_FLG, EMAIL_ADDR, FAILED_ATTEMPTS, LAST_TMST) " &
+            "VALUES (@ID, '" & User & "', 'Profile Tester', '" & Pw & "', 'N', 'N', 'mi4@example.com', 0, '" & Format(Now, "yyyy-MM-dd HH:mm") & "')")
+        Sql("INSERT INTO USER_BY_ROLES (USER_ID, ROLE_ID) VALUES (@ID, @ID)")
+        Sql("INSERT INTO FUNCTION_BY_ROLES (ROLE_ID, FUNC_ID) VALUES (@ID, @ID)")
+        Sql("INSERT INTO FUNCTIONS (FUNC_ID, FUNC_NAME) VALUES (@ID, 'MANUAL_INTERFACE')")
+        Sql("INSERT INTO PATIENT (IDNO, FIRSTNAME, LASTNAME, PID, FACILITY_ID, SUSPEND, LOCKED) VALUES (99104, 'DORA', 'MILOGIN', 'P4', 'MI HOME', 'N', '0')", MM.Common.Manual_Interface_DataBase)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim F = Zentaza.My.MyProject.Forms.Main
+        F.Auto_Logoff_Timer.Stop()
+        MM.Config.Common.Security_Auto_Logoff = 0
+        F.Close()
+        With Zentaza.My.MyProject.Forms
+            .Main = Nothing : .LoginForm1 = Nothing : .ChangePW = Nothing
+        End With
+        MM.usrProfile = New Global.Common.UserProfile
+    End Sub
+
+    Private Shared Function Sql(Text As String, Optional DB As String = "DISPSECU") As Object
+        Dim Conn As MySqlConnection = Nothing
+        Assert.True(MM.Common.OpenConnection2(Conn, DB, False, False))
+        Using Cmd As MySqlCommand = Conn.CreateCommand
+            Cmd.CommandText = Text
+            Cmd.Parameters.AddWithValue("@ID", User_Id)
+            Sql = Cmd.ExecuteScalar
+        End Using
+        Conn.Close()
+    End Function
+
+    <Fact>
+    Public Sub Start_Asks_The_Login_Refuses_A_Wrong_Password_And_Lists_The_Patients_For_The_User()
+        Dim Messages As New List(Of String), Asked_For As String = "", Open_After_Wrong As Boolean = False
+        ' Message boxes (Mono's are forms of their own) are kept and closed.
+        Dim Boxes As New Timer With {.Interval = 200}
+        AddHandler Boxes.Tick, Sub()
+                                   For Each Fm As Form In Application.OpenForms.Cast(Of Form).ToList
+                                       If Fm.GetType.Name = "MessageBoxForm" Then
+                                           Messages.Add(String.Join(" ", Fm.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Select(Function(Fi) TryCast(Fi.GetValue(Fm), String))))
+                                           Fm.Close()
+                                       End If
+                                   Next
+                               End Sub
+        Boxes.Start()
+        ' The login: a wrong password first, then the right one; closed if it is still open after.
+        Dim Tm As New Timer With {.Interval = 300}
+        AddHandler Tm.Tick, Sub()
+                                Dim L = Application.OpenForms.OfType(Of Zentaza.LoginForm1).FirstOrDefault(Function(X) X.Visible)
+                                If L Is Nothing Then Exit Sub
+                                Tm.Stop()
+                                Asked_For = L.Fn_Name
+                                L.UsernameTextBox.Text = User
+                                L.PasswordTextBox.Text = "Wrong4pw"
+                                L.OK.PerformClick()
+                                Open_After_Wrong = L.Visible
+                                L.PasswordTextBox.Text = Pw
+                                L.OK.PerformClick()
+                                If L.Visible Then L.Cancel.PerformClick()
+                            End Sub
+        Tm.Start()
+        Dim F = Zentaza.My.MyProject.Forms.Main
+        F.Show()
+        Application.DoEvents()
+        Tm.Dispose() : Boxes.Dispose()
+
+        Assert.Equal("MANUAL_INTERFACE", Asked_For)
+        Assert.True(Open_After_Wrong)
+        Assert.Contains(Messages, Function(M) M.Contains("Authentification failed"))
+        Assert.True(F.Form_Loaded)
+        Assert.EndsWith("User : " & User, F.Text)
+        Assert.Contains(F.DataGridView2.Rows.Cast(Of DataGridViewRow), Function(R) R.Cells.Cast(Of DataGridViewCell).Any(Function(C) "MILOGIN".Equals(C.Value)))
+    End Sub
+End Class
