@@ -243,24 +243,33 @@ Public Class PatientEditingTests
         Assert.Equal("TRUE 2099-12-31", SA("SELECT CONCAT(ON_HOLD, ' ', DATE(HOLD_DATE)) FROM MEDS WHERE IDNO = 99201"))
         ' an eMAR facility's medication is discontinued through Delete_Discontinue
         Restart()
-        Dim Fac As Common.Non_SQL.Facility_Struc = MM.Config.Common.Facilities.FirstOrDefault
+        ' an eMAR facility of this test's own (2D eMAR from company D)
+        MM.Config.Common.Facilities.Add(New Common.Non_SQL.Facility_Struc With {.Facility_ID = "MIEDIT EMAR", .Facility_name = "Miedit eMAR", .Facility_eMAR_Cie = "D", .Facility_eMAR_2D = True})
+        Dim Fac As Common.Non_SQL.Facility_Struc = MM.Config.Common.Facilities.FirstOrDefault(Function(X) X.Facility_ID = "MIEDIT EMAR")
         Assert.False(Fac.Facility_ID Is Nothing, "a facility is configured")
-        SA("UPDATE PATIENT SET FACILITY_ID = '" & Fac.Facility_ID & "' WHERE IDNO = 99201")
-        Dialog_Actions("Delete_Discontinue") = Sub(Dlg)
-                                                   Dim D = CType(Dlg, Zentaza.Delete_Discontinue)
-                                                   D.DateTimePicker1.Value = Today.AddDays(1)
-                                                   D.OK_Button.PerformClick()
-                                               End Sub
-        Edit_Patient("MIEDITA", Sub(P)
-                                    Select_Med(P, "MIDRUGA")
-                                    P.Del_Med_Button.PerformClick()
-                                End Sub)
+        Try
+            SA("UPDATE PATIENT SET FACILITY_ID = '" & Fac.Facility_ID & "' WHERE IDNO = 99201")
+            Dialog_Actions("Delete_Discontinue") = Sub(Dlg)
+                                                       Dim D = CType(Dlg, Zentaza.Delete_Discontinue)
+                                                       D.DateTimePicker1.Value = Today.AddDays(1)
+                                                       D.OK_Button.PerformClick()
+                                                   End Sub
+            Edit_Patient("MIEDITA", Sub(P)
+                                        Select_Med(P, "MIDRUGA")
+                                        P.Del_Med_Button.PerformClick()
+                                    End Sub)
+        Finally
+            MM.Config.Common.Facilities.Remove(Fac)
+        End Try
         Assert.Equal(0L, CLng(SA("SELECT COUNT(*) FROM MEDS WHERE IDNO = 99201")))
     End Sub
 
     <Fact>
     Public Sub Med_Grouping_Saves_The_Intake_Times_Of_A_Group()
         Start()
+        ' an intake-time set of this test's own for the group to take
+        Dim Times As New Common.Non_SQL.Int_Times_Struc With {.Int_Name = "MIEDIT TIMES"}
+        MM.Config.Common.Intake_Times.Add(Times)
         Dim Names As String = ""
         Dialog_Actions("Meds_Grouping") = Sub(Dlg)
                                               Dim G = CType(Dlg, Zentaza.Meds_Grouping)
@@ -268,7 +277,11 @@ Public Class PatientEditingTests
                                               G.Int_Time_STD.SelectedIndex = G.Int_Time_STD.Items.Count - 1
                                               G.OK_Button.PerformClick()
                                           End Sub
-        Edit_Patient("MIEDITA", Sub(P) P.Int_Time_Cust.PerformClick())
+        Try
+            Edit_Patient("MIEDITA", Sub(P) P.Int_Time_Cust.PerformClick())
+        Finally
+            MM.Config.Common.Intake_Times.Remove(Times)
+        End Try
         Assert.Contains("MIDRUGA", Names)
         Assert.Equal("STD", SA("SELECT SPC_PROCESS FROM GROUPS WHERE IDNO = 99201"))
     End Sub
