@@ -21,10 +21,27 @@ Public Class PatientEditingTests
         Return Zentaza.My.MyProject.Forms.Main
     End Function
 
+    ' The pharmacy's intake times (set 0), as the configuration program lays them on its first start,
+    ' where a fresh machine has none: the medication screen reads the intake codes against them.
+    Private Shared ReadOnly Intake_Times As String() = {"INTAKE NAME|Zentaza", "INT COLOR SET|Zentaza", "INT DEFAULT|True",
+        "AM SHORT|Mo", "AM LONG|Morning", "AM CUSTOM|", "AM CUSTOM SHORT|", "AM START|1/1/2011 04:00",
+        "PM SHORT|Nn", "PM LONG|Noon", "PM CUSTOM|", "PM CUSTOM SHORT|", "NOON START|1/1/2011 12:00",
+        "SP SHORT|Ev", "SP LONG|Evening", "SP CUSTOM|", "SP CUSTOM SHORT|", "EV START|1/1/2011 16:00",
+        "HS SHORT|Bd", "HS LONG|BedTime", "HS CUSTOM|", "HS CUSTOM SHORT|", "BED START|1/1/2011 20:00"}
+    Private ReadOnly Made_Intake_Times As Boolean
+
     Public Sub New()
         MM.Common.Create_Databases()
         MM.Common.Validate_All_Databases(Nothing)
         MM.Common.Validate_Sqlite_Tables(MM.Common.Manual_Interface_DataBase)
+        MM.Common.Validate_Config_DB(False)
+        MM.Common.Validate_SQlite_Config_DB(False)
+        Made_Intake_Times = CInt(DB("SELECT COUNT(*) FROM INT_TIMES WHERE VALUEINT = 0", MM.Common.Config_DataBase)) = 0
+        If Made_Intake_Times Then
+            For Each Item As String In Intake_Times
+                DB("INSERT INTO INT_TIMES (ITEM, VALUECHAR, VALUEINT) VALUES ('" & Item.Replace("|", "', '") & "', 0)", MM.Common.Config_DataBase)
+            Next
+        End If
         Clean_Up()
         SA("INSERT INTO PATIENT (IDNO, FIRSTNAME, LASTNAME, PID, FACILITY_ID, SUSPEND, LOCKED, CITY) VALUES " &
            "(99201, 'ANNA', 'MIEDITA', 'P1', '', 'N', '0', 'OLDTOWN')")
@@ -48,6 +65,7 @@ Public Class PatientEditingTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        If Made_Intake_Times Then DB("DELETE FROM INT_TIMES WHERE VALUEINT = 0", MM.Common.Config_DataBase)
         Boxes.Stop()
         F.Auto_Logoff_Timer.Stop()
         F.Close()
