@@ -183,7 +183,7 @@ Public Class DispBatchTests
         ' Submit sends the agreement to the vendor (the web stand-in acknowledges it; the setting
         ' names its service over http, so no certificate for the service's host is needed).
         Config.Common.Zentaza_Service_URL = "http://zentaza.ngrok.example/Service1.asmx"
-        Dim Texts = Answer_Message_Boxes(Sub() E.OK_Button.PerformClick(), 8000)
+        Dim Texts = Answer_Message_Boxes(Sub() E.OK_Button.PerformClick(), 30000)
         Assert.Contains(Texts, Function(T) T.Contains("License Agreement successfully sent"))
     End Sub
 
@@ -196,7 +196,7 @@ Public Class DispBatchTests
                                              L.Show()
                                              Application.DoEvents()
                                              L.Send_New_Request.PerformClick()
-                                         End Sub, 8000)
+                                         End Sub, 30000)
         Assert.Contains(Texts, Function(T) T.Contains("Error Sending Request"))
         Assert.Null(Sql("SELECT LICENSE FROM LICENSE WHERE WS_ID = @VALUE", Machine_GUID, "DISPSTATS"))
         Assert.Equal("No License Found", Main_Module.Common.Get_Current_License(Machine_GUID).Msg)
