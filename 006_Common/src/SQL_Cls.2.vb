@@ -326,7 +326,7 @@ Partial Public Class SQL_Cls
                     ElseIf DDL_List(i).Col_Type.Trim.ToUpper.Contains("DATETIME") Then
 
                         Dim IE As String = ""
-                        If (Rdr(rdr_fld)).GetType Is GetType(System.DBNull) Then
+                        If (Rdr(rdr_fld)).GetType Is GetType(System.DBNull) And Not DDL_List(i).Col_Default.ToUpper.Contains("CURRENT") Then
                             IE = DDL_List(i).Col_Default
                         Else
                             Try

@@ -63,7 +63,7 @@ Partial Public Class SQL_Cls
                         TSql = TSql & Int_Val.ToString & ","
                     ElseIf DDL_List(I).Col_Type.Trim.ToUpper.Contains("DATETIME") Then
                         Dim Dte_Value As String = ""
-                        If Rdr.Item(Fld_Idx) Is DBNull.Value = True Then
+                        If Rdr.Item(Fld_Idx) Is DBNull.Value = True And DDL_List(I).Col_Default.ToUpper.Contains("CURRENT") = False Then
                             ErrMsgs.Add("Null Value in Sqlite Table.  Value Set to Default in MYSQL for " & Tb_Name & "." & DDL_List(I).Col_Name & ", length = " & Rdr.Item(Fld_Idx).ToString.Length.ToString & ", Default = " & DDL_List(I).Col_Default.ToString)
                             Dte_Value = DDL_List(I).Col_Default
                         Else

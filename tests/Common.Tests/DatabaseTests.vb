@@ -203,4 +203,17 @@ Public Class DatabaseTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Old_Local_Row_Without_A_Date_Moves_To_The_Server_Table()
+        With_Fresh_Install(
+            Sub(Cmn)
+                ' an old install's local PATIENT table (OLDSA.DB3) whose last dispense date was never set
+                Dim Cols As String = Lite_Rows("DISPDDL.DB3", "SELECT group_concat(COL_NAME || ' ' || COL_TYPE || CASE COL_TYPE WHEN 'DATETIME' THEN ' DEFAULT ''2020-01-01 10:00:00''' WHEN 'INT' THEN ' DEFAULT 0' ELSE ' DEFAULT ''''' END, ', ') FROM DDL_DEF WHERE DB_NAME = 'ZENTAZASA' AND TB_NAME = 'PATIENT' AND ENGINE = 'MYSQL'").Single
+                Lite_Rows("OLDSA.DB3", "CREATE TABLE PATIENT (" & Cols & ")")
+                Lite_Rows("OLDSA.DB3", "INSERT INTO PATIENT (IDNO, LASTNAME, LAST_DISP_DATE) VALUES (1, 'Doe', NULL)")
+                Cmn.Transfer_Table_From_DB("PATIENT", "OLDSA", "ZENTAZASA")
+                Assert.Equal({"Doe"}, Query("SELECT LASTNAME FROM ZENTAZASA_" & Store & ".PATIENT WHERE LAST_DISP_DATE > NOW() - INTERVAL 1 HOUR"))
+            End Sub)
+    End Sub
+
 End Class
