@@ -469,7 +469,7 @@ Partial Public Class SQL_Cls
     Private Shared Sub Set_Config_Field(Of T)(ByRef Cfg As T, Field_Name As String, Row As Config_Item_Struc, Int_From_Char As Boolean)
         Dim Fld As FieldInfo = GetType(T).GetField(Field_Name)
         Dim Boxed As ValueType = CType(CObj(Cfg), ValueType) ' See Load_Indexed_List.
-        Dim Num As Integer = If(Int_From_Char AndAlso Fld.FieldType IsNot GetType(String), CInt(Val(Row.ValueChar)), Row.ValueInt)
+        Dim Num As Integer = If(Int_From_Char AndAlso (Fld.FieldType Is GetType(Integer) OrElse Fld.FieldType Is GetType(Byte)), CInt(Val(Row.ValueChar)), Row.ValueInt)
         If Fld.FieldType Is GetType(String) Then
             Fld.SetValue(Boxed, Row.ValueChar)
         ElseIf Fld.FieldType Is GetType(Boolean) Then

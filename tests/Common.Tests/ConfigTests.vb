@@ -169,4 +169,12 @@ Public Class ConfigTests
         Assert.False(Cfg.Backup_Drug_DB)
     End Sub
 
+    <Fact>
+    Public Sub A_Store_Pharmacist_Typed_With_Digits_First_Loads()
+        ' as 009's Basic_Config saves the pharmacist box of a new store
+        Exec("INSERT INTO dispcfg_zc5.STORES (ITEM, VALUECHAR, VALUEINT, STORE_NO) VALUES ('PHARMACIST','5551234567 Ann Lee',0,1)")
+
+        Assert.Equal("5551234567 Ann Lee", Cmn.Exec_Load_Config(False, True, False, False).Common.Pharm_Info(1).Pharmacist.Single)
+    End Sub
+
 End Class
