@@ -245,9 +245,11 @@ Public Class ZentazaConfigTests
         Assert.DoesNotContain(Id, F.Fac_ID.Items.Cast(Of String))
     End Sub
 
-    <Fact(Skip:="On a fresh machine the saved prescriber does not load back (city empty); the cause is not found yet (see the closing note)")>
+    <Fact>
     Public Sub New_Prescriber_Is_Saved_In_PRESCRIBERS()
         Dim Last As String = "Test" & Now.ToString("HHmmssfff")
+        ' Until the pharmacy is valid (a fresh machine has none) the form keeps the user on its tab.
+        Fill_Pharmacy()
         F.TabControl1.SelectedIndex = 6
         F.Presc_NewBtn.PerformClick()
         F.Presc_FN.Text = "John"
