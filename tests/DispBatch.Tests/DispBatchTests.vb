@@ -73,6 +73,10 @@ Public Class DispBatchTests
                                 Next
                             End Sub
         Tm.Start()
+        ' xunit may run this test on another thread than the one that made the first control; Mono's
+        ' WinForms context posts to that first thread, which no longer pumps, so a web request started
+        ' here with that context would never see its answer. The program has one UI thread.
+        Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
         Act()
         Dim Until As Date = Now.AddMilliseconds(Wait_Ms)
         Do While Now < Until
@@ -192,11 +196,9 @@ Public Class DispBatchTests
         Start_Tray()
         Dim L As License_Details = Zentaza.My.MyProject.Forms.License_Details
         L.WS_ID.Text = Machine_GUID
-        Dim Texts = Answer_Message_Boxes(Sub()
-                                             L.Show()
-                                             Application.DoEvents()
-                                             L.Send_New_Request.PerformClick()
-                                         End Sub, 30000)
+        L.Show()
+        Application.DoEvents()
+        Dim Texts = Answer_Message_Boxes(Sub() L.Send_New_Request.PerformClick(), 30000)
         Assert.Contains(Texts, Function(T) T.Contains("Error Sending Request"))
         Assert.Null(Sql("SELECT LICENSE FROM LICENSE WHERE WS_ID = @VALUE", Machine_GUID, "DISPSTATS"))
         Assert.Equal("No License Found", Main_Module.Common.Get_Current_License(Machine_GUID).Msg)
