@@ -209,6 +209,8 @@ Public Module Extract_Module
                         Case "REPLACE"
                             Med.Med_No = M.Pill_No
                             Dim RT As List(Of Non_SQL.Variance) = Med.DetailedCompare(Med, Common.Read_Current_Med(P.IDNO, M.Pill_No))
+                            ' A med read from a line always says "-- Standard --" here, and Common's update has no column for it.
+                            RT.RemoveAll(Function(V) V.Prop = "Custom_Intake_Time")
                             If RT.Count > 0 Then MRet = Common.DO_Import_Update(Med, RT)
                         Case "DELETE"
                             MRet = Common.Delete_Med_By_ID_And_No(P.IDNO, M.Pill_No)

@@ -180,6 +180,7 @@ Public Class ExtractTests
         Assert.Equal("REPLACE", Patient_Import_List(0).Action)
         Assert.Equal(2, Review_Meds)   ' the med in the file and the one missing from it
         Assert.Contains(Patient_Import_List(0).Meds, Function(M) M.Not_In_File And M.Action = "DELETE" And M.Result = "SUCCESS")
+        Assert.Contains(Patient_Import_List(0).Meds, Function(M) M.Action = "REPLACE" And M.Result = "SUCCESS")
         Assert.Equal("ASPIRIN CA", CStr(Sql("SELECT GROUP_CONCAT(NAME) FROM MEDS WHERE IDNO = " & IDNO)))
     End Sub
 
