@@ -4,7 +4,7 @@ Imports MM = Zentaza.Main_Module
 
 ''' <summary>
 ''' The Patient Profile's part-3 jobs, each run from the main window's menus and buttons: the test
-''' patients (IDNO 99401-99402, last names starting with MIXP; the CSV one CSVMIXP) in ZENTAZASA,
+''' patients (IDNO 99401-99403, last names starting with MIXP; the CSV one CSVMIXP) in ZENTAZASA,
 ''' the files they write in DataDir; each test removes what it put there.
 ''' </summary>
 Public Class ImportExportPrintTests
@@ -51,19 +51,20 @@ Public Class ImportExportPrintTests
         Boxes.Stop()
         F.Auto_Logoff_Timer.Stop()
         F.Close()
-        Zentaza.My.MyProject.Forms.Main = Nothing
+        ManualInterfaceTests.Dispose_Forms()
         Actions.Clear()
         Clean_Up()
     End Sub
 
     Private Shared Sub Clean_Up()
-        For Each Tb In {"MEDS", "GROUPS", "PATIENT_EXTRA", "PATIENT_PHOTOS"}
-            SA("DELETE FROM " & Tb & " WHERE IDNO IN (SELECT IDNO FROM PATIENT WHERE LASTNAME LIKE '%MIXP%') OR IDNO BETWEEN 99401 AND 99402")
+        For Each Tb In {"MEDS", "GROUPS", "PATIENT_EXTRA", "PATIENT_PHOTOS", "NEXTPILL"}
+            SA("DELETE FROM " & Tb & " WHERE IDNO IN (SELECT IDNO FROM PATIENT WHERE LASTNAME LIKE '%MIXP%') OR IDNO BETWEEN 99401 AND 99403")
         Next
-        SA("DELETE FROM PATIENT WHERE LASTNAME LIKE '%MIXP%' OR IDNO BETWEEN 99401 AND 99402")
+        SA("DELETE FROM PATIENT WHERE LASTNAME LIKE '%MIXP%' OR IDNO BETWEEN 99401 AND 99403")
         SA("DELETE FROM HL7 WHERE FILE LIKE 'MIXP%'")
         SA("DELETE FROM PACK WHERE PACK_GUID LIKE 'MIXP%'", MM.Common.eMAR_DataBase)
         SA("DELETE FROM PACK_EVENT WHERE PACK_GUID LIKE 'MIXP%'", MM.Common.eMAR_DataBase)
+        SA("DELETE FROM PACK_DETAIL WHERE PACK_GUID LIKE 'MIXP%'", MM.Common.eMAR_DataBase)
         For Each Fl In IO.Directory.GetFiles(DataDir, "EXPORT ZENTAZA *.dat").Concat({DataDir & "\DISPMANUAL.TXT", DataDir & "\DSPCALENDAR.TXT", DataDir & "\MIXP.CSV", DataDir & "\IMPORT_CSV.DAT"})
             If IO.File.Exists(Fl) Then IO.File.Delete(Fl)
         Next
@@ -307,14 +308,11 @@ Public Class ImportExportPrintTests
         Assert.Equal("MIXP1.HL7|I" & vbLf & "MIXP2.HL7|", Rows("SELECT FILE, ACTION FROM HL7 WHERE FILE LIKE 'MIXP%' ORDER BY FILE"))
     End Sub
 
-    <Fact>
-    Public Sub Confirm_Delivery_Confirms_The_Ticked_Pack()
-        SA("INSERT INTO PACK (PACK_GUID, PACK_ID, LTC, IDNO, FIRSTNAME, LASTNAME, BIRTHDATE, DATE_DEBUT, DATE_FIN, CALL_TSTMP, PRINT_TYPE, PRINT_TMST, PRINT_INFO, STATUS) VALUES " &
-           "('MIXP-PACK-1', '7', '', 99401, 'ANNA', 'MIXP', '1950-02-03', '2026-12-01', '2026-12-07', '2026-11-30', 'SCH', '2026-11-30', '', 'N'), " &
-           "('MIXP-PACK-2', '8', '', 99401, 'ANNA', 'MIXP', '1950-02-03', '2026-12-08', '2026-12-14', '2026-11-30', 'SCH', '2026-11-30', '', 'N')", MM.Common.eMAR_DataBase)
+    ''' <summary>eMAR, Confirm Delivery: ticks the pack, confirms and closes.</summary>
+    Private Shared Sub Confirm_Pack(Guid As String)
         Actions("eMAR_Confirm") = Function(Fm)
                                       Dim Ec = CType(Fm, Zentaza.eMAR_Confirm)
-                                      Dim Row = Ec.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(R) R.Cells(1).Value.ToString = "MIXP-PACK-1")
+                                      Dim Row = Ec.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(R) R.Cells(1).Value.ToString = Guid)
                                       Click_Cell(Ec.DataGridView1, 0, Row.Index)
                                       Fm.BeginInvoke(Sub()
                                                          Ec.Confirm_Dlv_Btn.PerformClick()
@@ -323,6 +321,14 @@ Public Class ImportExportPrintTests
                                       Return True
                                   End Function
         F.ConfirmDeliveryOfBlisterPacksToolStripMenuItem.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub Confirm_Delivery_Confirms_The_Ticked_Pack()
+        SA("INSERT INTO PACK (PACK_GUID, PACK_ID, LTC, IDNO, FIRSTNAME, LASTNAME, BIRTHDATE, DATE_DEBUT, DATE_FIN, CALL_TSTMP, PRINT_TYPE, PRINT_TMST, PRINT_INFO, STATUS) VALUES " &
+           "('MIXP-PACK-1', '7', '', 99401, 'ANNA', 'MIXP', '1950-02-03', '2026-12-01', '2026-12-07', '2026-11-30', 'SCH', '2026-11-30', '', 'N'), " &
+           "('MIXP-PACK-2', '8', '', 99401, 'ANNA', 'MIXP', '1950-02-03', '2026-12-08', '2026-12-14', '2026-11-30', 'SCH', '2026-11-30', '', 'N')", MM.Common.eMAR_DataBase)
+        Confirm_Pack("MIXP-PACK-1")
         Assert.Equal("MIXP-PACK-1|C" & vbLf & "MIXP-PACK-2|N", Rows("SELECT PACK_GUID, STATUS FROM " & MM.Common.eMAR_DataBase & ".PACK WHERE PACK_GUID LIKE 'MIXP%' ORDER BY 1"))
     End Sub
 
@@ -360,5 +366,71 @@ Public Class ImportExportPrintTests
             SA("DROP DATABASE IF EXISTS LTCDSPSR" & Sfx)
             SA("DROP DATABASE LORA" & Sfx)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub Confirming_A_Repack_Records_The_Pack_It_Replaces()
+        SA("INSERT INTO PACK (PACK_GUID, PACK_ID, LTC, IDNO, FIRSTNAME, LASTNAME, BIRTHDATE, DATE_DEBUT, DATE_FIN, CALL_TSTMP, PRINT_TYPE, PRINT_TMST, PRINT_INFO, STATUS) VALUES " &
+           "('MIXP-PACK-4', '1', '', 99401, 'ANNA', 'MIXP', '1950-02-03', '2026-12-01', '2026-12-14', '2026-11-30', 'SCH', '2026-11-30', '', 'C'), " &
+           "('MIXP-PACK-5', '9', '', 99401, 'ANNA', 'MIXP', '1950-02-03', '2026-12-08', '2026-12-14', '2026-12-07', 'SCH', '2026-12-07', '', 'N')", MM.Common.eMAR_DataBase)
+        SA("INSERT INTO PACK_DETAIL (PACK_GUID, RX_NO, NDC_NO, DRUG_NAME, INTAKE_CODE) VALUES ('MIXP-PACK-4', 'RX4011', '00000009941', 'MIXPOL', '1;0;0;0'), " &
+           "('MIXP-PACK-5', 'RX4011', '00000009941', 'MIXPOL', '1;0;0;0')", MM.Common.eMAR_DataBase)
+        Dim Offered As String = ""
+        Actions("Repacks_Confirm") = Function(Fm)
+                                         Dim Rc = CType(Fm, Zentaza.Repacks_Confirm)
+                                         Offered = Rc.Repack_Button_0.Text
+                                         Fm.BeginInvoke(Sub() Rc.Repack_Button_0.PerformClick())
+                                         Return True
+                                     End Function
+        Confirm_Pack("MIXP-PACK-5")
+        Assert.Equal("Confirm Re-Pack of Pack ID = 1", Offered)
+        Assert.Equal("MIXP-PACK-4|C|" & vbLf & "MIXP-PACK-5|C|MIXP-PACK-4", Rows("SELECT PACK_GUID, STATUS, REPACK_GUID FROM " & MM.Common.eMAR_DataBase & ".PACK WHERE PACK_GUID LIKE 'MIXP%' ORDER BY 1"))
+    End Sub
+
+    <Fact>
+    Public Sub Merge_Patients_Folds_The_Duplicate_Profile_Into_The_Lowest_IDNO()
+        SA("INSERT INTO PATIENT (IDNO, FIRSTNAME, LASTNAME, PID, BIRTHDATE, FACILITY_ID, SUSPEND, LOCKED) VALUES (99403, 'ANNA', 'MIXP', 'X3', '1950-02-03', 'MIXP HOME', 'N', '0')")
+        SA("INSERT INTO MEDS (IDNO, PILL_NO, RXNO, NDC, NAME, DESCRIPTION, INTAKE_TIME, START_DATE) VALUES " &
+           "(99403, 1, 'RX4011', '00000009941', 'MIXPOL', '10 MG', '1000', '2026-12-01'), (99403, 2, 'RX4033', '00000009944', 'MIXPEX', '1 MG', '1000', '2026-12-05')")
+        Dim Mp As New Zentaza.Merge_Patients      ' nothing in the program opens it
+        Mp.Show()
+        Mp.TreeView1.Nodes.Cast(Of TreeNode).Single(Function(N) N.Tag.ToString.StartsWith("MIXP|ANNA|")).Checked = True
+        Mp.OK_Button.PerformClick()
+        Mp.Close()
+        Assert.Equal("99401", Rows("SELECT IDNO FROM PATIENT WHERE LASTNAME = 'MIXP'"))
+        Assert.Equal("1|RX4011" & vbLf & "2|RX4012" & vbLf & "3|RX4033", Rows("SELECT PILL_NO, RXNO FROM MEDS WHERE IDNO IN (99401, 99403) ORDER BY IDNO, PILL_NO"))
+    End Sub
+
+    <Fact>
+    Public Sub Mail_LTC_Code_Mails_The_Facility_eMAR_ID()
+        Dim Mail_Dir As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.run/mail"))
+        Dim Guid As String = "MIXP-GUID-" & Now.Ticks
+        Dim Sent As String = Nothing
+        MM.Config.Common.Facilities.Add(New Common.Non_SQL.Facility_Struc With {.Facility_ID = "MIXP HOME", .Facility_name = "Mixp Home", .Facility_eMAR_Cie = "D", .Facility_GUID = Guid})
+        Try
+            Dim Ml As New Zentaza.Mail_LTC_Code   ' nothing in the program opens it
+            Ml.Show()
+            Ml.Facility_List.SelectedItem = "Mixp Home"
+            Assert.Equal(Guid, Ml.LTC_Code.Text)
+            Actions("Form") = Function(Fm)               ' the InputBox (a plain Form under Mono)
+                                          All_Controls(Fm).OfType(Of TextBox).First.Text = "nurse@facility.test"
+                                          Dim OK = All_Controls(Fm).OfType(Of Button).First(Function(B) B.Text.Replace("&", "") = "OK")
+                                          Fm.BeginInvoke(Sub() OK.PerformClick())
+                                          Return True
+                                      End Function
+            Ml.Send_Mail.PerformClick()
+            For I = 1 To 100
+                Sent = IO.Directory.GetFiles(Mail_Dir, "*.eml").Select(Function(P) IO.File.ReadAllText(P)).FirstOrDefault(Function(T) T.Contains(Guid))
+                If Sent IsNot Nothing Then Exit For
+                Application.DoEvents()
+                Threading.Thread.Sleep(200)
+            Next
+            Ml.Close()
+        Finally
+            MM.Config.Common.Facilities.RemoveAt(MM.Config.Common.Facilities.Count - 1)
+        End Try
+        Assert.NotNull(Sent)
+        Assert.Contains("nurse@facility.test", Sent)
+        Assert.Contains("eMAR Facility Code", Sent)
     End Sub
 End Class

@@ -91,9 +91,7 @@ Public Class LoginTests
         F.Auto_Logoff_Timer.Stop()
         MM.Config.Common.Security_Auto_Logoff = 0
         F.Close()
-        With Zentaza.My.MyProject.Forms
-            .Main = Nothing : .LoginForm1 = Nothing : .ChangePW = Nothing
-        End With
+        ManualInterfaceTests.Dispose_Forms()
         MM.usrProfile = New Global.Common.UserProfile
     End Sub
 

@@ -45,9 +45,22 @@ Public Class ManualInterfaceTests
         F.Auto_Logoff_Timer.Stop()
         MM.Config.Common.Security_Auto_Logoff = 0
         F.Close()
-        Zentaza.My.MyProject.Forms.Main = Nothing
+        Dispose_Forms()
         Dialog_Actions.Clear()
         Clean_Up()
+    End Sub
+
+    ''' <summary>
+    ''' Disposes the program's forms (My.Forms, Main with them) at a fixture's end. Under Mono a form
+    ''' left undisposed is finalized when the test domain unloads, after its owner's fonts, and lays
+    ''' its owner out again: the unload times out and the run reports nothing.
+    ''' </summary>
+    Friend Shared Sub Dispose_Forms()
+        Dim Forms = Zentaza.My.MyProject.Forms
+        For Each Fi In Forms.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic)
+            Dim Fm = TryCast(Fi.GetValue(Forms), Form)
+            If Fm IsNot Nothing Then Fm.Dispose()
+        Next
     End Sub
 
     Private Shared Sub Clean_Up()
@@ -224,6 +237,14 @@ Public Class ManualInterfaceTests
         F.SuspendToolStripMenuItem.PerformClick()
         Assert.Equal("N", SA("SELECT SUSPEND FROM PATIENT WHERE IDNO = 99101"))
         F.Suspend_Patient.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Reset_Sharing_Frees_The_Patient_In_Use()
+        Start()
+        F.ResetSharingToolStripMenuItem.PerformClick()
+        Assert.Equal("0", SA("SELECT LOCKED FROM PATIENT WHERE IDNO = 99103"))
+        Assert.Same(MM.No_Icon, Row("MITEST3").Cells(Col("LOCKED")).Value)
     End Sub
 
     <Fact>

@@ -69,7 +69,7 @@ Public Class PatientEditingTests
         Boxes.Stop()
         F.Auto_Logoff_Timer.Stop()
         F.Close()
-        Zentaza.My.MyProject.Forms.Main = Nothing
+        ManualInterfaceTests.Dispose_Forms()
         Dialog_Actions.Clear()
         Clean_Up()
     End Sub
