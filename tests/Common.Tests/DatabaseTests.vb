@@ -3,6 +3,7 @@ Imports System.Data.SQLite
 Imports Common
 Imports MySql.Data.MySqlClient
 Imports Xunit
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' The suite's own database creation (Create_Databases, Validate_*) on an empty DataDir holding
@@ -13,52 +14,11 @@ Public Class DatabaseTests
 
     Private Const Store As String = "ZT4"
 
-    Private Shared Function Env(Name As String, Dflt As String) As String
-        Dim V As String = Environment.GetEnvironmentVariable(Name)
-        Return If(String.IsNullOrEmpty(V), Dflt, V)
-    End Function
-
     ''' <summary>A fresh DataDir with a copy of DISPDDL.DB3 and the login saved through Common.</summary>
     Private Shared Function New_DataDir(Saved_DataDir As String) As SQL_Cls
-        Dim Dir As String = Path.Combine(Path.GetTempPath, "zentaza_db_" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(Dir)
-        File.Copy(Path.Combine(Saved_DataDir.Replace("\", "/"), "DISPDDL.DB3"), Path.Combine(Dir, "DISPDDL.DB3"))
-        SQL_Cls.DataDir = Dir
-        Dim Setup As New SQL_Cls(Nothing)
-        Setup.Validate_SQlite_Database("MYSQLCFG")
-        Dim Auth As SQL_Cls.DBMS_Auth_Struc = Setup.Load_MySql_Auth()
-        Auth.Server = "127.0.0.1" : Auth.Port = "3306" : Auth.Store_ID = Store
-        Auth.User = Env("ZENTAZA_DB_USER", "zentaza") : Auth.Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")
-        Setup.Save_Connection_Detail(Auth)
+        Lay_Scratch_DataDir(Path.Combine(Path.GetTempPath, "zentaza_db_" & Guid.NewGuid.ToString("N")), Saved_DataDir, Store)
         Return New SQL_Cls(Nothing)
     End Function
-
-    Private Shared Function Query(Sql As String) As List(Of String)
-        Dim Rows As New List(Of String)
-        Dim Csb As New MySqlConnectionStringBuilder With {.Server = "127.0.0.1", .Port = 3306,
-            .UserID = Env("ZENTAZA_DB_USER", "zentaza"), .Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")}
-        Using Conn As New MySqlConnection(Csb.ConnectionString)
-            Conn.Open()
-            Using Cmd As New MySqlCommand(Sql, Conn)
-                Using Rdr = Cmd.ExecuteReader
-                    While Rdr.Read
-                        Dim Cols As New List(Of String)
-                        For I As Integer = 0 To Rdr.FieldCount - 1
-                            Cols.Add(Rdr(I).ToString)
-                        Next
-                        Rows.Add(String.Join("|", Cols))
-                    End While
-                End Using
-            End Using
-        End Using
-        Return Rows
-    End Function
-
-    Private Shared Sub Drop_Scratch()
-        For Each Db In Query("SELECT SCHEMA_NAME FROM INFORMATION_SCHEMA.SCHEMATA WHERE SCHEMA_NAME LIKE '%\_" & Store.ToLower & "'")
-            Query("DROP DATABASE `" & Db & "`")
-        Next
-    End Sub
 
     ''' <summary>022's install sequence, in its order.</summary>
     Private Shared Function Install(Cmn As SQL_Cls) As List(Of String)
@@ -126,7 +86,7 @@ Public Class DatabaseTests
         ' PILL_PHOTOS has a "_" in its name, so it takes no store suffix: it is dropped after only
         ' if this test made it.
         Dim Had_Photos As Boolean = Query("SHOW DATABASES LIKE 'pill\_photos'").Count > 0
-        Drop_Scratch()
+        Drop_Store(Store)
         Try
             Dim Cmn As SQL_Cls = New_DataDir(Saved)
             Assert.Empty(Install(Cmn))
@@ -134,7 +94,7 @@ Public Class DatabaseTests
         Finally
             Dim Dir As String = SQL_Cls.DataDir
             SQL_Cls.DataDir = Saved
-            Drop_Scratch()
+            Drop_Store(Store)
             If Not Had_Photos Then Query("DROP DATABASE IF EXISTS PILL_PHOTOS")
             If Dir <> Saved Then Directory.Delete(Dir, True)
         End Try

@@ -2,6 +2,7 @@ Imports System.IO
 Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports Zentaza
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' A DataDir of its own (DISPDDL.DB3, STDSETS.DB3 made by Common's Validate_SQlite_Database as
@@ -16,20 +17,10 @@ Public Class Scratch_Store
     Public ReadOnly Comm_Folder As String
 
     Public Sub New()
-        Dim Dir As String = Path.Combine(Path.GetTempPath, "zentaza_csm_" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(Dir)
-        Comm_Folder = Path.Combine(Dir, "Communication_Folder")
+        Lay_Scratch_DataDir(Path.Combine(Path.GetTempPath, "zentaza_csm_" & Guid.NewGuid.ToString("N")), Saved_DataDir, Store, "STDSETS")
+        Comm_Folder = Path.Combine(Global.Common.SQL_Cls.DataDir, "Communication_Folder")
         Directory.CreateDirectory(Comm_Folder)
-        File.Copy(Path.Combine(Saved_DataDir.Replace("\", "/"), "DISPDDL.DB3"), Path.Combine(Dir, "DISPDDL.DB3"))
-        Global.Common.SQL_Cls.DataDir = Dir
-        Dim Setup As New Global.Common.SQL_Cls(Nothing)
-        Setup.Validate_SQlite_Database("MYSQLCFG")
-        Setup.Validate_SQlite_Database("STDSETS")
-        Dim Auth As Global.Common.SQL_Cls.DBMS_Auth_Struc = Setup.Load_MySql_Auth()
-        Auth.Server = "127.0.0.1" : Auth.Port = "3306" : Auth.Store_ID = Store
-        Auth.User = Env("ZENTAZA_DB_USER", "zentaza") : Auth.Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")
-        Setup.Save_Connection_Detail(Auth)
-        Drop()
+        Drop_Store(Store)
         Dim Common As New Global.Common.SQL_Cls(Nothing)
         Common.Create_Databases()
         Common.Validate_SQlite_Config_DB(False)
@@ -37,40 +28,8 @@ Public Class Scratch_Store
         Common.Validate_Customization_DB(False)
     End Sub
 
-    Public Shared Function Env(Name As String, Dflt As String) As String
-        Dim V As String = Environment.GetEnvironmentVariable(Name)
-        Return If(String.IsNullOrEmpty(V), Dflt, V)
-    End Function
-
-    Public Shared Function Connect() As MySqlConnection
-        Dim Csb As New MySqlConnectionStringBuilder With {.Server = "127.0.0.1", .Port = 3306,
-            .UserID = Env("ZENTAZA_DB_USER", "zentaza"), .Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")}
-        Dim Conn As New MySqlConnection(Csb.ConnectionString)
-        Conn.Open()
-        Return Conn
-    End Function
-
-    Private Shared Sub Drop()
-        Using Conn = Connect()
-            Dim Dbs As New List(Of String)
-            Using Cmd As New MySqlCommand("SELECT SCHEMA_NAME FROM INFORMATION_SCHEMA.SCHEMATA WHERE SCHEMA_NAME LIKE '%\_" & Store.ToLower & "'", Conn)
-                Using Rdr = Cmd.ExecuteReader
-                    While Rdr.Read : Dbs.Add(Rdr.GetString(0)) : End While
-                End Using
-            End Using
-            For Each Db In Dbs
-                Using Cmd As New MySqlCommand("DROP DATABASE `" & Db & "`", Conn)
-                    Cmd.ExecuteNonQuery()
-                End Using
-            Next
-        End Using
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
-        Drop()
-        Dim Dir As String = Global.Common.SQL_Cls.DataDir
-        Global.Common.SQL_Cls.DataDir = Saved_DataDir
-        Try : Directory.Delete(Dir, True) : Catch : End Try
+        End_Scratch_DataDir(Store, Saved_DataDir)
     End Sub
 End Class
 
@@ -118,7 +77,7 @@ Public Class Custom_Set_MakerTests
     End Sub
 
     Private Shared Function Sql(Text As String, Optional DB As String = "DISPCFG", Optional Value As String = "") As Object
-        Using Conn = Scratch_Store.Connect()
+        Using Conn = Connect()
             Conn.ChangeDatabase(DB & "_" & Scratch_Store.Store)
             Using Cmd As New MySqlCommand(Text, Conn)
                 Cmd.Parameters.AddWithValue("@V", Value)
@@ -129,7 +88,7 @@ Public Class Custom_Set_MakerTests
 
     Private Shared Function Rows(Set_No As Object) As String
         Dim L As New List(Of String)
-        Using Conn = Scratch_Store.Connect()
+        Using Conn = Connect()
             Conn.ChangeDatabase("DISPCUST_" & Scratch_Store.Store)
             Using Cmd As New MySqlCommand("SELECT SECTION, INFO, LOC_X, FONTNAME FROM CUSTOMSET WHERE SET_NO = @N ORDER BY SECTION, INFO", Conn)
                 Cmd.Parameters.AddWithValue("@N", Set_No)

@@ -3,6 +3,7 @@ Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports Zentaza
 Imports Zentaza.Main_Module
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' The print requests DispBatch picks up from DataDir: each comes out of the default printer
@@ -16,30 +17,19 @@ Public Class PrintRequestTests
         "M7001,OXYCODONE 5MG,TAB,WHITE ROUND,56,Take 1 tablet by mouth twice a day.,DR. HALVERSON,1.0;0;0;1.0,00406055262,2,1,Mallinckrodt,,,,,,,,,,,,,,28,,,,,,,,,,,",
         "M7002,LORAZEPAM 1MG,TAB,WHITE ROUND,28,Take 1 tablet by mouth at bedtime.,DR. PELLWOOD,0;0;0;1.0,00591024001,0,1,,,,,,,,,,,,,,,28,,,,,,,,,,,"}
     Private ReadOnly PDF_Dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-    ' The pharmacy's intake times (set 0), as the configuration program saves them, where none are set.
-    Private Shared ReadOnly Intake_Times As String() = {"INTAKE NAME|Zentaza", "INT COLOR SET|Zentaza", "INT DEFAULT|True",
-        "AM SHORT|Mo", "AM LONG|Morning", "AM CUSTOM|", "AM CUSTOM SHORT|", "AM START|1/1/2011 04:00",
-        "PM SHORT|Nn", "PM LONG|Noon", "PM CUSTOM|", "PM CUSTOM SHORT|", "NOON START|1/1/2011 12:00",
-        "SP SHORT|Ev", "SP LONG|Evening", "SP CUSTOM|", "SP CUSTOM SHORT|", "EV START|1/1/2011 16:00",
-        "HS SHORT|Bd", "HS LONG|BedTime", "HS CUSTOM|", "HS CUSTOM SHORT|", "BED START|1/1/2011 20:00"}
     Private ReadOnly Made_Intake_Times As Boolean
 
     Public Sub New()
         Main_Module.Common.Create_Databases()
         Main_Module.Common.Validate_All_Databases(Nothing)
         Main_Module.Common.Validate_Config_DB(False)   ' the main configuration (CFG_MGR 0): the reports' printer settings
-        For Each Item As String In Intake_Times
-            Dim Made As Boolean = Hist("INSERT INTO INT_TIMES (ITEM, VALUECHAR, VALUEINT) SELECT @T, @L, 0 FROM DUAL WHERE " &
-                If(Made_Intake_Times, "TRUE", "NOT EXISTS (SELECT 1 FROM INT_TIMES WHERE VALUEINT = 0)"), Item.Split("|"c)(0), Item.Split("|"c)(1), Main_Module.Common.Config_DataBase) > 0
-            If Not Made Then Exit For
-            Made_Intake_Times = True
-        Next
+        Made_Intake_Times = Lay_Intake_Times(Main_Module.Common, Main_Module.Common.Config_DataBase)
         Load_Config(False)
         Directory.CreateDirectory(PDF_Dir)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Made_Intake_Times Then Hist("DELETE FROM INT_TIMES WHERE VALUEINT = 0", "", "", Main_Module.Common.Config_DataBase)
+        If Made_Intake_Times Then Remove_Intake_Times(Main_Module.Common, Main_Module.Common.Config_DataBase)
     End Sub
 
     ''' <summary>Runs the pickup as Timer1 does, and returns the text of the PDF it printed.</summary>
@@ -134,9 +124,9 @@ Public Class PrintRequestTests
         Assert.Contains("Unknown NDC 00406055262 for OXYCODONE 5MG", Text)
     End Sub
 
-    Private Shared Function Hist(Text As String, Stamp As String, Line As String, Optional DB As String = Nothing) As Integer
+    Private Shared Function Hist(Text As String, Stamp As String, Line As String) As Integer
         Dim Conn As MySqlConnection = Nothing
-        Assert.True(Main_Module.Common.OpenConnection2(Conn, If(DB, Main_Module.Common.History_DataBase), True, False))
+        Assert.True(Main_Module.Common.OpenConnection2(Conn, Main_Module.Common.History_DataBase, True, False))
         Using Cmd As MySqlCommand = Conn.CreateCommand
             Cmd.CommandText = Text
             Cmd.Parameters.AddWithValue("@T", Stamp)

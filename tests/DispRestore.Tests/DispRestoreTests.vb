@@ -3,6 +3,7 @@ Imports System.Threading
 Imports MySql.Data.MySqlClient
 Imports DispRestore
 Imports Xunit
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' DispRestore's jobs on this machine: the suite's tables in MariaDB (made by Common's Create_* and
@@ -62,29 +63,7 @@ Public Class DispRestoreTests
 
     ''' <summary>Runs Act when a form of type T is open, from inside the modal loop.</summary>
     Private Shared Function When_Open(Of T As Form)(Act As Action(Of T)) As Windows.Forms.Timer
-        Dim Tm As New Windows.Forms.Timer With {.Interval = 300}
-        AddHandler Tm.Tick, Sub()
-                                For Each F As Form In Application.OpenForms
-                                    If TypeOf F Is T Then Tm.Stop() : Act(DirectCast(F, T)) : Exit For
-                                Next
-                            End Sub
-        Tm.Start()
-        Return Tm
-    End Function
-
-    ''' <summary>Answers each message box that opens (Mono's is a form of its own) and keeps its text.</summary>
-    Private Shared Function Answer_Message_Boxes(Texts As List(Of String)) As Windows.Forms.Timer
-        Dim Tm As New Windows.Forms.Timer With {.Interval = 300}
-        AddHandler Tm.Tick, Sub()
-                                For Each F As Form In Application.OpenForms.Cast(Of Form).ToList
-                                    If F.GetType.Name = "MessageBoxForm" Then
-                                        Texts.Add(String.Join(" ", F.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Select(Function(Fi) TryCast(Fi.GetValue(F), String))))
-                                        F.Close()
-                                    End If
-                                Next
-                            End Sub
-        Tm.Start()
-        Return Tm
+        Return Test_Support.When_Open(Act, Visible_Only:=False)
     End Function
 
     <Fact>

@@ -2,6 +2,7 @@ Imports System.IO
 Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports MM = Zentaza.Main_Module
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' A DataDir of its own whose saved login carries the store ID "MI4", so every database name
@@ -16,17 +17,8 @@ Public Class Login_Scratch_Store
     Private ReadOnly Saved_Common As Global.Common.SQL_Cls = MM.Common
 
     Public Sub New()
-        Dim Dir As String = Path.Combine(Path.GetTempPath, "zentaza_mi_" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(Dir)
-        File.Copy(Path.Combine(Saved_DataDir.Replace("\", "/"), "DISPDDL.DB3"), Path.Combine(Dir, "DISPDDL.DB3"))
-        Global.Common.SQL_Cls.DataDir = Dir
-        Dim Setup As New Global.Common.SQL_Cls(Nothing)
-        Setup.Validate_SQlite_Database("MYSQLCFG")
-        Dim Auth As Global.Common.SQL_Cls.DBMS_Auth_Struc = Setup.Load_MySql_Auth()
-        Auth.Server = "127.0.0.1" : Auth.Port = "3306" : Auth.Store_ID = Store
-        Auth.User = Env("ZENTAZA_DB_USER", "zentaza") : Auth.Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")
-        Setup.Save_Connection_Detail(Auth)
-        Drop()
+        Lay_Scratch_DataDir(Path.Combine(Path.GetTempPath, "zentaza_mi_" & Guid.NewGuid.ToString("N")), Saved_DataDir, Store)
+        Drop_Store(Store)
         MM.Common = New Global.Common.SQL_Cls(Nothing)
         MM.Common.Create_Databases()
         MM.Common.Validate_All_Databases(Nothing)
@@ -34,36 +26,9 @@ Public Class Login_Scratch_Store
         MM.Common.Validate_Sqlite_Tables(MM.Common.Manual_Interface_DataBase)
     End Sub
 
-    Private Shared Function Env(Name As String, Dflt As String) As String
-        Dim V As String = Environment.GetEnvironmentVariable(Name)
-        Return If(String.IsNullOrEmpty(V), Dflt, V)
-    End Function
-
-    Private Shared Sub Drop()
-        Dim Csb As New MySqlConnectionStringBuilder With {.Server = "127.0.0.1", .Port = 3306,
-            .UserID = Env("ZENTAZA_DB_USER", "zentaza"), .Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")}
-        Using Conn As New MySqlConnection(Csb.ConnectionString)
-            Conn.Open()
-            Dim Dbs As New List(Of String)
-            Using Cmd As New MySqlCommand("SELECT SCHEMA_NAME FROM INFORMATION_SCHEMA.SCHEMATA WHERE SCHEMA_NAME LIKE '%\_" & Store.ToLower & "'", Conn)
-                Using Rdr = Cmd.ExecuteReader
-                    While Rdr.Read : Dbs.Add(Rdr.GetString(0)) : End While
-                End Using
-            End Using
-            For Each Db In Dbs
-                Using Cmd As New MySqlCommand("DROP DATABASE `" & Db & "`", Conn)
-                    Cmd.ExecuteNonQuery()
-                End Using
-            Next
-        End Using
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
-        Drop()
-        Dim Dir As String = Global.Common.SQL_Cls.DataDir
-        Global.Common.SQL_Cls.DataDir = Saved_DataDir
+        End_Scratch_DataDir(Store, Saved_DataDir)
         MM.Common = Saved_Common
-        Try : Directory.Delete(Dir, True) : Catch : End Try
     End Sub
 End Class
 

@@ -1,6 +1,7 @@
 Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports MM = Zentaza.Main_Module
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' The Patient Profile's part-1 jobs on this machine: patients of each test (IDNO 99101-99103,
@@ -98,22 +99,13 @@ Public Class ManualInterfaceTests
 
     ''' <summary>Answers every message box Yes (or closes it) and runs the queued dialog actions.</summary>
     Private Shared Function Answer_Message_Boxes(Texts As List(Of String)) As Windows.Forms.Timer
-        Dim Tm As New Windows.Forms.Timer With {.Interval = 200}
-        AddHandler Tm.Tick, Sub()
-                                For Each Fm As Form In Application.OpenForms.Cast(Of Form).ToList
-                                    If Fm.GetType.Name = "MessageBoxForm" Then
-                                        Texts.Add(String.Join(" ", Fm.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Select(Function(Fi) TryCast(Fi.GetValue(Fm), String))))
-                                        Dim Yes = Fm.Controls.OfType(Of Button).FirstOrDefault(Function(B) B.Text.Replace("&", "") = "Yes")
-                                        If Yes IsNot Nothing Then Yes.PerformClick() Else Fm.Close()
-                                    ElseIf Fm.Visible AndAlso Dialog_Actions.ContainsKey(Fm.GetType.Name) Then
-                                        Dim Act = Dialog_Actions(Fm.GetType.Name)
-                                        Dialog_Actions.Remove(Fm.GetType.Name)
-                                        Act(Fm)
-                                    End If
-                                Next
-                            End Sub
-        Tm.Start()
-        Return Tm
+        Return Test_Support.Answer_Message_Boxes(Texts, True, 200, Sub(Fm)
+                                                                       If Fm.Visible AndAlso Dialog_Actions.ContainsKey(Fm.GetType.Name) Then
+                                                                           Dim Act = Dialog_Actions(Fm.GetType.Name)
+                                                                           Dialog_Actions.Remove(Fm.GetType.Name)
+                                                                           Act(Fm)
+                                                                       End If
+                                                                   End Sub)
     End Function
 
     Private Shared Function Col(Name As String) As Integer

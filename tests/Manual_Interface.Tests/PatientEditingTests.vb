@@ -2,6 +2,7 @@ Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports MM = Zentaza.Main_Module
 Imports PI = Zentaza.Patient_Info_Module
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' The Patient Profile's part-2 jobs (patient and medication editing) on this machine: patients
@@ -21,13 +22,6 @@ Public Class PatientEditingTests
         Return Zentaza.My.MyProject.Forms.Main
     End Function
 
-    ' The pharmacy's intake times (set 0), as the configuration program lays them on its first start,
-    ' where a fresh machine has none: the medication screen reads the intake codes against them.
-    Private Shared ReadOnly Intake_Times As String() = {"INTAKE NAME|Zentaza", "INT COLOR SET|Zentaza", "INT DEFAULT|True",
-        "AM SHORT|Mo", "AM LONG|Morning", "AM CUSTOM|", "AM CUSTOM SHORT|", "AM START|1/1/2011 04:00",
-        "PM SHORT|Nn", "PM LONG|Noon", "PM CUSTOM|", "PM CUSTOM SHORT|", "NOON START|1/1/2011 12:00",
-        "SP SHORT|Ev", "SP LONG|Evening", "SP CUSTOM|", "SP CUSTOM SHORT|", "EV START|1/1/2011 16:00",
-        "HS SHORT|Bd", "HS LONG|BedTime", "HS CUSTOM|", "HS CUSTOM SHORT|", "BED START|1/1/2011 20:00"}
     Private ReadOnly Made_Intake_Times As Boolean
 
     Public Sub New()
@@ -36,12 +30,7 @@ Public Class PatientEditingTests
         MM.Common.Validate_Sqlite_Tables(MM.Common.Manual_Interface_DataBase)
         MM.Common.Validate_Config_DB(False)
         MM.Common.Validate_SQlite_Config_DB(False)
-        Made_Intake_Times = CInt(DB("SELECT COUNT(*) FROM INT_TIMES WHERE VALUEINT = 0", MM.Common.Config_DataBase)) = 0
-        If Made_Intake_Times Then
-            For Each Item As String In Intake_Times
-                DB("INSERT INTO INT_TIMES (ITEM, VALUECHAR, VALUEINT) VALUES ('" & Item.Replace("|", "', '") & "', 0)", MM.Common.Config_DataBase)
-            Next
-        End If
+        Made_Intake_Times = Lay_Intake_Times(MM.Common, MM.Common.Config_DataBase)
         Clean_Up()
         SA("INSERT INTO PATIENT (IDNO, FIRSTNAME, LASTNAME, PID, FACILITY_ID, SUSPEND, LOCKED, CITY) VALUES " &
            "(99201, 'ANNA', 'MIEDITA', 'P1', '', 'N', '0', 'OLDTOWN')")
@@ -65,7 +54,7 @@ Public Class PatientEditingTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Made_Intake_Times Then DB("DELETE FROM INT_TIMES WHERE VALUEINT = 0", MM.Common.Config_DataBase)
+        If Made_Intake_Times Then Remove_Intake_Times(MM.Common, MM.Common.Config_DataBase)
         Boxes.Stop()
         F.Auto_Logoff_Timer.Stop()
         F.Close()
@@ -100,31 +89,22 @@ Public Class PatientEditingTests
 
     ''' <summary>Answers every message box Yes (or closes it) and runs the queued dialog actions.</summary>
     Private Shared Function Answer_Message_Boxes(Texts As List(Of String)) As Windows.Forms.Timer
-        Dim Tm As New Windows.Forms.Timer With {.Interval = 200}
-        AddHandler Tm.Tick, Sub()
-                                For Each Fm As Form In Application.OpenForms.Cast(Of Form).ToList
-                                    If Fm.GetType.Name = "MessageBoxForm" Then
-                                        Texts.Add(String.Join(" ", Fm.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Select(Function(Fi) TryCast(Fi.GetValue(Fm), String))))
-                                        Dim Yes = Fm.Controls.OfType(Of Button).FirstOrDefault(Function(B) B.Text.Replace("&", "") = "Yes")
-                                        If Yes IsNot Nothing Then Yes.PerformClick() Else Fm.Close()
-                                    ElseIf Fm.Visible AndAlso Dialog_Actions.ContainsKey(Fm.GetType.Name) Then
-                                        Dim Act = Dialog_Actions(Fm.GetType.Name)
-                                        Dialog_Actions.Remove(Fm.GetType.Name)
-                                        ' Run outside the tick, so that boxes and dialogs the action opens are answered too.
-                                        Fm.BeginInvoke(Sub()
-                                                           Try
-                                                               Act(Fm)
-                                                           Catch ex As Exception
-                                                               Texts.Add("FAILED " & ex.ToString)
-                                                               IO.File.AppendAllText("/tmp/h21/trace", ex.ToString & vbLf)
-                                                               Fm.Close()
-                                                           End Try
-                                                       End Sub)
-                                    End If
-                                Next
-                            End Sub
-        Tm.Start()
-        Return Tm
+        Return Test_Support.Answer_Message_Boxes(Texts, True, 200, Sub(Fm)
+                                                                       If Fm.Visible AndAlso Dialog_Actions.ContainsKey(Fm.GetType.Name) Then
+                                                                           Dim Act = Dialog_Actions(Fm.GetType.Name)
+                                                                           Dialog_Actions.Remove(Fm.GetType.Name)
+                                                                           ' Run outside the tick, so that boxes and dialogs the action opens are answered too.
+                                                                           Fm.BeginInvoke(Sub()
+                                                                                              Try
+                                                                                                  Act(Fm)
+                                                                                              Catch ex As Exception
+                                                                                                  Texts.Add("FAILED " & ex.ToString)
+                                                                                                  IO.File.AppendAllText("/tmp/h21/trace", ex.ToString & vbLf)
+                                                                                                  Fm.Close()
+                                                                                              End Try
+                                                                                          End Sub)
+                                                                       End If
+                                                                   End Sub)
     End Function
 
     Private Shared Function Col(Name As String) As Integer

@@ -5,6 +5,7 @@ Imports Common
 Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports Zentaza
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' The Master Drug Updater's job against the web stand-in (http_proxy, serving .run/www) and
@@ -20,23 +21,11 @@ Public Class DrugUpdaterTests
     Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "Master_Drug_Updater.Tests." & Guid.NewGuid.ToString("N"))
     Private ReadOnly Served_Zip As String
 
-    Private Shared Function Env(Name As String, Dflt As String) As String
-        Dim V As String = Environment.GetEnvironmentVariable(Name)
-        Return If(String.IsNullOrEmpty(V), Dflt, V)
-    End Function
-
     Public Sub New()
         Dim Root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
         Served_Zip = Path.Combine(Root, ".run", "www", "download", "MASTER_DRUG.zip")
         Directory.CreateDirectory(Path.Combine(Dir, "zip"))
-        File.Copy(Path.Combine(Env("ZENTAZA_DATADIR", "/usr/share/Zentaza"), "DISPDDL.DB3"), Path.Combine(Dir, "DISPDDL.DB3"))
-        SQL_Cls.DataDir = Dir
-        Dim Setup As New SQL_Cls(Nothing)
-        Setup.Validate_SQlite_Database("MYSQLCFG")
-        Dim Auth As SQL_Cls.DBMS_Auth_Struc = Setup.Load_MySql_Auth()
-        Auth.Server = "127.0.0.1" : Auth.Port = "3306" : Auth.Store_ID = Store
-        Auth.User = Env("ZENTAZA_DB_USER", "zentaza") : Auth.Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")
-        Setup.Save_Connection_Detail(Auth)
+        Lay_Scratch_DataDir(Dir, Env("ZENTAZA_DATADIR", "/usr/share/Zentaza"), Store)
         Dim Cmn As New SQL_Cls(Nothing)
         Cmn.Create_Databases()
         Cmn.Validate_MySQL_Database(Cmn.Drug_DataBase)
@@ -46,33 +35,10 @@ Public Class DrugUpdaterTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each Db In Query("SELECT SCHEMA_NAME FROM INFORMATION_SCHEMA.SCHEMATA WHERE SCHEMA_NAME LIKE '%\_" & Store.ToLower & "'")
-            Query("DROP DATABASE `" & Db & "`")
-        Next
+        Drop_Store(Store)
         File.Delete(Served_Zip)
         If Directory.Exists(Dir) Then Directory.Delete(Dir, True)
     End Sub
-
-    Private Shared Function Query(Sql As String) As List(Of String)
-        Dim Rows As New List(Of String)
-        Dim Csb As New MySqlConnectionStringBuilder With {.Server = "127.0.0.1", .Port = 3306,
-            .UserID = Env("ZENTAZA_DB_USER", "zentaza"), .Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")}
-        Using Conn As New MySqlConnection(Csb.ConnectionString)
-            Conn.Open()
-            Using Cmd As New MySqlCommand(Sql, Conn)
-                Using Rdr = Cmd.ExecuteReader
-                    While Rdr.Read
-                        Dim Cols As New List(Of String)
-                        For I As Integer = 0 To Rdr.FieldCount - 1
-                            Cols.Add(Rdr(I).ToString)
-                        Next
-                        Rows.Add(String.Join("|", Cols))
-                    End While
-                End Using
-            End Using
-        End Using
-        Return Rows
-    End Function
 
     ''' <summary>
     ''' Serves MASTER_DRUG.zip: two new codes, the old one listed as obsolete, and Pad_Bytes random

@@ -3,6 +3,7 @@ Imports System.Threading
 Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports RM = Reprint.Reprint_Module
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' Zentaza Reprint's jobs on this machine: the history tables in MariaDB (made by Common's Create_*
@@ -42,7 +43,7 @@ Public Class ReprintTests
         Hist("INSERT INTO HIST_FILEDATA_ROOT (FILE_SEQ, FILENAME) VALUES (990101, 'RPTEST_F1.TXT')")
         Hist("INSERT INTO HIST_FILEDATA (FILE_SEQ, SEQ, DATA) VALUES (990101, 1, 'F1001,RPTEST,JOHN'), (990101, 2, '" & M1 & "'), (990101, 3, '" & M2 & "')")
         Hist("INSERT INTO VFA_PAGES (PACK_GUID, FILENO, PAGENO, SERIAL, TSTAMP) VALUES ('rptest-pack-0002', 'RPTEST_F2.TXT', 1, 'SNRPTEST0002', '" & T2 & "')")
-        Boxes = Answer_Message_Boxes(Messages)
+        Boxes = Answer_Message_Boxes(Messages, True)
         F.Show()
         F.Timer1.Enabled = False            ' the grid is loaded by each test
         RM.DataGrid_Load()
@@ -113,34 +114,6 @@ Public Class ReprintTests
             Thread.Sleep(20)
         End While
     End Sub
-
-    ''' <summary>Runs Act when a form of type T is open, from inside the modal loop.</summary>
-    Private Shared Function When_Open(Of T As Form)(Act As Action(Of T)) As Windows.Forms.Timer
-        Dim Tm As New Windows.Forms.Timer With {.Interval = 300}
-        AddHandler Tm.Tick, Sub()
-                                For Each Fm As Form In Application.OpenForms
-                                    If TypeOf Fm Is T AndAlso Fm.Visible Then Tm.Stop() : Act(DirectCast(Fm, T)) : Exit For
-                                Next
-                            End Sub
-        Tm.Start()
-        Return Tm
-    End Function
-
-    ''' <summary>Answers each message box that opens (Mono's is a form of its own) with Yes, keeping its text.</summary>
-    Private Shared Function Answer_Message_Boxes(Texts As List(Of String)) As Windows.Forms.Timer
-        Dim Tm As New Windows.Forms.Timer With {.Interval = 300}
-        AddHandler Tm.Tick, Sub()
-                                For Each Fm As Form In Application.OpenForms.Cast(Of Form).ToList
-                                    If Fm.GetType.Name = "MessageBoxForm" Then
-                                        Texts.Add(String.Join(" ", Fm.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Select(Function(Fi) TryCast(Fi.GetValue(Fm), String))))
-                                        Dim Yes = Fm.Controls.OfType(Of Button).FirstOrDefault(Function(B) B.Text.Replace("&", "") = "Yes")
-                                        If Yes IsNot Nothing Then Yes.PerformClick() Else Fm.Close()
-                                    End If
-                                Next
-                            End Sub
-        Tm.Start()
-        Return Tm
-    End Function
 
     <Fact>
     Public Sub Pack_List_Shows_Printed_Packs_Coloured_By_Their_Print_State()

@@ -3,6 +3,7 @@ Imports System.Reflection
 Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports Zentaza
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' A DataDir of its own (DISPDDL.DB3 and a saved login whose store ID "RC7" makes every database
@@ -16,17 +17,8 @@ Public Class Scratch_Store
     Private ReadOnly Saved_DataDir As String = Global.Common.SQL_Cls.DataDir
 
     Public Sub New()
-        Dim Dir As String = Path.Combine(Path.GetTempPath, "zentaza_rpt_" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(Dir)
-        File.Copy(Path.Combine(Saved_DataDir.Replace("\", "/"), "DISPDDL.DB3"), Path.Combine(Dir, "DISPDDL.DB3"))
-        Global.Common.SQL_Cls.DataDir = Dir
-        Dim Setup As New Global.Common.SQL_Cls(Nothing)
-        Setup.Validate_SQlite_Database("MYSQLCFG")
-        Dim Auth As Global.Common.SQL_Cls.DBMS_Auth_Struc = Setup.Load_MySql_Auth()
-        Auth.Server = "127.0.0.1" : Auth.Port = "3306" : Auth.Store_ID = Store
-        Auth.User = Env("ZENTAZA_DB_USER", "zentaza") : Auth.Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")
-        Setup.Save_Connection_Detail(Auth)
-        Drop()
+        Lay_Scratch_DataDir(Path.Combine(Path.GetTempPath, "zentaza_rpt_" & Guid.NewGuid.ToString("N")), Saved_DataDir, Store)
+        Drop_Store(Store)
         ' The program's own SQL_Cls (Main_Module.Common) is made now, on this DataDir.
         Main_Module.Common.Create_Databases()
         Main_Module.Common.Validate_SQlite_Config_DB(False)
@@ -34,35 +26,8 @@ Public Class Scratch_Store
         Main_Module.Common.Validate_Image_DB()
     End Sub
 
-    Public Shared Function Env(Name As String, Dflt As String) As String
-        Dim V As String = Environment.GetEnvironmentVariable(Name)
-        Return If(String.IsNullOrEmpty(V), Dflt, V)
-    End Function
-
-    Private Shared Sub Drop()
-        Dim Csb As New MySqlConnectionStringBuilder With {.Server = "127.0.0.1", .Port = 3306,
-            .UserID = Env("ZENTAZA_DB_USER", "zentaza"), .Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")}
-        Using Conn As New MySqlConnection(Csb.ConnectionString)
-            Conn.Open()
-            Dim Dbs As New List(Of String)
-            Using Cmd As New MySqlCommand("SELECT SCHEMA_NAME FROM INFORMATION_SCHEMA.SCHEMATA WHERE SCHEMA_NAME LIKE '%\_" & Store.ToLower & "'", Conn)
-                Using Rdr = Cmd.ExecuteReader
-                    While Rdr.Read : Dbs.Add(Rdr.GetString(0)) : End While
-                End Using
-            End Using
-            For Each Db In Dbs
-                Using Cmd As New MySqlCommand("DROP DATABASE `" & Db & "`", Conn)
-                    Cmd.ExecuteNonQuery()
-                End Using
-            Next
-        End Using
-    End Sub
-
     Public Sub Dispose() Implements IDisposable.Dispose
-        Drop()
-        Dim Dir As String = Global.Common.SQL_Cls.DataDir
-        Global.Common.SQL_Cls.DataDir = Saved_DataDir
-        Try : Directory.Delete(Dir, True) : Catch : End Try
+        End_Scratch_DataDir(Store, Saved_DataDir)
     End Sub
 End Class
 

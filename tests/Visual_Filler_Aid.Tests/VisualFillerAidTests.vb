@@ -3,6 +3,7 @@ Imports System.Threading
 Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports MM = Zentaza.Main_Module
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' The Visual Fill Board's jobs on this machine: history labels made the way DispBatch stores them
@@ -28,13 +29,6 @@ Public Class VisualFillerAidTests
         Return Zentaza.My.MyProject.Forms.Form1
     End Function
 
-    ' The pharmacy's intake times (set 0), as the configuration program lays them on its first start,
-    ' where a fresh machine has none: the medication lines' intake codes are read against them.
-    Private Shared ReadOnly Intake_Times As String() = {"INTAKE NAME|Zentaza", "INT COLOR SET|Zentaza", "INT DEFAULT|True",
-        "AM SHORT|Mo", "AM LONG|Morning", "AM CUSTOM|", "AM CUSTOM SHORT|", "AM START|1/1/2011 04:00",
-        "PM SHORT|Nn", "PM LONG|Noon", "PM CUSTOM|", "PM CUSTOM SHORT|", "NOON START|1/1/2011 12:00",
-        "SP SHORT|Ev", "SP LONG|Evening", "SP CUSTOM|", "SP CUSTOM SHORT|", "EV START|1/1/2011 16:00",
-        "HS SHORT|Bd", "HS LONG|BedTime", "HS CUSTOM|", "HS CUSTOM SHORT|", "BED START|1/1/2011 20:00"}
     Private ReadOnly Made_Intake_Times As Boolean
 
     Public Sub New()
@@ -42,12 +36,7 @@ Public Class VisualFillerAidTests
         MM.Common.Validate_All_Databases(Nothing)
         MM.Common.Validate_Config_DB(False)
         MM.Common.Validate_SQlite_Config_DB(False)
-        Made_Intake_Times = CInt(Hist("SELECT COUNT(*) FROM INT_TIMES WHERE VALUEINT = 0", "DISPCFG")) = 0
-        If Made_Intake_Times Then
-            For Each Item As String In Intake_Times
-                Hist("INSERT INTO INT_TIMES (ITEM, VALUECHAR, VALUEINT) VALUES ('" & Item.Replace("|", "', '") & "', 0)", "DISPCFG")
-            Next
-        End If
+        Made_Intake_Times = Lay_Intake_Times(MM.Common, "DISPCFG")
         Clean_Up()
         Hist("INSERT INTO HISTORY (CALL_TSTMP, NAME, DATERANGE, LABEL_TYPE, RESULT, FILENAME, F_LINE, FACILITY, CALLER, PAPERTYPE, PAPERSIZE, CONFIG, NBMEDS, PTL_FILLED, VERSION) VALUES " &
              "('" & T1 & "', 'VFATEST, JOHN', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F1.TXT', '" & F1 & "', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 2, 'N', ''), " &
@@ -92,7 +81,7 @@ Public Class VisualFillerAidTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Made_Intake_Times Then Hist("DELETE FROM INT_TIMES WHERE VALUEINT = 0", "DISPCFG")
+        If Made_Intake_Times Then Remove_Intake_Times(MM.Common, "DISPCFG")
         MM.Config.Common.Debug_Active = False
         MM.Meds_Flashed = 0
         F.Close()
@@ -160,33 +149,6 @@ Public Class VisualFillerAidTests
 
     Private Shared Function Meds() As String
         Return String.Join("|", F.DGV_Med.Rows.Cast(Of DataGridViewRow).Select(Function(R) R.Cells(0).Value.ToString))
-    End Function
-
-    ''' <summary>Answers each message box that opens (Mono's is a form of its own) with OK, keeping its text.</summary>
-    Private Shared Function Answer_Message_Boxes(Texts As List(Of String)) As Windows.Forms.Timer
-        Dim Tm As New Windows.Forms.Timer With {.Interval = 300}
-        AddHandler Tm.Tick, Sub()
-                                For Each Fm As Form In Application.OpenForms.Cast(Of Form).ToList
-                                    If Fm.GetType.Name = "MessageBoxForm" Then
-                                        Texts.Add(String.Join(" ", Fm.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Select(Function(Fi) TryCast(Fi.GetValue(Fm), String))))
-                                        Fm.Close()
-                                    End If
-                                Next
-                            End Sub
-        Tm.Start()
-        Return Tm
-    End Function
-
-    ''' <summary>Runs Act when a form of type T is open, from inside the modal loop.</summary>
-    Private Shared Function When_Open(Of T As Form)(Act As Action(Of T)) As Windows.Forms.Timer
-        Dim Tm As New Windows.Forms.Timer With {.Interval = 300}
-        AddHandler Tm.Tick, Sub()
-                                For Each Fm As Form In Application.OpenForms
-                                    If TypeOf Fm Is T AndAlso Fm.Visible Then Tm.Stop() : Act(DirectCast(Fm, T)) : Exit For
-                                Next
-                            End Sub
-        Tm.Start()
-        Return Tm
     End Function
 
     <Fact>
