@@ -4,6 +4,7 @@ Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports Zentaza
 Imports Zentaza.Main_Module
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' DispBatch's tray jobs on this machine: the suite's tables in MariaDB (Common's Create_* and
@@ -44,14 +45,7 @@ Public Class DispBatchTests
     End Sub
 
     Private Shared Function Sql(Text As String, Optional Value As String = "", Optional DB As String = "DISPCFG") As Object
-        Dim Conn As MySqlConnection = Nothing
-        Assert.True(Main_Module.Common.OpenConnection2(Conn, DB, False, False))
-        Using Cmd As MySqlCommand = Conn.CreateCommand
-            Cmd.CommandText = Text
-            Cmd.Parameters.AddWithValue("@VALUE", Value)
-            Sql = Cmd.ExecuteScalar
-        End Using
-        Conn.Close()
+        Return Run_Sql(Main_Module.Common, DB, Text, "@VALUE", Value)
     End Function
 
     ''' <summary>Runs the form's own handler, as a click or a key press on it would.</summary>

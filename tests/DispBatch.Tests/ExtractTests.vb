@@ -3,6 +3,7 @@ Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports Zentaza
 Imports Zentaza.Main_Module
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' The manual extract (menu row 15) as a user runs it: each translator's sample extract from
@@ -38,13 +39,7 @@ Public Class ExtractTests
     End Sub
 
     Private Shared Function Sql(Text As String) As Object
-        Dim Conn As MySqlConnection = Nothing
-        Assert.True(Main_Module.Common.OpenConnection2(Conn, "ZENTAZASA", False, False))
-        Using Cmd As MySqlCommand = Conn.CreateCommand
-            Cmd.CommandText = Text
-            Sql = Cmd.ExecuteScalar
-        End Using
-        Conn.Close()
+        Return Run_Sql(Main_Module.Common, "ZENTAZASA", Text)
     End Function
 
     Private Shared Sub Delete_Test_Patients()

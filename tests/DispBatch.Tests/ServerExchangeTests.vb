@@ -4,6 +4,7 @@ Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports Zentaza
 Imports Zentaza.Main_Module
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' DispBatch's exchanges with the vendor and its utilities, against the stand-ins scripts/env.sh
@@ -33,14 +34,7 @@ Public Class ServerExchangeTests
     End Sub
 
     Private Shared Function Sql(Text As String, Optional Value As String = "", Optional DB As String = "DISPSTATS") As Object
-        Dim Conn As MySqlConnection = Nothing
-        Assert.True(Main_Module.Common.OpenConnection2(Conn, DB, False, False))
-        Using Cmd As MySqlCommand = Conn.CreateCommand
-            Cmd.CommandText = Text
-            Cmd.Parameters.AddWithValue("@VALUE", Value)
-            Sql = Cmd.ExecuteScalar
-        End Using
-        Conn.Close()
+        Return Run_Sql(Main_Module.Common, DB, Text, "@VALUE", Value)
     End Function
 
     ''' <summary>Lets the tray's message loop run until Done holds or Seconds pass.</summary>

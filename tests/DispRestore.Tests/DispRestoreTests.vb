@@ -49,16 +49,7 @@ Public Class DispRestoreTests
     End Sub
 
     Private Shared Function Sql(Text As String, Optional DB As String = "DISPSECU", Optional Value As String = "") As Object
-        Dim Conn As MySqlConnection = Nothing
-        Assert.True(Module1.Common.OpenConnection2(Conn, DB, False, False))
-        Using Cmd As MySqlCommand = Conn.CreateCommand
-            Cmd.CommandText = Text
-            Cmd.Parameters.AddWithValue("@ID", User_Id)
-            Cmd.Parameters.AddWithValue("@NOW", Format(Now, "yyyy-MM-dd HH:mm"))
-            Cmd.Parameters.AddWithValue("@VALUE", Value)
-            Sql = Cmd.ExecuteScalar
-        End Using
-        Conn.Close()
+        Return Run_Sql(Module1.Common, DB, Text, "@ID", User_Id, "@NOW", Format(Now, "yyyy-MM-dd HH:mm"), "@VALUE", Value)
     End Function
 
     ''' <summary>Runs Act when a form of type T is open, from inside the modal loop.</summary>

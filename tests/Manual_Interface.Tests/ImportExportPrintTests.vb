@@ -1,6 +1,7 @@
 Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports MM = Zentaza.Main_Module
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' The Patient Profile's part-3 jobs, each run from the main window's menus and buttons: the test
@@ -71,13 +72,7 @@ Public Class ImportExportPrintTests
     End Sub
 
     Private Shared Function SA(Text As String, Optional Base As String = Nothing) As Object
-        Dim Conn As MySqlConnection = Nothing
-        Assert.True(MM.Common.OpenConnection2(Conn, If(Base, MM.Common.Manual_Interface_DataBase), False, False))
-        Using Cmd As MySqlCommand = Conn.CreateCommand
-            Cmd.CommandText = Text
-            SA = Cmd.ExecuteScalar
-        End Using
-        Conn.Close()
+        Return Run_Sql(MM.Common, If(Base, MM.Common.Manual_Interface_DataBase), Text)
     End Function
 
     ''' <summary>Every row of a query as one "|"-joined text, in order.</summary>

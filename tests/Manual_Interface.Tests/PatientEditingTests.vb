@@ -78,13 +78,7 @@ Public Class PatientEditingTests
     End Function
 
     Private Shared Function DB(Text As String, Base As String) As Object
-        Dim Conn As MySqlConnection = Nothing
-        Assert.True(MM.Common.OpenConnection2(Conn, Base, False, False))
-        Using Cmd As MySqlCommand = Conn.CreateCommand
-            Cmd.CommandText = Text
-            DB = Cmd.ExecuteScalar
-        End Using
-        Conn.Close()
+        Return Run_Sql(MM.Common, Base, Text)
     End Function
 
     ''' <summary>Answers every message box Yes (or closes it) and runs the queued dialog actions.</summary>

@@ -74,13 +74,7 @@ Public Class PickToLightTests
     End Sub
 
     Private Shared Function Hist(Text As String, Optional DB As String = "ZENTAZAHIST") As Object
-        Dim Conn As MySqlConnection = Nothing
-        Assert.True(MM.Common.OpenConnection2(Conn, DB, False, False))
-        Using Cmd As MySqlCommand = Conn.CreateCommand
-            Cmd.CommandText = Text
-            Hist = Cmd.ExecuteScalar
-        End Using
-        Conn.Close()
+        Return Run_Sql(MM.Common, DB, Text)
     End Function
 
     ''' <summary>Runs Text on this machine's DISPCFG.DB3 (parameters @P0.. from Values), rows into Into.</summary>

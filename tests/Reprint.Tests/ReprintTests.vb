@@ -73,14 +73,7 @@ Public Class ReprintTests
     End Sub
 
     Private Shared Function Hist(Text As String, Optional DB As String = "ZENTAZAHIST") As Object
-        Dim Conn As MySqlConnection = Nothing
-        Assert.True(RM.Common.OpenConnection2(Conn, DB, False, False))
-        Using Cmd As MySqlCommand = Conn.CreateCommand
-            Cmd.CommandText = Text
-            Cmd.Parameters.AddWithValue("@PC", Environment.MachineName)
-            Hist = Cmd.ExecuteScalar
-        End Using
-        Conn.Close()
+        Return Run_Sql(RM.Common, DB, Text, "@PC", Environment.MachineName)
     End Function
 
     ''' <summary>The names listed in the grid that belong to the tests' packs.</summary>

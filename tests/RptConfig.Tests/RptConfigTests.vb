@@ -59,15 +59,7 @@ Public Class RptConfigTests
     End Sub
 
     Private Shared Function Sql(Text As String, Optional DB As String = "DISPCFG", Optional Value As String = "") As Object
-        Dim Conn As MySqlConnection = Nothing
-        Assert.True(Main_Module.Common.OpenConnection2(Conn, DB, False, False))
-        Using Cmd As MySqlCommand = Conn.CreateCommand
-            Cmd.CommandText = Text
-            Cmd.Parameters.AddWithValue("@ID", User_Id)
-            Cmd.Parameters.AddWithValue("@VALUE", Value)
-            Sql = Cmd.ExecuteScalar
-        End Using
-        Conn.Close()
+        Return Run_Sql(Main_Module.Common, DB, Text, "@ID", User_Id, "@VALUE", Value)
     End Function
 
     Private Shared Sub Set_Common(Item As String, Value As String, Int_Value As Integer)

@@ -57,28 +57,31 @@ Namespace Global.Zentaza.TestSupport
 
         ''' <summary>Lays the intake times in Base's INT_TIMES where a fresh machine has none; True when laid here.</summary>
         Public Function Lay_Intake_Times(Cmn As Global.Common.SQL_Cls, Base As String) As Boolean
-            If CInt(Run(Cmn, Base, "SELECT COUNT(*) FROM INT_TIMES WHERE VALUEINT = 0")) > 0 Then Return False
+            If CInt(Run_Sql(Cmn, Base, "SELECT COUNT(*) FROM INT_TIMES WHERE VALUEINT = 0")) > 0 Then Return False
             For Each Item As String In Intake_Times
-                Run(Cmn, Base, "INSERT INTO INT_TIMES (ITEM, VALUECHAR, VALUEINT) VALUES (@P0, @P1, 0)", Item.Split("|"c))
+                Run_Sql(Cmn, Base, "INSERT INTO INT_TIMES (ITEM, VALUECHAR, VALUEINT) VALUES (@ITEM, @VALUE, 0)", "@ITEM", Item.Split("|"c)(0), "@VALUE", Item.Split("|"c)(1))
             Next
             Return True
         End Function
 
         ''' <summary>Takes out the intake times Lay_Intake_Times laid.</summary>
         Public Sub Remove_Intake_Times(Cmn As Global.Common.SQL_Cls, Base As String)
-            Run(Cmn, Base, "DELETE FROM INT_TIMES WHERE VALUEINT = 0")
+            Run_Sql(Cmn, Base, "DELETE FROM INT_TIMES WHERE VALUEINT = 0")
         End Sub
 
-        ''' <summary>Runs Text on the server base Base through Cmn's login (parameters @P0.. from Values).</summary>
-        Private Function Run(Cmn As Global.Common.SQL_Cls, Base As String, Text As String, ParamArray Values As Object()) As Object
+        ''' <summary>
+        ''' Runs Text on the server base Base through Cmn's login, with Params given in pairs of
+        ''' name and value; the first column of the first row.
+        ''' </summary>
+        Public Function Run_Sql(Cmn As Global.Common.SQL_Cls, Base As String, Text As String, ParamArray Params As Object()) As Object
             Dim Conn As MySqlConnection = Nothing
             Assert.True(Cmn.OpenConnection2(Conn, Base, False, False))
             Using Cmd As MySqlCommand = Conn.CreateCommand
                 Cmd.CommandText = Text
-                For I As Integer = 0 To Values.Length - 1
-                    Cmd.Parameters.AddWithValue("@P" & I, Values(I))
+                For I As Integer = 0 To Params.Length - 2 Step 2
+                    Cmd.Parameters.AddWithValue(CStr(Params(I)), Params(I + 1))
                 Next
-                Run = Cmd.ExecuteScalar
+                Run_Sql = Cmd.ExecuteScalar
             End Using
             Conn.Close()
         End Function

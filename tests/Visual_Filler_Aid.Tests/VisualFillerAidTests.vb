@@ -121,14 +121,7 @@ Public Class VisualFillerAidTests
     End Sub
 
     Private Shared Function Hist(Text As String, Optional DB As String = "ZENTAZAHIST") As Object
-        Dim Conn As MySqlConnection = Nothing
-        Assert.True(MM.Common.OpenConnection2(Conn, DB, False, False))
-        Using Cmd As MySqlCommand = Conn.CreateCommand
-            Cmd.CommandText = Text
-            Cmd.Parameters.AddWithValue("@MOIS", Now.Year.ToString & ":" & Now.Month.ToString("00"))
-            Hist = Cmd.ExecuteScalar
-        End Using
-        Conn.Close()
+        Return Run_Sql(MM.Common, DB, Text, "@MOIS", Now.Year.ToString & ":" & Now.Month.ToString("00"))
     End Function
 
     Private Shared Function Row(Name As String) As DataGridViewRow

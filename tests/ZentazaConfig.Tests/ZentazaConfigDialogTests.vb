@@ -4,6 +4,7 @@ Imports System.Data.SQLite
 Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports Zentaza
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' ZentazaConfig's dialogs and the jobs behind its menus (part 2), each run from Form1 as the user
@@ -86,14 +87,7 @@ Public Class ZentazaConfigDialogTests
     End Function
 
     Private Shared Function Sql(Text As String, Optional Value As String = "", Optional DB As String = "DISPCFG") As Object
-        Dim Conn As MySqlConnection = Nothing
-        Assert.True(Common_Module.Common.OpenConnection2(Conn, DB, False, False))
-        Using Cmd As MySqlCommand = Conn.CreateCommand
-            Cmd.CommandText = Text
-            Cmd.Parameters.AddWithValue("@VALUE", Value)
-            Sql = Cmd.ExecuteScalar
-        End Using
-        Conn.Close()
+        Return Run_Sql(Common_Module.Common, DB, Text, "@VALUE", Value)
     End Function
 
     ''' <summary>This workstation's setting (LCL_CONFIG in the local store), as Change_Config_For_View reads it.</summary>

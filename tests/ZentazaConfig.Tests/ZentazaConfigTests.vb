@@ -2,6 +2,7 @@ Imports System.Reflection
 Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports Zentaza
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' ZentazaConfig's jobs on this machine: Form1 opened as the program opens it (Form1_Load),
@@ -62,14 +63,7 @@ Public Class ZentazaConfigTests
     End Function
 
     Private Shared Function Sql(Text As String, Optional Value As String = "", Optional DB As String = "DISPCFG") As Object
-        Dim Conn As MySqlConnection = Nothing
-        Assert.True(Common_Module.Common.OpenConnection2(Conn, DB, False, False))
-        Using Cmd As MySqlCommand = Conn.CreateCommand
-            Cmd.CommandText = Text
-            Cmd.Parameters.AddWithValue("@VALUE", Value)
-            Sql = Cmd.ExecuteScalar
-        End Using
-        Conn.Close()
+        Return Run_Sql(Common_Module.Common, DB, Text, "@VALUE", Value)
     End Function
 
     ''' <summary>The Zentaza set as the program's reset (Reset_Zentaza_Int_Time_Click) writes it, as set 0 and default.</summary>
