@@ -93,7 +93,6 @@ Public Class PatientEditingTests
                                                                                                   Act(Fm)
                                                                                               Catch ex As Exception
                                                                                                   Texts.Add("FAILED " & ex.ToString)
-                                                                                                  IO.File.AppendAllText("/tmp/h21/trace", ex.ToString & vbLf)
                                                                                                   Fm.Close()
                                                                                               End Try
                                                                                           End Sub)
