@@ -262,6 +262,8 @@ Public Class ManualInterfaceTests
     <Fact>
     Public Sub Auto_Logoff_Counts_Idle_Seconds_And_Warns_In_The_Last_Thirty_And_A_Change_Notice_Reloads_The_Config()
         Start()
+        ' The start's own writes to the local config file reach the watcher late; its notice would reload the config mid-count.
+        F.FileSystemWatcher1.EnableRaisingEvents = False : F.FileSystemWatcher2.EnableRaisingEvents = False : MM.Event_Count = 0
         MM.Config.Common.Security_Auto_Logoff = 1
         MM.Auto_Timer_Count = 28
         F.Auto_Logoff_Timer.Stop()
