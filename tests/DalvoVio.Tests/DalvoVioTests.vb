@@ -3,6 +3,7 @@ Imports System.Reflection
 Imports Common
 Imports MySql.Data.MySqlClient
 Imports Xunit
+Imports Zentaza.TestSupport
 Imports DalvoVio
 Imports DalvoVio.Main_Module
 
@@ -19,22 +20,10 @@ Public Class Scratch
     Private ReadOnly Had_Photos As Boolean
     Public ReadOnly Auth As SQL_Cls.DBMS_Auth_Struc
 
-    Public Shared Function Env(Name As String, Dflt As String) As String
-        Dim V As String = Environment.GetEnvironmentVariable(Name)
-        Return If(String.IsNullOrEmpty(V), Dflt, V)
-    End Function
-
     Public Sub New()
         Had_Photos = Query("SHOW DATABASES LIKE 'pill\_photos'").Count > 0
-        Directory.CreateDirectory(Dir)
-        File.Copy(Path.Combine(Saved_DataDir.Replace("\", "/"), "DISPDDL.DB3"), Path.Combine(Dir, "DISPDDL.DB3"))
-        SQL_Cls.DataDir = Dir
-        Dim Setup As New SQL_Cls(Nothing)
-        Setup.Validate_SQlite_Database("MYSQLCFG")
-        Auth = Setup.Load_MySql_Auth()
-        Auth.Server = "127.0.0.1" : Auth.Port = "3306" : Auth.Store_ID = Store
-        Auth.User = Env("ZENTAZA_DB_USER", "zentaza") : Auth.Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")
-        Setup.Save_Connection_Detail(Auth)
+        Lay_Scratch_DataDir(Dir, Saved_DataDir, Store)
+        Auth = New SQL_Cls(Nothing).Load_MySql_Auth()
         Main_Module.Common = New SQL_Cls(Nothing)
         Main_Module.Common.Create_Databases()
         Main_Module.Common.Validate_SQlite_Config_DB(False)
@@ -48,10 +37,7 @@ Public Class Scratch
 
     Public Shared Function Query(Sql As String, ParamArray Values As Object()) As List(Of String)
         Dim Rows As New List(Of String)
-        Dim Csb As New MySqlConnectionStringBuilder With {.Server = "127.0.0.1", .Port = 3306,
-            .UserID = Env("ZENTAZA_DB_USER", "zentaza"), .Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")}
-        Using Conn As New MySqlConnection(Csb.ConnectionString)
-            Conn.Open()
+        Using Conn = Connect()
             Using Cmd As New MySqlCommand(Sql, Conn)
                 For I As Integer = 0 To Values.Length - 1
                     Cmd.Parameters.AddWithValue("@P" & I, Values(I))
@@ -68,9 +54,7 @@ Public Class Scratch
 
     Public Sub Dispose() Implements IDisposable.Dispose
         SQL_Cls.DataDir = Saved_DataDir
-        For Each Db In Query("SELECT SCHEMA_NAME FROM INFORMATION_SCHEMA.SCHEMATA WHERE SCHEMA_NAME LIKE '%\_" & Store.ToLower & "'")
-            Query("DROP DATABASE `" & Db & "`")
-        Next
+        Drop_Store(Store)
         If Not Had_Photos Then Query("DROP DATABASE IF EXISTS PILL_PHOTOS")
         Directory.Delete(Dir, True)
     End Sub

@@ -1,9 +1,9 @@
 Imports System.Data.SQLite
 Imports System.IO
 Imports Common
-Imports MySql.Data.MySqlClient
 Imports WindowsApplication1
 Imports Xunit
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' Installation - Conversion Task's jobs on MariaDB from scripts/env.sh. DataDir is a folder of each
@@ -15,11 +15,6 @@ Public Class InstallationTests
 
     Private Const Store As String = "ZT22"
     Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "Installation_Conversion_Task.Tests." & Guid.NewGuid.ToString("N"))
-
-    Private Shared Function Env(Name As String, Dflt As String) As String
-        Dim V As String = Environment.GetEnvironmentVariable(Name)
-        Return If(String.IsNullOrEmpty(V), Dflt, V)
-    End Function
 
     Public Sub New()
         Directory.CreateDirectory(Dir)
@@ -40,29 +35,10 @@ Public Class InstallationTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each Db In Query("SELECT SCHEMA_NAME FROM INFORMATION_SCHEMA.SCHEMATA WHERE SCHEMA_NAME LIKE '%\_" & Store.ToLower & "'")
-            Query("DROP DATABASE `" & Db & "`")
-        Next
+        Drop_Store(Store)
         SQLiteConnection.ClearAllPools()
         If Directory.Exists(Dir) Then Directory.Delete(Dir, True)
     End Sub
-
-    Private Shared Function Query(Sql As String) As List(Of String)
-        Dim Rows As New List(Of String)
-        Dim Csb As New MySqlConnectionStringBuilder With {.Server = "127.0.0.1", .Port = 3306,
-            .UserID = Env("ZENTAZA_DB_USER", "zentaza"), .Password = Env("ZENTAZA_DB_PASS", "Zentaza-2026")}
-        Using Conn As New MySqlConnection(Csb.ConnectionString)
-            Conn.Open()
-            Using Cmd As New MySqlCommand(Sql, Conn)
-                Using Rdr = Cmd.ExecuteReader
-                    While Rdr.Read
-                        Rows.Add(Rdr(0).ToString)
-                    End While
-                End Using
-            End Using
-        End Using
-        Return Rows
-    End Function
 
     Private Sub SQLite(Db As String, Sql As String)
         Using Conn As New SQLiteConnection("Data Source=" & Path.Combine(Dir, Db & ".DB3"))
