@@ -67,27 +67,10 @@ Public Class ZentazaConfigDialogTests
         Assert.Empty(Unexpected)
     End Sub
 
-    Private Shared Sub Set_Cmn(Item As String, Value As String, Keep As String)
-        Sql("DELETE FROM CMN_CONFIG WHERE ITEM = '" & Item & "'")
-        Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('" & Item & "', @VALUE, 0, '" & Keep & "')", Value)
-    End Sub
-
-    Private Function Open_Form() As Form1
-        Zentaza.My.MyProject.Forms.Form1 = Nothing
-        Dim Frm As Form1 = Zentaza.My.MyProject.Forms.Form1
-        Frm.Show()
-        Application.DoEvents()
-        Return Frm
-    End Function
-
     Private Function Reopen() As Form1
         F.Close()
         F = Open_Form()
         Return F
-    End Function
-
-    Private Shared Function Sql(Text As String, Optional Value As String = "", Optional DB As String = "DISPCFG") As Object
-        Return Run_Sql(Common_Module.Common, DB, Text, "@VALUE", Value)
     End Function
 
     ''' <summary>This workstation's setting (LCL_CONFIG in the local store), as Change_Config_For_View reads it.</summary>

@@ -27,7 +27,7 @@ Public Class ZentazaConfigTests
             Set_Cmn(Item, "False")
         Next
         ' The screen needs one intake-time set; a fresh install gets the Zentaza set.
-        If CInt(Sql("SELECT COUNT(*) FROM INT_TIMES")) = 0 Then Reset_Intake_Times()
+        If CInt(Sql("SELECT COUNT(*) FROM INT_TIMES")) = 0 Then Lay_Intake_Times(Common_Module.Common, "DISPCFG")
         F = Open_Form()
     End Sub
 
@@ -40,42 +40,11 @@ Public Class ZentazaConfigTests
         Next
     End Sub
 
-    ''' <summary>One CMN_CONFIG setting; KEEP as its writer gives it (SecurityCenter 'Y', Save_Config 'N').</summary>
-    Private Shared Sub Set_Cmn(Item As String, Value As String, Optional Keep As String = "")
-        If Keep = "" Then Keep = If(Item = "SECURITY USE", "Y", "N")
-        Sql("DELETE FROM CMN_CONFIG WHERE ITEM = '" & Item & "'")
-        Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('" & Item & "', @VALUE, 0, '" & Keep & "')", Value)
-    End Sub
-
-    ''' <summary>Form1 as the program starts it: a new instance, shown, so Form1_Load runs.</summary>
-    Private Function Open_Form() As Form1
-        Zentaza.My.MyProject.Forms.Form1 = Nothing
-        Dim Frm As Form1 = Zentaza.My.MyProject.Forms.Form1
-        Frm.Show()
-        Application.DoEvents()
-        Return Frm
-    End Function
-
     Private Function Reopen() As Form1
         F.Close()
         F = Open_Form()
         Return F
     End Function
-
-    Private Shared Function Sql(Text As String, Optional Value As String = "", Optional DB As String = "DISPCFG") As Object
-        Return Run_Sql(Common_Module.Common, DB, Text, "@VALUE", Value)
-    End Function
-
-    ''' <summary>The Zentaza set as the program's reset (Reset_Zentaza_Int_Time_Click) writes it, as set 0 and default.</summary>
-    Private Shared Sub Reset_Intake_Times()
-        For Each Row In {"INT DEFAULT|True", "INT COLOR SET|Zentaza", "INTAKE NAME|Zentaza", "AM SHORT|Mo", "AM LONG|Morning", "AM START|1/1/2011 04:00",
-                         "PM SHORT|Nn", "PM LONG|Noon", "NOON START|1/1/2011 12:00", "SP SHORT|Ev", "SP LONG|Evening", "EV START|1/1/2011 16:00",
-                         "HS SHORT|Bd", "HS LONG|BedTime", "BED START|1/1/2011 20:00", "AM CUSTOM|", "AM CUSTOM SHORT|", "PM CUSTOM|",
-                         "PM CUSTOM SHORT|", "SP CUSTOM|", "SP CUSTOM SHORT|", "HS CUSTOM|", "HS CUSTOM SHORT|"}
-            Dim P = Row.Split("|"c)
-            Sql("INSERT INTO INT_TIMES (ITEM, VALUECHAR, VALUEINT) VALUES ('" & P(0) & "', @VALUE, 0)", P(1))
-        Next
-    End Sub
 
     ''' <summary>
     ''' Answers the next modal dialog (InputBox, Secure_Access ...) once it shows: its text box gets
@@ -274,3 +243,27 @@ Public Class ZentazaConfigTests
         Assert.Equal("/tmp/zentaza-photos", F.Patient_Photo_Dir.Text)
     End Sub
 End Class
+
+''' <summary>What both test classes of this project use.</summary>
+Friend Module Config_Test_Support
+
+    ''' <summary>One CMN_CONFIG setting; KEEP as its writer gives it (SecurityCenter 'Y', Save_Config 'N').</summary>
+    Friend Sub Set_Cmn(Item As String, Value As String, Optional Keep As String = "")
+        If Keep = "" Then Keep = If(Item = "SECURITY USE", "Y", "N")
+        Sql("DELETE FROM CMN_CONFIG WHERE ITEM = '" & Item & "'")
+        Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('" & Item & "', @VALUE, 0, '" & Keep & "')", Value)
+    End Sub
+
+    ''' <summary>Form1 as the program starts it: a new instance, shown, so Form1_Load runs.</summary>
+    Friend Function Open_Form() As Form1
+        Zentaza.My.MyProject.Forms.Form1 = Nothing
+        Dim Frm As Form1 = Zentaza.My.MyProject.Forms.Form1
+        Frm.Show()
+        Application.DoEvents()
+        Return Frm
+    End Function
+
+    Friend Function Sql(Text As String, Optional Value As String = "", Optional DB As String = "DISPCFG") As Object
+        Return Run_Sql(Common_Module.Common, DB, Text, "@VALUE", Value)
+    End Function
+End Module
