@@ -231,11 +231,12 @@ Public Class DalvoVioTests
         Timer1.Interval = 2000
         Timer1.Start()
         Try
-            Pump_Until(Function() Scratch.Query("SELECT COUNT(*) FROM " & Db & ".STATS2")(0) = "0", 60)
+            ' Delete_Stats clears STATS2 first and STATS_DETAIL after it: wait for the second.
+            Pump_Until(Function() Scratch.Query("SELECT COUNT(*) FROM " & Db & ".STATS_DETAIL")(0) = "0", 60)
         Finally
             Timer1.Interval = 3600000
         End Try
-        Assert.Equal("0", Scratch.Query("SELECT COUNT(*) FROM " & Db & ".STATS_DETAIL")(0))
+        Assert.Equal("0", Scratch.Query("SELECT COUNT(*) FROM " & Db & ".STATS2")(0))
     End Sub
 
     <Fact>
