@@ -20,9 +20,10 @@ start_mariadb() {
      mysqladmin -S "$RUN/mysqld.sock" -uroot ping >/dev/null 2>&1; then return 0; fi
   if [ ! -d "$RUN/mysql/mysql" ]; then
     mkdir -p "$RUN/mysql"
-    mysql_install_db --user=root --datadir="$RUN/mysql" --auth-root-authentication-method=normal >"$RUN/mysql_install.log" 2>&1
+    mysql_install_db --user=root --datadir="$RUN/mysql" --tmpdir="$RUN" --auth-root-authentication-method=normal >"$RUN/mysql_install.log" 2>&1
   fi
-  (mysqld --user=root --datadir="$RUN/mysql" --bind-address=127.0.0.1 --port=3306 \
+  # tmpdir of its own: a starting server deletes every #sql* file in its tmpdir (other servers' temp tables in a shared /tmp)
+  (mysqld --user=root --datadir="$RUN/mysql" --tmpdir="$RUN" --bind-address=127.0.0.1 --port=3306 \
      --socket="$RUN/mysqld.sock" --lower_case_table_names=1 --pid-file="$RUN/mysqld.pid" \
      --log-error="$RUN/mysqld.err" --max-connections=500 >/dev/null 2>&1 &)
   for _ in $(seq 1 60); do
