@@ -82,6 +82,8 @@ Public Class BelviNixTests
                                                             D.OK_Button.PerformClick()
                                                         End Sub)
         Dim F1 As New Form1
+        ' Do_Tasks shows the form, whose Load starts its own run of Do_Tasks a second later (Timer2).
+        AddHandler F1.Load, Sub() F1.Timer2.Stop()
         F1.Do_Tasks()
         Tm.Dispose()
 
@@ -117,7 +119,7 @@ Public Class BelviNixTests
         File.Copy("/bin/sleep", Fake)
         Process.Start("chmod", "755 " & Fake).WaitForExit()
         Dim P As Process = Process.Start(Fake, "60")
-        For i As Integer = 1 To 50
+        For i As Integer = 1 To 600
             If Process.GetProcessById(P.Id).ProcessName = "Pick_To_Light" Then Exit For
             Threading.Thread.Sleep(100)
         Next

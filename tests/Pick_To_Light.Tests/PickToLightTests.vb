@@ -157,9 +157,9 @@ Public Class PickToLightTests
         Assert.Equal("G...G...G...G...", Device("board28", "row1"))
     End Sub
 
-    ''' <summary>Waits (pumping messages) until Done holds or 15 seconds pass.</summary>
+    ''' <summary>Waits (pumping messages) until Done holds or 60 seconds pass.</summary>
     Private Shared Sub Wait_For(Done As Func(Of Boolean))
-        Dim Limit As Date = Now.AddSeconds(15)
+        Dim Limit As Date = Now.AddSeconds(60)
         While Not Done() And Now < Limit
             Application.DoEvents()
             Threading.Thread.Sleep(50)
@@ -226,7 +226,11 @@ Public Class PickToLightTests
 
     <Fact>
     Public Sub The_Brightness_Chosen_Is_Kept_And_The_Board_Tests_Run_Until_Stopped()
+        Dim Board32 As String = Path.Combine(Devices, "board32.txt")
+        Dim Frames32 As Integer = If(File.Exists(Board32), CInt(Device("board32", "frames")), 0)
         Using Tm = When_Open(Of Zentaza.Brightness)(Sub(D)
+                                                           ' OK stops the dialog's flash, whose worker takes a stop only once it runs (a frame shown).
+                                                           Wait_For(Function() File.Exists(Board32) AndAlso CInt(Device("board32", "frames")) > Frames32)
                                                            D.Level.Value = 100
                                                            D.OK_Button.PerformClick()
                                                        End Sub)

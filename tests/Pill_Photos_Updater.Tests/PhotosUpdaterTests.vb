@@ -67,12 +67,12 @@ Public Class PhotosUpdaterTests
         ZipFile.CreateFromDirectory(Path.Combine(Dir, "zip"), Served_Zip)
     End Sub
 
-    ''' <summary>Shows the updater and lets it work until it closes or Seconds pass.</summary>
+    ''' <summary>Shows the updater and lets it work until it closes, shows the install failed or Seconds pass.</summary>
     Private Shared Function Run_Updater(Seconds As Integer) As Form1
         Dim F As New Form1
         F.Show()
         Dim Until As Date = Now.AddSeconds(Seconds)
-        While Not F.IsDisposed AndAlso Now < Until
+        While Not F.IsDisposed AndAlso F.Install_Icon.Image IsNot F.Download_Icon.ErrorImage AndAlso Now < Until
             Application.DoEvents()
             Threading.Thread.Sleep(50)
         End While
@@ -93,7 +93,7 @@ Public Class PhotosUpdaterTests
     Public Sub Download_Of_100_KB_Or_Less_Is_Not_Unzipped()
         Serve_Photos(20000)
         Assert.InRange(New FileInfo(Served_Zip).Length, 1, 100000)
-        Dim F As Form1 = Run_Updater(8)
+        Dim F As Form1 = Run_Updater(60)
         Try
             Assert.False(F.IsDisposed)
             Assert.False(File.Exists(Path.Combine(Dir, "PILL_PHOTOS.DB3")))

@@ -40,7 +40,8 @@ Public Class PatcherTests
         Dim F As New Form1
         F.Show()
         Dim Until As Date = Now.AddSeconds(60)
-        While Not F.SuccessFul_Update.Visible AndAlso Now < Until
+        ' The run's last step (from its own thread, after the result shows): the close countdown starts.
+        While Not F.Timer_Close.Enabled AndAlso Now < Until
             Application.DoEvents()
             Threading.Thread.Sleep(50)
         End While
@@ -56,6 +57,8 @@ Public Class PatcherTests
     <Fact>
     Public Sub Patch_Of_Wrong_Size_Is_Not_Applied()
         Dim F As New Form1
+        ' Its start timer would begin a patch run of its own at the first message pump a second on.
+        F.Timer1.Stop()
         Dim H As IntPtr = F.Handle
         Dim P As Module1.Download_Patch_Struc
         P.Component = Patch_Name
