@@ -265,6 +265,8 @@ Public Class RptConfigTests
         ' 30 seconds before the minute runs out, the warning counts down; nobody answers it.
         Main_Module.Auto_Timer_Count = 29
         When_Open(Of Auto_Logoff)(Sub(D)
+                                      ' Its own clock (ticks on pool threads) stops first: these 30 ticks stand for its 30 seconds.
+                                      DirectCast(GetType(Auto_Logoff).GetField("_Timer1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(D), Timers.Timer).Stop()
                                       For I As Integer = 1 To 30
                                           D.Auto_Logoff_Timer_Tick(D, EventArgs.Empty)
                                       Next

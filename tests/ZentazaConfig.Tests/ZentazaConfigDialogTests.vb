@@ -115,6 +115,8 @@ Public Class ZentazaConfigDialogTests
     End Sub
 
     Private Unanswered As Form, Unanswered_Since As Date, Acting As Boolean
+    ''' <summary>The dialogs whose answer is still at work (it may wait on the dialog, as for a reply from a stand-in).</summary>
+    Private ReadOnly Answering As New List(Of Form)
     Private ReadOnly Unexpected As New List(Of String)
 
     Private Sub Answer_Timer_Tick(sender As Object, e As EventArgs) Handles Answer_Timer.Tick
@@ -129,13 +131,15 @@ Public Class ZentazaConfigDialogTests
                 Acting = True
                 Top.BeginInvoke(New Action(Sub()
                                                Acting = False
+                                               Answering.Add(Top)
                                                A.Value.Invoke(Top)
+                                               Answering.Remove(Top)
                                            End Sub))
                 Exit Sub
             End If
         Next
-        ' A dialog no answer fits is closed after a while, so that the test fails instead of waiting.
-        If Top IsNot Unanswered Then
+        ' A dialog no answer fits (nor works on) is closed after a while, so that the test fails instead of waiting.
+        If Top IsNot Unanswered OrElse Answering.Contains(Top) Then
             Unanswered = Top : Unanswered_Since = Now
         ElseIf Now > Unanswered_Since.AddSeconds(8) Then
             Unexpected.Add(Top.Text & " " & Message_Of(Top))
@@ -189,12 +193,16 @@ Public Class ZentazaConfigDialogTests
         Return Found
     End Function
 
-    ''' <summary>The programs started from this one (mono ... Name.exe), found by their command line.</summary>
+    ''' <summary>
+    ''' The programs started from this one (mono ... Name.exe), found by their command line and their
+    ''' parent (this process: another run on the machine may start the same program).
+    ''' </summary>
     Private Shared Function Started(Name As String) As List(Of Integer)
         Return Directory.GetDirectories("/proc").Select(Function(D) Path.GetFileName(D)).Where(Function(D) D.All(AddressOf Char.IsDigit)).
             Where(Function(D)
                       Try
-                          Return File.ReadAllText("/proc/" & D & "/cmdline").Contains(Name & ".exe")
+                          Return File.ReadAllText("/proc/" & D & "/cmdline").Contains(Name & ".exe") AndAlso
+                              File.ReadAllText("/proc/" & D & "/stat").Split(")"c).Last.Split(" "c)(2) = Process.GetCurrentProcess.Id.ToString
                       Catch
                           Return False
                       End Try
