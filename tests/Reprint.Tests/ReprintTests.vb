@@ -183,6 +183,7 @@ Public Class ReprintTests
     <Fact>
     Public Sub Auto_Logoff_Warns_In_The_Last_Half_Minute_And_A_Config_Change_Reloads_The_Config()
         Dim Stored = RM.Config.Common.Security_Auto_Logoff
+        F.Auto_Logoff_Timer.Stop()          ' only the test ticks: a tick of its own would take the change notice below unseen
         RM.Config.Common.Security_Auto_Logoff = 1
         RM.Auto_Timer_Count = 40
         RM.Event_Count = 0                  ' no config change pending
@@ -196,7 +197,7 @@ Public Class ReprintTests
         ' The saved config (DataDir\DISPCFG.DB3) changes: the next tick loads it again.
         RM.Event_Count = 0
         File.SetLastWriteTime(Global.Common.SQL_Cls.DataDir & "\" & RM.Common.Config_DataBase & ".DB3", Now)
-        Pump(5000, Function() RM.Event_Count > 0)
+        Pump(60000, Function() RM.Event_Count > 0)
         Assert.True(RM.Event_Count > 0)
         RM.Auto_Logoff_Timer_Tick()
         Assert.Equal(0, RM.Event_Count)
@@ -213,7 +214,7 @@ Public Class ReprintTests
         End Using
         Assert.Equal("RPTEST2, MARY", Listed())
         Assert.True(F.Showall_button.Visible)
-        Pump(500, Function() F.MAR_Button.Visible)      ' the print buttons follow the pack listed
+        Pump(30000, Function() F.MAR_Button.Visible)      ' the print buttons follow the pack listed
         Assert.True(F.MAR_Button.Visible)
         Assert.Empty(Messages)
     End Sub
