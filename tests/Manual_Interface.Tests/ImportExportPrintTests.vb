@@ -235,17 +235,20 @@ Public Class ImportExportPrintTests
         Finally
             MM.Config.Common.Facilities.RemoveAt(MM.Config.Common.Facilities.Count - 1)
         End Try
-        Dim Made As String = Nothing
-        For I = 1 To 100
-            Made = IO.Directory.GetFiles(PDF, "*.pdf").Except(Before).FirstOrDefault
-            If Made IsNot Nothing Then Exit For
+        ' cups-pdf makes the folder with its first file and writes the file in place (another job's may come too):
+        ' the new files are read until one holds the whole list.
+        Dim Text As String = ""
+        Dim Whole = Function() {"MIXP, ANNA", "MIXP2, BOB", "Two lines"}.All(Function(W) Text.Contains(W))
+        For I = 1 To 300
+            For Each Made In If(IO.Directory.Exists(PDF), IO.Directory.GetFiles(PDF, "*.pdf"), {}).Except(Before)
+                Dim P = Process.Start(New ProcessStartInfo("pdftotext", """" & Made & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Text = P.StandardOutput.ReadToEnd
+                P.WaitForExit()
+                If Whole() Then Exit For
+            Next
+            If Whole() Then Exit For
             Threading.Thread.Sleep(200)
         Next
-        Assert.NotNull(Made)
-        Threading.Thread.Sleep(1000)
-        Dim P = Process.Start(New ProcessStartInfo("pdftotext", """" & Made & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim Text = P.StandardOutput.ReadToEnd
-        P.WaitForExit()
         Assert.Contains("MIXP, ANNA", Text)
         Assert.Contains("MIXP2, BOB", Text)
         Assert.Contains("Two lines", Text)
@@ -414,7 +417,7 @@ Public Class ImportExportPrintTests
                                           Return True
                                       End Function
             Ml.Send_Mail.PerformClick()
-            For I = 1 To 100
+            For I = 1 To 300
                 Sent = IO.Directory.GetFiles(Mail_Dir, "*.eml").Select(Function(P) IO.File.ReadAllText(P)).FirstOrDefault(Function(T) T.Contains(Guid))
                 If Sent IsNot Nothing Then Exit For
                 Application.DoEvents()

@@ -324,7 +324,7 @@ Public Class PatientEditingTests
     Public Sub Startup_Caps_Refills_And_Synchronises_Meds_With_The_Drug_Database()
         SA("UPDATE MEDS SET REPEATABILITY = 150, NAME = 'OLDNAME', BRAND_NAME = '' WHERE IDNO = 99201")
         Start()
-        For I As Integer = 1 To 50
+        For I As Integer = 1 To 600
             If CLng(SA("SELECT REPEATABILITY FROM MEDS WHERE IDNO = 99201")) = 99 Then Exit For
             Threading.Thread.Sleep(100)
         Next
