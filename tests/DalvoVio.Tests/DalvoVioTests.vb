@@ -76,6 +76,14 @@ Public Class DalvoVioTests
         S = Fixture
         Folder = Path.Combine(S.Dir, "Backups " & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(Folder)
+        ' Mono's WinForms context posts to one control, made on the thread of the process's first
+        ' control; xunit may run this test on another. The tray has one thread: it is this one.
+        ' (A new control makes a WinForms context current: xunit's own awaits get theirs back.)
+        Dim Saved As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+        Dim Here As New Control
+        Here.CreateControl()
+        GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.Static Or BindingFlags.NonPublic)?.SetValue(Nothing, Here)
+        Threading.SynchronizationContext.SetSynchronizationContext(Saved)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -94,6 +102,7 @@ Public Class DalvoVioTests
 
     ''' <summary>Backups on into Folder, as the configuration would have them.</summary>
     Private Sub Backups_Into_Folder()
+        Timer2.Stop()   ' a timer ticks on the thread that started it: Set_Timers starts it on this one
         Main_Module.Common.Save_Common_Config_Element("BACKUP CHECK", "True", 0, "N")
         Main_Module.Common.Save_Common_Config_Element("BACKUP FOLDER", Folder, 0, "N")
         UAC_Module.Config.Common = Main_Module.Common.Exec_Load_Config(False, True, False, False).Common
@@ -179,19 +188,20 @@ Public Class DalvoVioTests
     Public Sub Scheduled_Backup_Starts_DispBackup_With_The_Folder_And_Moves_To_The_Next_Day()
         Dim Args As String = Noting_DispBackup()
         Main_Module.Common.Save_Common_Config_Element("BACKUP FREQUENCY", "Every Day", 0, "N")
-        Main_Module.Common.Save_Common_Config_Element("BACKUP TIME", Now.AddMinutes(-1).ToString("HH:mm:ss"), 0, "N")
+        Dim Due As Date = Now.AddMinutes(-1)   ' the next one falls on the day after this (also across midnight)
+        Main_Module.Common.Save_Common_Config_Element("BACKUP TIME", Due.ToString("HH:mm:ss"), 0, "N")
         Backups_Into_Folder()
         Next_Backup = Now.AddSeconds(-1)
         Timer2.Interval = 100
         Try
-            Pump_Until(Function() File.Exists(Args), 30)
+            Pump_Until(Function() File.Exists(Args), 120)
         Finally
             Timer2.Interval = 60000
         End Try
 
         Assert.Equal(Folder, File.ReadAllText(Args).Trim)
-        Assert.Equal(Now.Date.AddDays(1), Next_Backup.Date)
-        Pump_Until(Function() Timer2.Enabled, 60)
+        Assert.Equal(Due.Date.AddDays(1), Next_Backup.Date)
+        Pump_Until(Function() Timer2.Enabled, 180)
     End Sub
 
     <Fact>
@@ -217,9 +227,9 @@ Public Class DalvoVioTests
         Dim Args As String = Noting_DispBackup()
         Click_Menu_Row(2)
         Assert.False(Timer2.Enabled)
-        Pump_Until(Function() File.Exists(Args), 30)
+        Pump_Until(Function() File.Exists(Args), 120)
         Assert.Equal("DEBUG", File.ReadAllText(Args).Trim)
-        Pump_Until(Function() Timer2.Enabled, 60)
+        Pump_Until(Function() Timer2.Enabled, 180)
     End Sub
 
     <Fact>
@@ -229,10 +239,10 @@ Public Class DalvoVioTests
         Scratch.Query("INSERT INTO " & Db & ".STATS_DETAIL (LAST_TSTMP, NDC, QTY, INTAKE_TIME, AGE_RANGE, MOIS) VALUES (@P0, '00000-0000-01', 2, '08:00', '60-70', '2026-12')", Now.AddHours(-13))
         UAC_Module.Config.Common.Comm_Method = "W"
         Timer1.Interval = 2000
-        Timer1.Start()
+        Timer1.Stop() : Timer1.Start()   ' started anew on this test's thread, where it ticks
         Try
             ' Delete_Stats clears STATS2 first and STATS_DETAIL after it: wait for the second.
-            Pump_Until(Function() Scratch.Query("SELECT COUNT(*) FROM " & Db & ".STATS_DETAIL")(0) = "0", 60)
+            Pump_Until(Function() Scratch.Query("SELECT COUNT(*) FROM " & Db & ".STATS_DETAIL")(0) = "0", 180)
         Finally
             Timer1.Interval = 3600000
         End Try

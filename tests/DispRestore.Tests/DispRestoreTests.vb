@@ -35,6 +35,15 @@ Public Class DispRestoreTests
         Sql("INSERT INTO FUNCTION_BY_ROLES (ROLE_ID, FUNC_ID) VALUES (@ID, @ID)")
         Sql("INSERT INTO FUNCTIONS (FUNC_ID, FUNC_NAME) VALUES (@ID, 'RESTORE BACKUP')")
         DispRestore.My.MyProject.Forms.LoginForm1.usrProfile = New Global.Common.UserProfile
+        ' Mono's WinForms context posts (a worker's end, the mail's SendCompleted) to one control, made
+        ' on the thread of the process's first control; xunit may run this test on another. The
+        ' program has one thread: it is this one.
+        ' (A new control makes a WinForms context current: xunit's own awaits get theirs back.)
+        Dim Saved As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+        Dim Here As New Control
+        Here.CreateControl()
+        GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)?.SetValue(Nothing, Here)
+        Threading.SynchronizationContext.SetSynchronizationContext(Saved)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
