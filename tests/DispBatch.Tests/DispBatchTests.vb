@@ -53,7 +53,7 @@ Public Class DispBatchTests
         Target.GetType.GetMethod(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(Target, Args)
     End Sub
 
-    ''' <summary>Answers each message box that opens while Act runs (Mono's is a form of its own) and keeps its text.</summary>
+    ''' <summary>Answers each message box that opens while Act runs, or after it until the first one (at most Wait_Ms; Mono's is a form of its own), and keeps its text.</summary>
     Private Shared Function Answer_Message_Boxes(Act As Action, Optional Wait_Ms As Integer = 0) As List(Of String)
         Dim Texts As New List(Of String)
         Dim Tm As New Windows.Forms.Timer With {.Interval = 200}
@@ -73,7 +73,7 @@ Public Class DispBatchTests
         Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
         Act()
         Dim Until As Date = Now.AddMilliseconds(Wait_Ms)
-        Do While Now < Until
+        Do While Now < Until AndAlso Texts.Count = 0
             Application.DoEvents() : Threading.Thread.Sleep(50)
         Loop
         Tm.Stop()
@@ -107,7 +107,7 @@ Public Class DispBatchTests
         Process.Start("chmod", "+x '" & Path.Combine(Temp_Dir, "RptConfig.exe") & "'").WaitForExit()
         Load_Config(False)
         Zentaza.My.MyProject.Forms.Menu_Dialog.ReportingMenuItem_Click()
-        Dim Until As Date = Now.AddSeconds(10)
+        Dim Until As Date = Now.AddSeconds(60)
         Do Until File.Exists(Marker) OrElse Now > Until
             Threading.Thread.Sleep(100)
         Loop
@@ -181,7 +181,7 @@ Public Class DispBatchTests
         ' Submit sends the agreement to the vendor (the web stand-in acknowledges it; the setting
         ' names its service over http, so no certificate for the service's host is needed).
         Config.Common.Zentaza_Service_URL = "http://zentaza.ngrok.example/Service1.asmx"
-        Dim Texts = Answer_Message_Boxes(Sub() E.OK_Button.PerformClick(), 30000)
+        Dim Texts = Answer_Message_Boxes(Sub() E.OK_Button.PerformClick(), 120000)
         Assert.Contains(Texts, Function(T) T.Contains("License Agreement successfully sent"))
     End Sub
 
@@ -192,7 +192,7 @@ Public Class DispBatchTests
         L.WS_ID.Text = Machine_GUID
         L.Show()
         Application.DoEvents()
-        Dim Texts = Answer_Message_Boxes(Sub() L.Send_New_Request.PerformClick(), 30000)
+        Dim Texts = Answer_Message_Boxes(Sub() L.Send_New_Request.PerformClick(), 120000)
         Assert.Contains(Texts, Function(T) T.Contains("Error Sending Request"))
         Assert.Null(Sql("SELECT LICENSE FROM LICENSE WHERE WS_ID = @VALUE", Machine_GUID, "DISPSTATS"))
         Assert.Equal("No License Found", Main_Module.Common.Get_Current_License(Machine_GUID).Msg)

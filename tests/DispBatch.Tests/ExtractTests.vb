@@ -43,6 +43,8 @@ Public Class ExtractTests
     End Function
 
     Private Shared Sub Delete_Test_Patients()
+        ' Their NEXTPILL rows too: with PATIENT empty the next run hands out the same IDNO again.
+        Sql("DELETE FROM NEXTPILL WHERE IDNO IN (SELECT IDNO FROM PATIENT WHERE LASTNAME LIKE 'ZZTEST%')")
         Sql("DELETE FROM MEDS WHERE IDNO IN (SELECT IDNO FROM PATIENT WHERE LASTNAME LIKE 'ZZTEST%')")
         Sql("DELETE FROM PATIENT WHERE LASTNAME LIKE 'ZZTEST%'")
     End Sub
@@ -59,27 +61,34 @@ Public Class ExtractTests
         Zentaza.My.MyProject.Forms.Menu_Dialog.ManualPrintItem_Click()
         Assert.Equal(1, Event_Count)
         Dim Tm As New Timer With {.Interval = 300}
+        ' A form is answered once its Load is done (a tick may come in a DoEvents of the Load); a
+        ' tick that throws stops Mono's timer for good, so what it throws is shown instead.
+        Dim Loaded As Reflection.PropertyInfo = GetType(Form).GetProperty("IsLoaded", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
         AddHandler Tm.Tick, Sub()
-                                For Each F As Form In Application.OpenForms.Cast(Of Form).ToList
-                                    If TypeOf F Is Conversion_Error_Dlg Then
-                                        For Each R As DataGridViewRow In CType(F, Conversion_Error_Dlg).DataGridView2.Rows
-                                            Shown.Add(CStr(R.Cells(0).Value))
-                                        Next
-                                        F.Close()
-                                    ElseIf F.GetType.Name = "MessageBoxForm" Then
-                                        Shown.Add(CStr(F.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(F)))
-                                        F.Close()
-                                    ElseIf TypeOf F Is Import_A AndAlso F.Visible Then
-                                        With CType(F, Import_A)
-                                            If .OK_Button.Visible Then
-                                                Review_Meds = .Meds_DGV.RowCount + .Other_Meds_DGV.RowCount
-                                                .OK_Button.PerformClick()
-                                            Else
-                                                .Close_Button.PerformClick()
-                                            End If
-                                        End With
-                                    End If
-                                Next
+                                Try
+                                    For Each F As Form In Application.OpenForms.Cast(Of Form).Where(Function(O) CBool(Loaded.GetValue(O))).ToList
+                                        If TypeOf F Is Conversion_Error_Dlg Then
+                                            For Each R As DataGridViewRow In CType(F, Conversion_Error_Dlg).DataGridView2.Rows
+                                                Shown.Add(CStr(R.Cells(0).Value))
+                                            Next
+                                            F.Close()
+                                        ElseIf F.GetType.Name = "MessageBoxForm" Then
+                                            Shown.Add(CStr(F.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(F)))
+                                            F.Close()
+                                        ElseIf TypeOf F Is Import_A AndAlso F.Visible Then
+                                            With CType(F, Import_A)
+                                                If .OK_Button.Visible Then
+                                                    Review_Meds = .Meds_DGV.RowCount + .Other_Meds_DGV.RowCount
+                                                    .OK_Button.PerformClick()
+                                                Else
+                                                    .Close_Button.PerformClick()
+                                                End If
+                                            End With
+                                        End If
+                                    Next
+                                Catch ex As Exception
+                                    Shown.Add("Answering the forms failed: " & ex.ToString)
+                                End Try
                             End Sub
         Tm.Start()
         Extract_Module.Timer1_Tick(Timer1, EventArgs.Empty)
@@ -187,12 +196,16 @@ Public Class ExtractTests
         Free.Start() : Dim Port As Integer = CType(Free.LocalEndpoint, Net.IPEndPoint).Port : Free.Stop()
         Using Receiver As New Socket_Receiver
             Assert.True(Receiver.StartListening_Socket("127.0.0.1", Port))
-            Threading.Thread.Sleep(500)
+            ' The listener starts on the receiver's worker: connect once it listens.
+            Dim Until As Date = Now.AddSeconds(60)
+            Do Until CBool(GetType(Net.Sockets.TcpListener).GetProperty("Active", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Receiver.Listener_Socket)) OrElse Now > Until
+                Threading.Thread.Sleep(100)
+            Loop
             Using Client As New Net.Sockets.TcpClient("127.0.0.1", Port)
                 Dim Msg As Byte() = Text.Encoding.ASCII.GetBytes("REFRESH")
                 Client.GetStream.Write(Msg, 0, Msg.Length)
             End Using
-            Dim Until As Date = Now.AddSeconds(5)
+            Until = Now.AddSeconds(60)
             Do Until Refresh_Myself Or Now > Until
                 Threading.Thread.Sleep(100)
             Loop

@@ -42,13 +42,13 @@ Public Class PrintRequestTests
         Dim Before As New HashSet(Of String)(Directory.GetFiles(PDF_Dir))
         Print()
         Dim PDF As String = Nothing
-        For i As Integer = 1 To 60
-            PDF = Directory.GetFiles(PDF_Dir, "*.pdf").FirstOrDefault(Function(F) Not Before.Contains(F) AndAlso New FileInfo(F).Length > 0)
+        ' cups-pdf writes the file as Ghostscript makes it: it is whole once it ends with %%EOF.
+        For i As Integer = 1 To 240
+            PDF = Directory.GetFiles(PDF_Dir, "*.pdf").FirstOrDefault(Function(F) Not Before.Contains(F) AndAlso File.ReadAllText(F).TrimEnd.EndsWith("%%EOF"))
             If PDF IsNot Nothing Then Exit For
             Threading.Thread.Sleep(500)
         Next
         Assert.NotNull(PDF)
-        Threading.Thread.Sleep(1000)
         Dim P As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & PDF & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Printed_Text = P.StandardOutput.ReadToEnd
         P.WaitForExit()

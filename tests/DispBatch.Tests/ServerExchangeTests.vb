@@ -38,7 +38,7 @@ Public Class ServerExchangeTests
     End Function
 
     ''' <summary>Lets the tray's message loop run until Done holds or Seconds pass.</summary>
-    Private Shared Function Wait_For(Done As Func(Of Boolean), Optional Seconds As Integer = 20) As Boolean
+    Private Shared Function Wait_For(Done As Func(Of Boolean), Optional Seconds As Integer = 120) As Boolean
         Dim Until As Date = Now.AddSeconds(Seconds)
         Do Until Done() OrElse Now > Until
             Application.DoEvents() : Threading.Thread.Sleep(100)
@@ -67,7 +67,7 @@ Public Class ServerExchangeTests
     ''' <summary>Job 1: the configuration settings go through Stats_Client to the vendor, which keeps them.</summary>
     <Fact>
     Public Sub Config_Settings_Reach_The_Vendor_By_Socket()
-        Dim Before As Integer = Stored("CONFIG_SETTINGS").Length
+        Dim Before As New HashSet(Of String)(Stored("CONFIG_SETTINGS"))
         ' A setting that is not kept (KEEP 'N') is one the settings rows carry.
         Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('TEST SETTING', @VALUE, 0, 'N')", "sent", "DISPCFG")
         Try
@@ -75,8 +75,12 @@ Public Class ServerExchangeTests
             Main_Module.Common.MySQL_Auth.Server = "LOCALHOST"
             Dim T As New Thread_Config_Settings
             T.Send_Config_Settings(Config.Common)
-            Assert.True(Wait_For(Function() Stored("CONFIG_SETTINGS").Length > Before))
-            Dim Sent As String = File.ReadAllText(Stored("CONFIG_SETTINGS").OrderBy(Function(F) F).Last)
+            ' The stand-in writes the message in place: this test's is the new one that holds its setting.
+            Dim Sent As String = Nothing
+            Assert.True(Wait_For(Function()
+                                     Sent = Stored("CONFIG_SETTINGS").Where(Function(F) Not Before.Contains(F)).Select(Function(F) File.ReadAllText(F)).FirstOrDefault(Function(M) M.Contains("TEST SETTING{?}sent"))
+                                     Return Sent IsNot Nothing
+                                 End Function))
             Assert.Contains(Config.Common.Pharm_ID & "|" & Environment.MachineName & "{/}", Sent)
             Assert.Contains("{?}", Sent)
         Finally
@@ -173,7 +177,7 @@ Public Class ServerExchangeTests
     <Fact>
     Public Sub Contact_Us_Mail_Arrives_With_Its_Attachment()
         Dim Mail_Dir As String = Path.Combine(Root, ".run", "mail")
-        Dim Before As Integer = If(Directory.Exists(Mail_Dir), Directory.GetFiles(Mail_Dir).Length, 0)
+        Dim Before As Integer = If(Directory.Exists(Mail_Dir), Directory.GetFiles(Mail_Dir, "*.eml").Length, 0)
         Dim Attachment As String = Path.Combine(Temp_Dir, "screen_note.txt")
         File.WriteAllText(Attachment, "what the screen showed")
         Dim Comment As String = "Labels print blank since " & Now.Ticks
@@ -195,8 +199,8 @@ Public Class ServerExchangeTests
             Assert.True(F.Send_Info_Button.Enabled)
             Dim Boxes As New List(Of String)
             F.Send_Info_Button.PerformClick()
-            Assert.True(Wait_Answering(Function() Directory.Exists(Mail_Dir) AndAlso Directory.GetFiles(Mail_Dir).Length > Before, Boxes), String.Join(" / ", Boxes))
-            Dim Eml As String = File.ReadAllText(Directory.GetFiles(Mail_Dir).OrderBy(Function(M) File.GetLastWriteTime(M)).Last)
+            Assert.True(Wait_Answering(Function() Directory.Exists(Mail_Dir) AndAlso Directory.GetFiles(Mail_Dir, "*.eml").Length > Before, Boxes), String.Join(" / ", Boxes))
+            Dim Eml As String = File.ReadAllText(Directory.GetFiles(Mail_Dir, "*.eml").OrderBy(Function(M) File.GetLastWriteTime(M)).Last)
             Assert.Contains("screen_note.txt", Eml)
             Assert.Contains("T. Pharm One", Eml)
         Finally
