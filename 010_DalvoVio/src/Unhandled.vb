@@ -169,15 +169,15 @@ Public Class Unhandled
         processList = System.Diagnostics.Process.GetProcesses
         For i As Integer = 0 To processList.Length - 1
             ' ToUpper makes the prefix match case-insensitive. A failed Kill, such as access
-            ' denied or the process already gone, is ignored so the loop still reaches the rest.
-            If processList(i).ProcessName.ToUpper.StartsWith("DISPSRV_") Then
-                Try
+            ' denied or the process already gone, is ignored so the loop still reaches the rest;
+            ' so is a process gone before its name is read (Mono reads the name only then).
+            Try
+                If processList(i).ProcessName.ToUpper.StartsWith("DISPSRV_") Then
                     processList(i).Kill()
-                Catch excep As Exception
+                End If
+            Catch excep As Exception
 
-                End Try
-
-            End If
+            End Try
         Next
 
     End Sub
