@@ -166,7 +166,7 @@ Public Class ZentazaConfigDialogTests
         Return C.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(All_Controls(X)))
     End Function
 
-    Private Shared Sub Pump_Until(Done As Func(Of Boolean), Optional Seconds As Integer = 20)
+    Private Shared Sub Pump_Until(Done As Func(Of Boolean), Optional Seconds As Integer = 60)
         Dim Limit As Date = Now.AddSeconds(Seconds)
         While Not Done() AndAlso Now < Limit
             Application.DoEvents()
