@@ -76,14 +76,19 @@ Public Class DalvoVioTests
         S = Fixture
         Folder = Path.Combine(S.Dir, "Backups " & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(Folder)
-        ' Mono's WinForms context posts to one control, made on the thread of the process's first
-        ' control; xunit may run this test on another. The tray has one thread: it is this one.
-        ' (A new control makes a WinForms context current: xunit's own awaits get theirs back.)
-        Dim Saved As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+    End Sub
+
+    ''' <summary>
+    ''' Makes this test's thread the tray's one UI thread: Mono's WinForms context posts to one
+    ''' control, made on the thread of the process's first control, and xunit may run this test on
+    ''' another. The workers' ends and the tray's posts are then this test's to pump, not xunit's to
+    ''' await after it.
+    ''' </summary>
+    Private Shared Sub On_Tray_Thread()
         Dim Here As New Control
         Here.CreateControl()
         GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.Static Or BindingFlags.NonPublic)?.SetValue(Nothing, Here)
-        Threading.SynchronizationContext.SetSynchronizationContext(Saved)
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -159,6 +164,7 @@ Public Class DalvoVioTests
 
     <Fact>
     Public Sub Backup_Now_Leaves_The_Zips_In_The_Folder_And_Timer2_Waits_For_DispBackup()
+        On_Tray_Thread()
         ' The installed DispBackup backs up with the machine's saved login: its default databases.
         Dim Had As List(Of String) = Scratch.Query("SHOW DATABASES")
         SQL_Cls.DataDir = S.Saved_DataDir
@@ -186,6 +192,7 @@ Public Class DalvoVioTests
 
     <Fact>
     Public Sub Scheduled_Backup_Starts_DispBackup_With_The_Folder_And_Moves_To_The_Next_Day()
+        On_Tray_Thread()
         Dim Args As String = Noting_DispBackup()
         Main_Module.Common.Save_Common_Config_Element("BACKUP FREQUENCY", "Every Day", 0, "N")
         Dim Due As Date = Now.AddMinutes(-1)   ' the next one falls on the day after this (also across midnight)
@@ -206,6 +213,7 @@ Public Class DalvoVioTests
 
     <Fact>
     Public Sub Change_Backup_Directory_Saves_The_Folder_And_Debug_Backup_Runs_DispBackup_In_Debug()
+        On_Tray_Thread()
         Dim Tm As New Timer With {.Interval = 200}
         AddHandler Tm.Tick, Sub()
                                 For Each F As Form In Application.OpenForms.Cast(Of Form).ToList
@@ -234,6 +242,7 @@ Public Class DalvoVioTests
 
     <Fact>
     Public Sub Stats_Timer_Sends_The_Stats_And_Clears_Them_Once_Acknowledged()
+        On_Tray_Thread()
         Dim Db As String = "dispstats_" & Scratch.Store.ToLower
         Scratch.Query("INSERT INTO " & Db & ".STATS2 (LAST_TSTMP, PRINT_TYPE, AUTO, MANUAL, REPRINT, MOIS) VALUES (@P0, 'BLISTER', 3, 1, 0, '2026-12')", Now.AddHours(-13))
         Scratch.Query("INSERT INTO " & Db & ".STATS_DETAIL (LAST_TSTMP, NDC, QTY, INTAKE_TIME, AGE_RANGE, MOIS) VALUES (@P0, '00000-0000-01', 2, '08:00', '60-70', '2026-12')", Now.AddHours(-13))
