@@ -79,15 +79,11 @@ Public Class DalvoVioTests
     End Sub
 
     ''' <summary>
-    ''' Makes this test's thread the tray's one UI thread: Mono's WinForms context posts to one
-    ''' control, made on the thread of the process's first control, and xunit may run this test on
-    ''' another. The workers' ends and the tray's posts are then this test's to pump, not xunit's to
-    ''' await after it.
+    ''' Makes this test's thread the tray's one UI thread (see Post_To_This_Thread): the workers' ends
+    ''' and the tray's posts are then this test's to pump, not xunit's to await after it.
     ''' </summary>
     Private Shared Sub On_Tray_Thread()
-        Dim Here As New Control
-        Here.CreateControl()
-        GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.Static Or BindingFlags.NonPublic)?.SetValue(Nothing, Here)
+        Post_To_This_Thread()
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
     End Sub
 

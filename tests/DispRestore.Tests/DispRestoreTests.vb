@@ -35,14 +35,10 @@ Public Class DispRestoreTests
         Sql("INSERT INTO FUNCTION_BY_ROLES (ROLE_ID, FUNC_ID) VALUES (@ID, @ID)")
         Sql("INSERT INTO FUNCTIONS (FUNC_ID, FUNC_NAME) VALUES (@ID, 'RESTORE BACKUP')")
         DispRestore.My.MyProject.Forms.LoginForm1.usrProfile = New Global.Common.UserProfile
-        ' Mono's WinForms context posts (a worker's end, the mail's SendCompleted) to one control, made
-        ' on the thread of the process's first control; xunit may run this test on another. The
-        ' program has one thread: it is this one.
+        ' The program has one thread: it is this one (see Post_To_This_Thread).
         ' (A new control makes a WinForms context current: xunit's own awaits get theirs back.)
         Dim Saved As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
-        Dim Here As New Control
-        Here.CreateControl()
-        GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)?.SetValue(Nothing, Here)
+        Post_To_This_Thread()
         Threading.SynchronizationContext.SetSynchronizationContext(Saved)
     End Sub
 

@@ -152,5 +152,16 @@ Namespace Global.Zentaza.TestSupport
             Global.Common.SQL_Cls.DataDir = Saved_DataDir
             Try : Directory.Delete(Dir, True) : Catch : End Try
         End Sub
+
+        ''' <summary>
+        ''' Mono's WinForms context posts (a worker's end, a mail's SendCompleted) to one control, made
+        ''' on the thread of the process's first control, and xunit may run a test on another thread:
+        ''' this points those posts at a control of this test's thread.
+        ''' </summary>
+        Public Sub Post_To_This_Thread()
+            Dim Here As New Control
+            Here.CreateControl()
+            GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)?.SetValue(Nothing, Here)
+        End Sub
     End Module
 End Namespace
