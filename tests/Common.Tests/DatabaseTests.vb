@@ -62,22 +62,14 @@ Public Class DatabaseTests
     End Function
 
     Private Shared Function Lite_Rows(File_Name As String, Sql As String) As List(Of String)
-        Dim Rows As New List(Of String)
         Using Conn As New SQLiteConnection("Data Source=" & Path.Combine(SQL_Cls.DataDir, File_Name))
             Conn.Open()
             Using Cmd As New SQLiteCommand(Sql, Conn)
                 Using Rdr = Cmd.ExecuteReader
-                    While Rdr.Read
-                        Dim Cols As New List(Of String)
-                        For I As Integer = 0 To Rdr.FieldCount - 1
-                            Cols.Add(Rdr(I).ToString)
-                        Next
-                        Rows.Add(String.Join("|", Cols))
-                    End While
+                    Return Rows_Of(Rdr)
                 End Using
             End Using
         End Using
-        Return Rows
     End Function
 
     ''' <summary>Runs Test on a fresh DataDir and fresh scratch schemas, and clears both after.</summary>

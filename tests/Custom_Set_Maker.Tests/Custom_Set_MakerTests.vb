@@ -106,20 +106,12 @@ Public Class Custom_Set_MakerTests
     ''' </summary>
     Private Answer As String = ""
     Private Function Answer_Dialogs() As Timer
-        Dim Tm As New Timer With {.Interval = 200}
-        AddHandler Tm.Tick, Sub()
-                                For Each Fm As Form In Application.OpenForms.Cast(Of Form).ToList
-                                    If Fm.GetType.Name = "MessageBoxForm" Then
-                                        Msgs.Add(String.Join(" ", Fm.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Select(Function(Fi) TryCast(Fi.GetValue(Fm), String))))
-                                        Fm.Close()
-                                    ElseIf Fm.Modal Then
-                                        Fm.Controls.OfType(Of TextBox).First.Text = Answer
-                                        Fm.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick()
-                                    End If
-                                Next
-                            End Sub
-        Tm.Start()
-        Return Tm
+        Return Answer_Message_Boxes(Msgs, Interval:=200, Other:=Sub(Fm)
+                                                            If Fm.Modal Then
+                                                                Fm.Controls.OfType(Of TextBox).First.Text = Answer
+                                                                Fm.Controls.OfType(Of Button).First(Function(B) B.Text = "OK").PerformClick()
+                                                            End If
+                                                        End Sub)
     End Function
 
     ''' <summary>Form1 as the program starts it: a new instance, shown, so Form1_Load runs.</summary>

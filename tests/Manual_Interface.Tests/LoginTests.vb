@@ -75,16 +75,7 @@ Public Class LoginTests
     Public Sub Start_Asks_The_Login_Refuses_A_Wrong_Password_And_Lists_The_Patients_For_The_User()
         Dim Messages As New List(Of String), Asked_For As String = "", Open_After_Wrong As Boolean = False
         ' Message boxes (Mono's are forms of their own) are kept and closed.
-        Dim Boxes As New Timer With {.Interval = 200}
-        AddHandler Boxes.Tick, Sub()
-                                   For Each Fm As Form In Application.OpenForms.Cast(Of Form).ToList
-                                       If Fm.GetType.Name = "MessageBoxForm" Then
-                                           Messages.Add(String.Join(" ", Fm.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Select(Function(Fi) TryCast(Fi.GetValue(Fm), String))))
-                                           Fm.Close()
-                                       End If
-                                   Next
-                               End Sub
-        Boxes.Start()
+        Dim Boxes As Timer = Answer_Message_Boxes(Messages, Interval:=200)
         ' The login: a wrong password first, then the right one; closed if it is still open after.
         Dim Tm As New Timer With {.Interval = 300}
         AddHandler Tm.Tick, Sub()

@@ -127,24 +127,16 @@ Public Class RptConfigTests
 
     ''' <summary>Picks File_Name in the next file dialog (Nothing: none); message boxes that open are closed and kept in Messages.</summary>
     Private Shared Function Choose_File(File_Name As String, Messages As List(Of String)) As Timer
-        Dim Tm As New Timer With {.Interval = 300}
-        AddHandler Tm.Tick, Sub()
-                                For Each Frm As Form In Application.OpenForms.Cast(Of Form).ToList
-                                    If Frm.GetType.Name = "MessageBoxForm" Then
-                                        Messages.Add(String.Join(" ", Frm.GetType.GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Select(Function(Fi) TryCast(Fi.GetValue(Frm), String))))
-                                        Frm.Close()
-                                    ElseIf Frm.GetType.Name = "DialogForm" AndAlso Frm.Visible AndAlso File_Name IsNot Nothing Then
-                                        ' Mono's dialog: the file name box is the last plain ComboBox, then its Open button
-                                        ' (clicked after this tick, so a message it raises is answered by the next one).
-                                        Dim Ctls = All_Controls(Frm).ToList
-                                        Ctls.OfType(Of ComboBox).Last(Function(C) C.GetType Is GetType(ComboBox)).Text = File_Name
-                                        File_Name = Nothing
-                                        Frm.BeginInvoke(New Action(AddressOf Ctls.OfType(Of Button).First(Function(B) B.Text = "Open").PerformClick))
-                                    End If
-                                Next
-                            End Sub
-        Tm.Start()
-        Return Tm
+        Return Answer_Message_Boxes(Messages, Other:=Sub(Frm)
+                                                        If Frm.GetType.Name = "DialogForm" AndAlso Frm.Visible AndAlso File_Name IsNot Nothing Then
+                                                            ' Mono's dialog: the file name box is the last plain ComboBox, then its Open button
+                                                            ' (clicked after this tick, so a message it raises is answered by the next one).
+                                                            Dim Ctls = All_Controls(Frm).ToList
+                                                            Ctls.OfType(Of ComboBox).Last(Function(C) C.GetType Is GetType(ComboBox)).Text = File_Name
+                                                            File_Name = Nothing
+                                                            Frm.BeginInvoke(New Action(AddressOf Ctls.OfType(Of Button).First(Function(B) B.Text = "Open").PerformClick))
+                                                        End If
+                                                    End Sub)
     End Function
 
     Private Shared Function All_Controls(C As Control) As IEnumerable(Of Control)

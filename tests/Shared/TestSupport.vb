@@ -102,20 +102,25 @@ Namespace Global.Zentaza.TestSupport
 
         ''' <summary>The rows of Sql on the server, their columns joined by "|".</summary>
         Public Function Query(Sql As String) As List(Of String)
-            Dim Rows As New List(Of String)
             Using Conn = Connect()
                 Using Cmd As New MySqlCommand(Sql, Conn)
                     Using Rdr = Cmd.ExecuteReader
-                        While Rdr.Read
-                            Dim Cols As New List(Of String)
-                            For I As Integer = 0 To Rdr.FieldCount - 1
-                                Cols.Add(Rdr(I).ToString)
-                            Next
-                            Rows.Add(String.Join("|", Cols))
-                        End While
+                        Return Rows_Of(Rdr)
                     End Using
                 End Using
             End Using
+        End Function
+
+        ''' <summary>The rows Rdr reads, their columns joined by "|".</summary>
+        Public Function Rows_Of(Rdr As Data.IDataReader) As List(Of String)
+            Dim Rows As New List(Of String)
+            While Rdr.Read
+                Dim Cols As New List(Of String)
+                For I As Integer = 0 To Rdr.FieldCount - 1
+                    Cols.Add(Rdr(I).ToString)
+                Next
+                Rows.Add(String.Join("|", Cols))
+            End While
             Return Rows
         End Function
 
