@@ -6,7 +6,7 @@ ROOT="$(cd "$(dirname "$0")" && pwd)"
 source "$ROOT/scripts/env.sh"
 prog="${1:?usage: ./start.sh <Program> [args]}"; shift
 if [ ! -f "$PROGRAMDIR/$prog.exe" ]; then
-  dotnet build "$ROOT/Zentaza.sln" -nologo -v q -clp:ErrorsOnly >/dev/null
+  env -u http_proxy -u https_proxy dotnet build "$ROOT/Zentaza.sln" -nologo -v q -clp:ErrorsOnly >/dev/null
   install_programs
 fi
 exe="$PROGRAMDIR/$prog.exe"

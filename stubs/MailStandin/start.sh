@@ -13,7 +13,7 @@ mkdir -p "$MAIL" "$LOG"
 if (exec 3<>"/dev/tcp/127.0.0.1/$PORT") 2>/dev/null; then exit 0; fi
 EXE="$HERE/bin/Debug/MailStandin.exe"
 if [ ! -f "$EXE" ] || [ "$HERE/Program.vb" -nt "$EXE" ]; then
-  dotnet build "$HERE/MailStandin.vbproj" -v q -nologo -clp:ErrorsOnly >"$LOG/mail-build.log" 2>&1 || exit 1
+  env -u http_proxy -u https_proxy dotnet build "$HERE/MailStandin.vbproj" -v q -nologo -clp:ErrorsOnly >"$LOG/mail-build.log" 2>&1 || exit 1
 fi
 PFX="$(bash "$ROOT/stubs/WebStandin/cert.sh")"
 nohup mono "$EXE" "$PORT" "$MAIL" "$PFX" >>"$LOG/mail.log" 2>&1 </dev/null &

@@ -12,7 +12,7 @@ listening() { (exec 3<>/dev/tcp/127.0.0.1/51489) 2>/dev/null && (exec 3<>/dev/tc
 listening && exit 0
 EXE="$HERE/bin/Debug/VendorServer.exe"
 if [ ! -f "$EXE" ] || [ "$HERE/Program.vb" -nt "$EXE" ]; then
-  dotnet build "$HERE/VendorServer.vbproj" -nologo -v q -clp:ErrorsOnly >>"$VENDOR_DIR/build.log" 2>&1 || exit 1
+  env -u http_proxy -u https_proxy dotnet build "$HERE/VendorServer.vbproj" -nologo -v q -clp:ErrorsOnly >>"$VENDOR_DIR/build.log" 2>&1 || exit 1
 fi
 nohup mono "$EXE" >>"$VENDOR_DIR/server.log" 2>&1 </dev/null &
 echo $! >"$VENDOR_DIR/server.pid"

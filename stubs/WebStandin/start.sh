@@ -18,7 +18,7 @@ mkdir -p "$WWW/download" "$LOG" "$VENDOR/files/patches"
 if (exec 3<>"/dev/tcp/127.0.0.1/$PORT") 2>/dev/null; then exit 0; fi
 EXE="$HERE/bin/Debug/WebStandin.exe"
 if [ ! -f "$EXE" ] || [ "$HERE/Program.vb" -nt "$EXE" ]; then
-  dotnet build "$HERE/WebStandin.vbproj" -v q -nologo -clp:ErrorsOnly >"$LOG/build.log" 2>&1 || exit 1
+  env -u http_proxy -u https_proxy dotnet build "$HERE/WebStandin.vbproj" -v q -nologo -clp:ErrorsOnly >"$LOG/build.log" 2>&1 || exit 1
 fi
 PFX="$(bash "$HERE/cert.sh")"
 nohup mono "$EXE" "$PORT" "$WWW" "$LOG" "$PFX" >>"$LOG/standin.log" 2>&1 </dev/null &
