@@ -102,7 +102,8 @@ Partial Public Class Form1
         mb.ExportInfo.ExportTableStructure = True
         mb.ExportInfo.GetTotalRowsBeforeExport = True
         mb.ExportInfo.IntervalForProgressReport = 1000
-        mb.ExportInfo.ExportDebug_File = Debug_File
+        ' only a debug backup (DEBUG, or debug on in the configuration) logs each table's export
+        mb.ExportInfo.ExportDebug_File = If(Log_Debug, Debug_File, "")
 
         ' The name is folder\DBName-FirstTable.EngineBKP. For example, DB "main", first table
         ' "users" and engine "SQLITE" give "main-users.SQLITEBKP".

@@ -410,7 +410,8 @@ Module Module1
     Public Sub Restart_Zentaza()
         Dim P As New Process
         Dim PS As New ProcessStartInfo
-        PS.FileName = SQL_Cls.ProgramDir + "\DispBatch.exe"
+        ' Mono starts no program named with "\": the path takes this system's separator (unchanged on Windows)
+        PS.FileName = (SQL_Cls.ProgramDir + "\DispBatch.exe").Replace("\", IO.Path.DirectorySeparatorChar)
         PS.WorkingDirectory = SQL_Cls.ProgramDir
         PS.Arguments = ""
 

@@ -6,8 +6,9 @@ Partial Module Main_Module
 
 
     ''' <summary>
-    ''' Puts the PREVIEW backup back into REPORTING. If the connection does not open, it returns
-    ''' without a message and REPORTING is left as it was.
+    ''' Puts the PREVIEW backup back into REPORTING and clears it, so the next preview copies
+    ''' afresh. If the connection does not open, it returns without a message and REPORTING is
+    ''' left as it was.
     ''' </summary>
     Sub Restore_Copied_Config()
         Dim Conn_1 As New SQL_Cls.SQL_Connectors(1)
@@ -32,6 +33,7 @@ Partial Module Main_Module
             Conn_1.Cmd.ExecuteNonQuery()
         End If
         Conn_1.Conn.Close()
+        Delete_Copy_Config()
     End Sub
 
     ''' <summary>
