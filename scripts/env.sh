@@ -7,6 +7,8 @@ ROOT="$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)"
 RUN="$ROOT/.run"                       # git-ignored state: database files, logs
 DATADIR="${ZENTAZA_DATADIR:-/usr/share/Zentaza}"
 PROGRAMDIR="${ZENTAZA_PROGRAMDIR:-/Zentaza}"
+# LTC mode (argument LTC) takes CommonApplicationData\Zentaza_LTC and ProgramFiles\Zentaza_LTC (Common's SQL_Cls)
+DATADIR_LTC="${DATADIR}_LTC" PROGRAMDIR_LTC="${PROGRAMDIR}_LTC"
 STANDIN_HOSTS="smtp.gmail.com fileserver.example keyservice.example photo-sockets.example statsrelay.example statsserver.example statshost.example stats-host.example stats-server.example statsdns.example"
 # the vendor's web endpoints and fixed download URLs reach the web stand-in (stubs/WebStandin)
 export ZENTAZA_FTDI_DIR="$RUN/ftdi"
@@ -50,6 +52,7 @@ start_cups() {
 }
 
 lay_datadir() {
+  local DATADIR="$1"
   mkdir -p "$DATADIR" "$DATADIR/Temp"
   if [ -f "$ROOT/schema/DISPDDL.sql" ]; then
     if [ ! -f "$DATADIR/DISPDDL.DB3" ] || [ "$ROOT/schema/DISPDDL.sql" -nt "$DATADIR/DISPDDL.DB3" ]; then
@@ -85,9 +88,9 @@ install_programs() {
   # ProgramDir is SpecialFolder.ProgramFiles & "\Zentaza": "" under Mono, so "/Zentaza" with
   # MONO_IOMAP=all. The suite's programs start each other from there, so the built programs are laid
   # in as the installer would.
-  mkdir -p "$PROGRAMDIR"
+  mkdir -p "$PROGRAMDIR" "$PROGRAMDIR_LTC"
   for d in "$ROOT"/0*/src/bin/Debug; do
-    ls "$d"/*.exe >/dev/null 2>&1 && cp -ru "$d"/. "$PROGRAMDIR"/
+    ls "$d"/*.exe >/dev/null 2>&1 && cp -ru "$d"/. "$PROGRAMDIR"/ && cp -ru "$d"/. "$PROGRAMDIR_LTC"/
   done
   # Custom Set Maker's barcode fonts for this user: Mono draws a private font's text blank, so its
   # CustomFont takes the family by name from the machine's fonts
@@ -112,5 +115,5 @@ start_stubs() {
 export ZENTAZA_PROGRAMDIR="$PROGRAMDIR" ZENTAZA_DB_USER="$DB_USER" ZENTAZA_DB_PASS="$DB_PASS" ZENTAZA_DATADIR="$DATADIR"
 export MONO_IOMAP=all
 if [ "${1:-}" != "--functions-only" ]; then
-  start_mariadb; start_cups; lay_datadir; install_programs; map_hosts; start_stubs
+  start_mariadb; start_cups; lay_datadir "$DATADIR"; lay_datadir "$DATADIR_LTC"; install_programs; map_hosts; start_stubs
 fi

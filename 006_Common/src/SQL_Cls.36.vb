@@ -240,9 +240,11 @@ Partial Public Class SQL_Cls : Implements IDisposable
         Dim Errors As New List(Of String)
         Errors.AddRange(Validate_MySQL_Database("DISPCFG"))
         Errors.AddRange(Validate_MySQL_Database("DISPSECU"))
-        ' The LTC configuration and security databases are added only in LTC mode.
+        ' The LTC configuration (with the dispenser's, where Basic_Config saves the pharmacy) and
+        ' security databases are added only in LTC mode.
         If LTC_Mode Then
             Errors.AddRange(Validate_MySQL_Database("LTCCFG"))
+            Errors.AddRange(Validate_MySQL_Database(Dispenser_CFG_DB))
             Errors.AddRange(Validate_MySQL_Database("LTCSECU"))
         End If
         Validate_MySql_CfgMgr_Main_Config()
