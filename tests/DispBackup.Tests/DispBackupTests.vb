@@ -55,6 +55,15 @@ Public Class DispBackupTests
     End Sub
 
     <Fact>
+    Public Sub Backup_Without_Debug_Writes_No_Log()
+        File.Delete(Backup_Module.Debug_File)
+        Backup_Module.Take_Backup(Dir)
+
+        Assert.Single(Directory.GetFiles(Dir, "BACKUP ZENTAZA *-V4.zip"))
+        Assert.False(File.Exists(Backup_Module.Debug_File))
+    End Sub
+
+    <Fact>
     Public Sub Debug_Log_Tells_Of_A_Missing_Backup_Folder()
         Backup_Module.Log_Debug = True
         Backup_Module.Take_Backup(Path.Combine(Dir, "missing"))

@@ -120,6 +120,19 @@ Public Class DispRestoreTests
     End Sub
 
     <Fact>
+    Public Sub OK_Starts_DispBatch_From_ProgramDir()
+        ' DispBatch as scripts/env.sh installs it: started by a path it can't resolve, it dies at
+        ' once reading its own file version; started right, it is still up seconds later.
+        Module1.Restart_Zentaza()
+        Thread.Sleep(10000)
+        Dim Running As List(Of Integer) = Started("DispBatch")
+        For Each Id In Running
+            Process.GetProcessById(Id).Kill()
+        Next
+        Assert.NotEmpty(Running)
+    End Sub
+
+    <Fact>
     Public Sub Details_Show_Rows_Restored_Or_None()
         Module1.Restore_Details_List.Clear()
         Module1.Restore_Details_List.Add(New Module1.Restore_Detail_Struc With {.Engine = "MYSQL", .DB = "DISPCFG", .Table = "SIGS", .Rowcount = 12})

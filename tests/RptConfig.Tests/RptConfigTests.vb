@@ -231,17 +231,38 @@ Public Class RptConfigTests
         F.Mar_Title.Text = "Before"
         F.Save_Btn.PerformClick()
         F.Mar_Title.Text = "During preview"
-        Show(F.MAR_Preview)
-        F.MAR_Preview.PerformClick()
-        Assert.Equal("During preview", Rpt("MAR TITLE"))
-        File.WriteAllText(Path.Combine(Global.Common.SQL_Cls.DataDir, "PREVIEW_ON.TXT"), "")
-        Wait_Until(Function() Not Zentaza.My.MyProject.Forms.Generate_Preview.Visible)
-        File.Delete(Path.Combine(Global.Common.SQL_Cls.DataDir, "PREVIEW_ON.TXT"))
-        Wait_Until(Function() F.MAR_Preview.Enabled)
+        MAR_Preview_Through_DispBatch(Sub() Assert.Equal("During preview", Rpt("MAR TITLE")))
 
         F.Cancel_Button.PerformClick()
         Assert.True(F.IsDisposed)
         Assert.Equal("Before", Rpt("MAR TITLE"))
+    End Sub
+
+    ''' <summary>Show Preview of the MAR, DispBatch's side played here; During runs while it is asked for.</summary>
+    Private Sub MAR_Preview_Through_DispBatch(Optional During As Action = Nothing)
+        Show(F.MAR_Preview)
+        F.MAR_Preview.PerformClick()
+        During?.Invoke()
+        File.WriteAllText(Path.Combine(Global.Common.SQL_Cls.DataDir, "PREVIEW_ON.TXT"), "")
+        Wait_Until(Function() Not Zentaza.My.MyProject.Forms.Generate_Preview.Visible)
+        File.Delete(Path.Combine(Global.Common.SQL_Cls.DataDir, "PREVIEW_ON.TXT"))
+        Wait_Until(Function() F.MAR_Preview.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub Cancel_After_A_Later_Preview_Keeps_What_Was_Saved_Since_The_First()
+        Open_Form()
+        F.Mar_Title.Text = "First"
+        F.Save_Btn.PerformClick()
+        MAR_Preview_Through_DispBatch()
+        F.Cancel_Button.PerformClick()
+        ' saved meanwhile elsewhere (another workstation's RptConfig)
+        Sql("UPDATE REPORTING SET VALUECHAR = 'Saved since' WHERE ITEM = 'MAR TITLE' AND CONFIG_NO = 0")
+
+        Open_Form()
+        MAR_Preview_Through_DispBatch()
+        F.Cancel_Button.PerformClick()
+        Assert.Equal("Saved since", Rpt("MAR TITLE"))
     End Sub
 
     <Fact>

@@ -159,6 +159,22 @@ Namespace Global.Zentaza.TestSupport
         End Sub
 
         ''' <summary>
+        ''' The programs started from this one (mono ... Name.exe), found by their command line and their
+        ''' parent (this process: another run on the machine may start the same program).
+        ''' </summary>
+        Public Function Started(Name As String) As List(Of Integer)
+            Return Directory.GetDirectories("/proc").Select(Function(D) Path.GetFileName(D)).Where(Function(D) D.All(AddressOf Char.IsDigit)).
+                Where(Function(D)
+                          Try
+                              Return File.ReadAllText("/proc/" & D & "/cmdline").Contains(Name & ".exe") AndAlso
+                                  File.ReadAllText("/proc/" & D & "/stat").Split(")"c).Last.Split(" "c)(2) = Process.GetCurrentProcess.Id.ToString
+                          Catch
+                              Return False
+                          End Try
+                      End Function).Select(Function(D) CInt(D)).ToList
+        End Function
+
+        ''' <summary>
         ''' Mono's WinForms context posts (a worker's end, a mail's SendCompleted) to one control, made
         ''' on the thread of the process's first control, and xunit may run a test on another thread:
         ''' this points those posts at a control of this test's thread.

@@ -193,22 +193,6 @@ Public Class ZentazaConfigDialogTests
         Return Found
     End Function
 
-    ''' <summary>
-    ''' The programs started from this one (mono ... Name.exe), found by their command line and their
-    ''' parent (this process: another run on the machine may start the same program).
-    ''' </summary>
-    Private Shared Function Started(Name As String) As List(Of Integer)
-        Return Directory.GetDirectories("/proc").Select(Function(D) Path.GetFileName(D)).Where(Function(D) D.All(AddressOf Char.IsDigit)).
-            Where(Function(D)
-                      Try
-                          Return File.ReadAllText("/proc/" & D & "/cmdline").Contains(Name & ".exe") AndAlso
-                              File.ReadAllText("/proc/" & D & "/stat").Split(")"c).Last.Split(" "c)(2) = Process.GetCurrentProcess.Id.ToString
-                      Catch
-                          Return False
-                      End Try
-                  End Function).Select(Function(D) CInt(D)).ToList
-    End Function
-
     <Fact>
     Public Sub Configuration_Manager_Copies_The_Default_Configuration_And_Deletes_The_Copy()
         Dim Name As String = "Cfg" & Now.ToString("HHmmssff")
