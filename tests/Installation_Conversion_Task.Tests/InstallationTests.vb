@@ -138,16 +138,51 @@ Public Class InstallationTests
         UAC_Module.Common.Create_Databases()
         UAC_Module.Common.Validate_Config_DB(False)
         UAC_Module.Config.Common = UAC_Module.Common.Exec_Load_Config(False, True, False, False).Common
+        Save_Pharmacy("Corner Pharmacy")
+        Assert.Equal({"Corner Pharmacy"}, Query("SELECT VALUECHAR FROM dispcfg_zt22.CMN_CONFIG WHERE ITEM = 'PHARMNAME'"))
+        Assert.Equal({"Ann Smith"}, Query("SELECT VALUECHAR FROM dispcfg_zt22.CMN_CONFIG WHERE ITEM = 'PHARMACIST'"))
+    End Sub
+
+    ''' <summary>Basic_Config filled in for the pharmacy Name and saved, as the user does.</summary>
+    Private Shared Sub Save_Pharmacy(Name As String)
         Using F As New Basic_Config
             F.Show()
-            F.Dflt_ph_name.Text = "Corner Pharmacy" : F.Dflt_Ph_Adr1.Text = "12 Elm Street" : F.Dflt_ph_City.Text = "Salem"
+            F.Dflt_ph_name.Text = Name : F.Dflt_Ph_Adr1.Text = "12 Elm Street" : F.Dflt_ph_City.Text = "Salem"
             F.Dflt_Ph_State.SelectedIndex = 1 : F.Dflt_ph_Zip.Text = "97301" : F.Dflt_Ph_Phone.Text = "5035550123"
             F.Pharm_NPI.Text = "1234567890" : F.Pharmacist.Text = "Ann Smith" : F.Dflt_Ph_Email.Text = "rx@corner.com"
             Assert.True(F.Button1.Enabled)
             F.Button1.PerformClick()
         End Using
-        Assert.Equal({"Corner Pharmacy"}, Query("SELECT VALUECHAR FROM dispcfg_zt22.CMN_CONFIG WHERE ITEM = 'PHARMNAME'"))
-        Assert.Equal({"Ann Smith"}, Query("SELECT VALUECHAR FROM dispcfg_zt22.CMN_CONFIG WHERE ITEM = 'PHARMACIST'"))
+    End Sub
+
+    <Fact>
+    Public Sub LTC_Install_Runs_In_The_LTC_DataDir_And_Makes_The_LTC_Databases()
+        ' LTC mode takes CommonApplicationData\Zentaza_LTC, as scripts/env.sh lays it; its saved login is put back after
+        Dim Saved_Programs As String = SQL_Cls.ProgramDir
+        UAC_Module.Common = New SQL_Cls(New ObjectModel.ReadOnlyCollection(Of String)({"LTC"}))
+        Dim Login As String = Path.Combine(SQL_Cls.DataDir.Replace("\", "/"), "MYSQLCFG.DB3")
+        Dim Saved_Login As Byte() = If(File.Exists(Login), File.ReadAllBytes(Login), Nothing)
+        Dim Messages As New List(Of String)
+        Dim Boxes = Answer_Message_Boxes(Messages)
+        Try
+            UAC_Module.Config.Common.Version = ""
+            Assert.True(UAC_Module.Do_Take_Backup_Copy())
+            Save_Login("3306", Store)
+            Assert.Empty(UAC_Module.Common.Create_Databases())
+            Assert.Empty(UAC_Module.Common.Validate_SQlite_Config_DB(True))
+            Assert.Empty(UAC_Module.Common.Validate_Config_DB(True))
+            Assert.True(UAC_Module.Common.Transfer_Common_Config())
+            UAC_Module.Config.Common = UAC_Module.Common.Exec_Load_Config(True, True, True, False).Common
+            Save_Pharmacy("Care Home Pharmacy")
+            Assert.Equal({"Care Home Pharmacy"}, Query("SELECT VALUECHAR FROM ltcdspcfg_zt22.CMN_CONFIG WHERE ITEM = 'PHARMNAME'"))
+            Assert.Contains("ltcmi_zt22", Query("SHOW DATABASES"))
+            Assert.Empty(Messages)
+        Finally
+            Boxes.Dispose()
+            SQLiteConnection.ClearAllPools()
+            If Saved_Login IsNot Nothing Then File.WriteAllBytes(Login, Saved_Login)
+            SQL_Cls.ProgramDir = Saved_Programs
+        End Try
     End Sub
 
     <Fact>
