@@ -1,13 +1,14 @@
 Module CustomFont
     ''' <summary>
-    ''' The collection is built once, on the first GetInstance call, and every later call reuses it.
+    ''' Each name's collection is built on the first GetInstance call for that name and kept for its later calls.
     ''' </summary>
     Private _pfc As Drawing.Text.PrivateFontCollection = Nothing
+    Private ReadOnly _Collections As New Dictionary(Of String, Drawing.Text.PrivateFontCollection)
 
 #Region " GetInstance "
     Public ReadOnly Property GetInstance(ByVal Name As String, ByVal Size As Single, ByVal style As Drawing.FontStyle) As Drawing.Font
         Get
-            If _pfc Is Nothing Then
+            If Not _Collections.TryGetValue(Name.Trim.ToUpper, _pfc) Then
                 ' Name is compared trimmed and case-insensitive. "CODE 128" loads the code128
                 ' resource, and anything else loads FRE3OF9X.
                 If Name.Trim.ToUpper = "CODE 128" Then
@@ -15,6 +16,7 @@ Module CustomFont
                 Else
                     LoadFont()
                 End If
+                _Collections(Name.Trim.ToUpper) = _pfc
             End If
             ' Each call returns a new Font, which the caller owns. Under Mono a private family's text
             ' is drawn blank, so the family is taken by name from the machine's fonts.

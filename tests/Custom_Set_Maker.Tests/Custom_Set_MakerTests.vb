@@ -48,6 +48,8 @@ Public Class Custom_Set_MakerTests
 
     Public Sub New(S As Scratch_Store)
         Me.S = S
+        ' Each test sees only the change notices of its own saves.
+        For Each Notice In Directory.GetFiles(S.Comm_Folder) : File.Delete(Notice) : Next
         Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'COMM FOLDER'")
         Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('COMM FOLDER', @V, 0, 'Y')", "DISPCFG", S.Comm_Folder)
         ' A configured pharmacy has its pharmacist (the form shows the first one).
@@ -130,12 +132,12 @@ Public Class Custom_Set_MakerTests
         Return F
     End Function
 
-    ''' <summary>What a scanner reads from the panel as painted.</summary>
-    Private Shared Function Scan(P As Control) As String
+    ''' <summary>What a scanner set to Format reads from the panel as painted.</summary>
+    Private Shared Function Scan(P As Control, Optional Format As ZXing.BarcodeFormat = ZXing.BarcodeFormat.CODE_128) As String
         Using Bmp As New Bitmap(P.Width, P.Height)
             P.DrawToBitmap(Bmp, New Rectangle(0, 0, P.Width, P.Height))
             Dim Reader As New ZXing.BarcodeReader
-            Reader.Options.PossibleFormats = {ZXing.BarcodeFormat.CODE_128}
+            Reader.Options.PossibleFormats = {Format}
             Reader.Options.TryHarder = True
             Dim R = Reader.Decode(Bmp)
             Return If(R Is Nothing, Nothing, R.Text)
@@ -153,6 +155,25 @@ Public Class Custom_Set_MakerTests
         Pick("#3 - Silver")
         Assert.Equal(0, F.dgvTopHD.RowCount)
         Assert.False(F.Copy_Btn.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub Code_39_And_Code_128_Fields_Preview_And_Save_Each_With_Its_Own_Font()
+        Sql("UPDATE CUSTOMSET SET FONTNAME = '3_of_9' WHERE SET_NO = 8 AND SECTION = 'TOPHD'", "DISPCUST")
+        Open_Form()
+        Assert.Equal("12345", Scan(F.TopHdr, ZXing.BarcodeFormat.CODE_39))
+        Assert.Equal("12345", Scan(F.BlistAM))
+        ' The user gives each field the other font, then saves.
+        For Each Field In {New With {.Tab = 0, .Grid = F.dgvTopHD, .Font = "Code 128"}, New With {.Tab = 3, .Grid = F.dgvBlist, .Font = "3_of_9"}}
+            F.TabControl1.SelectedIndex = Field.Tab
+            Field.Grid.Rows(0).Selected = True
+            F.cb_FontName.SelectedItem = Field.Font
+        Next
+        F.Save_Btn.PerformClick()
+        Assert.Equal("BLIST FILEID 20 3_of_9|TOPHD FILEID 20 Code 128", Rows(8))
+        Open_Form()
+        Assert.Equal("12345", Scan(F.TopHdr))
+        Assert.Equal("12345", Scan(F.BlistAM, ZXing.BarcodeFormat.CODE_39))
     End Sub
 
     <Fact>
