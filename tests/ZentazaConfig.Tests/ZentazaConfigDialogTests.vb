@@ -20,7 +20,7 @@ Public Class ZentazaConfigDialogTests
     Private ReadOnly Answers As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
     Private WithEvents Answer_Timer As New Timer With {.Interval = 150}
     Private Const Admin_Id As String = "CTEST19", Admin_Pw As String = "Cfg19Pass"
-    Private ReadOnly Admin_Rows As String() = {"DELETE FROM USERS WHERE USER_ID = 9919", "DELETE FROM USER_BY_ROLES WHERE USER_ID = 9919",
+    Private ReadOnly Admin_Rows As String() = {"DELETE FROM USERS WHERE USER_ID IN (9919, 9921)", "DELETE FROM USER_BY_ROLES WHERE USER_ID = 9919",
                                                "DELETE FROM FUNCTION_BY_ROLES WHERE ROLE_ID = 9919", "DELETE FROM FUNCTIONS WHERE FUNC_ID IN (9919, 9920)"}
 
     Public Sub New()
@@ -33,12 +33,13 @@ Public Class ZentazaConfigDialogTests
         Next
         Set_Cmn("SECURITY USE", "False", "Y") : Set_Cmn("USE PILL PHOTOS", "False", "N")
         If CInt(Sql("SELECT COUNT(*) FROM INT_TIMES")) = 0 Then Answer(Function(Fr) Message_Of(Fr).Contains("Intake Time Reset"), Sub(Fr) Click(Fr, "OK"))
-        ' A security administrator (function SECURITY) for Secure_Access and the security center.
+        ' A security administrator (MANAGE_SECURITY, as the installation seeds it) for Secure_Access and the security center, and a clerk without a role.
         For Each Cmd In Admin_Rows.Concat({"INSERT INTO USERS (USER_ID, LOGON_USER_ID, USER_NAME, PASSWORD, NEW_FLG, KEEP_FLG, EMAIL_ADDR, FAILED_ATTEMPTS, LAST_TMST) " &
-                                           "VALUES (9919, '" & Admin_Id & "', 'Config Admin', @VALUE, 'N', 'N', 'ctest19@example.com', 0, NOW())",
+                                           "VALUES (9919, '" & Admin_Id & "', 'Config Admin', @VALUE, 'N', 'N', 'ctest19@example.com', 0, NOW()), " &
+                                           "(9921, 'CLERK19', 'Config Clerk', @VALUE, 'N', 'N', 'clerk19@example.com', 0, NOW())",
                                            "INSERT INTO USER_BY_ROLES (USER_ID, ROLE_ID) VALUES (9919, 9919)",
-                                           "INSERT INTO FUNCTION_BY_ROLES (ROLE_ID, FUNC_ID) VALUES (9919, 9919), (9919, 9920)",
-                                           "INSERT INTO FUNCTIONS (FUNC_ID, FUNC_NAME) VALUES (9919, 'SECURITY'), (9920, 'MANAGE_SECURITY')"})
+                                           "INSERT INTO FUNCTION_BY_ROLES (ROLE_ID, FUNC_ID) VALUES (9919, 9920)",
+                                           "INSERT INTO FUNCTIONS (FUNC_ID, FUNC_NAME) VALUES (9920, 'MANAGE_SECURITY')"})
             Sql(Cmd, Admin_Pw, "DISPSECU")
         Next
         Answer_Timer.Start()
@@ -395,10 +396,16 @@ Public Class ZentazaConfigDialogTests
     End Sub
 
     <Fact>
-    Public Sub Static_Workstation_Id_Is_Kept_And_Mailed_To_Support()
+    Public Sub Static_Workstation_Id_Is_Set_By_A_Security_Administrator_Kept_And_Mailed_To_Support()
         Dim Since As Date = Now.AddSeconds(-1)
         Dim Id As String = ""
         Dim Kept As String = Local_Value("STATIC WS_ID", "VALUECHAR")
+        ' The clerk is refused; the administrator then signs in the same dialog.
+        Answer(Of Secure_Access)(Sub(D)
+                                     D.User_Id.Text = "CLERK19" : D.Password.Text = Admin_Pw
+                                     D.OK_Button.PerformClick()
+                                 End Sub)
+        Message("You are not authorized to this function.")
         Secure()
         Answer(Of Static_WSID)(Sub(D)
                                    Id = D.WS_ID.Text
@@ -410,6 +417,7 @@ Public Class ZentazaConfigDialogTests
                                    D.OK_Button.PerformClick()
                                End Sub)
         F.SetStaticWorkStationIDToolStripMenuItem.PerformClick()
+        Assert.Empty(Answers)
         Assert.Equal(32, Id.Length)
         Assert.Equal(Id, Local_Value("STATIC WS_ID", "VALUECHAR"))
         If Kept = "" Then Common_Module.Common.Save_Local_Config_Element("STATIC WS_ID", "", 0, "Y")
