@@ -162,7 +162,7 @@ Public Class Customizer_Loader
         Try
             _Downloader.DownloadFile("https://www.vendor-site.example/Customization/CustomList.txt", SQL_Cls.DataDir & "\CustomList.txt")
             If My.Computer.FileSystem.FileExists(SQL_Cls.DataDir & "\CustomList.txt") Then
-                Dim myReader As New Microsoft.VisualBasic.FileIO.
+                Using myReader As New Microsoft.VisualBasic.FileIO.
                   TextFieldParser((SQL_Cls.DataDir & "\CustomList.txt"))
                 myReader.TextFieldType = FileIO.FieldType.Delimited
                 myReader.Delimiters = New String() {","}
@@ -179,6 +179,7 @@ Public Class Customizer_Loader
                 Catch ex As Exception
                     Return (False)
                 End Try
+                End Using
             End If
         Catch ex As Exception
             Return (False)

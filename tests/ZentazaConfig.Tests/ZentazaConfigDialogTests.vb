@@ -555,20 +555,24 @@ Public Class ZentazaConfigDialogTests
     End Sub
 
     <Fact>
-    Public Sub Customizer_Applies_A_Custom_Set_From_The_Vendor_List()
+    Public Sub Customizer_Lists_The_Vendor_Sets_At_Every_Open_And_Applies_One()
         Dim Www As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.run/www/Customization"))
         Dim Name As String = "Test Pharmacy, Springfield, IL"
         Directory.CreateDirectory(Www)
         File.WriteAllText(Path.Combine(Www, "CustomList.txt"), Name & ",TestSet19.txt" & vbLf)
         File.WriteAllText(Path.Combine(Www, "TestSet19.txt"), "(0,""TOP"",""FILE_ID"",""Barcode"",""Arial"",""Regular"",10,5,5,100,""LEFT"","""")" & vbLf)
         Try
-            Answer(Of Customizer_Loader)(Sub(D)
-                                             Pump_Until(Function() D.Select_Button.Visible)
-                                             D.Select_Button.PerformClick()
-                                             D.Button1.PerformClick()
-                                         End Sub)
-            F.Customizer_MenuItem.PerformClick()
+            Dim Listed As New List(Of String)
+            For Each Open In {1, 2, 3}
+                Answer(Of Customizer_Loader)(Sub(D)
+                                                 Pump_Until(Function() D.Select_Button.Visible)
+                                                 Listed.Add(String.Join("|", D.Custom_Selection.Items.Cast(Of String)))
+                                                 If Open = 1 Then D.Select_Button.PerformClick() : D.Button1.PerformClick() Else D.Close()
+                                             End Sub)
+                F.Customizer_MenuItem.PerformClick()
+            Next
             Assert.Empty(Answers)
+            Assert.Equal({Name, Name, Name}, Listed)
             Assert.True(Common_Module.Customizer)
             Assert.Equal(1L, Sql("SELECT COUNT(*) FROM CUSTOMSET WHERE SET_NO = (SELECT SET_NO FROM SETS WHERE SET_NAME = @VALUE) AND INFO = 'FILE_ID'", Name, "DISPCUST"))
         Finally
