@@ -417,6 +417,8 @@ Public Class ZentazaConfigDialogTests
                                    D.OK_Button.PerformClick()
                                End Sub)
         F.SetStaticWorkStationIDToolStripMenuItem.PerformClick()
+        ' The gate owns the refusal's message box: both are disposed now, not finalized at unload (Mono's finalizer then lays out freed fonts).
+        Zentaza.My.MyProject.Forms.Secure_Access = Nothing
         Assert.Empty(Answers)
         Assert.Equal(32, Id.Length)
         Assert.Equal(Id, Local_Value("STATIC WS_ID", "VALUECHAR"))
