@@ -57,7 +57,7 @@ lay_datadir() {
     fi
   fi
   # the files the installer lays into DataDir (tray icon, agreement texts: placeholders here)
-  cp -n "$ROOT"/install/DataDir/* "$DATADIR"/ 2>/dev/null
+  cp -u "$ROOT"/install/DataDir/* "$DATADIR"/ 2>/dev/null
   # the saved server login (Common's Load_MySql_Auth), as 022's MySQL setup would save it
   if [ ! -f "$DATADIR/MYSQLCFG.DB3" ] && [ -f "$DATADIR/DISPDDL.DB3" ]; then
     local cols
@@ -95,6 +95,13 @@ install_programs() {
   return 0
 }
 
+lan_address() {
+  # DispBatch's HL7 listener (Pioneer_HL7) binds the machine's first 192.* IPv4 address, a pharmacy
+  # LAN's: a machine with none (an isolated one has loopback only) gets one on its loopback
+  ip -4 addr 2>/dev/null | grep -q "inet 192\." || ip addr add 192.168.250.1/32 dev lo 2>/dev/null
+  return 0
+}
+
 map_hosts() {
   # the hosts the code names for the vendor's servers and mail reach the stand-ins on this machine
   local h
@@ -112,5 +119,5 @@ start_stubs() {
 export ZENTAZA_PROGRAMDIR="$PROGRAMDIR" ZENTAZA_DB_USER="$DB_USER" ZENTAZA_DB_PASS="$DB_PASS" ZENTAZA_DATADIR="$DATADIR"
 export MONO_IOMAP=all
 if [ "${1:-}" != "--functions-only" ]; then
-  start_mariadb; start_cups; lay_datadir; install_programs; map_hosts; start_stubs
+  start_mariadb; start_cups; lay_datadir; install_programs; map_hosts; lan_address; start_stubs
 fi

@@ -16,6 +16,11 @@ Public Module Main_Module
     Public Curr_Pharmacist As Integer = 0
     Public Curr_Store_Ix As Integer = 0
     Public Refresh_Myself As Boolean = False
+    ' The configuration names no port for the refresh socket and nothing in the tree sends its
+    ' REFRESH: it takes the port beside the HL7 listener's fixed 4445.
+    Public Const Refresh_Port As Integer = 4444
+    Public Refresh_Socket As New Socket_Receiver
+    Public HL7_Listener As Pioneer_HL7
     Public Server_Request_FileLock As New Object
     Public Drug_Alert_Number As Integer = 0
     Public Patch1 As Download_Patch_Struc
@@ -211,6 +216,11 @@ Public Module Main_Module
         Load_Config(False)
         Machine_GUID = Cmn_NonSQL.MachineGuid(Config.Common.Force_GUID)
         License = Common.Get_Current_License(Machine_GUID)
+        ' The current version's agreement rows (free time -1: none yet) are laid for Save_EULA/Save_BAA to mark.
+        If License.EULA_Free_Time < 0 Or License.BAA_Free_Time < 0 Then
+            Common.Set_Agreement_Free_Time(5000, License.EULA_Free_Time < 0, License.BAA_Free_Time < 0)
+            License = Common.Get_Current_License(Machine_GUID)
+        End If
         License_Events.Add(Format(Now, "yyyy-MM-dd HH:mm:ss") & "|" & License.Msg)
         Curr_Pharmacist = Math.Max(0, Config.Common.Pharmacist.IndexOf(Config.Common.Active_Pharmacist))
         usrProfile.Authenticate_User("Public", "Public", "", Config.Common)
@@ -219,6 +229,13 @@ Public Module Main_Module
         Timer1 = New Timer With {.Interval = 1000, .Enabled = True}
         AddHandler Timer1.Tick, AddressOf Timer1_Tick
         Start_Server_Threads()
+        Refresh_Socket.StartListening_Socket(My.Computer.Name, Refresh_Port)
+        If Config.Common.Interface_Name = "PioneerRx" Then HL7_Listener = New Pioneer_HL7 : HL7_Listener.Start_Listener()
+    End Sub
+
+    ''' <summary>A "REFRESH" on the refresh socket (Refresh_Myself) reloads the configuration.</summary>
+    Private Sub Refresh_Config(sender As Object, e As EventArgs) Handles Timer1.Tick
+        If Refresh_Myself Then Refresh_Myself = False : Load_Config(False)
     End Sub
 
     Public Sub NotifyIcon1_MouseClick(sender As Object, e As MouseEventArgs) Handles NotifyIcon1.MouseClick

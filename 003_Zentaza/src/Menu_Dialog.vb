@@ -518,7 +518,7 @@ Public Class Menu_Dialog
     Public Sub PwdChgMenuItem_Click()
         Me.Hide()
         If Config.Common.Security Then
-
+            LoginForm1.usrProfile = usrProfile  ' ChangePW takes the signed-in profile from LoginForm1
             Dim ChPW As New ChangePW()
             ChPW.ShowDialog()
 

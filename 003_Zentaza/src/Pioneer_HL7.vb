@@ -19,12 +19,13 @@ Public Class Pioneer_HL7
 
   Sub Start_Listener()
     ' IsConnected refreshes ipHostInfo, so it must run before GetLocalIP reads the address list.
-    If IsConnected() Then
-      localIpV4 = getLocalIP()
+    If IsConnected() Then localIpV4 = getLocalIP()
+    If localIpV4 IsNot Nothing Then
       listenThread = New Threading.Thread(AddressOf ListenForClients)
       listenThread.Start()
     Else
-      ' The host lookup failed, so no listener thread is started.
+      ' The host lookup failed or found no 192.* address, so no listener thread is started (its
+      ' TcpListener on no address would throw on that thread and end the program).
       Dispose()
     End If
   End Sub

@@ -33,15 +33,25 @@ Public Class DispBatchTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Close_Tray()
+        Main_Module.Common.Save_Local_Config_Element("ACTIVE PHARMACIST", "", 0, "Y")
+        Global.Common.SQL_Cls.ProgramDir = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\Zentaza"
+        Directory.Delete(Temp_Dir, True)
+    End Sub
+
+    ''' <summary>
+    ''' Closes what the tray start and the tests opened (forms, icon, timer) and takes out the test
+    ''' pharmacists and the agreement rows (the start lays them, a sign-off marks them accepted).
+    ''' </summary>
+    Friend Shared Sub Close_Tray()
         With Zentaza.My.MyProject.Forms
-            .Menu_Dialog = Nothing : .EULA = Nothing : .License_Details = Nothing : .Stats_View2 = Nothing
+            .Menu_Dialog = Nothing : .EULA = Nothing : .BAA = Nothing : .License_Details = Nothing : .Stats_View2 = Nothing
         End With
         If NotifyIcon1 IsNot Nothing Then NotifyIcon1.Visible = False : NotifyIcon1.Dispose() : NotifyIcon1 = Nothing
         If Timer1 IsNot Nothing Then Timer1.Dispose() : Timer1 = Nothing
         Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'PHARMACIST' AND VALUECHAR LIKE 'T. Pharm%'")
-        Main_Module.Common.Save_Local_Config_Element("ACTIVE PHARMACIST", "", 0, "Y")
-        Global.Common.SQL_Cls.ProgramDir = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\Zentaza"
-        Directory.Delete(Temp_Dir, True)
+        Sql("DELETE FROM EULA", "", "DISPSTATS")
+        Sql("DELETE FROM BAA", "", "DISPSTATS")
     End Sub
 
     Private Shared Function Sql(Text As String, Optional Value As String = "", Optional DB As String = "DISPCFG") As Object
@@ -185,13 +195,19 @@ Public Class DispBatchTests
         Assert.Contains(Texts, Function(T) T.Contains("License Agreement successfully sent"))
     End Sub
 
-    <Fact>
-    Public Sub Licence_Details_Show_No_Licence_And_Trial_Request_Is_Refused()
+    ''' <summary>Starts the tray and opens License Details on this workstation, as About's button does.</summary>
+    Friend Shared Function Open_Licence_Details() As License_Details
         Start_Tray()
         Dim L As License_Details = Zentaza.My.MyProject.Forms.License_Details
         L.WS_ID.Text = Machine_GUID
         L.Show()
         Application.DoEvents()
+        Return L
+    End Function
+
+    <Fact>
+    Public Sub Licence_Details_Show_No_Licence_And_Trial_Request_Is_Refused()
+        Dim L As License_Details = Open_Licence_Details()
         Dim Texts = Answer_Message_Boxes(Sub() L.Send_New_Request.PerformClick(), 120000)
         Assert.Contains(Texts, Function(T) T.Contains("Error Sending Request"))
         Assert.Null(Sql("SELECT LICENSE FROM LICENSE WHERE WS_ID = @VALUE", Machine_GUID, "DISPSTATS"))

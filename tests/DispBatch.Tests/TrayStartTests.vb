@@ -1,0 +1,165 @@
+Imports System.IO
+Imports System.Net
+Imports System.Reflection
+Imports Xunit
+Imports Zentaza
+Imports Zentaza.Main_Module
+Imports Zentaza.TestSupport
+
+''' <summary>
+''' What the tray start joins: the agreement texts laid into DataDir and their rows, the tray user's
+''' password change, the refresh socket and the HL7 listener. Each test starts the tray as the
+''' program does (Start_Tray) with no agreement rows and one test pharmacist in CMN_CONFIG.
+''' </summary>
+Public Class TrayStartTests
+    Implements IDisposable
+
+    Private Const Pharmacist As String = "T. Pharm Tray"
+
+    Public Sub New()
+        Main_Module.Common.Create_Databases()
+        Main_Module.Common.Validate_All_Databases(Nothing)
+        DispBatchTests.Close_Tray()
+        Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMACIST', @VALUE, 0, 'Y')", Pharmacist)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        DispBatchTests.Close_Tray()
+    End Sub
+
+    Private Shared Function Sql(Text As String, Optional Value As String = "", Optional DB As String = "DISPCFG") As Object
+        Return Run_Sql(Main_Module.Common, DB, Text, "@VALUE", Value)
+    End Function
+
+    ''' <summary>Scrolls the agreement to its last line and leaves the box, as the reader does.</summary>
+    Private Shared Sub Read_To_End(Form As Form, Box As RichTextBox)
+        Box.SelectionStart = Box.TextLength
+        Box.ScrollToCaret()
+        Application.DoEvents()
+        Form.GetType.GetMethod("RichTextBox1_Leave", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Form, {Box, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Runs Act until it holds or a minute has passed, the tray's timer ticking meanwhile.</summary>
+    Private Shared Sub Wait_For(Act As Func(Of Boolean))
+        Dim Until As Date = Now.AddSeconds(60)
+        Do Until Act() OrElse Now > Until
+            Application.DoEvents() : Threading.Thread.Sleep(100)
+        Loop
+    End Sub
+
+    ''' <summary>Sends Msg to Address:Port once something listens there; the reply's first two bytes.</summary>
+    Private Shared Function Send(Address As IPAddress, Port As Integer, Msg As String) As String
+        Dim Client As Sockets.TcpClient = Nothing
+        Wait_For(Function()
+                     Try
+                         Client = New Sockets.TcpClient(Address.ToString, Port)
+                     Catch ex As Sockets.SocketException
+                     End Try
+                     Return Client IsNot Nothing
+                 End Function)
+        Assert.NotNull(Client)
+        Using Client
+            Dim Bytes As Byte() = Text.Encoding.ASCII.GetBytes(Msg)
+            Client.GetStream.Write(Bytes, 0, Bytes.Length)
+            Dim Reply(1) As Byte
+            Client.ReceiveTimeout = 5000
+            Try : Client.GetStream.Read(Reply, 0, 2) : Catch ex As IOException : End Try
+            Return Text.Encoding.ASCII.GetString(Reply)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Agreement_Texts_Laid_In_DataDir_Can_Be_Read_To_Their_End()
+        Start_Tray()
+        Dim E As EULA = Zentaza.My.MyProject.Forms.EULA
+        E.Show()
+        E.CheckBox1.Checked = True
+        E.E_SIGN.Text = "J. Signer"
+        Read_To_End(E, E.RichTextBox1)
+        Assert.True(E.OK_Button.Enabled, E.Errors.Text)
+
+        Dim B As BAA = Zentaza.My.MyProject.Forms.BAA
+        B.Show()
+        B.CheckBox1.Checked = True
+        B.E_SIGN_FirstName.Text = "Jane" : B.E_SIGN_LastNAme.Text = "Signer" : B.E_SIGN_eMail.Text = "jane.signer@example.com"
+        Read_To_End(B, B.RichTextBox1)
+        Assert.True(B.OK_Button.Enabled, B.Errors.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Signed_Off_Agreements_Are_Stored_And_Shown_Accepted()
+        Dim L As License_Details = DispBatchTests.Open_Licence_Details()
+        Assert.Equal("No", L.Accepted.Text)
+        L.Signoff_EULA.PerformClick()
+        L.Signoff_BAA.PerformClick()
+        Assert.StartsWith("Yes, dated", L.Accepted.Text)
+        Assert.StartsWith("Yes, dated", L.BAA_Accepted.Text)
+        Assert.Equal("Y|Fax", Query("SELECT ACCEPTED, ACCEP_BY FROM DISPSTATS.EULA").Single)
+        Assert.Equal("Y|Fax Fax", Query("SELECT ACCEPTED, ACCEP_BY FROM DISPSTATS.BAA").Single)
+    End Sub
+
+    <Fact>
+    Public Sub Modify_Password_Changes_The_Tray_Users_Password()
+        If Query("SELECT USER_ID FROM DISPSECU.USERS WHERE LOGON_USER_ID = 'Public'").Count = 0 Then
+            Sql("INSERT INTO USERS (USER_ID, LOGON_USER_ID, USER_NAME, KEEP_FLG, EMAIL_ADDR, PASSWORD, NEW_FLG, LAST_TMST, MOD_USERID) VALUES (3, 'Public', 'Public', 'Y', '', 'Public', 'N', '', '')", "", "DISPSECU")
+        End If
+        Try
+            Start_Tray()
+            Config.Common.Security = True        ' SECURITY USE on
+            Dim M As Menu_Dialog = Zentaza.My.MyProject.Forms.Menu_Dialog
+            M.Menu_Dialog_Load()
+            M.Show()
+            M.GetType.GetMethod("Menu_Dialog_ItemClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(M, {M.DGV_Menu, New DataGridViewCellEventArgs(1, 8)})
+            Assert.True(M.DGV_Menu.Rows(11).Visible)   ' Modify Password
+            Dim Result As String = ""
+            Dim Tm = When_Open(Of ChangePW)(Sub(C)
+                                                 C.Old_pw_TB.Text = "Public"
+                                                 C.New_PW_TB.Text = "Tray-Pw-7" : C.New_Pw2_TB.Text = "Tray-Pw-7"
+                                                 C.Button1.PerformClick()
+                                                 Result = C.Msg_TB.Text
+                                                 C.Close()
+                                             End Sub)
+            M.GetType.GetMethod("Menu_Dialog_ItemClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(M, {M.DGV_Menu, New DataGridViewCellEventArgs(1, 11)})
+            Tm.Stop()
+            Assert.Equal("Successful password change.", Result)
+            Assert.Equal("Tray-Pw-7", Query("SELECT PASSWORD FROM DISPSECU.USERS WHERE LOGON_USER_ID = 'Public'").Single)
+        Finally
+            Sql("UPDATE USERS SET PASSWORD = 'Public' WHERE LOGON_USER_ID = 'Public'", "", "DISPSECU")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Refresh_Sent_To_The_Tray_Socket_Reloads_The_Configuration()
+        Start_Tray()
+        Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMACIST', @VALUE, 0, 'Y')", Pharmacist & " Refresh")
+        Application.DoEvents()
+        Assert.DoesNotContain(Pharmacist & " Refresh", Config.Common.Pharmacist)
+        Send(Dns.GetHostEntry(Environment.MachineName).AddressList(0), Refresh_Port, "REFRESH")
+        Wait_For(Function() Config.Common.Pharmacist.Contains(Pharmacist & " Refresh"))
+        Assert.Contains(Pharmacist & " Refresh", Config.Common.Pharmacist)
+    End Sub
+
+    <Fact>
+    Public Sub HL7_Message_Sent_To_The_Tray_Listener_Is_Printed_And_Answered_OK()
+        Dim Saved As List(Of String) = Query("SELECT VALUECHAR FROM DISPCFG.CMN_CONFIG WHERE ITEM = 'INTERFACE'")
+        Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'INTERFACE'")
+        Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('INTERFACE', 'PioneerRx', 0, 'Y')")
+        Dim Out As New StringWriter, Std_Out As TextWriter = Console.Out
+        Console.SetOut(Out)
+        Try
+            Start_Tray()
+            ' The listener's address: this machine's first IPv4 address in 192.* (scripts/env.sh gives
+            ' a machine without one such an address on its loopback).
+            Dim Lan As IPAddress = Dns.GetHostEntry(Dns.GetHostName).AddressList.First(Function(A) A.AddressFamily = Sockets.AddressFamily.InterNetwork AndAlso A.ToString.StartsWith("192"))
+            Assert.Equal("OK", Send(Lan, 4445, "MSH|^~\&|PIONEERRX|PHARMACY|ZENTAZA|TRAY|20261215||RDS^O13|1|P|2.5"))
+            Wait_For(Function() Out.ToString.Contains("MSH|"))
+        Finally
+            Console.SetOut(Std_Out)
+            Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'INTERFACE'")
+            For Each V In Saved
+                Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('INTERFACE', @VALUE, 0, 'Y')", V)
+            Next
+        End Try
+        Assert.Contains("You received the following message : MSH|^~\&|PIONEERRX|", Out.ToString)
+    End Sub
+End Class
