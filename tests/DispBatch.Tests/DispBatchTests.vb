@@ -25,7 +25,7 @@ Public Class DispBatchTests
         Main_Module.Common.Validate_SQlite_Config_DB(False)   ' the local LCL_CONFIG the pharmacist choice is saved in
         Dim Icon_File As String = Path.Combine("/usr/share/Zentaza", "AppIcon.ico")
         If Not File.Exists(Icon_File) Then File.WriteAllBytes(Icon_File, Convert.FromBase64String(Icon_B64))
-        Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'PHARMACIST' AND VALUECHAR LIKE 'T. Pharm%'")
+        Close_Tray()   ' what an earlier run left: its pharmacists, a signed agreement
         For Each P As String In Pharmacists
             Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMACIST', @VALUE, 0, 'Y')", P)
         Next
