@@ -216,7 +216,8 @@ Public Module Main_Module
         Load_Config(False)
         Machine_GUID = Cmn_NonSQL.MachineGuid(Config.Common.Force_GUID)
         License = Common.Get_Current_License(Machine_GUID)
-        ' The current version's agreement rows (free time -1: none yet) are laid for Save_EULA/Save_BAA to mark.
+        ' The current version's agreement rows (free time -1: none yet) are laid, with the free time
+        ' License Details' reset gives, for a sign-off (Save_EULA/Save_BAA) to mark accepted.
         If License.EULA_Free_Time < 0 Or License.BAA_Free_Time < 0 Then
             Common.Set_Agreement_Free_Time(5000, License.EULA_Free_Time < 0, License.BAA_Free_Time < 0)
             License = Common.Get_Current_License(Machine_GUID)
