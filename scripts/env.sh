@@ -60,7 +60,7 @@ lay_datadir() {
     fi
   fi
   # the files the installer lays into DataDir (tray icon, agreement texts: placeholders here)
-  cp -n "$ROOT"/install/DataDir/* "$DATADIR"/ 2>/dev/null
+  cp -u "$ROOT"/install/DataDir/* "$DATADIR"/ 2>/dev/null
   # the saved server login (Common's Load_MySql_Auth), as 022's MySQL setup would save it
   if [ ! -f "$DATADIR/MYSQLCFG.DB3" ] && [ -f "$DATADIR/DISPDDL.DB3" ]; then
     local cols
