@@ -24,6 +24,11 @@ Public Class PatientInfo
             Next
         End If
         Reset_Filternames()
+        ' The intake-time sets as Meds_Grouping lists them, for the patient's choice and the grouping.
+        Intake_Times.Items.Clear() : Intake_Times.Items.Add("-- Standard --")
+        For Each T As Int_Times_Struc In Config.Common.Intake_Times
+            Intake_Times.Items.Add(T.Int_Name)
+        Next
         If Manual_Config.PatientInfo_Size.Width > 0 Then Size = Manual_Config.PatientInfo_Size
         Med_No_CB.Checked = Manual_Config.Med_No
         Med_Status.SelectedIndex = Math.Min(Math.Max(Manual_Config.Med_Status, 0), Med_Status.Items.Count - 1)
@@ -142,7 +147,7 @@ Public Class PatientInfo
                             Dim V As Object = SQL.Rdr(Fields(Name))
                             Row(I) = If(TypeOf V Is Date, Format(V, "yyyy-MM-dd"), V.ToString)
                         Else
-                            Row(I) = ""
+                            Row(I) = If(Meds_Cols(I).View_Name.StartsWith("IS_"), No_Icon, "")
                         End If
                     Next
                     Row(Loc_Status) = ""

@@ -27,7 +27,7 @@ Partial Module Patient_Info_Module
                 Case "RXNO"
                     Line(i) = DrugInfo.Rx_No.Text
 
-                Case "NAME"
+                Case "NAME", "RXNAME"
                     Line(i) = DrugInfo.Drug_Name.Text
 
                 Case "ORIG_RX_DATE"

@@ -118,6 +118,7 @@ Partial Module Patient_Info_Module
             ' row. A hidden row goes negative and is skipped.
             If PatientInfo.Med_GridView.Rows.GetRowState(r - 1) - DataGridViewElementStates.Visible >= DataGridViewElementStates.Selected Then
                 If Cmn_NonSQL.Is_eMAR_Patient(PatientInfo.Fac_ID.Text, Config.Common.Facilities, Common.Run_In_LTC_Mode, False) Then
+                    Delete_Discontinue.Med_Data.Text = PatientInfo.Med_GridView.Rows(r - 1).Cells(Loc_RxName).Value & " " & PatientInfo.Med_GridView.Rows(r - 1).Cells(Loc_RxDesc).Value
                     If Delete_Discontinue.ShowDialog() = DialogResult.OK Then
                         If Delete_Discontinue.CheckBox1.Checked Then
                             PatientInfo.Med_GridView.Rows(r - 1).Cells(Loc_Status).Value = "DELETE_"

@@ -213,57 +213,58 @@ Partial Public Class PrintAll_Dialog
 
         Datagrid_Create(DataGridView2, Print_Cols, "PRINT")
 
-        ' One template column is cloned for each report. Each *_Loc is read right after its Add,
+        ' One template column is cloned for each report, each clone with a header cell of its own
+        ' (Mono's Clone shares the template's). Each *_Loc is read right after its Add,
         ' so it equals that column's grid index. The order of the Adds sets the column order.
         Dim CheckColumn As New DataGridViewCheckBoxColumn
         CheckColumn.Width = 39
         CheckColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
 
-        CheckColumn.HeaderText = "Label"
+        CheckColumn.HeaderCell = New DataGridViewColumnHeaderCell With {.Value = "Label"}
         DataGridView2.Columns.Add(CheckColumn.Clone)
         Label_Loc = DataGridView2.Columns.Count - 1
 
-        CheckColumn.HeaderText = "MAR"
+        CheckColumn.HeaderCell = New DataGridViewColumnHeaderCell With {.Value = "MAR"}
         DataGridView2.Columns.Add(CheckColumn.Clone)
         MAR_Loc = DataGridView2.Columns.Count - 1
 
-        CheckColumn.HeaderText = "MOR"
+        CheckColumn.HeaderCell = New DataGridViewColumnHeaderCell With {.Value = "MOR"}
         DataGridView2.Columns.Add(CheckColumn.Clone)
         MOR_Loc = DataGridView2.Columns.Count - 1
 
-        CheckColumn.HeaderText = "POS"
+        CheckColumn.HeaderCell = New DataGridViewColumnHeaderCell With {.Value = "POS"}
         DataGridView2.Columns.Add(CheckColumn.Clone)
         POS_Loc = DataGridView2.Columns.Count - 1
 
-        CheckColumn.HeaderText = "POC"
+        CheckColumn.HeaderCell = New DataGridViewColumnHeaderCell With {.Value = "POC"}
         DataGridView2.Columns.Add(CheckColumn.Clone)
         POC_Loc = DataGridView2.Columns.Count - 1
 
-        CheckColumn.HeaderText = "MDC"
+        CheckColumn.HeaderCell = New DataGridViewColumnHeaderCell With {.Value = "MDC"}
         DataGridView2.Columns.Add(CheckColumn.Clone)
         MDC_Loc = DataGridView2.Columns.Count - 1
 
-        CheckColumn.HeaderText = "MVR"
+        CheckColumn.HeaderCell = New DataGridViewColumnHeaderCell With {.Value = "MVR"}
         DataGridView2.Columns.Add(CheckColumn.Clone)
         MVR_Loc = DataGridView2.Columns.Count - 1
 
-        CheckColumn.HeaderText = "RxList"
+        CheckColumn.HeaderCell = New DataGridViewColumnHeaderCell With {.Value = "RxList"}
         DataGridView2.Columns.Add(CheckColumn.Clone)
         RxList_Loc = DataGridView2.Columns.Count - 1
 
-        CheckColumn.HeaderText = "Profile"
+        CheckColumn.HeaderCell = New DataGridViewColumnHeaderCell With {.Value = "Profile"}
         DataGridView2.Columns.Add(CheckColumn.Clone)
         Profile_Loc = DataGridView2.Columns.Count - 1
 
-        CheckColumn.HeaderText = "MFR"
+        CheckColumn.HeaderCell = New DataGridViewColumnHeaderCell With {.Value = "MFR"}
         DataGridView2.Columns.Add(CheckColumn.Clone)
         MFR_Loc = DataGridView2.Columns.Count - 1
 
-        CheckColumn.HeaderText = "Prn_Sheet"
+        CheckColumn.HeaderCell = New DataGridViewColumnHeaderCell With {.Value = "Prn_Sheet"}
         DataGridView2.Columns.Add(CheckColumn.Clone)
         Prn_Sheet_Loc = DataGridView2.Columns.Count - 1
 
-        CheckColumn.HeaderText = "CDR"
+        CheckColumn.HeaderCell = New DataGridViewColumnHeaderCell With {.Value = "CDR"}
         DataGridView2.Columns.Add(CheckColumn.Clone)
         CDR_Loc = DataGridView2.Columns.Count - 1
 

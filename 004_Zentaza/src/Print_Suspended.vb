@@ -51,14 +51,16 @@ Public Class Print_Suspended
         Dim Title As New Font("Arial", 14, FontStyle.Bold)
         Dim Body As New Font("Arial", 10)
         Dim Cols As Single() = {0, 260, 360, 480}
+        ' Offsets are hundredths of an inch; under Mono printer text is placed in points (see Print_Support).
+        Dim K As Single = If(Type.GetType("Mono.Runtime") Is Nothing, 1, 0.72F)
         Dim X As Single = ev.MarginBounds.Left
         Dim Y As Single = ev.MarginBounds.Top
-        ev.Graphics.DrawString("Patient List - " & Format(Now, "yyyy-MM-dd HH:mm"), Title, Brushes.Black, X, Y)
+        ev.Graphics.DrawString("Patient List - " & Format(Now, "yyyy-MM-dd HH:mm"), Title, Brushes.Black, X * K, Y * K)
         Y += Title.GetHeight(ev.Graphics) * 2
         While List_Pos < List_Lines.Count And Y + Body.GetHeight(ev.Graphics) < ev.MarginBounds.Bottom
             Dim Fields As String() = Split(List_Lines(List_Pos), "|")
             For I As Integer = 0 To Fields.Length - 1
-                ev.Graphics.DrawString(Fields(I), Body, Brushes.Black, X + Cols(I), Y)
+                ev.Graphics.DrawString(Fields(I), Body, Brushes.Black, (X + Cols(I)) * K, Y * K)
             Next
             Y += Body.GetHeight(ev.Graphics)
             List_Pos += 1

@@ -280,7 +280,8 @@ exit_Function:
             ' number is not handed out again. Example: NEXTID 40 and PATIENT max 42 give 43.
             Ret = Conn.Cmd.ExecuteScalar + 1
             Conn.Cmd.CommandText = "Select MAX(IDNO) FROM PATIENT"
-            Ret = Math.Max(Conn.Cmd.ExecuteScalar + 1, Ret)
+            ' An empty PATIENT (NULL) keeps NEXTID's number: an ID handed out to a cancelled New is not reused.
+            Ret = Math.Max(Val(Conn.Cmd.ExecuteScalar.ToString) + 1, Ret)
         Catch ex As Exception
 
             ' B marks that NEXTID could not be read. It is then rebuilt with DELETE and INSERT
