@@ -96,8 +96,6 @@ Partial Class PatientInfo
         Me.ContextMenuStrip2 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ClearPictureToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SuspendLayout()
-        ' The form has its size before its controls come in, so the anchored buttons keep their distance to its bottom.
-        Me.ClientSize = New System.Drawing.Size(836, 665)
         Me.Lbl_LastNameTextBox.Name = "Lbl_LastNameTextBox"
         Me.Lbl_LastNameTextBox.Location = New System.Drawing.Point(12, 15)
         Me.Lbl_LastNameTextBox.Text = "Last Name"
@@ -471,6 +469,7 @@ Partial Class PatientInfo
         Me.CancelButton = Me.Cancel_Button
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(836, 665)
         Me.Name = "PatientInfo"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Patient Information"

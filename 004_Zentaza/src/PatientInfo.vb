@@ -29,7 +29,6 @@ Public Class PatientInfo
         For Each T As Int_Times_Struc In Config.Common.Intake_Times
             Intake_Times.Items.Add(T.Int_Name)
         Next
-        If Manual_Config.PatientInfo_Size.Width > 0 Then Size = Manual_Config.PatientInfo_Size
         Med_No_CB.Checked = Manual_Config.Med_No
         Med_Status.SelectedIndex = Math.Min(Math.Max(Manual_Config.Med_Status, 0), Med_Status.Items.Count - 1)
         Only_Show_Zentaza_Meds.Checked = Show_Zentaza_Only
@@ -86,6 +85,8 @@ Public Class PatientInfo
         End If
         Set_Intake_Times_View()
         Patient_Info_Add_Handlers()
+        ' Sized once its handlers are on: the medications grid is fitted above the buttons.
+        If Manual_Config.PatientInfo_Size.Width > 0 Then Size = Manual_Config.PatientInfo_Size
         Set_All_Patient_Change_Handlers()
         Updates_Made = False
         PatientInfo_Resize = False

@@ -282,9 +282,9 @@ Partial Module Patient_Info_Module
         AddHandler PatientInfo.Int_Time_Cust.Click, AddressOf Customize_Intake_Times
         AddHandler PatientInfo.Extra_Info.Click, AddressOf Additional_Info_Click
         AddHandler PatientInfo.OK_Button.Click, AddressOf OK_Button_Click
+        ' One double-click raises CellDoubleClick, CellMouseDoubleClick and CellContentDoubleClick: the
+        ' medication screen opens on the first only (opened again, it read back the row half-edited).
         AddHandler PatientInfo.Med_GridView.CellDoubleClick, AddressOf datagridview1_CellDoubleClick
-        AddHandler PatientInfo.Med_GridView.CellContentDoubleClick, AddressOf datagridview1_CellDoubleClick
-        AddHandler PatientInfo.Med_GridView.CellMouseDoubleClick, AddressOf datagridview1_CellMouseDoubleClick
         AddHandler PatientInfo.Printall_Btn.Click, AddressOf Printall_Btn_Click
         AddHandler PatientInfo.SizeChanged, AddressOf PatientInfo_SizeChanged
         AddHandler PatientInfo.LocationChanged, AddressOf PatientInfo_LocChanged
@@ -322,8 +322,6 @@ Partial Module Patient_Info_Module
         RemoveHandler PatientInfo.Extra_Info.Click, AddressOf Additional_Info_Click
         RemoveHandler PatientInfo.OK_Button.Click, AddressOf OK_Button_Click
         RemoveHandler PatientInfo.Med_GridView.CellDoubleClick, AddressOf datagridview1_CellDoubleClick
-        RemoveHandler PatientInfo.Med_GridView.CellContentDoubleClick, AddressOf datagridview1_CellDoubleClick
-        RemoveHandler PatientInfo.Med_GridView.CellMouseDoubleClick, AddressOf datagridview1_CellMouseDoubleClick
         RemoveHandler PatientInfo.Printall_Btn.Click, AddressOf Printall_Btn_Click
         RemoveHandler PatientInfo.SizeChanged, AddressOf PatientInfo_SizeChanged
         RemoveHandler PatientInfo.LocationChanged, AddressOf PatientInfo_LocChanged

@@ -198,12 +198,13 @@ Public Class ImportExportPrintTests
         Select_Only("MIXP")
         Actions("PrintAll_Dialog") = Function(Fm)
                                          Dim Grid = CType(Fm, Zentaza.PrintAll_Dialog).DataGridView2
-                                         ' The last twelve columns are the documents: Label, MAR, MOR, POS, POC ...
+                                         ' The last twelve columns are the documents: Label, MAR, MOR, POS, POC ..., ticked by their headers
                                          For C = Grid.ColumnCount - 12 To Grid.ColumnCount - 1
                                              Grid.Rows(0).Cells(C).Value = False
                                          Next
-                                         Grid.Rows(0).Cells(Grid.ColumnCount - 11).Value = True
-                                         Grid.Rows(0).Cells(Grid.ColumnCount - 9).Value = True
+                                         For Each H In {"MAR", "POS"}
+                                             Grid.Rows(0).Cells(Grid.Columns.Cast(Of DataGridViewColumn).Single(Function(C) C.HeaderText = H).Index).Value = True
+                                         Next
                                          Return Click_OK(Fm)
                                      End Function
         F.PrintCurrent_Btn.PerformClick()
@@ -238,7 +239,7 @@ Public Class ImportExportPrintTests
         ' cups-pdf makes the folder with its first file and writes the file in place (another job's may come too):
         ' the new files are read until one holds the whole list.
         Dim Text As String = ""
-        Dim Whole = Function() {"MIXP, ANNA", "MIXP2, BOB", "Two lines"}.All(Function(W) Text.Contains(W))
+        Dim Whole = Function() {"MIXP, ANNA", "MIXP2, BOB", "Two lines", "MIXP HOME"}.All(Function(W) Text.Contains(W))
         For I = 1 To 300
             For Each Made In If(IO.Directory.Exists(PDF), IO.Directory.GetFiles(PDF, "*.pdf"), {}).Except(Before)
                 Dim P = Process.Start(New ProcessStartInfo("pdftotext", """" & Made & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
@@ -252,6 +253,8 @@ Public Class ImportExportPrintTests
         Assert.Contains("MIXP, ANNA", Text)
         Assert.Contains("MIXP2, BOB", Text)
         Assert.Contains("Two lines", Text)
+        ' the facility column whole on the page
+        Assert.Contains("MIXP HOME", Text)
     End Sub
 
     <Fact>

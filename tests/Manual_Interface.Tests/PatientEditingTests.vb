@@ -177,7 +177,14 @@ Public Class PatientEditingTests
                                          D.Rx_No.Text = "RX9922"
                                          D.OK_Button.PerformClick()
                                      End Sub
-        Edit_Patient("MIEDITA", Sub(P) P.NewMEd_Button.PerformClick())
+        Dim Rx_Name As String = ""
+        Edit_Patient("MIEDITA", Sub(P)
+                                    P.NewMEd_Button.PerformClick()
+                                    ' the Rx Name column the screen shows (RXNAME) of the added row
+                                    Select_Med(P, "MIDRUGB")
+                                    Rx_Name = CStr(P.Med_GridView.SelectedRows(0).Cells(MM.Meds_Cols.FindIndex(Function(G) G.Colname = "RXNAME")).Value)
+                                End Sub)
+        Assert.Equal("MIDRUGB", Rx_Name)
         Assert.Equal("MIDRUGB|20 MG|CAP|2;0;0;0", SA("SELECT CONCAT_WS('|', NAME, DESCRIPTION, DRUG_FORM, INTAKE_TIME) FROM MEDS WHERE IDNO = 99201 AND RXNO = 'RX9922'"))
         ' change the first one's evening quantity, delete the new one
         Restart()
@@ -240,8 +247,10 @@ Public Class PatientEditingTests
         Assert.False(Fac.Facility_ID Is Nothing, "a facility is configured")
         Try
             SA("UPDATE PATIENT SET FACILITY_ID = '" & Fac.Facility_ID & "' WHERE IDNO = 99201")
+            Dim Med_Shown As String = ""
             Dialog_Actions("Delete_Discontinue") = Sub(Dlg)
                                                        Dim D = CType(Dlg, Zentaza.Delete_Discontinue)
+                                                       Med_Shown = D.Med_Data.Text
                                                        D.DateTimePicker1.Value = Today.AddDays(1)
                                                        D.OK_Button.PerformClick()
                                                    End Sub
@@ -249,6 +258,7 @@ Public Class PatientEditingTests
                                         Select_Med(P, "MIDRUGA")
                                         P.Del_Med_Button.PerformClick()
                                     End Sub)
+            Assert.Equal("MIDRUGA 10 MG", Med_Shown)
         Finally
             MM.Config.Common.Facilities.Remove(Fac)
         End Try
@@ -275,6 +285,124 @@ Public Class PatientEditingTests
         End Try
         Assert.Contains("MIDRUGA", Names)
         Assert.Equal("STD", SA("SELECT SPC_PROCESS FROM GROUPS WHERE IDNO = 99201"))
+    End Sub
+
+    <Fact>
+    Public Sub Groups_Of_Two_Intake_Times_Are_Saved_From_The_Open_Patient()
+        ' a second medication in group GR1, the groups on two intake-time sets
+        SA("INSERT INTO MEDS (IDNO, PILL_NO, RXNO, NDC, NAME, DESCRIPTION, DRUG_FORM, INTAKE_TIME, INSTRUCTIONS, REPEATABILITY, ON_HOLD, PROFILE_ONLY, MANUAL_INPUT, SPC_PROCESS, START_DATE, END_DATE) VALUES " &
+           "(99201, 2, 'RX9923', '99999000022', 'MIDRUGB', '20 MG', 'CAP', '0;1;0;0', 'TAKE TWO', 1, 'FALSE', 'N', 'Y', 'GR1', '2020-01-01', '2099-12-31')")
+        SA("INSERT INTO GROUPS (IDNO, SPC_PROCESS, INTAKE_TIMES) VALUES (99201, 'STD', 'Zentaza'), (99201, 'GR1', 'Zentaza')")
+        Start()
+        Dim Times As New Common.Non_SQL.Int_Times_Struc With {.Int_Name = "MIEDIT TIMES"}
+        MM.Config.Common.Intake_Times.Add(Times)
+        Dialog_Actions("Meds_Grouping") = Sub(Dlg)
+                                              Dim G = CType(Dlg, Zentaza.Meds_Grouping)
+                                              G.Int_Time_GR1.SelectedItem = "MIEDIT TIMES"
+                                              G.OK_Button.PerformClick()
+                                          End Sub
+        Dim Multiple As Boolean
+        Try
+            Edit_Patient("MIEDITA", Sub(P)
+                                        P.Int_Time_Cust.PerformClick()
+                                        Multiple = P.Mult_Intake_Times.Visible
+                                    End Sub)
+        Finally
+            MM.Config.Common.Intake_Times.Remove(Times)
+        End Try
+        Assert.True(Multiple)
+        Assert.Equal("MIEDIT TIMES", SA("SELECT INTAKE_TIMES FROM GROUPS WHERE IDNO = 99201 AND SPC_PROCESS = 'GR1'"))
+        Assert.Equal("0", SA("SELECT LOCKED FROM PATIENT WHERE IDNO = 99201"))
+    End Sub
+
+    <Fact>
+    Public Sub A_New_Patient_With_A_Medication_Opens_Again_In_Edit_And_Is_Released()
+        Start()
+        Dialog_Actions("DrugInfo") = Sub(Dlg)
+                                         Dim D = CType(Dlg, Zentaza.DrugInfo)
+                                         D.NDC_COde.Text = "99999000022"
+                                         D.Lookup_NDC.PerformClick()
+                                         D.Choose_Button.PerformClick()
+                                         D.AM_Qty.Value = 1
+                                         Check(D.AM_ListBox, 0)
+                                         D.OK_Button.PerformClick()
+                                     End Sub
+        Dialog_Actions("PatientInfo") = Sub(Dlg)
+                                            Dim P = CType(Dlg, Zentaza.PatientInfo)
+                                            P.LastNameTextBox.Text = "MIEDITMEDS"
+                                            P.FirstNameTextBox.Text = "NORA"
+                                            P.NewMEd_Button.PerformClick()
+                                            P.OK_Button.PerformClick()
+                                        End Sub
+        F.NewButton.PerformClick()
+        Dim Meds As Integer
+        Edit_Patient("MIEDITMEDS", Sub(P) Meds = P.Med_GridView.Rows.Count)
+        Assert.Equal(1, Meds)
+        Assert.Equal("0", SA("SELECT LOCKED FROM PATIENT WHERE LASTNAME = 'MIEDITMEDS'"))
+    End Sub
+
+    <Fact>
+    Public Sub A_Cancelled_New_On_An_Empty_Patient_Table_Leaves_The_Next_New_Its_Own_Number()
+        ' PATIENT empty for this test: its rows kept aside
+        SA("RENAME TABLE PATIENT TO PATIENT_MIKEEP")
+        SA("CREATE TABLE PATIENT LIKE PATIENT_MIKEEP")
+        Dim Ids As New List(Of Integer)
+        Try
+            Start()
+            For I As Integer = 1 To 2
+                Dialog_Actions("PatientInfo") = Sub(Dlg)
+                                                    Ids.Add(PI.IDNO)
+                                                    CType(Dlg, Zentaza.PatientInfo).Cancel_Button.PerformClick()
+                                                End Sub
+                F.NewButton.PerformClick()
+            Next
+        Finally
+            SA("DROP TABLE PATIENT")
+            SA("RENAME TABLE PATIENT_MIKEEP TO PATIENT")
+        End Try
+        Assert.Equal(2, Ids.Count)
+        Assert.True(Ids(1) > Ids(0))
+    End Sub
+
+    <Fact>
+    Public Sub Patient_Information_Shows_Its_Buttons_At_Its_First_Size()
+        Start()
+        Dim Grid_Bottom, Ok_Top, Ok_Bottom, Height As Integer
+        Edit_Patient("MIEDITA", Sub(P)
+                                    Grid_Bottom = P.Med_GridView.Bottom
+                                    Ok_Top = P.OK_Button.Top
+                                    Ok_Bottom = P.OK_Button.Bottom
+                                    Height = P.ClientSize.Height
+                                End Sub)
+        ' inside the window, not under the medications grid
+        Assert.InRange(Ok_Bottom, 1, Height)
+        Assert.True(Grid_Bottom < Ok_Top, "grid bottom " & Grid_Bottom & ", OK top " & Ok_Top)
+    End Sub
+
+    <Fact>
+    Public Sub One_Double_Click_On_A_Medication_Opens_It_Once_And_Keeps_The_Refills_Typed()
+        Start()
+        Dim Opened As Integer
+        Dim Answer As Action(Of Form) = Sub(Dlg)
+                                             Dim D = CType(Dlg, Zentaza.DrugInfo)
+                                             Opened += 1
+                                             D.Refills.Text = "7"
+                                             D.OK_Button.PerformClick()
+                                             Dialog_Actions("DrugInfo") = Answer
+                                         End Sub
+        Dialog_Actions("DrugInfo") = Answer
+        Edit_Patient("MIEDITA", Sub(P)
+                                    Select_Med(P, "MIDRUGA")
+                                    Dim Cell = P.Med_GridView.SelectedRows(0).Cells(MM.Meds_Cols.FindIndex(Function(G) G.Colname = "RXNAME"))
+                                    ' the events Mono's grid raises for one double-click on a cell
+                                    Dim Raise = Sub(Name As String, Args As Object) GetType(DataGridView).GetMethod(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(P.Med_GridView, {Args})
+                                    Raise("OnCellDoubleClick", New DataGridViewCellEventArgs(Cell.ColumnIndex, Cell.RowIndex))
+                                    Raise("OnCellContentDoubleClick", New DataGridViewCellEventArgs(Cell.ColumnIndex, Cell.RowIndex))
+                                    Raise("OnCellMouseDoubleClick", New DataGridViewCellMouseEventArgs(Cell.ColumnIndex, Cell.RowIndex, 3, 3, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)))
+                                    Dialog_Actions.Remove("DrugInfo")
+                                End Sub)
+        Assert.Equal(1, Opened)
+        Assert.Equal(7L, CLng(SA("SELECT REPEATABILITY FROM MEDS WHERE IDNO = 99201")))
     End Sub
 
     <Fact>
