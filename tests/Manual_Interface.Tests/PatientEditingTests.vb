@@ -84,6 +84,8 @@ Public Class PatientEditingTests
     ''' <summary>Answers every message box Yes (or closes it) and runs the queued dialog actions.</summary>
     Private Shared Function Answer_Message_Boxes(Texts As List(Of String)) As Windows.Forms.Timer
         Return Test_Support.Answer_Message_Boxes(Texts, True, 200, Sub(Fm)
+                                                                       ' the program's crash screen: noted and closed, so that the test goes on to fail
+                                                                       If Fm.Visible AndAlso TypeOf Fm Is Zentaza.Unhandled Then Texts.Add("UNHANDLED") : Fm.Close()
                                                                        If Fm.Visible AndAlso Dialog_Actions.ContainsKey(Fm.GetType.Name) Then
                                                                            Dim Act = Dialog_Actions(Fm.GetType.Name)
                                                                            Dialog_Actions.Remove(Fm.GetType.Name)
@@ -132,6 +134,20 @@ Public Class PatientEditingTests
         L.SelectedIndex = Item
     End Sub
 
+    ''' <summary>The next medication screen: drug MIDRUGB looked up by its NDC, Qty in the morning every day, OK.</summary>
+    Private Shared Sub Add_MIDRUGB_On_Next_DrugInfo(Qty As Integer, Rx_No As String)
+        Dialog_Actions("DrugInfo") = Sub(Dlg)
+                                         Dim D = CType(Dlg, Zentaza.DrugInfo)
+                                         D.NDC_COde.Text = "99999000022"
+                                         D.Lookup_NDC.PerformClick()
+                                         D.Choose_Button.PerformClick()
+                                         D.AM_Qty.Value = Qty
+                                         Check(D.AM_ListBox, 0)
+                                         D.Rx_No.Text = Rx_No
+                                         D.OK_Button.PerformClick()
+                                     End Sub
+    End Sub
+
     Private Shared Sub Select_Med(P As Zentaza.PatientInfo, Name As String)
         P.Med_GridView.ClearSelection()
         P.Med_GridView.Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells(PI.Loc_RxName).Value) = Name).Selected = True
@@ -166,17 +182,8 @@ Public Class PatientEditingTests
     <Fact>
     Public Sub Medications_Are_Added_Through_The_NDC_Lookup_Changed_And_Deleted()
         Start()
-        ' add: the NDC looked up in the drug database, one in the morning
-        Dialog_Actions("DrugInfo") = Sub(Dlg)
-                                         Dim D = CType(Dlg, Zentaza.DrugInfo)
-                                         D.NDC_COde.Text = "99999000022"
-                                         D.Lookup_NDC.PerformClick()
-                                         D.Choose_Button.PerformClick()
-                                         D.AM_Qty.Value = 2
-                                         Check(D.AM_ListBox, 0)
-                                         D.Rx_No.Text = "RX9922"
-                                         D.OK_Button.PerformClick()
-                                     End Sub
+        ' add: the NDC looked up in the drug database, two in the morning
+        Add_MIDRUGB_On_Next_DrugInfo(2, "RX9922")
         Dim Rx_Name As String = ""
         Edit_Patient("MIEDITA", Sub(P)
                                     P.NewMEd_Button.PerformClick()
@@ -318,15 +325,7 @@ Public Class PatientEditingTests
     <Fact>
     Public Sub A_New_Patient_With_A_Medication_Opens_Again_In_Edit_And_Is_Released()
         Start()
-        Dialog_Actions("DrugInfo") = Sub(Dlg)
-                                         Dim D = CType(Dlg, Zentaza.DrugInfo)
-                                         D.NDC_COde.Text = "99999000022"
-                                         D.Lookup_NDC.PerformClick()
-                                         D.Choose_Button.PerformClick()
-                                         D.AM_Qty.Value = 1
-                                         Check(D.AM_ListBox, 0)
-                                         D.OK_Button.PerformClick()
-                                     End Sub
+        Add_MIDRUGB_On_Next_DrugInfo(1, "")
         Dialog_Actions("PatientInfo") = Sub(Dlg)
                                             Dim P = CType(Dlg, Zentaza.PatientInfo)
                                             P.LastNameTextBox.Text = "MIEDITMEDS"
@@ -335,9 +334,15 @@ Public Class PatientEditingTests
                                             P.OK_Button.PerformClick()
                                         End Sub
         F.NewButton.PerformClick()
-        Dim Meds As Integer
-        Edit_Patient("MIEDITMEDS", Sub(P) Meds = P.Med_GridView.Rows.Count)
-        Assert.Equal(1, Meds)
+        Dim Shown As New List(Of Object)
+        Edit_Patient("MIEDITMEDS", Sub(P)
+                                       ' what the grid paints of the medication: its cells' formatted values
+                                       For Each C As DataGridViewCell In P.Med_GridView.Rows(0).Cells
+                                           Shown.Add(C.FormattedValue)
+                                       Next
+                                   End Sub)
+        Assert.DoesNotContain("UNHANDLED", Messages)
+        Assert.Contains("MIDRUGB", Shown)
         Assert.Equal("0", SA("SELECT LOCKED FROM PATIENT WHERE LASTNAME = 'MIEDITMEDS'"))
     End Sub
 
