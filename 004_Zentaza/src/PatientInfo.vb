@@ -24,7 +24,11 @@ Public Class PatientInfo
             Next
         End If
         Reset_Filternames()
-        If Manual_Config.PatientInfo_Size.Width > 0 Then Size = Manual_Config.PatientInfo_Size
+        ' The intake-time sets as Meds_Grouping lists them, for the patient's choice and the grouping.
+        Intake_Times.Items.Clear() : Intake_Times.Items.Add("-- Standard --")
+        For Each T As Int_Times_Struc In Config.Common.Intake_Times
+            Intake_Times.Items.Add(T.Int_Name)
+        Next
         Med_No_CB.Checked = Manual_Config.Med_No
         Med_Status.SelectedIndex = Math.Min(Math.Max(Manual_Config.Med_Status, 0), Med_Status.Items.Count - 1)
         Only_Show_Zentaza_Meds.Checked = Show_Zentaza_Only
@@ -81,6 +85,8 @@ Public Class PatientInfo
         End If
         Set_Intake_Times_View()
         Patient_Info_Add_Handlers()
+        ' Sized once its handlers are on: the medications grid is fitted above the buttons.
+        If Manual_Config.PatientInfo_Size.Width > 0 Then Size = Manual_Config.PatientInfo_Size
         Set_All_Patient_Change_Handlers()
         Updates_Made = False
         PatientInfo_Resize = False
@@ -142,7 +148,7 @@ Public Class PatientInfo
                             Dim V As Object = SQL.Rdr(Fields(Name))
                             Row(I) = If(TypeOf V Is Date, Format(V, "yyyy-MM-dd"), V.ToString)
                         Else
-                            Row(I) = ""
+                            Row(I) = If(Meds_Cols(I).View_Name.StartsWith("IS_"), No_Icon, "")
                         End If
                     Next
                     Row(Loc_Status) = ""
