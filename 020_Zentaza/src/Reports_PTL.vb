@@ -161,6 +161,12 @@ Public Class Reports_PTL
         For Each ctrl In PrintPreviewDialog1.Controls
             If ctrl.Name.ToString = "toolStrip1" Then
                 toolstp = ctrl
+            ElseIf TypeOf ctrl Is ToolBar Then
+                ' Mono's preview has a ToolBar, no ToolStrip, and its own print button prints
+                ' nothing: that button is taken by the replacement's handler. Removing first keeps
+                ' one handler on the reused dialog.
+                RemoveHandler CType(ctrl, ToolBar).ButtonClick, AddressOf Preview_ToolBar_Click
+                AddHandler CType(ctrl, ToolBar).ButtonClick, AddressOf Preview_ToolBar_Click
             End If
         Next
 
@@ -208,6 +214,13 @@ Public Class Reports_PTL
         PrintPreviewDialog1.Name = "Print Preview"
         Print_From_Memory()
         PrintPreviewDialog1.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The first button of Mono's preview toolbar is its print button.
+    ''' </summary>
+    Sub Preview_ToolBar_Click(sender As Object, e As ToolBarButtonClickEventArgs)
+        If e.Button Is CType(sender, ToolBar).Buttons(0) Then PrintPreviewDialog1_PreviewKeyDown(sender, e)
     End Sub
 
     ''' <summary>

@@ -319,6 +319,9 @@ Partial Module Main_Module
         End With
     End Function
 
+    ''' <summary>The med row dgv_Med_SelectedIndexChanged took last.</summary>
+    Private Med_Row_Taken As DataGridViewRow
+
     ''' <summary>
     ''' Rebuilds Pill_Days for the selected med row, shows its SIG, image and imprint, and lights
     ''' the pack cells.
@@ -330,6 +333,13 @@ Partial Module Main_Module
         Dim Parts() As String
         Dim Temp_Move_To_Fill As Boolean
 
+        ' Under Mono one pick with the mouse raises this at each step: the new row selected while
+        ' the old one still is, then once per cell of the old row unselected, the new row alone
+        ' selected each time. The first step with one row selected is taken, once, so the scan
+        ' dialog comes once.
+        If Form1.DGV_Med.SelectedRows.Count > 1 Then Exit Sub
+        If Form1.DGV_Med.SelectedRows.Count = 1 AndAlso Form1.DGV_Med.SelectedRows(0) Is Med_Row_Taken Then Exit Sub
+        Med_Row_Taken = If(Form1.DGV_Med.SelectedRows.Count = 1, Form1.DGV_Med.SelectedRows(0), Nothing)
         Form1.tabcontrol1.Enabled = False
         Clear_Matrix_View(Form1.Hist_Nb_Cells.Text)
         Flash_Pass_Number = 1

@@ -114,7 +114,10 @@ Partial Module Main_Module
                     If M_Line.Rx_NDCNo.Trim.Length >= 9 Then
                         For j = 0 To NDC_Rack_List.Count - 1
                             'Row found -> recup Drawer No -> yes
-                            If NDC_Rack_List(j).NDC = M_Line.Rx_NDCNo.Trim.Substring(0, 9) Then
+                            ' As in Send_Rack_NDC: the first nine characters at level 9, the whole
+                            ' trimmed code at level 11.
+                            If (NDC_Rack_List(j).NDC = M_Line.Rx_NDCNo.Trim.Substring(0, 9) And Config.Common.PTL_NDC_Level = 9) Or
+                                (NDC_Rack_List(j).NDC = M_Line.Rx_NDCNo.Trim And Config.Common.PTL_NDC_Level = 11) Then
                                 p_rack = NDC_Rack_List(j)
                                 Exit For
                             End If

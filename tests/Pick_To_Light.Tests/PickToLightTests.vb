@@ -173,6 +173,16 @@ Public Class PickToLightTests
     End Sub
 
     <Fact>
+    Public Sub Packs_Marked_As_Filled_Record_The_Drawer_Each_Medication_Came_From()
+        Select_Label()
+        Scan_Drawer_5_And_Select_Aspirin()
+        Select_Med(1)
+        Select_Med(2)
+        F.Pack_filled.PerformClick()
+        Assert.Equal("5|B1", Hist("SELECT CONCAT(DRAWER_NO, '|', BATCH) FROM PTL_RACK_STATS WHERE PATIENT_NAME = 'PTLTEST, JOHN' AND MED_NAME = 'ASPIRIN'", "DISPSTATS"))
+    End Sub
+
+    <Fact>
     Public Sub Device_Discovery_Shows_Which_Devices_Answer()
         Assert.Equal("Connected", F.PTL32_Board_Status.Text)
         File.WriteAllLines(Path.Combine(Devices, "devices"), {"C", "R"})
@@ -211,7 +221,12 @@ Public Class PickToLightTests
     Public Sub The_Rack_Setup_Report_Prints_To_PDF()
         Dim Pdf_Dir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim Before As Integer = If(Directory.Exists(Pdf_Dir), Directory.GetFiles(Pdf_Dir).Length, 0)
-        Using Preview = When_Open(Of PrintPreviewDialog)(Sub(D) Zentaza.My.MyProject.Forms.Reports_PTL.PrintPreviewDialog1_PreviewKeyDown(D, EventArgs.Empty))
+        ' The preview's own print button: under Mono the first button of its ToolBar.
+        Using Preview = When_Open(Of PrintPreviewDialog)(Sub(D)
+                                                             Dim Bar As ToolBar = D.Controls.OfType(Of ToolBar).First
+                                                             Bar.GetType.GetMethod("OnButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Bar, {New ToolBarButtonClickEventArgs(Bar.Buttons(0))})
+                                                             D.Close()
+                                                         End Sub)
             Using Tm = When_Open(Of Zentaza.Reports_PTL)(Sub(D)
                                                                 If D.Rpt_Rack_Setup.Checked Then D.Close() : Exit Sub
                                                                 D.Rpt_Rack_Setup.Checked = True

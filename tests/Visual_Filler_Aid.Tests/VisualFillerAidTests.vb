@@ -253,6 +253,31 @@ Public Class VisualFillerAidTests
     End Sub
 
     <Fact>
+    Public Sub A_Medication_Picked_With_The_Mouse_Asks_For_Its_Bottle_Once()
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 1, .Color = "Green"})
+        MM.Config.Common.Visual_Filler_NDC_Chk = True
+        Select_Label("VFATEST, JOHN")
+        Dim Asked As Integer = 0
+        Using Tm = When_Open(Of Zentaza.NDC_Validation)(Sub(D)
+                                                               Asked += 1
+                                                               D.Pill_Bottle.Text = "300000000001"     ' UPC of NDC 0000000000(1)
+                                                           End Sub, Each_Time:=True)
+            Press_Mouse_On_Med(1)
+            Press_Mouse_On_Med(0)
+        End Using
+        Assert.Equal(2, Asked)
+        Assert.Equal(2, MM.Meds_Flashed)
+        Assert.True(MM.PTL_Matrix(0, 16))                       ' ASPIRIN's morning, day 1
+    End Sub
+
+    ''' <summary>A press of the left mouse button on a med row, as the grid takes it from the mouse.</summary>
+    Private Shared Sub Press_Mouse_On_Med(Index As Integer)
+        Dim Cell As Rectangle = F.DGV_Med.GetCellDisplayRectangle(0, Index, False)
+        F.DGV_Med.GetType.GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(F.DGV_Med, {New MouseEventArgs(MouseButtons.Left, 1, Cell.X + 5, Cell.Y + 5, 0)})
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
     Public Sub A_Configuration_Changed_Elsewhere_Is_Reloaded_At_The_Next_Label()
         MM.Config.Common.Visual_Filler_Color_Use = "CHANGED"
         MM.Config_Change = True
