@@ -175,9 +175,9 @@ Public Class PickToLightTests
     <Fact>
     Public Sub Packs_Marked_As_Filled_Record_The_Drawer_Each_Medication_Came_From()
         Select_Label()
-        Scan_Drawer_5_And_Select_Aspirin()
-        Select_Med(1)
         Select_Med(2)
+        Select_Med(1)
+        Scan_Drawer_5_And_Select_Aspirin()
         F.Pack_filled.PerformClick()
         Assert.Equal("5|B1", Hist("SELECT CONCAT(DRAWER_NO, '|', BATCH) FROM PTL_RACK_STATS WHERE PATIENT_NAME = 'PTLTEST, JOHN' AND MED_NAME = 'ASPIRIN'", "DISPSTATS"))
     End Sub
