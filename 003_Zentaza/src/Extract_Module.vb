@@ -32,12 +32,18 @@ Public Module Extract_Module
         Conversion_Progress.File_Name.Text = Extract
         Conversion_Progress.Show()
         Common.DoEvents()
-        Ret_Struc = Convert_Extract(Extract, WorkFile)
-        Conversion_Progress.Close()
+        Try
+            Ret_Struc = Convert_Extract(Extract, WorkFile)
+        Finally
+            Conversion_Progress.Close()
+        End Try
 
         If Ret_Struc.Warnings IsNot Nothing AndAlso Ret_Struc.Warnings.Count > 0 Then
             Conversion_Error_Dlg.Error_List = Ret_Struc
             Conversion_Error_Dlg.ShowDialog()
+        ElseIf Not Ret_Struc.Valid Then
+            ' A failure with no warning of the extract's format: its Zentaza-format lines are in the Error Report.
+            MsgBox("Extract File " & Extract & " could not be converted" & vbCrLf & String.Join(vbCrLf, Ret_Struc_Zentaza.Warnings.Select(Function(W) W.Message)), MsgBoxStyle.Critical, "Conversion Error")
         End If
         If Not Ret_Struc.Valid Then Exit Sub
 
@@ -55,6 +61,8 @@ Public Module Extract_Module
     ''' </summary>
     Public Function Convert_Extract(ByVal Extract As String, ByVal OutFile As String) As Return_Convert_Struc_V2
         Dim Ret As New Return_Convert_Struc_V2 With {.Valid = True, .Field_List = New List(Of Interface_Fields), .Warnings = New List(Of Interface_Conversion_Message)}
+        Ret_Struc_Zentaza = New Return_Convert_Zentaza_Struc With {.P_Line = New List(Of Interface_Fields), .F_Line = New List(Of Interface_Fields),
+            .M_Line = New List(Of Interface_Fields), .Warnings = New List(Of Zentaza_Conversion_Message)}
         Select Case Config.Common.Interface_Name
             Case "McKesson", "Enterprise Rx"
                 Ret = New McKesson().executeTranslate(Extract, OutFile, Config)

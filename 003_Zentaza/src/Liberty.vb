@@ -63,8 +63,8 @@ Public Class Liberty
     ''' Reads the export record by record, keyed on the first non-blank character. P and F lines are
     ''' copied through encrypted. Each M line's D lines are collected into DTQ. Once the next F or M
     ''' line or the end of the file is reached, those doses are written as one or more encrypted
-    ''' copies of the M line. Any exception on a line sets Valid to False, and the loop carries on
-    ''' with the next line.
+    ''' copies of the M line. Any exception on a line sets Valid to False and adds an error on its
+    ''' lines to Ret_Struc_Zentaza, and the loop carries on with the next line.
     ''' </summary>
     Public Function executeTranslate(ByVal infile As String, _
                                   ByVal outputFile As String, ByVal Cfg As Config_Struc) As Return_Convert_Struc_V2
@@ -77,6 +77,7 @@ Public Class Liberty
         Dim F_SIG As String = ""
         Dim Return_Struc As Return_Convert_Struc_V2
         Dim fltr_doses As Boolean
+        Dim P_Ln, F_Ln, M_Ln As String
 
 
         Return_Struc.Warnings = New List(Of Interface_Conversion_Message)
@@ -111,6 +112,7 @@ Public Class Liberty
                 ln = Instream.ReadLine
                 If ln.Trim.Length > 0 Then
                     If ln.Trim.Substring(0, 1) = "P" Then
+                        P_Ln = ln
                         outStream.WriteLine(Cmn_NonSQL.AES_Encrypt(ln))
                     ElseIf ln.Trim.Substring(0, 1) = "F" Then
                         ' Writes the previous medication's doses before F_Line is replaced,
@@ -126,6 +128,7 @@ Public Class Liberty
                             Next
                         End If
                         outStream.WriteLine(Cmn_NonSQL.AES_Encrypt(ln))
+                        F_Ln = ln : M_Ln = Nothing
                         ' The new F line's facility and config apply only to medications read
                         ' after it.
                         F_Line = Common.Read_F_Line(ln, Cfg.Std.Monthly_Fill, Cfg.Std.NbDays_Default)
@@ -143,6 +146,7 @@ Public Class Liberty
                                 outStream.WriteLine(Cmn_NonSQL.AES_Encrypt(Cmn_NonSQL.Build_TextLine_From_M_Line(M_Line)))
                             Next
                         End If
+                        M_Ln = ln
                         ' Substring(1) drops the leading record letter before parsing.
                         M_Line = Common.Read_M_Line(ln.Substring(1, ln.Length - 1), False)
 
@@ -204,6 +208,9 @@ Public Class Liberty
 
             Catch ex As Exception
                 Return_Struc.Valid = False
+                ' The line at fault goes to the Error Report with the P, F and M lines it belongs to; a D
+                ' line's dose was meant for the M line's intake code (its 8th field).
+                Add_Zentaza_Warning(P_Ln, F_Ln, M_Ln, If(ln.Trim.StartsWith("D"), 7, -1), ln.Trim & " : " & ex.Message)
             End Try
         Loop Until Instream.EndOfStream
 
@@ -230,6 +237,24 @@ Public Class Liberty
         Return Return_Struc
 
     End Function
+    ''' <summary>
+    ''' Adds an error to Ret_Struc_Zentaza on the Zentaza-format lines P, F and M (Nothing: none),
+    ''' their fields named by letter and position ("M8": the M line's 8th field).
+    ''' </summary>
+    Private Sub Add_Zentaza_Warning(P As String, F As String, M As String, M_Field As Integer, Message As String)
+        Dim Row As Func(Of String, List(Of Interface_Fields), List(Of String)) =
+            Function(Line, Fields)
+                If Line Is Nothing Then Return Nothing
+                Dim Values As List(Of String) = Line.Trim.Substring(1).Split(","c).ToList
+                Do While Fields.Count < Values.Count
+                    Fields.Add(New Interface_Fields With {.Field_Name = Line.Trim.Substring(0, 1) & (Fields.Count + 1)})
+                Loop
+                Return Values
+            End Function
+        Ret_Struc_Zentaza.Warnings.Add(New Zentaza_Conversion_Message With {.P_Error_Row = Row(P, Ret_Struc_Zentaza.P_Line), .P_Error_Field = -1,
+            .F_Error_Row = Row(F, Ret_Struc_Zentaza.F_Line), .F_Error_Field = -1, .M_Error_Row = Row(M, Ret_Struc_Zentaza.M_Line),
+            .M_Error_Field = M_Field, .Message = Message, .Severity = 2})
+    End Sub
     ''' <summary>
     ''' Joins the four slot codes as morning;noon;evening;bedtime. If any slot has varying
     ''' quantities, the days are regrouped into several codes joined by "||". For example, morning 1

@@ -10,7 +10,7 @@ Module Print_Requests
 
     ''' <summary>The request files, in the order they are taken.</summary>
     Public ReadOnly Request_Files As String() = {"\DSPREPRINT.TXT", "\DSPORIG.TXT", "\DISPMANUAL.TXT", "\ZENTAZA_MVR.TXT", "\ZENTAZA_MDC.TXT", "\DSPCALENDAR.TXT"}
-    ''' <summary>The types of a reprint request whose pages DispBatch draws (MVR has its own).</summary>
+    ''' <summary>The types of a reprint request whose pages DispBatch draws (MVR: Print_MVR).</summary>
     Public ReadOnly Printed_Types As String() = {"QOH", "CSMDR"}
     ''' <summary>What each request printed, or why it did not ("time|file|type|result").</summary>
     Public Print_Events As New List(Of String)
@@ -99,25 +99,25 @@ Module Print_Requests
     ''' <summary>
     ''' A reprint/original/manual request: blocks of F line, "T type", "I file|time" and M lines
     ''' (Reprint, Manual Interface, tray validation), or "T MVR" and V lines (the MVR generators).
+    ''' The MVR blocks print together as one MVR, their M lines written as the generators' V lines.
     ''' </summary>
     Private Sub Print_Request(FileName As String)
         Dim Lines As List(Of String) = Read_Request(FileName)
         Dim Req As String = IO.Path.GetFileName(FileName)
-        If Request_Type(Lines) = "MVR" Then
-            DataFile = FileName
-            Fill_MVR_Struc_New()
-            If MVR_List_New.Count = 0 Then Fill_MVR_Struc_Old() : MVR_Type = "OLD"
-            MVR_Print_Count = 0
-            Print_Report("MVR", False, Req)
+        If Request_Type(Lines) = "MVR" AndAlso Not Lines(0).StartsWith("F") Then
+            Print_MVR(FileName, Req)
             Exit Sub
         End If
         Dim FLine As String = Nothing
         Dim Kind As String = ""
         Dim MLines As New List(Of String)
+        Dim MVR_Lines As New List(Of String)
         For Each L As String In Lines.Concat({"F"})
             If L.StartsWith("F") Then
                 If FLine IsNot Nothing Then
-                    If Array.IndexOf(Printed_Types, Kind) >= 0 Then
+                    If Kind = "MVR" Then
+                        MVR_Lines.AddRange(MLines.Select(Function(M) Cmn_NonSQL.AES_Encrypt("V|F" & FLine & "|" & M)))
+                    ElseIf Array.IndexOf(Printed_Types, Kind) >= 0 Then
                         Load_Request_Patient(FLine, MLines)
                         CSMDR_Pos = 1
                         QOH_Rx_Start = 1
@@ -135,6 +135,21 @@ Module Print_Requests
                 MLines.Add(L)
             End If
         Next
+        If MVR_Lines.Count > 0 Then
+            Dim MVR_File As String = IO.Path.GetTempFileName
+            IO.File.WriteAllLines(MVR_File, MVR_Lines)
+            Print_MVR(MVR_File, Req)
+            IO.File.Delete(MVR_File)
+        End If
+    End Sub
+
+    ''' <summary>An MVR file of V lines (MVR_Report reads it as DataFile), printed.</summary>
+    Private Sub Print_MVR(FileName As String, Req As String)
+        DataFile = FileName
+        Fill_MVR_Struc_New()
+        If MVR_List_New.Count = 0 Then Fill_MVR_Struc_Old() : MVR_Type = "OLD"
+        MVR_Print_Count = 0
+        Print_Report("MVR", False, Req)
     End Sub
 
     ''' <summary>The calendar of the Manual Interface (Calendar_Print reads the file).</summary>
