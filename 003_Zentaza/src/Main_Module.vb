@@ -232,6 +232,15 @@ Public Module Main_Module
     ''' </summary>
     Public Sub PrintPreview_Click()
         Dim Preview As New PrintPreviewDialog With {.Document = PrintDocument1, .WindowState = FormWindowState.Maximized}
+        ' Mono's preview has a ToolBar whose Print button (the first) prints nothing, and leaves its
+        ' preview controller on the document: the button prints here, to the printer.
+        For Each Bar As ToolBar In Preview.Controls.OfType(Of ToolBar)
+            AddHandler Bar.ButtonClick, Sub(S, E)
+                                            If Bar.Buttons.IndexOf(E.Button) <> 0 Then Exit Sub
+                                            PrintDocument1.PrintController = New Printing.StandardPrintController
+                                            PrintDocument1.Print()
+                                        End Sub
+        Next
         Preview.ShowDialog()
     End Sub
 

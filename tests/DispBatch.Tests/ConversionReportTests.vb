@@ -32,11 +32,16 @@ Partial Public Class PrintRequestTests
         Dim Extract As String = Path.GetTempFileName
         File.WriteAllLines(Extract, {"P,,,,,,", F_Text, M_Texts(0), "D,2026-12-32 08:00,1"})
         Dim Listed As New List(Of String)
-        ' The preview's drawing keeps Mono's timers from firing: its print is posted instead, again until it is open.
+        ' The preview's drawing keeps Mono's timers from firing: its Print button is posted instead, again until it is open, once it has drawn.
+        Dim Click_Print As Action(Of PrintPreviewDialog) = Sub(P)
+                                                               P.PrintPreviewControl.Refresh()
+                                                               Dim Bar As ToolBar = P.Controls.OfType(Of ToolBar).First
+                                                               GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Bar, {New ToolBarButtonClickEventArgs(Bar.Buttons(0))})
+                                                           End Sub
         Dim Print_Preview As Action = Nothing
         Print_Preview = Sub()
                             Dim P As PrintPreviewDialog = Application.OpenForms.OfType(Of PrintPreviewDialog).FirstOrDefault(Function(D) D.Visible)
-                            If P Is Nothing Then Zentaza.My.MyProject.Forms.Conversion_Zentaza_Error_Dlg.BeginInvoke(Print_Preview) Else P.Document.Print() : P.Close()
+                            If P Is Nothing Then Zentaza.My.MyProject.Forms.Conversion_Zentaza_Error_Dlg.BeginInvoke(Print_Preview) Else Click_Print(P) : P.Close()
                         End Sub
         Dim Report As Timer = When_Open(Of Conversion_Zentaza_Error_Dlg)(
             Sub(F)
