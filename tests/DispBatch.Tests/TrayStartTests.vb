@@ -148,14 +148,21 @@ Public Class TrayStartTests
         Console.SetOut(Out)
         Try
             Start_Tray()
-            ' The listener binds the machine's first 192.* address (a pharmacy LAN's), which no run
-            ' here may reach: the tray's listener runs its accept loop on loopback instead.
+            ' The listener binds this machine's first 192.* address; on a machine without one (none was
+            ' started) the tray's listener runs its accept loop on loopback.
             Dim Listener As Object = HL7_Listener
             Assert.NotNull(Listener)
-            Listener.GetType.GetField("localIpV4", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Listener, IPAddress.Loopback)
-            Dim Loop_Thread As New Threading.Thread(Sub() Listener.GetType.GetMethod("ListenForClients", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Listener, Nothing)) With {.IsBackground = True}
-            Loop_Thread.Start()
-            Assert.Equal("OK", Send(IPAddress.Loopback, 4445, "MSH|^~\&|PIONEERRX|PHARMACY|ZENTAZA|TRAY|20261215||RDS^O13|1|P|2.5"))
+            Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim Address As IPAddress = Listener.GetType.GetField("localIpV4", Flags).GetValue(Listener)
+            Dim Loop_Thread As Threading.Thread = Listener.GetType.GetField("listenThread", Flags).GetValue(Listener)
+            If Address Is Nothing Then
+                Address = IPAddress.Loopback
+                Listener.GetType.GetField("localIpV4", Flags).SetValue(Listener, Address)
+                Loop_Thread = New Threading.Thread(Sub() Listener.GetType.GetMethod("ListenForClients", Flags).Invoke(Listener, Nothing))
+                Loop_Thread.Start()
+            End If
+            Loop_Thread.IsBackground = True     ' its loop never ends: the test run may end around it
+            Assert.Equal("OK", Send(Address, 4445, "MSH|^~\&|PIONEERRX|PHARMACY|ZENTAZA|TRAY|20261215||RDS^O13|1|P|2.5"))
             Wait_For(Function() Out.ToString.Contains("MSH|"))
         Finally
             Console.SetOut(Std_Out)
