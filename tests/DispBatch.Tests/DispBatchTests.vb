@@ -54,7 +54,7 @@ Public Class DispBatchTests
         Sql("DELETE FROM BAA", "", "DISPSTATS")
     End Sub
 
-    Private Shared Function Sql(Text As String, Optional Value As String = "", Optional DB As String = "DISPCFG") As Object
+    Friend Shared Function Sql(Text As String, Optional Value As String = "", Optional DB As String = "DISPCFG") As Object
         Return Run_Sql(Main_Module.Common, DB, Text, "@VALUE", Value)
     End Function
 

@@ -38,7 +38,7 @@ Public Class ServerExchangeTests
     End Function
 
     ''' <summary>Lets the tray's message loop run until Done holds or Seconds pass.</summary>
-    Private Shared Function Wait_For(Done As Func(Of Boolean), Optional Seconds As Integer = 120) As Boolean
+    Friend Shared Function Wait_For(Done As Func(Of Boolean), Optional Seconds As Integer = 120) As Boolean
         Dim Until As Date = Now.AddSeconds(Seconds)
         Do Until Done() OrElse Now > Until
             Application.DoEvents() : Threading.Thread.Sleep(100)

@@ -20,16 +20,12 @@ Public Class TrayStartTests
         Main_Module.Common.Create_Databases()
         Main_Module.Common.Validate_All_Databases(Nothing)
         DispBatchTests.Close_Tray()
-        Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMACIST', @VALUE, 0, 'Y')", Pharmacist)
+        DispBatchTests.Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMACIST', @VALUE, 0, 'Y')", Pharmacist)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         DispBatchTests.Close_Tray()
     End Sub
-
-    Private Shared Function Sql(Text As String, Optional Value As String = "", Optional DB As String = "DISPCFG") As Object
-        Return Run_Sql(Main_Module.Common, DB, Text, "@VALUE", Value)
-    End Function
 
     ''' <summary>Scrolls the agreement to its last line and leaves the box, as the reader does.</summary>
     Private Shared Sub Read_To_End(Form As Form, Box As RichTextBox)
@@ -39,24 +35,16 @@ Public Class TrayStartTests
         Form.GetType.GetMethod("RichTextBox1_Leave", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Form, {Box, EventArgs.Empty})
     End Sub
 
-    ''' <summary>Runs Act until it holds or a minute has passed, the tray's timer ticking meanwhile.</summary>
-    Private Shared Sub Wait_For(Act As Func(Of Boolean))
-        Dim Until As Date = Now.AddSeconds(60)
-        Do Until Act() OrElse Now > Until
-            Application.DoEvents() : Threading.Thread.Sleep(100)
-        Loop
-    End Sub
-
     ''' <summary>Sends Msg to Address:Port once something listens there; the reply's first two bytes.</summary>
     Private Shared Function Send(Address As IPAddress, Port As Integer, Msg As String) As String
         Dim Client As Sockets.TcpClient = Nothing
-        Wait_For(Function()
-                     Try
-                         Client = New Sockets.TcpClient(Address.ToString, Port)
-                     Catch ex As Sockets.SocketException
-                     End Try
-                     Return Client IsNot Nothing
-                 End Function)
+        ServerExchangeTests.Wait_For(Function()
+                                         Try
+                                             Client = New Sockets.TcpClient(Address.ToString, Port)
+                                         Catch ex As Sockets.SocketException
+                                         End Try
+                                         Return Client IsNot Nothing
+                                     End Function, 60)
         Assert.NotNull(Client)
         Using Client
             Dim Bytes As Byte() = Text.Encoding.ASCII.GetBytes(Msg)
@@ -101,7 +89,7 @@ Public Class TrayStartTests
     <Fact>
     Public Sub Modify_Password_Changes_The_Tray_Users_Password()
         If Query("SELECT USER_ID FROM DISPSECU.USERS WHERE LOGON_USER_ID = 'Public'").Count = 0 Then
-            Sql("INSERT INTO USERS (USER_ID, LOGON_USER_ID, USER_NAME, KEEP_FLG, EMAIL_ADDR, PASSWORD, NEW_FLG, LAST_TMST, MOD_USERID) VALUES (3, 'Public', 'Public', 'Y', '', 'Public', 'N', '', '')", "", "DISPSECU")
+            DispBatchTests.Sql("INSERT INTO USERS (USER_ID, LOGON_USER_ID, USER_NAME, KEEP_FLG, EMAIL_ADDR, PASSWORD, NEW_FLG, LAST_TMST, MOD_USERID) VALUES (3, 'Public', 'Public', 'Y', '', 'Public', 'N', '', '')", "", "DISPSECU")
         End If
         Try
             Start_Tray()
@@ -124,26 +112,26 @@ Public Class TrayStartTests
             Assert.Equal("Successful password change.", Result)
             Assert.Equal("Tray-Pw-7", Query("SELECT PASSWORD FROM DISPSECU.USERS WHERE LOGON_USER_ID = 'Public'").Single)
         Finally
-            Sql("UPDATE USERS SET PASSWORD = 'Public' WHERE LOGON_USER_ID = 'Public'", "", "DISPSECU")
+            DispBatchTests.Sql("UPDATE USERS SET PASSWORD = 'Public' WHERE LOGON_USER_ID = 'Public'", "", "DISPSECU")
         End Try
     End Sub
 
     <Fact>
     Public Sub Refresh_Sent_To_The_Tray_Socket_Reloads_The_Configuration()
         Start_Tray()
-        Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMACIST', @VALUE, 0, 'Y')", Pharmacist & " Refresh")
+        DispBatchTests.Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMACIST', @VALUE, 0, 'Y')", Pharmacist & " Refresh")
         Application.DoEvents()
         Assert.DoesNotContain(Pharmacist & " Refresh", Config.Common.Pharmacist)
         Send(Dns.GetHostEntry(Environment.MachineName).AddressList(0), Refresh_Port, "REFRESH")
-        Wait_For(Function() Config.Common.Pharmacist.Contains(Pharmacist & " Refresh"))
+        ServerExchangeTests.Wait_For(Function() Config.Common.Pharmacist.Contains(Pharmacist & " Refresh"), 60)
         Assert.Contains(Pharmacist & " Refresh", Config.Common.Pharmacist)
     End Sub
 
     <Fact>
     Public Sub HL7_Message_Sent_To_The_Tray_Listener_Is_Printed_And_Answered_OK()
         Dim Saved As List(Of String) = Query("SELECT VALUECHAR FROM DISPCFG.CMN_CONFIG WHERE ITEM = 'INTERFACE'")
-        Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'INTERFACE'")
-        Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('INTERFACE', 'PioneerRx', 0, 'Y')")
+        DispBatchTests.Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'INTERFACE'")
+        DispBatchTests.Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('INTERFACE', 'PioneerRx', 0, 'Y')")
         Dim Out As New StringWriter, Std_Out As TextWriter = Console.Out
         Console.SetOut(Out)
         Try
@@ -163,12 +151,12 @@ Public Class TrayStartTests
             End If
             Loop_Thread.IsBackground = True     ' its loop never ends: the test run may end around it
             Assert.Equal("OK", Send(Address, 4445, "MSH|^~\&|PIONEERRX|PHARMACY|ZENTAZA|TRAY|20261215||RDS^O13|1|P|2.5"))
-            Wait_For(Function() Out.ToString.Contains("MSH|"))
+            ServerExchangeTests.Wait_For(Function() Out.ToString.Contains("MSH|"), 60)
         Finally
             Console.SetOut(Std_Out)
-            Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'INTERFACE'")
+            DispBatchTests.Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'INTERFACE'")
             For Each V In Saved
-                Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('INTERFACE', @VALUE, 0, 'Y')", V)
+                DispBatchTests.Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('INTERFACE', @VALUE, 0, 'Y')", V)
             Next
         End Try
         Assert.Contains("You received the following message : MSH|^~\&|PIONEERRX|", Out.ToString)
