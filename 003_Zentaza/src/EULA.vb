@@ -99,6 +99,7 @@ Public Class EULA
             CheckBox1.Visible = False
             Accepted_By_Lbl.Visible = True
             Accepted_By.Text = License.EULA_Accepted_By
+            Accepted_By.Visible = True
             License_Accepted.Visible = True
             e_Sign_lbl.Visible = False
             E_SIGN.Visible = False

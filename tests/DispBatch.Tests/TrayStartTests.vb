@@ -78,12 +78,24 @@ Public Class TrayStartTests
     Public Sub Signed_Off_Agreements_Are_Stored_And_Shown_Accepted()
         Dim L As License_Details = DispBatchTests.Open_Licence_Details()
         Assert.Equal("No", L.Accepted.Text)
+        ' About's License Agreement shows the one EULA dialog each time, before the sign-off and after it
+        ' (About reloads the licence when License Details closes).
+        Dim Seen As New List(Of String)
+        Dim Tm = When_Open(Of EULA)(Sub(E)
+                                        Seen.Add(E.Accepted_By.Visible & "|" & E.Accepted_By.Text)
+                                        E.Close()
+                                    End Sub, True)
+        Zentaza.My.MyProject.Forms.EULA.ShowDialog()
         L.Signoff_EULA.PerformClick()
         L.Signoff_BAA.PerformClick()
         Assert.StartsWith("Yes, dated", L.Accepted.Text)
         Assert.StartsWith("Yes, dated", L.BAA_Accepted.Text)
         Assert.Equal("Y|Fax", Query("SELECT ACCEPTED, ACCEP_BY FROM DISPSTATS.EULA").Single)
         Assert.Equal("Y|Fax Fax", Query("SELECT ACCEPTED, ACCEP_BY FROM DISPSTATS.BAA").Single)
+        License = Main_Module.Common.Get_Current_License(Machine_GUID)
+        Zentaza.My.MyProject.Forms.EULA.ShowDialog()
+        Tm.Dispose()
+        Assert.Equal({"False|", "True|Fax"}, Seen)
     End Sub
 
     <Fact>
