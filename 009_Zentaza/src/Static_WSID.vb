@@ -21,6 +21,7 @@ Public Class Static_WSID
     Public Sub Save_Static_WSID(WS As String)
 
         Common.Save_Local_Config_Element("STATIC WS_ID", WS, 0, "Y")
+        Config.Common.Static_Machine_GUID = WS
     End Sub
 
 

@@ -401,12 +401,22 @@ Public Class ZentazaConfigDialogTests
                                    D.OK_Button.PerformClick()
                                End Sub)
         F.SetStaticWorkStationIDToolStripMenuItem.PerformClick()
+        ' Opened again in the same session it shows the id just saved, and LCL_CONFIG keeps it.
+        Dim Again As String = ""
+        Secure()
+        Answer(Of Static_WSID)(Sub(D)
+                                   Again = D.WS_ID.Text
+                                   D.OK_Button.PerformClick()
+                               End Sub)
+        F.SetStaticWorkStationIDToolStripMenuItem.PerformClick()
         ' The gate owns the refusal's message box: both are disposed now, not finalized at unload (Mono's finalizer then lays out freed fonts).
         Zentaza.My.MyProject.Forms.Secure_Access = Nothing
+        Dim Stored As String = Local_Value("STATIC WS_ID", "VALUECHAR")
+        If Kept = "" Then Common_Module.Common.Save_Local_Config_Element("STATIC WS_ID", "", 0, "Y") : Common_Module.Config.Common.Static_Machine_GUID = ""
         Assert.Empty(Answers)
         Assert.Equal(32, Id.Length)
-        Assert.Equal(Id, Local_Value("STATIC WS_ID", "VALUECHAR"))
-        If Kept = "" Then Common_Module.Common.Save_Local_Config_Element("STATIC WS_ID", "", 0, "Y")
+        Assert.Equal(Id, Again)
+        Assert.Equal(Id, Stored)
         Dim Mail As String = Mail_With(Id, Since)
         Assert.NotNull(Mail)
         Assert.Contains("owner@pharmacy.test", Mail)
