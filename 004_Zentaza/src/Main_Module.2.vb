@@ -130,7 +130,7 @@ Partial Module Main_Module
         L.Clear()
         If Text.Length > 0 Then L.AddRange(Split(Text, Sep))
         For I As Integer = 0 To L.Count - 1
-            If L(I).Trim.Length = 0 And Dflt.Length > 0 Then L(I) = Dflt
+            If L(I).Trim.Length = 0 And Len(Dflt) > 0 Then L(I) = Dflt
         Next
         While L.Count < Count : L.Add(If(Dflt, "")) : End While
     End Sub

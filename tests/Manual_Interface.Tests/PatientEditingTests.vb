@@ -323,7 +323,7 @@ Public Class PatientEditingTests
     End Sub
 
     <Fact>
-    Public Sub A_New_Patient_With_A_Medication_Opens_Again_In_Edit_And_Is_Released()
+    Public Sub A_New_Patient_With_A_Medication_Opens_Again_In_Edit_With_Its_Medication_And_Is_Released()
         Start()
         Add_MIDRUGB_On_Next_DrugInfo(1, "")
         Dialog_Actions("PatientInfo") = Sub(Dlg)
@@ -335,14 +335,25 @@ Public Class PatientEditingTests
                                         End Sub
         F.NewButton.PerformClick()
         Dim Shown As New List(Of Object)
+        ' the medication (its hours saved, no facility's hours to default to) opened: a second intake time in the evening
+        Dialog_Actions("DrugInfo") = Sub(Dlg)
+                                         Dim D = CType(Dlg, Zentaza.DrugInfo)
+                                         D.New_Time.PerformClick()
+                                         D.Ev_Qty.Value = 1
+                                         Check(D.Ev_ListBox, 0)
+                                         D.OK_Button.PerformClick()
+                                     End Sub
         Edit_Patient("MIEDITMEDS", Sub(P)
                                        ' what the grid paints of the medication: its cells' formatted values
                                        For Each C As DataGridViewCell In P.Med_GridView.Rows(0).Cells
                                            Shown.Add(C.FormattedValue)
                                        Next
+                                       Select_Med(P, "MIDRUGB")
+                                       P.Edit_Med_Button_Click(P, EventArgs.Empty)
                                    End Sub)
         Assert.DoesNotContain("UNHANDLED", Messages)
         Assert.Contains("MIDRUGB", Shown)
+        Assert.Equal("1##0;0##0;0##1;0##0 08:00|08:00", SA("SELECT CONCAT(INTAKE_TIME, ' ', AM_HOA) FROM MEDS T1, PATIENT T2 WHERE T1.IDNO = T2.IDNO AND LASTNAME = 'MIEDITMEDS'"))
         Assert.Equal("0", SA("SELECT LOCKED FROM PATIENT WHERE LASTNAME = 'MIEDITMEDS'"))
     End Sub
 
