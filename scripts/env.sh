@@ -84,6 +84,25 @@ lay_datadir() {
   done
 }
 
+lay_emar_cloud() {
+  # the eMAR cloud's stand-in (SQL_Cls.eMAR_Cloud_Server = LOCALHOST): databases LORA (the beacons) and
+  # LTCDSPSR (LTCPACK, and the packs eMAR confirm publishes: PACK, BLISTER2, BLISTER_DETAIL2), their tables
+  # as DISPDDL gives them under DISPEMAR, in the form Common's Create_MySQL_Table writes, no rows. LTC
+  # mode's own LTCDSPSR tables (LTCBLSTR_DETAIL ...) have other names.
+  [ -f "$DATADIR/DISPDDL.DB3" ] || return 0
+  sqlite3 "$DATADIR/DISPDDL.DB3" "SELECT 'CREATE DATABASE IF NOT EXISTS ' || D || '; CREATE TABLE IF NOT EXISTS ' || D || '.' || TB_NAME || ' ( ' ||
+    group_concat(COL_NAME || ' ' || COL_TYPE || CASE WHEN COL_WIDTH = 0 THEN iif(N, ' ', ' NOT NULL ') WHEN COL_TYPE = 'TEXT' THEN ' NOT NULL '
+      ELSE ' ( ' || COL_WIDTH || ' ) ' || iif(N, '', 'NOT NULL') END ||
+      CASE WHEN substr(COL_TYPE, 1, 8) = 'DATETIME' OR COL_TYPE = 'DATE' THEN iif(trim(COL_DEFAULT) = '', '',
+        ' DEFAULT ' || iif(upper(COL_DEFAULT) LIKE '%CURRENT%', COL_DEFAULT, quote(COL_DEFAULT)))
+      WHEN COL_TYPE = 'TEXT' OR (COL_WIDTH = 0 AND trim(COL_DEFAULT) = '') THEN ''
+      ELSE ' DEFAULT ' || iif(COL_WIDTH = 0, COL_DEFAULT, quote(COL_DEFAULT)) END, ',') ||
+    ifnull(', PRIMARY KEY (' || group_concat(iif(trim(KEY) <> '', COL_NAME, NULL)) || ')', '') || ') CHARACTER SET utf8mb4;'
+    FROM (SELECT iif(TB_NAME = 'LORA', 'LORA', 'LTCDSPSR') D, upper(trim(COL_DEFAULT)) = 'NULL' N, * FROM DDL_DEF WHERE DB_NAME = 'DISPEMAR'
+      AND ENGINE = 'MYSQL' AND TB_NAME IN ('LORA', 'LTCPACK', 'PACK', 'BLISTER2', 'BLISTER_DETAIL2') ORDER BY rowid) GROUP BY TB_NAME" |
+    mysql --protocol=tcp -h127.0.0.1 -P3306 -u"$DB_USER" -p"$DB_PASS"
+}
+
 install_programs() {
   # ProgramDir is SpecialFolder.ProgramFiles & "\Zentaza": "" under Mono, so "/Zentaza" with
   # MONO_IOMAP=all. The suite's programs start each other from there, so the built programs are laid
@@ -115,5 +134,5 @@ start_stubs() {
 export ZENTAZA_PROGRAMDIR="$PROGRAMDIR" ZENTAZA_DB_USER="$DB_USER" ZENTAZA_DB_PASS="$DB_PASS" ZENTAZA_DATADIR="$DATADIR"
 export MONO_IOMAP=all
 if [ "${1:-}" != "--functions-only" ]; then
-  start_mariadb; start_cups; lay_datadir "$DATADIR"; lay_datadir "$DATADIR_LTC"; install_programs; map_hosts; start_stubs
+  start_mariadb; start_cups; lay_datadir "$DATADIR"; lay_datadir "$DATADIR_LTC"; lay_emar_cloud; install_programs; map_hosts; start_stubs
 fi

@@ -335,16 +335,10 @@ Public Class ImportExportPrintTests
 
     <Fact>
     Public Sub Manage_Beacons_Associates_The_Pack_Here_And_In_The_Cloud_Database()
-        ' The cloud databases (the beacons' LORA and the dispenser's LTCDSPSR) are scratch ones on this machine.
-        Dim Store As String = MM.Common.Load_MySql_Auth().Store_ID
-        Dim Sfx As String = If(Store IsNot Nothing AndAlso Store.Trim.Length > 0, "_" & Store, "")
-        SA("CREATE DATABASE LORA" & Sfx)
+        ' The cloud's stand-in databases LORA and LTCDSPSR, as scripts/env.sh lays them on this machine.
+        SA("INSERT INTO LORA.LORA VALUES ('MIXPBEACON000001', 90)")
         Try
-            SA("CREATE DATABASE LTCDSPSR" & Sfx)
-            SA("CREATE TABLE LORA" & Sfx & ".LORA (DEVICE_SERIAL VARCHAR(50) PRIMARY KEY, BATTERY INT)")
-            SA("CREATE TABLE LTCDSPSR" & Sfx & ".LTCPACK (PACK_GUID VARCHAR(50), PACK_ID VARCHAR(50), FIRSTNAME VARCHAR(100), LASTNAME VARCHAR(100), LORA_BEACON VARCHAR(50))")
-            SA("INSERT INTO LORA" & Sfx & ".LORA VALUES ('MIXPBEACON000001', 90)")
-            SA("INSERT INTO LTCDSPSR" & Sfx & ".LTCPACK VALUES ('MIXP-PACK-3', '9', 'ANNA', 'MIXP', '')")
+            SA("INSERT INTO LTCDSPSR.LTCPACK VALUES ('MIXP-PACK-3', '9', 'ANNA', 'MIXP', '')")
             SA("INSERT INTO PACK (PACK_GUID, PACK_ID, LTC, IDNO, FIRSTNAME, LASTNAME, BIRTHDATE, DATE_DEBUT, DATE_FIN, CALL_TSTMP, PRINT_TYPE, PRINT_TMST, PRINT_INFO, STATUS, LORA_BEACON) VALUES " &
                "('MIXP-PACK-3', '9', '', 99401, 'ANNA', 'MIXP', '1950-02-03', '" & Format(Today.AddDays(1), "yyyy-MM-dd") & "', '" & Format(Today.AddDays(8), "yyyy-MM-dd") &
                "', NOW(), 'SCH', NOW(), '', 'C', '')", MM.Common.eMAR_DataBase)
@@ -362,10 +356,10 @@ Public Class ImportExportPrintTests
                                       End Function
             F.ManageBeaconsToolStripMenuItem.PerformClick()
             Assert.Equal("MIXPBEACON000001", SA("SELECT LORA_BEACON FROM PACK WHERE PACK_GUID = 'MIXP-PACK-3'", MM.Common.eMAR_DataBase))
-            Assert.Equal("MIXPBEACON000001", SA("SELECT LORA_BEACON FROM LTCDSPSR" & Sfx & ".LTCPACK WHERE PACK_GUID = 'MIXP-PACK-3'"))
+            Assert.Equal("MIXPBEACON000001", SA("SELECT LORA_BEACON FROM LTCDSPSR.LTCPACK WHERE PACK_GUID = 'MIXP-PACK-3'"))
         Finally
-            SA("DROP DATABASE IF EXISTS LTCDSPSR" & Sfx)
-            SA("DROP DATABASE LORA" & Sfx)
+            SA("DELETE FROM LTCDSPSR.LTCPACK WHERE PACK_GUID = 'MIXP-PACK-3'")
+            SA("DELETE FROM LORA.LORA WHERE DEVICE_SERIAL = 'MIXPBEACON000001'")
         End Try
     End Sub
 
