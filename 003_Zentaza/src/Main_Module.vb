@@ -240,6 +240,8 @@ Public Module Main_Module
     End Sub
 
     Public Sub NotifyIcon1_MouseClick(sender As Object, e As MouseEventArgs) Handles NotifyIcon1.MouseClick
+        ' A menu raises Shown (its rules) once: an earlier click's, open or hidden behind About, goes (Close can't while About is open).
+        If Menu_Dialog.Created Then Menu_Dialog.Dispose()
         Menu_Dialog.Click_Location = Cursor.Position
         Menu_Dialog.Menu_Dialog_Load()
         Menu_Dialog.Show()

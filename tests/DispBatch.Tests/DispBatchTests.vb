@@ -107,6 +107,15 @@ Public Class DispBatchTests
         Assert.Equal(17, M.DGV_Menu.Rows.Count)
         Assert.False(M.DGV_Menu.Rows(0).Visible)   ' Patient Profile needs a licence with A or M
         Assert.True(M.DGV_Menu.Rows(5).Visible)
+
+        ' A second click with the menu open: Patient Profile, eMAR Dashboard, the Utilities rows stay hidden.
+        NotifyIcon1_MouseClick(NotifyIcon1, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        M = Zentaza.My.MyProject.Forms.Menu_Dialog
+        Application.DoEvents()
+        Assert.True(M.Visible)
+        For Each Row In {0, 2, 9, 10, 11, 12, 13, 14}
+            Assert.False(M.DGV_Menu.Rows(Row).Visible, CStr(M.DGV_Menu.Rows(Row).Cells(1).Value))
+        Next
     End Sub
 
     <Fact>
