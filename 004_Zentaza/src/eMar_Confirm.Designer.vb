@@ -50,6 +50,7 @@ Partial Class eMAR_Confirm
         Me.Cancel_Clr_Btn = New System.Windows.Forms.Button
         Me.Cancel_Select_Btn = New System.Windows.Forms.Button
         Me.DataGridView2 = New System.Windows.Forms.DataGridView
+        Me.LTC2 = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.Stats = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.PACK_ID = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.End_Date2 = New System.Windows.Forms.DataGridViewTextBoxColumn
@@ -361,7 +362,7 @@ Partial Class eMAR_Confirm
         Me.DataGridView2.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.DataGridView2.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.DataGridView2.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.DataGridView2.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewCheckBoxColumn1, Me.DataGridViewTextBoxColumn1, Me.FacID2, Me.DataGridViewTextBoxColumn2, Me.DataGridViewTextBoxColumn8, Me.DataGridViewTextBoxColumn7, Me.DataGridViewTextBoxColumn3, Me.End_Date2, Me.PACK_ID, Me.Stats})
+        Me.DataGridView2.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewCheckBoxColumn1, Me.DataGridViewTextBoxColumn1, Me.FacID2, Me.DataGridViewTextBoxColumn2, Me.DataGridViewTextBoxColumn8, Me.DataGridViewTextBoxColumn7, Me.DataGridViewTextBoxColumn3, Me.End_Date2, Me.PACK_ID, Me.Stats, Me.LTC2})
         Me.DataGridView2.Dock = System.Windows.Forms.DockStyle.Left
         Me.DataGridView2.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
         Me.DataGridView2.Location = New System.Drawing.Point(3, 3)
@@ -375,6 +376,14 @@ Partial Class eMAR_Confirm
         Me.DataGridView2.ShowRowErrors = False
         Me.DataGridView2.Size = New System.Drawing.Size(783, 437)
         Me.DataGridView2.TabIndex = 7
+        '
+        'LTC2
+        '
+        Me.LTC2.HeaderText = "LTC"
+        Me.LTC2.Name = "LTC2"
+        Me.LTC2.ReadOnly = True
+        Me.LTC2.Visible = False
+        Me.LTC2.Width = 52
         '
         'Stats
         '
@@ -775,6 +784,7 @@ Partial Class eMAR_Confirm
     Friend WithEvents End_Date2 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents PACK_ID As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Stats As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents LTC2 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Cancel_Select_Btn As System.Windows.Forms.Button
     Friend WithEvents Cancel_Clr_Btn As System.Windows.Forms.Button
     Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
