@@ -13,7 +13,9 @@ Public Class ImportExportPrintTests
 
     ''' <summary>What to do with a dialog of a given type while it is open (True when done).</summary>
     Private Shared ReadOnly Actions As New Dictionary(Of String, Func(Of Form, Boolean))
-    Private ReadOnly Boxes As New Windows.Forms.Timer With {.Interval = 200}
+    ''' <summary>Answers the message boxes (their texts kept in Said) and runs the Actions.</summary>
+    Private ReadOnly Boxes As Windows.Forms.Timer
+    Private Shared ReadOnly Said As New List(Of String)
     Private Shared ReadOnly DataDir As String = Global.Common.SQL_Cls.DataDir
 
     Private Shared Function F() As Zentaza.Main
@@ -33,17 +35,11 @@ Public Class ImportExportPrintTests
         SA("INSERT INTO GROUPS (IDNO, SPC_PROCESS, INTAKE_TIMES, LAST_TSTMP) VALUES (99401, 'STD', '0800', 'T1')")
         SA("INSERT INTO PATIENT_EXTRA (IDNO, S_SHEET) VALUES (99401, 'SHEET1')")
         SA("INSERT INTO PATIENT_PHOTOS (IDNO, PHOTO) VALUES (99401, 'UEhPVE8=')")
-        AddHandler Boxes.Tick, Sub()
-                                   For Each Fm As Form In Application.OpenForms.Cast(Of Form).ToList
-                                       If Fm.GetType.Name = "MessageBoxForm" Then
-                                           Dim Yes = Fm.Controls.OfType(Of Button).FirstOrDefault(Function(B) B.Text.Replace("&", "") = "Yes")
-                                           If Yes IsNot Nothing Then Yes.PerformClick() Else Fm.Close()
-                                       ElseIf Fm.Visible AndAlso Actions.ContainsKey(Fm.GetType.Name) Then
-                                           If Actions(Fm.GetType.Name)(Fm) Then Actions.Remove(Fm.GetType.Name)
-                                       End If
-                                   Next
-                               End Sub
-        Boxes.Start()
+        Boxes = Answer_Message_Boxes(Said, True, 200, Sub(Fm)
+                                                          If Fm.Visible AndAlso Actions.ContainsKey(Fm.GetType.Name) Then
+                                                              If Actions(Fm.GetType.Name)(Fm) Then Actions.Remove(Fm.GetType.Name)
+                                                          End If
+                                                      End Sub)
         F.Show()
         Application.DoEvents()
     End Sub
@@ -54,6 +50,7 @@ Public Class ImportExportPrintTests
         F.Close()
         ManualInterfaceTests.Dispose_Forms()
         Actions.Clear()
+        Said.Clear()
         Clean_Up()
     End Sub
 
@@ -66,6 +63,7 @@ Public Class ImportExportPrintTests
         SA("DELETE FROM PACK WHERE PACK_GUID LIKE 'MIXP%'", MM.Common.eMAR_DataBase)
         SA("DELETE FROM PACK_EVENT WHERE PACK_GUID LIKE 'MIXP%'", MM.Common.eMAR_DataBase)
         SA("DELETE FROM PACK_DETAIL WHERE PACK_GUID LIKE 'MIXP%'", MM.Common.eMAR_DataBase)
+        SA("DELETE FROM LTCDSPSR.PACK WHERE PACK_GUID LIKE 'MIXP%'")
         For Each Fl In IO.Directory.GetFiles(DataDir, "EXPORT ZENTAZA *.dat").Concat({DataDir & "\DISPMANUAL.TXT", DataDir & "\DSPCALENDAR.TXT", DataDir & "\MIXP.CSV", DataDir & "\IMPORT_CSV.DAT"})
             If IO.File.Exists(Fl) Then IO.File.Delete(Fl)
         Next
@@ -331,6 +329,30 @@ Public Class ImportExportPrintTests
            "('MIXP-PACK-2', '8', '', 99401, 'ANNA', 'MIXP', '1950-02-03', '2026-12-08', '2026-12-14', '2026-11-30', 'SCH', '2026-11-30', '', 'N')", MM.Common.eMAR_DataBase)
         Confirm_Pack("MIXP-PACK-1")
         Assert.Equal("MIXP-PACK-1|C" & vbLf & "MIXP-PACK-2|N", Rows("SELECT PACK_GUID, STATUS FROM " & MM.Common.eMAR_DataBase & ".PACK WHERE PACK_GUID LIKE 'MIXP%' ORDER BY 1"))
+    End Sub
+
+    <Fact>
+    Public Sub Cancel_Delivery_Lists_Every_Confirmed_Pack_From_Today()
+        SA("INSERT INTO PACK (PACK_GUID, PACK_ID, LTC, IDNO, FIRSTNAME, LASTNAME, BIRTHDATE, DATE_DEBUT, DATE_FIN, CALL_TSTMP, PRINT_TYPE, PRINT_TMST, PRINT_INFO, STATUS) VALUES " &
+           "('MIXP-PACK-6', '10', '', 99401, 'ANNA', 'MIXP', '1950-02-03', CURDATE(), CURDATE() + INTERVAL 6 DAY, NOW(), 'SCH', NOW(), '', 'N'), " &
+           "('MIXP-PACK-7', '11', '', 99401, 'ANNA', 'MIXP', '1950-02-03', CURDATE() + INTERVAL 7 DAY, CURDATE() + INTERVAL 13 DAY, NOW(), 'SCH', NOW(), '', 'N')", MM.Common.eMAR_DataBase)
+        Confirm_Pack("MIXP-PACK-6")
+        Confirm_Pack("MIXP-PACK-7")
+        Dim Listed As New List(Of String)
+        Actions("eMAR_Confirm") = Function(Fm)
+                                      Dim Ec = CType(Fm, Zentaza.eMAR_Confirm)
+                                      Fm.BeginInvoke(Sub()
+                                                         Said.Clear()
+                                                         Ec.TabControl.SelectedIndex = 1
+                                                         Listed.AddRange(Ec.DataGridView2.Rows.Cast(Of DataGridViewRow).Select(Function(R) R.Cells(1).Value.ToString).Where(Function(G) G.StartsWith("MIXP")))
+                                                         Ec.Cancel_Button.PerformClick()
+                                                     End Sub)
+                                      Return True
+                                  End Function
+        F.ConfirmDeliveryOfBlisterPacksToolStripMenuItem.PerformClick()
+        Assert.Equal({"MIXP-PACK-6", "MIXP-PACK-7"}, Listed)
+        ' the tab's load says nothing
+        Assert.Empty(Said)
     End Sub
 
     <Fact>
