@@ -55,7 +55,8 @@ Partial Module Main_Module
         DrugInfo.PROFILE_ONLY.Checked = (V(Loc_Profile) = "Y")
         DrugInfo.Manual_Input.Checked = (R Is Nothing OrElse V(Loc_Manual_Input) = "Y")
         DrugInfo.On_Hold_CB.Checked = (V(Loc_RxHold).ToUpper = "TRUE")
-        DrugInfo.On_Hold_Date.Value = Cmn_NonSQL.REturn_Date(V(Loc_Hold_Date), Now)
+        Dim Hold_Date As Date = Cmn_NonSQL.REturn_Date(V(Loc_Hold_Date), Now)
+        DrugInfo.On_Hold_Date.Value = If(Hold_Date < DrugInfo.On_Hold_Date.MinDate, Now, Hold_Date)
         DrugInfo.Orig_Rx_Date.Value = Cmn_NonSQL.REturn_Date(V(Loc_Orig_Rx_Date), #1/1/2013#)
         DrugInfo.Start_Date.Value = Cmn_NonSQL.REturn_Date(V(Loc_Start_Date), Today)
         DrugInfo.End_Date.Value = Cmn_NonSQL.REturn_Date(V(Loc_End_Date), #12/31/2099#)
@@ -101,10 +102,10 @@ Partial Module Main_Module
         Fill_List(Instruction_List, V(Loc_RxInstr), "##", "", Count)
         Fill_List(Lng_Instruction_List, V(Loc_Lng_Instr), "##", "", Count)
         Fill_List(SPC_Process_List, V(Loc_SPC_Process), "|", "STD", Count)
-        Fill_List(AM_HOA_List, V(Loc_AM_HOA), "|", Facility_Info.eMAR_AM_HOA, Count)
-        Fill_List(PM_HOA_List, V(Loc_PM_HOA), "|", Facility_Info.eMAR_PM_HOA, Count)
-        Fill_List(SP_HOA_List, V(Loc_SP_HOA), "|", Facility_Info.eMAR_SP_HOA, Count)
-        Fill_List(HS_HOA_List, V(Loc_HS_HOA), "|", Facility_Info.eMAR_HS_HOA, Count)
+        Fill_List(AM_HOA_List, V(Loc_AM_HOA), "|", Cmn_NonSQL.Format_HOA(Facility_Info.eMAR_AM_HOA, "08:00"), Count)
+        Fill_List(PM_HOA_List, V(Loc_PM_HOA), "|", Cmn_NonSQL.Format_HOA(Facility_Info.eMAR_PM_HOA, "11:30"), Count)
+        Fill_List(SP_HOA_List, V(Loc_SP_HOA), "|", Cmn_NonSQL.Format_HOA(Facility_Info.eMAR_SP_HOA, "17:30"), Count)
+        Fill_List(HS_HOA_List, V(Loc_HS_HOA), "|", Cmn_NonSQL.Format_HOA(Facility_Info.eMAR_HS_HOA, "20:00"), Count)
         For I As Integer = 0 To Count - 1
             Instruction_List(I) = Instruction_List(I).Trim
             Lng_Instruction_List(I) = Lng_Instruction_List(I).Trim

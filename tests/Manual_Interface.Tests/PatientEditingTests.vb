@@ -84,8 +84,9 @@ Public Class PatientEditingTests
     ''' <summary>Answers every message box Yes (or closes it) and runs the queued dialog actions.</summary>
     Private Shared Function Answer_Message_Boxes(Texts As List(Of String)) As Windows.Forms.Timer
         Return Test_Support.Answer_Message_Boxes(Texts, True, 200, Sub(Fm)
-                                                                       ' the program's crash screen: noted and closed, so that the test goes on to fail
-                                                                       If Fm.Visible AndAlso TypeOf Fm Is Zentaza.Unhandled Then Texts.Add("UNHANDLED") : Fm.Close()
+                                                                       ' the program's crash screen: noted and closed without ending the program (its end leaves the open dialog's loop
+                                                                       ' running under Mono), so that the test goes on to fail
+                                                                       If Fm.Visible AndAlso TypeOf Fm Is Zentaza.Unhandled Then Texts.Add("UNHANDLED") : CType(Fm, Zentaza.Unhandled).Ex.ExitApplication = False : Fm.Close()
                                                                        If Fm.Visible AndAlso Dialog_Actions.ContainsKey(Fm.GetType.Name) Then
                                                                            Dim Act = Dialog_Actions(Fm.GetType.Name)
                                                                            Dialog_Actions.Remove(Fm.GetType.Name)
@@ -153,6 +154,15 @@ Public Class PatientEditingTests
         P.Med_GridView.Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells(PI.Loc_RxName).Value) = Name).Selected = True
     End Sub
 
+    ''' <summary>Opens medication Name of patient MIEDITA in the medication screen (the handler of its double-click) and runs Act on the screen.</summary>
+    Private Shared Sub Open_Med(Name As String, Act As Action(Of Zentaza.DrugInfo))
+        Dialog_Actions("DrugInfo") = Sub(Dlg) Act(CType(Dlg, Zentaza.DrugInfo))
+        Edit_Patient("MIEDITA", Sub(P)
+                                    Select_Med(P, Name)
+                                    P.Edit_Med_Button_Click(P, EventArgs.Empty)
+                                End Sub)
+    End Sub
+
     <Fact>
     Public Sub New_Patient_Is_Saved_With_Its_Address_And_Logged_And_Edit_Changes_It_After_A_Restart()
         Start()
@@ -218,19 +228,14 @@ Public Class PatientEditingTests
         DB("UPDATE NDC SET DRUG_BATCH = 'B77', DRUG_EXPIRY = '2030-01' WHERE NDC_NO = '99999000011'", MM.Common.Drug_DataBase)
         Start()
         Dim Shown As String = ""
-        Dialog_Actions("DrugInfo") = Sub(Dlg)
-                                         Dim D = CType(Dlg, Zentaza.DrugInfo)
-                                         Shown = String.Join("|", D.AM_ListBox.CheckedIndices.Cast(Of Integer)) & " " & D.MonthCalendar_AM.Visible & " " &
-                                                 String.Join(",", Zentaza.DrugInfo_Module.Selected_Dates_AM.Select(Function(X) Format(X, "yyyy-MM-dd"))) & " " & D.Med_Edit.Visible
-                                         D.Translate_Btn.PerformClick()
-                                         Shown &= " [" & D.FL_Instr.Text & "]"
-                                         D.Med_Edit.PerformClick()
-                                         D.Cancel_Button.PerformClick()
-                                     End Sub
-        Edit_Patient("MIEDITA", Sub(P)
-                                    Select_Med(P, "MIDRUGA")
-                                    P.Edit_Med_Button_Click(P, EventArgs.Empty)
-                                End Sub)
+        Open_Med("MIDRUGA", Sub(D)
+                                Shown = String.Join("|", D.AM_ListBox.CheckedIndices.Cast(Of Integer)) & " " & D.MonthCalendar_AM.Visible & " " &
+                                        String.Join(",", Zentaza.DrugInfo_Module.Selected_Dates_AM.Select(Function(X) Format(X, "yyyy-MM-dd"))) & " " & D.Med_Edit.Visible
+                                D.Translate_Btn.PerformClick()
+                                Shown &= " [" & D.FL_Instr.Text & "]"
+                                D.Med_Edit.PerformClick()
+                                D.Cancel_Button.PerformClick()
+                            End Sub)
         Assert.Equal(Zentaza.DrugInfo_Module.Chk_Custom & " True " & Format(D1, "yyyy-MM-dd") & "," & Format(D2, "yyyy-MM-dd") & " True", Shown.Substring(0, Shown.IndexOf(" [")))
         ' the translation stand-in's French of the instructions
         Assert.EndsWith("TAKE ONE]", Shown)
@@ -355,6 +360,23 @@ Public Class PatientEditingTests
         Assert.Contains("MIDRUGB", Shown)
         Assert.Equal("1##0;0##0;0##1;0##0 08:00|08:00", SA("SELECT CONCAT(INTAKE_TIME, ' ', AM_HOA) FROM MEDS T1, PATIENT T2 WHERE T1.IDNO = T2.IDNO AND LASTNAME = 'MIEDITMEDS'"))
         Assert.Equal("0", SA("SELECT LOCKED FROM PATIENT WHERE LASTNAME = 'MIEDITMEDS'"))
+    End Sub
+
+    <Fact>
+    Public Sub An_Imported_PRN_Medication_Of_A_Patient_Without_Facility_Opens_With_The_Default_Hours()
+        Start()
+        ' a PRN medication imported as DispBatch's import writes it: no hold date, no hours
+        Dim Med = MM.Common.Search_Med_From_M_Line(MM.Common.Read_M_Line("RX9924,MIDRUGB,CAP,20 MG,10,TAKE AS NEEDED,,PRN2,99999000022"), MM.Config.Common.Interface_Name, 99201)
+        Med.Med_No = MM.Common.Get_Next_Pill_No(99201)
+        MM.Common.DO_Import_Insert(Med)
+        Assert.Equal("0001-01-01 PRN2 ", SA("SELECT CONCAT_WS(' ', DATE(HOLD_DATE), INTAKE_TIME, CONCAT(AM_HOA, PM_HOA, SP_HOA, HS_HOA)) FROM MEDS WHERE RXNO = 'RX9924'"))
+        Dim Hours As String = ""
+        Open_Med("MIDRUGB", Sub(D)
+                                Hours = String.Join(" ", {D.Morning_Time, D.Noon_Time, D.Evening_Time, D.Bed_Time}.Select(Function(T) Format(T.Value, "HH:mm")))
+                                D.Cancel_Button.PerformClick()
+                            End Sub)
+        Assert.DoesNotContain("UNHANDLED", Messages)
+        Assert.Equal("08:00 11:30 17:30 20:00", Hours)
     End Sub
 
     <Fact>
