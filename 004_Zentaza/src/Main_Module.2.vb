@@ -115,13 +115,7 @@ Partial Module Main_Module
         Split_SIG_Index = 0
         Selected_Dates_AM.Clear() : Selected_Dates_PM.Clear() : Selected_Dates_SP.Clear() : Selected_Dates_HS.Clear()
         Establish_Intake_Times()
-        If AM_Intake_List(0).StartsWith("PRN") Then
-            Show_PRN(AM_Intake_List(0), 0)
-            DrugInfo.Instructions.Text = Instruction_List(0)
-        Else
-            DrugInfo.Special_Instr_Check.Checked = (AM_Intake_List(0) = "XXXX")
-            Show_Intake_Info(0)
-        End If
+        Show_Intake_Info(0)
         Show_Intake_Grid()
         DrugInfo.DataGrid1.Visible = Count > 1
     End Sub

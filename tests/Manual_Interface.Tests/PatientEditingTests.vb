@@ -372,11 +372,12 @@ Public Class PatientEditingTests
         Assert.Equal("0001-01-01 PRN2 ", SA("SELECT CONCAT_WS(' ', DATE(HOLD_DATE), INTAKE_TIME, CONCAT(AM_HOA, PM_HOA, SP_HOA, HS_HOA)) FROM MEDS WHERE RXNO = 'RX9924'"))
         Dim Hours As String = ""
         Open_Med("MIDRUGB", Sub(D)
-                                Hours = String.Join(" ", {D.Morning_Time, D.Noon_Time, D.Evening_Time, D.Bed_Time}.Select(Function(T) Format(T.Value, "HH:mm")))
+                                Hours = String.Join(" ", {D.Morning_Time, D.Noon_Time, D.Evening_Time, D.Bed_Time}.Select(Function(T) Format(T.Value, "HH:mm"))) & "|" & D.Error_Info.Text
                                 D.Cancel_Button.PerformClick()
                             End Sub)
         Assert.DoesNotContain("UNHANDLED", Messages)
-        Assert.Equal("08:00 11:30 17:30 20:00", Hours)
+        ' and no intake error: its four slots hold no quantity
+        Assert.Equal("08:00 11:30 17:30 20:00|", Hours)
     End Sub
 
     <Fact>
