@@ -115,15 +115,7 @@ Partial Module Main_Module
         Split_SIG_Index = 0
         Selected_Dates_AM.Clear() : Selected_Dates_PM.Clear() : Selected_Dates_SP.Clear() : Selected_Dates_HS.Clear()
         Establish_Intake_Times()
-        If AM_Intake_List(0).StartsWith("PRN") Then
-            ' As Show_Intake_Info does for a PRN intake, its four slots hold no quantity.
-            DrugInfo.AM_Qty.Value = 0 : DrugInfo.Noon_Qty.Value = 0 : DrugInfo.Ev_Qty.Value = 0 : DrugInfo.Bed_Qty.Value = 0
-            Show_PRN(AM_Intake_List(0), 0)
-            DrugInfo.Instructions.Text = Instruction_List(0)
-        Else
-            DrugInfo.Special_Instr_Check.Checked = (AM_Intake_List(0) = "XXXX")
-            Show_Intake_Info(0)
-        End If
+        Show_Intake_Info(0)
         Show_Intake_Grid()
         DrugInfo.DataGrid1.Visible = Count > 1
     End Sub
@@ -133,9 +125,9 @@ Partial Module Main_Module
         L.Clear()
         If Text.Length > 0 Then L.AddRange(Split(Text, Sep))
         For I As Integer = 0 To L.Count - 1
-            If L(I).Trim.Length = 0 And Len(Dflt) > 0 Then L(I) = Dflt
+            If L(I).Trim.Length = 0 And Dflt.Length > 0 Then L(I) = Dflt
         Next
-        While L.Count < Count : L.Add(If(Dflt, "")) : End While
+        While L.Count < Count : L.Add(Dflt) : End While
     End Sub
 
     ''' <summary>
