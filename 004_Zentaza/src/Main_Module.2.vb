@@ -784,6 +784,10 @@ Dum_Label_HS:
         Else
             Intake_Error = ""
         End If
+        ' The step and delete handlers check no bound: they are clickable only inside the list.
+        DrugInfo.Previous_Time.Enabled = Cur_Intake_No > 0
+        DrugInfo.Next_Time.Enabled = Cur_Intake_No < AM_Intake_List.Count - 1
+        DrugInfo.Delete_Current.Enabled = AM_Intake_List.Count > 1
         Apply_Button_Views()
         Add_Handlers()
     End Sub

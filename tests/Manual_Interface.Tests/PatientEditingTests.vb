@@ -381,6 +381,26 @@ Public Class PatientEditingTests
     End Sub
 
     <Fact>
+    Public Sub Drug_Information_Steps_Only_Between_The_Intakes_It_Has()
+        Start()
+        ' per step: the intake shown, its morning quantity, and whether "<==", "Next ==>" and "Delete Current" are enabled
+        Dim States As New List(Of String)
+        Open_Med("MIDRUGA", Sub(D)
+                                Dim State = Sub() States.Add(String.Join(" ", Zentaza.DrugInfo_Module.Cur_Intake_No, CInt(D.AM_Qty.Value), D.Previous_Time.Enabled, D.Next_Time.Enabled, D.Delete_Current.Enabled))
+                                State()
+                                D.New_Time.PerformClick()
+                                State()
+                                D.Previous_Time.PerformClick()
+                                State()
+                                D.Next_Time.PerformClick()
+                                State()
+                                D.Cancel_Button.PerformClick()
+                            End Sub)
+        Assert.DoesNotContain("UNHANDLED", Messages)
+        Assert.Equal({"0 1 False False False", "1 0 True False True", "0 1 False True True", "1 0 True False True"}, States)
+    End Sub
+
+    <Fact>
     Public Sub A_Cancelled_New_On_An_Empty_Patient_Table_Leaves_The_Next_New_Its_Own_Number()
         ' PATIENT empty for this test: its rows kept aside
         SA("RENAME TABLE PATIENT TO PATIENT_MIKEEP")
