@@ -3,6 +3,7 @@ Imports System.IO.Compression
 Imports MySql.Data.MySqlClient
 Imports DispBackup
 Imports Xunit
+Imports Zentaza.TestSupport
 
 ''' <summary>
 ''' DispBackup's jobs on this machine: the suite's tables in MariaDB (made by Common's Create_* and
@@ -20,6 +21,10 @@ Public Class DispBackupTests
         Backup_Module.Startup_Tasks()
         Backup_Module.Cmn_Config.Backup_Copies = 2
         Backup_Module.Log_Debug = False
+        ' The workers' ends are posted to this test's thread (see Post_To_This_Thread).
+        Dim Saved As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+        Post_To_This_Thread()
+        Threading.SynchronizationContext.SetSynchronizationContext(Saved)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
