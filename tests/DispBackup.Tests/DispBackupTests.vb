@@ -22,9 +22,7 @@ Public Class DispBackupTests
         Backup_Module.Cmn_Config.Backup_Copies = 2
         Backup_Module.Log_Debug = False
         ' The workers' ends are posted to this test's thread (see Post_To_This_Thread).
-        Dim Saved As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
         Post_To_This_Thread()
-        Threading.SynchronizationContext.SetSynchronizationContext(Saved)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -36,10 +36,7 @@ Public Class DispRestoreTests
         Sql("INSERT INTO FUNCTIONS (FUNC_ID, FUNC_NAME) VALUES (@ID, 'RESTORE BACKUP')")
         DispRestore.My.MyProject.Forms.LoginForm1.usrProfile = New Global.Common.UserProfile
         ' The program has one thread: it is this one (see Post_To_This_Thread).
-        ' (A new control makes a WinForms context current: xunit's own awaits get theirs back.)
-        Dim Saved As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
         Post_To_This_Thread()
-        Threading.SynchronizationContext.SetSynchronizationContext(Saved)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

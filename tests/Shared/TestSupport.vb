@@ -177,12 +177,15 @@ Namespace Global.Zentaza.TestSupport
         ''' <summary>
         ''' Mono's WinForms context posts (a worker's end, a mail's SendCompleted) to one control, made
         ''' on the thread of the process's first control, and xunit may run a test on another thread:
-        ''' this points those posts at a control of this test's thread.
+        ''' this points those posts at a control of this test's thread. The thread keeps its own context (a
+        ''' new control makes a WinForms one current): xunit's own awaits get theirs back.
         ''' </summary>
         Public Sub Post_To_This_Thread()
+            Dim Saved As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
             Dim Here As New Control
             Here.CreateControl()
             GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)?.SetValue(Nothing, Here)
+            Threading.SynchronizationContext.SetSynchronizationContext(Saved)
         End Sub
     End Module
 End Namespace
