@@ -21,6 +21,8 @@ Partial Public Class Form1
     ''' </summary>
     Function Process_Customized_Info(ByVal G As Graphics, ByVal CPS As Custom_Print_Struc, ByVal alignment As StringFormat, ByVal TP As Integer, ByVal Column As Integer, ByVal Ypos As Integer, ByVal Section As String) As Boolean
         Dim Result As Boolean = False
+        ' printfont may also point at the shared ArialNarrow8Reg/9Reg, which stay.
+        If printfont IsNot Nothing AndAlso printfont IsNot ArialNarrow8Reg AndAlso printfont IsNot ArialNarrow9Reg Then printfont.Dispose()
         ' FONTNAME is required
         If CPS.FONTNAME.Trim.Length > 0 And CPS.FONTSIZE > 0 Then
             Try
@@ -313,6 +315,7 @@ Partial Public Class Form1
             _instructionText = Reformat_According_to_Caps(_instructionText, Config.Std.Top_Hdr_Caps)
             _instructionText = _instructionText.Replace(".", "")
             Print_Information(G, _instructionText, printfont, CPS.LOC_X, CPS.LOC_Y, alignment, CPS.FORMAT, "EN")
+            Result = True
         ElseIf CPS.INFO = "TEXT" Then
             _instructionText = CPS.TEXT
             _instructionText = Reformat_According_to_Caps(_instructionText, Config.Std.Blister_Caps)
@@ -353,7 +356,7 @@ Partial Public Class Form1
                     If CPS.JUSTIFY = "BOX" Then
                         Print_logo_Cell(TP, Ypos, G, Intake_Time_Icons(TP))
                     Else
-                        Print_Image_Cust_Cell(CPS, TP, Ypos, G, Intake_Time_Icons(TP))
+                        Print_Image_Cust_Cell(CPS, Column, Ypos, G, Intake_Time_Icons(TP))
                     End If
                 ElseIf Config.Std.Int_Time_Text Then
                     _instructionText = Temps_Prise(TP)
@@ -383,7 +386,7 @@ Partial Public Class Form1
             Result = True
         ElseIf CPS.INFO = "TP_ICON" And Section = "HDR" And Config.Std.Int_Times_Separate_Label Then
             ' Ignore the request if TP = 5. This is a multi-tp script with no TP designation.
-            If TP >= 0 And TP <= 4 Then
+            If TP >= 0 And TP <= 4 AndAlso Intake_Time_Icons(TP) IsNot Nothing Then
                 ' This branch is reached only when Config.Std.Int_Times_Separate_Label is on;
                 ' otherwise a header TP_ICON matches nothing and returns False. The icon's aspect
                 ' ratio sets its height from MAX_WIDTH, as it does for the logos.
