@@ -23,7 +23,7 @@ Partial Public Class Form1
       strWriter.WriteLine(Cmn_Nonsql.AES_Encrypt("P"))
       ' The currently selected set name and configuration name are carried in this record, so the
       ' preview reflects the current selection.
-      strWriter.WriteLine(Cmn_Nonsql.AES_Encrypt("FID_12345" & "," & "BLOW" & "," & "JOE" & "," & "" & "," & "1990/11/16" & "," & "111 STREET RD." & "," & "" & "," & "THATCITY" & "," & "CA" & "," & "12345" & "," & "" & "," & "2013-05-08" & "," & "7" & "," & "EN" & "," & "" & "," & "Preview Facility" & "," & "" & "," & "" & "," & "" & "," & "M" & "," & "" & "," & "" & "," & FilterName.Text.Replace(",", "&comma") & ", " & "Morning, Noon, Evening, BedTime," & "," & " " & Config_List.Text & ", "))
+      strWriter.WriteLine(Cmn_Nonsql.AES_Encrypt("FID_12345" & "," & "BLOW" & "," & "JOE" & "," & "" & "," & "1990/11/16" & "," & "111 STREET RD." & "," & "" & "," & "THATCITY" & "," & "CA" & "," & "12345" & "," & "" & "," & "2013-05-08" & "," & "7" & "," & "EN" & "," & "" & "," & "Preview Facility" & "," & "" & "," & "" & "," & "" & "," & "M" & "," & "" & "," & "" & "," & FilterName.Text.Replace(",", "&comma") & ", " & "Morning, Noon, Evening, BedTime," & "," & " " & Config_List.Text.Replace(",", "&comma") & ", "))
 
 
       strWriter.WriteLine(Cmn_Nonsql.AES_Encrypt("T" & " STD PRN"))
@@ -144,7 +144,9 @@ Partial Public Class Form1
          Conn.Cmd.CommandText = "SELECT SET_NO FROM SETS WHERE UPPER(LTRIM(RTRIM(SET_NAME))) = @SetName"
          Conn.Cmd.Parameters.AddWithValue("@SetName", Set_Name.ToUpper.Trim)
          Try
-            Set_No = CInt(Conn.Cmd.ExecuteScalar)
+            Dim Found As Object = Conn.Cmd.ExecuteScalar
+            If Found Is Nothing OrElse IsDBNull(Found) Then Throw New InvalidOperationException()
+            Set_No = CInt(Found)
             Conn.Cmd.Parameters.Clear()
             ' Layout rows are removed before the SETS row that names them.
             Conn.Cmd.CommandText = "DELETE FROM CUSTOMSET WHERE SET_NO = " & Set_No.ToString
@@ -174,6 +176,10 @@ Partial Public Class Form1
             Dim Active_Grid As DataGridView = dgvTopHD
             Conn.Trx = Conn.Conn.BeginTransaction
             Conn.Cmd.Transaction = Conn.Trx
+            Conn.Cmd.CommandText = "DELETE FROM CUSTOMSET WHERE SET_NO = " & Set_No.ToString
+            Conn.Cmd.ExecuteNonQuery()
+            Conn.Cmd.CommandText = "DELETE FROM SETS WHERE SET_NO = " & Set_No.ToString
+            Conn.Cmd.ExecuteNonQuery()
             Dim Section As String = ""
             ' Sections are written in a fixed order: TOPHD, HDR1, HDR2, BLIST, PRNBL.
             For n As Integer = 1 To 5
@@ -312,12 +318,30 @@ Partial Public Class Form1
       Conn.Dispose()
       Return Set_Next_Num
    End Function
+   Private Function Find_Set_No(Set_Name As String) As Integer
+      Dim Conn As New SQL_Cls.SQL_Connectors(1)
+      Dim Set_No As Integer = -1
+      If Common.OpenConnection2(Conn.Conn, Common.Custom_DataBase, True, False) Then
+         Conn.Cmd = Conn.Conn.CreateCommand
+         Conn.Cmd.CommandText = "SELECT SET_NO FROM SETS WHERE UPPER(LTRIM(RTRIM(SET_NAME))) = @SetName"
+         Conn.Cmd.Parameters.AddWithValue("@SetName", Set_Name.ToUpper.Trim)
+         Try
+            Dim Found As Object = Conn.Cmd.ExecuteScalar
+            If Found IsNot Nothing AndAlso Not IsDBNull(Found) Then Set_No = CInt(Found)
+         Catch ex As Exception
+            Set_No = -1
+         End Try
+         Conn.Conn.Close()
+      End If
+      Conn.Dispose()
+      Return Set_No
+   End Function
     Private Sub Save_Btn_Click(sender As System.Object, e As System.EventArgs) Handles Save_Btn.Click
       Dim Set_Num As Integer
       ' Saving over a custom set deletes it and reinserts it under the same SET_NO, so the number
       ' stays stable.
       If FilterName.SelectedIndex > 6 Then
-         Set_Num = Delete_Set(FilterName.Text)
+         Set_Num = Find_Set_No(FilterName.Text)
          If Set_Num >= 0 Then
             If Insert_Set(Set_Num, FilterName.Text) Then
                MsgBox("Custom Set Saved Successfully !", MsgBoxStyle.Information)
