@@ -287,9 +287,9 @@ Partial Public Class Form1
                         HeaderGrid1.Rows(idx).Cells(LocXColumn).Value = ValueInt
                     ElseIf MX > ValueInt Then
 
-                        ' A move to the left is refused when the preceding cell's width is already
-                        ' 10 or less.
-                        If HeaderGrid1.Rows(idx - 1).Cells(C_MaxWidth).Value <= 10 Then
+                        ' A move to the left is refused when it would leave the preceding cell's
+                        ' width below 10.
+                        If HeaderGrid1.Rows(idx - 1).Cells(C_MaxWidth).Value - (MX - ValueInt) < 10 Then
                             MsgBox("Can't move Left, Preceding Cell must be at least of size 10")
                         Else
                             dgc = HeaderGrid1.Rows(idx - 1).Cells(C_MaxWidth)
@@ -297,6 +297,8 @@ Partial Public Class Form1
                             dgc = HeaderGrid1.Rows(idx).Cells(C_MaxWidth)
                             dgc.Value = dgc.Value + (MX - ValueInt)
                         End If
+                    ElseIf ValueInt > MX And HeaderGrid1.Rows(idx).Cells(C_MaxWidth).Value + (MX - ValueInt) < 10 Then
+                        MsgBox("Can't move Right, Cell must be at least of size 10")
                     Else
 
                         dgc = HeaderGrid1.Rows(idx - 1).Cells(C_MaxWidth)
@@ -315,7 +317,7 @@ Partial Public Class Form1
                     If idx = 0 Then
                         HeaderGrid2.Rows(idx).Cells(LocXColumn).Value = ValueInt
                     ElseIf MX > ValueInt Then
-                        If HeaderGrid2.Rows(idx - 1).Cells(C_MaxWidth).Value <= 10 Then
+                        If HeaderGrid2.Rows(idx - 1).Cells(C_MaxWidth).Value - (MX - ValueInt) < 10 Then
                             MsgBox("Can't move Left, Preceding Cell must be at least of size 10")
                         Else
                             dgc = HeaderGrid2.Rows(idx - 1).Cells(C_MaxWidth)
@@ -323,6 +325,8 @@ Partial Public Class Form1
                             dgc = HeaderGrid2.Rows(idx).Cells(C_MaxWidth)
                             dgc.Value = dgc.Value + (MX - ValueInt)
                         End If
+                    ElseIf ValueInt > MX And HeaderGrid2.Rows(idx).Cells(C_MaxWidth).Value + (MX - ValueInt) < 10 Then
+                        MsgBox("Can't move Right, Cell must be at least of size 10")
                     Else
                         dgc = HeaderGrid2.Rows(idx - 1).Cells(C_MaxWidth)
                         dgc.Value = dgc.Value - (MX - ValueInt)
@@ -374,9 +378,11 @@ Partial Public Class Form1
     Private Sub Justify_Changed(sender As Object, e As EventArgs)
         Change_Info_In_Cell(C_Justify, -1, cb_Justify.Text)
 
-        ' These are the same visibility rules that Row_Selected applies to the scroll bars, except
-        ' that the tab is not checked here.
-        If cb_Justify.Text = "LEFT" Or cb_Justify.Text = "RIGHT" Then
+        ' These are the same visibility rules that Row_Selected applies to the scroll bars.
+        If TabControl1.SelectedIndex = 1 Or TabControl1.SelectedIndex = 2 Then
+            HScrollBar1.Visible = True
+            VScrollBar1.Visible = False
+        ElseIf cb_Justify.Text = "LEFT" Or cb_Justify.Text = "RIGHT" Then
             HScrollBar1.Visible = True
             VScrollBar1.Visible = True
         ElseIf cb_Justify.Text = "BOX" Then
