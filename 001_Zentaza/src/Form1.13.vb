@@ -118,6 +118,7 @@ Partial Public Class Form1
                 Dim ix As Integer = HeaderGrid1.SelectedRows.Item(0).Index
                 If ix < HeaderGrid1.RowCount - 1 Then
                     If HeaderGrid1.Rows(ix).Cells(C_Info).Value = "RXAM" Then
+                        If ix + 4 >= HeaderGrid1.RowCount Then Exit Sub
                         ' Moving the block right: the column after RXHS gets one less than RXAM's
                         ' position, so after sorting it sits in front of the block.
                         HeaderGrid1.Rows(ix + 4).Cells(LocXColumn).Value = HeaderGrid1.Rows(ix).Cells(LocXColumn).Value - 1
@@ -141,6 +142,7 @@ Partial Public Class Form1
                 Dim ix As Integer = HeaderGrid2.SelectedRows.Item(0).Index
                 If ix < HeaderGrid2.RowCount - 1 Then
                     If HeaderGrid2.Rows(ix).Cells(C_Info).Value = "RXAM" Then
+                        If ix + 4 >= HeaderGrid2.RowCount Then Exit Sub
                         HeaderGrid2.Rows(ix + 4).Cells(LocXColumn).Value = HeaderGrid2.Rows(ix).Cells(LocXColumn).Value - 1
                     ElseIf HeaderGrid2.Rows(ix + 1).Cells(C_Info).Value = "RXAM" Then
                         HeaderGrid2.Rows(ix).Cells(LocXColumn).Value = HeaderGrid2.Rows(ix + 4).Cells(LocXColumn).Value + 1
@@ -177,12 +179,16 @@ Partial Public Class Form1
                     Beep()
                     sender.rows(e.rowindex).cells(e.columnindex).value = 400
                     e.Cancel = True
+                ElseIf newval < 21 And sender.Rows(e.RowIndex).Cells(0).Value = "RXAM" Then
+                    Beep()
+                    sender.rows(e.rowindex).cells(e.columnindex).value = 21
+                    e.Cancel = True
                 Else
                     ' calculate the row total
                     Dim rt As Integer = 0
                     For i As Object = 0 To sender.RowCount - 1
                         If sender.Rows(i).Cells(C_Info).Value.ToString.StartsWith("--") Then Continue For
-                        If sender.Rows(e.RowIndex).Cells(0).ToString = "RXAM" And sender.Rows(e.RowIndex).Cells(C_MaxWidth).Value < 21 Then
+                        If sender.Rows(e.RowIndex).Cells(0).Value = "RXAM" And sender.Rows(e.RowIndex).Cells(C_MaxWidth).Value < 21 Then
                             sender.Rows(e.RowIndex).Cells(C_MaxWidth).Value = 21
                         ElseIf sender.Rows(e.RowIndex).Cells(C_MaxWidth).Value < 10 Then
                             sender.Rows(e.RowIndex).Cells(C_MaxWidth).Value = 10
