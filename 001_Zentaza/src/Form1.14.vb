@@ -137,7 +137,7 @@ Partial Public Class Form1
 
             MAX_WIDTH = dgv.Rows(dgv.RowCount - 1).Cells(LocXColumn).Value + dgv.Rows(dgv.RowCount - 1).Cells(C_MaxWidth).Value
             ' The second pass uses the tighter tolerance of 798..802.
-            If MAX_WIDTH < 798 Or MAX_WIDTH > 802 Then
+            If (MAX_WIDTH < 798 Or MAX_WIDTH > 802) And ADJUST_CNT > 0 Then
                 'Look by line
                 ADJUST = MAX_WIDTH - 800
                 ' The residual is split over the counted rows, which needs ADJUST_CNT > 0. The
