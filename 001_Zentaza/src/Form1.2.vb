@@ -220,7 +220,7 @@ Partial Public Class Form1
     Private pharmState As String = "ST"
     Private pharmZip As String = "90210"
     Private pharmPhone As String = "(555) 555-5555"
-    Private pharmacist As String = "(555) 555-5555"
+    Private pharmacist As String = "Pharmacist_Name"
     Private pharm_DEA As String = "DEA#"
     Private pharm_Fax As String = "(999) 999-9999"
 
