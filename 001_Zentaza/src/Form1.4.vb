@@ -133,6 +133,7 @@ Partial Public Class Form1
             Else
                 Dim tmpFont As New Font(FontName, Fnt_size, newfntstyle, Unit, GdiCharSet, GdiVerticalFont)
                 Set_New_Font = CType(tmpFont.Clone, Font)
+                tmpFont.Dispose()
             End If
 
         End If
@@ -147,7 +148,7 @@ Partial Public Class Form1
         ' Arial Unicode MS is swapped in for Korean so Hangul glyphs render. It is disposed right
         ' after drawing because a new instance is made on every call.
         If Lang = "KO" Then
-            Dim Korean_Font As Font = Set_New_Font("Arial Unicode MS", CInt(LeFont.Size), LeFont.Style,
+            Dim Korean_Font As Font = Set_New_Font("Arial Unicode MS", CInt(LeFont.Size), LeFont.Style.ToString.ToUpper,
                                                   LeFont.Unit, LeFont.GdiCharSet, LeFont.GdiVerticalFont)
 
             g.DrawString(Info, Korean_Font, Brushes.Black, Loc_X, Loc_y, PrintFormat)
@@ -346,10 +347,12 @@ Partial Public Class Form1
         PharmLogo = Me.Common.Get_App_Logo("App_Logo")
 
         Try
-            PharmLogo = Me.Common.Get_DB_Image(Config.Common.LogoFileName)
-            PharmLogo.Tag = Config.Common.LogoFileName
+            Dim DB_Logo As Image = Me.Common.Get_DB_Image(Config.Common.LogoFileName)
+            DB_Logo.Tag = Config.Common.LogoFileName
+            If PharmLogo IsNot Nothing Then PharmLogo.Dispose()
+            PharmLogo = DB_Logo
         Catch ex As Exception
-            PharmLogo = Common.Get_App_Logo("App_Logo")
+            If PharmLogo Is Nothing Then PharmLogo = Common.Get_App_Logo("App_Logo")
         End Try
         App_Logo = Common.Get_App_Logo("")
 
