@@ -138,13 +138,16 @@ Partial Public Class Form1
                     .Rdr = .Cmd.ExecuteReader
 
                     Do While .Rdr.Read
-                        Item.Set_Name = .Rdr(1)
+                        Item.Set_Name = .Rdr(1).ToString
                         Item.Set_No = .Rdr(0)
                         Custom_Sets.Add(Item)
                         FilterName.Items.Add(.Rdr(1).ToString)
                     Loop
                     .Rdr.Close()
                 Catch ex As Exception
+                    MsgBox(ex.Message)
+                Finally
+                    If .Rdr IsNot Nothing Then .Rdr.Close()
                 End Try
                 .Conn.Close()
             End If
@@ -203,6 +206,7 @@ Partial Public Class Form1
             ' under it are redrawn.
             If Cur_View = "P" Then
                 Cur_View = "S"
+                Redraw_Top_Hdr(sender, e)
                 Redraw_Blisters(sender, e)
             End If
 
@@ -281,6 +285,7 @@ Partial Public Class Form1
             If Cur_View = "P" Then
                 Cur_View = "S"
                 Redraw_Top_Hdr(sender, e)
+                Redraw_Blisters(sender, e)
 
             End If
 
