@@ -80,7 +80,7 @@ Partial Public Class Form1
                             Offset = -1
                         End If
                         CPS_Item.LOC_X = 800 + Offset
-                        crect = New Rectangle(TopHdr.Width - Offset, CPS_Item.LOC_Y, CPS_Item.MAX_WIDTH, e.Graphics.MeasureString("1", printfont).Height)
+                        crect = New Rectangle(TopHdr.Width + Offset - CPS_Item.MAX_WIDTH, CPS_Item.LOC_Y, CPS_Item.MAX_WIDTH, e.Graphics.MeasureString("1", printfont).Height)
                         Align = Right_Orient.Clone
                     End If
                     e.Graphics.FillRectangle(Brushes.LightYellow, crect)
@@ -90,7 +90,7 @@ Partial Public Class Form1
             End If
 
             'Flag setup to detect Logo no presence.
-            If (CPS_Item.INFO = "ZENTAZA_LOGO") Or (CPS_Item.INFO = "LOGO") And Show_Row And PharmLogo.Tag.ToString.ToUpper.Trim = "APP_LOGO" Then
+            If ((CPS_Item.INFO = "ZENTAZA_LOGO") Or (CPS_Item.INFO = "LOGO")) And Show_Row And PharmLogo.Tag.ToString.ToUpper.Trim = "APP_LOGO" Then
                 Image_Logo_Found = True
                 ' With Facility_eMAR_Cie "D" and 2D enabled, a 30 px code sits 40 px left of the
                 ' logo, for example at X 680 for a logo at 720.
@@ -163,6 +163,7 @@ Partial Public Class Form1
             Dim img As Image = GenerateQRCode(Guid.NewGuid.ToString,
                                                 CPS_3Code.MAX_WIDTH, True)
             Print_Boxed_Image(e.Graphics, img, CPS_3Code.LOC_X, CPS_3Code.LOC_Y, CPS_3Code.MAX_WIDTH, CPS_3Code.MAX_WIDTH)
+            If img IsNot Nothing Then img.Dispose()
             If CPS_3Code.LOC_Y + CPS_3Code.MAX_WIDTH > Headr_Hgt Then
                 Headr_Hgt = CPS_3Code.LOC_Y + CPS_3Code.MAX_WIDTH
             End If
@@ -530,9 +531,9 @@ Partial Public Class Form1
                         BoxInfo.Y += BoxInfo.Height - 2
                         BoxInfo.Height = Orig_H - BoxInfo.Height
                         ev.DrawString(Info, ArialNarrow6Reg, Brushes.Black, BoxInfo, printFontStyle)
-                        LeFont128.Dispose()
                         printFontStyle.Dispose()
                     End If
+                    LeFont128.Dispose()
                 Else
                     ev.DrawString(Info, LeFont, Brushes.Black, BoxInfo, PrintFormat)
                 End If
