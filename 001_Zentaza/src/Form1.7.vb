@@ -51,7 +51,6 @@ Partial Public Class Form1
             If TP = 5 Then
                 'if As Needed
                 l_str = "1 As Needed"
-                Print_Formatted_Info(ev, l_str, printfont, Box, sf, "")
             Else
                 l_str = Pill_No.ToString
             End If
