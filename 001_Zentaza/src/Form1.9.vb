@@ -102,7 +102,7 @@ Partial Public Class Form1
                 ' caption for that pill.
                 Box_Ltp(0, X) = dgv.Rows(X).Cells(C_Title).Value
                 If Pill > 0 Then
-                    Apply_HdrCaps_Rules(ev, dgv.Rows(X).Cells(C_Sample).Value, dgv.Rows(X).Cells(C_Sample).Value, X, Pill, dgv.Rows(X).Cells(C_CellWidth).Value, dgv.Rows(X).Cells(C_Format).Value)
+                    Apply_HdrCaps_Rules(ev, "" & dgv.Rows(X).Cells(C_Sample).Value, "" & dgv.Rows(X).Cells(C_Sample).Value, X, Pill, dgv.Rows(X).Cells(C_CellWidth).Value, "" & dgv.Rows(X).Cells(C_Format).Value)
                 End If
             Next
         Catch ex As Exception
