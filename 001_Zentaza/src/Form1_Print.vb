@@ -102,6 +102,7 @@ Partial Public Class Form1
             ' MEDFONT and NO_MEDS are control rows, and nothing is drawn for them. MEDFONT takes
             ' only the font name; the size is fixed at 8 and the row's own size is ignored.
             If CPS_rec.INFO = "MEDFONT" Then
+                If font1 IsNot ArialNarrow8Reg Then font1.Dispose()
                 font1 = New Font(CPS_rec.FONTNAME, 8)
             ElseIf CPS_rec.INFO = "NO_MEDS" Then
                 NO_MEDS = True
@@ -172,6 +173,7 @@ Partial Public Class Form1
                 g.DrawString(M_Line2.RX_Name, font1, Brushes.Black, 0, ybase + 22)
             End If
         End If
+        If font1 IsNot ArialNarrow8Reg Then font1.Dispose()
 
 
     End Sub
@@ -418,7 +420,7 @@ Partial Public Class Form1
                 End If
                 Reposition_Grid(HeaderGrid1, -1)
                 ' The grid is also re-adjusted when the first field starts past X 5.
-                If CInt(HeaderGrid1.Rows(HeaderGrid1.RowCount - 1).Cells(LocXColumn).Value + HeaderGrid1.Rows(HeaderGrid1.RowCount - 1).Cells(C_MaxWidth).Value) < 795 Or HeaderGrid1.Rows(0).Cells(LocXColumn).Value > 5 Then
+                If HeaderGrid1.RowCount > 0 AndAlso (CInt(HeaderGrid1.Rows(HeaderGrid1.RowCount - 1).Cells(LocXColumn).Value + HeaderGrid1.Rows(HeaderGrid1.RowCount - 1).Cells(C_MaxWidth).Value) < 795 Or HeaderGrid1.Rows(0).Cells(LocXColumn).Value > 5) Then
                     AdjustColumnWidths(HeaderGrid1, False, "")
                 End If
                 Redraw_Top_Grid(sender, e)
@@ -432,7 +434,7 @@ Partial Public Class Form1
                 End If
                 ZoneHeaderPanel.Refresh()
                 Reposition_Grid(HeaderGrid2, -1)
-                If CInt(HeaderGrid2.Rows(HeaderGrid2.RowCount - 1).Cells(LocXColumn).Value + HeaderGrid2.Rows(HeaderGrid2.RowCount - 1).Cells(C_MaxWidth).Value) < 795 Then
+                If HeaderGrid2.RowCount > 0 AndAlso CInt(HeaderGrid2.Rows(HeaderGrid2.RowCount - 1).Cells(LocXColumn).Value + HeaderGrid2.Rows(HeaderGrid2.RowCount - 1).Cells(C_MaxWidth).Value) < 795 Then
                     AdjustColumnWidths(HeaderGrid2, False, "")
                 End If
                 Redraw_Top_Grid(sender, e)
