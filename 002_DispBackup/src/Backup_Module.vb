@@ -64,15 +64,15 @@ Module Backup_Module
     Sub Doit() Handles D.DoWork
         Base_Total_Time = 0
         Form1.MySQL_Backup()
-        D.Dispose()
-        ' D is WithEvents, so assigning a new worker moves the Handles D.DoWork hookup to it. The
-        ' next RunWorkerAsync still reaches Doit.
-        D = New ComponentModel.BackgroundWorker
         ' Adds the finished table's row total to Cur_Total_Rows, so overall progress counts every
         ' completed table in full. Args is then cleared so Show_Table_Progress does nothing until
         ' the next table reports.
         If Not Args Is Nothing Then Cur_Total_Rows += Args.TotalRowsInCurrentTable
         Args = Nothing
+        D.Dispose()
+        ' D is WithEvents, so assigning a new worker moves the Handles D.DoWork hookup to it. The
+        ' next RunWorkerAsync still reaches Doit.
+        D = New ComponentModel.BackgroundWorker
     End Sub
 
     ''' <summary>
@@ -407,7 +407,7 @@ Module Backup_Module
                 Try
                     My.Computer.FileSystem.CreateDirectory(Config.Backup_Folder)
                 Catch ex As Exception
-                    DoLog_Debug("Error trying to recreate Backup Folder :  " & Backup_Folder)
+                    If Debug_File.Length > 0 Then DoLog_Debug("Error trying to recreate Backup Folder :  " & Backup_Folder)
                 End Try
             End If
         End If
@@ -506,9 +506,10 @@ Module Backup_Module
         iFiles = My.Computer.FileSystem.GetFiles(Temp_Backup_Folder, FileIO.SearchOption.SearchTopLevelOnly, "*.*BKP")
         For cFlNo As Integer = 0 To iFiles.Count - 1
             FlIfo = My.Computer.FileSystem.GetFileInfo(iFiles.Item(cFlNo))
-            ' Drug and archive exports are kept out of the main zip because they go into their own
-            ' packages below.
+            ' Drug, pill photo and archive exports are kept out of the main zip because they go
+            ' into their own packages below.
             If FlIfo.Name.ToUpper.StartsWith("ZENTAZA-NDC") Or
+                    FlIfo.Name.ToUpper.StartsWith("PILL_PHOTOS") Or
                     FlIfo.Name.ToUpper.StartsWith("ZENTAZAARCH") Then
                 'Do nothing
             Else
@@ -539,8 +540,8 @@ Module Backup_Module
             ' any optional package.
             Common.Log_Backup_History("Successful !", Bkup_Date)
             FlIfo = My.Computer.FileSystem.GetFileInfo(Dtl_BackupFile)
-            Common.Log_Backup_Detail(iFiles.Count.ToString & " Files Backed Up, Backup File Size = " & CInt(FlIfo.Length / (1024 * 1024)) & " MB", Bkup_Date)
-            DoLog_Debug(iFiles.Count.ToString & " Files Backed Up, Backup File Size = " & CInt(FlIfo.Length / (1024 * 1024)) & " MB")
+            Common.Log_Backup_Detail(My.Computer.FileSystem.GetFiles(ToZip_Folder).Count.ToString & " Files Backed Up, Backup File Size = " & CInt(FlIfo.Length / (1024 * 1024)) & " MB", Bkup_Date)
+            DoLog_Debug(My.Computer.FileSystem.GetFiles(ToZip_Folder).Count.ToString & " Files Backed Up, Backup File Size = " & CInt(FlIfo.Length / (1024 * 1024)) & " MB")
             Common.DoEvents()
 
             If Not My.Computer.FileSystem.DirectoryExists(Backup_Folder) Then
