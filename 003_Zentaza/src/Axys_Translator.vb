@@ -166,6 +166,10 @@ Public Class Axys_Translator
     ''' Key (patient name, NDC, drug name) of the last HOA_Times lookup.
     ''' </summary>
     Dim LastMed_Patient As String = ""
+    ''' <summary>
+    ''' Set by Manage_Split_SIGS when a row too short for the medicament fields is left out.
+    ''' </summary>
+    Dim Short_Row_Dropped As Boolean = False
 
     ''' <summary>
     ''' Starts with the configured default intake times. Later lookups replace them per patient and
@@ -301,10 +305,14 @@ Public Class Axys_Translator
         For i = 0 To SplitCSZ.Length - 2 - 1
             Pharmacy.Pharmacy_City &= SplitCSZ(i)
         Next
-        ' Needs at least two tokens. With fewer, the index is negative and the exception leaves
-        ' Translate_Axys, which catches only MalformedLineException.
-        Pharmacy.Pharmacy_State = SplitCSZ(SplitCSZ.Length - 2)
-        Pharmacy.Pharmacy_Zip = SplitCSZ(SplitCSZ.Length - 1)
+        ' With fewer than two tokens, state and ZIP are left empty.
+        If SplitCSZ.Length >= 2 Then
+            Pharmacy.Pharmacy_State = SplitCSZ(SplitCSZ.Length - 2)
+            Pharmacy.Pharmacy_Zip = SplitCSZ(SplitCSZ.Length - 1)
+        Else
+            Pharmacy.Pharmacy_State = ""
+            Pharmacy.Pharmacy_Zip = ""
+        End If
 
     End Sub
 
@@ -470,6 +478,7 @@ Public Class Axys_Translator
         patient = New patientStrc
 
         SoftFile2.Clear()
+        Short_Row_Dropped = False
         For LineNo = 0 To SoftFile.Count - 1
             Try
                 Line = SoftFile(LineNo)
@@ -536,6 +545,16 @@ Continue_Loop:
                 Previous_Row = DirectCast(currentRow.Clone(), String())
 
             Catch ex As Exception
+                If currentRow IsNot Nothing AndAlso currentRow.Length <= LC_Barcode Then
+                    Short_Row_Dropped = True
+                    Result.Valid = False
+                    Dim aWarning As Main_Module.Interface_Conversion_Message
+                    aWarning.Error_Field = -1
+                    aWarning.Error_Row = New List(Of String)(currentRow)
+                    aWarning.Message = "Number of fields in line < 79"
+                    aWarning.Severity = 2
+                    Result.Warnings.Add(aWarning)
+                End If
             End Try
         Next
 
@@ -656,7 +675,7 @@ Continue_Loop:
         medicament.lotno_batchno = CurrentRow(LC_Batchno).Replace(",", "&comma")
         medicament.refills = CurrentRow(LC_Refills).Replace(",", "&comma")
         If CurrentRow.Length >= LC_HOA2 Then
-            medicament.manufacturer = CurrentRow(LC_Manufacturer)
+            medicament.manufacturer = CurrentRow(LC_Manufacturer).Replace(",", "&comma")
         Else
             medicament.manufacturer = ""
         End If
@@ -704,6 +723,7 @@ Continue_Loop:
         Result.Field_List = New List(Of Interface_Fields)
         Result.Warnings = New List(Of Interface_Conversion_Message)
         Result.Field_List.AddRange(Build_Field_List())
+        patientLst.Clear()
 
         ' Must run before Manage_Split_SIGS, which reads SoftFile and replaces it with the sorted,
         ' renumbered lines.
@@ -722,8 +742,9 @@ Continue_Loop:
                 Dim previousPatientInfo() As String
                 If validateLine(currentRow) Then
                     ' This sets Valid back to True, so a False left by Clean_File_Before_Xlate
-                    ' does not stop the output. Later validateLine failures still do.
-                    Result.Valid = True
+                    ' does not stop the output. A short row dropped by Manage_Split_SIGS and later
+                    ' validateLine failures still do.
+                    Result.Valid = Not Short_Row_Dropped
                     previousPatientInfo = currentRow
 
                     'Extract patient Info
@@ -792,6 +813,11 @@ Continue_Loop:
                     ' Do We need to cancel conversion for 1st line if patient name in Error
                     Result.Valid = False
                     previousPatientInfo = currentRow
+                    patient.medicamentLst = New List(Of medicamentStrc)
+                    medicament.morningLst = New List(Of intakeTimeStrc)
+                    medicament.eveningLst = New List(Of intakeTimeStrc)
+                    medicament.bedtimeLst = New List(Of intakeTimeStrc)
+                    medicament.noonLst = New List(Of intakeTimeStrc)
                 End If
 
                 For LineNo = 1 To SoftFile.Count - 1
@@ -858,11 +884,9 @@ Continue_Loop:
                         ' Change of Patient
                         ' Need to save previous med & patient
                         patient.medicamentLst.Add(medicament)
-                        If Not isPRN(currentRow(LC_BagType)) Then
-                            ' Inclusive day count: a start on the 1st and a last dose on the 7th
-                            ' give 7.
-                            patient.nbDays = DateDiff("d", patient.startDate, patient.maxDate) + 1
-                        End If
+                        ' Inclusive day count: a start on the 1st and a last dose on the 7th
+                        ' give 7.
+                        patient.nbDays = DateDiff("d", patient.startDate, patient.maxDate) + 1
 
                         ' patient is a structure, so the list keeps a copy of its fields. The
                         ' lists inside the copy are the same list objects.
@@ -1078,7 +1102,7 @@ clot_split:
             intakeString &= "STD"
         End If
         If HasPRN Then
-            intakeString &= " PRN"
+            intakeString &= If(HasStandard, " PRN", "PRN")
         End If
 
         Return intakeString
@@ -1350,7 +1374,7 @@ clot_split:
                 'record type Patient
                 StrBuild.Append("F")
                 ' First and last name become two separate fields.
-                fullname = liste(i).patientFirstName & separateur & liste(i).patientLastName
+                fullname = liste(i).patientFirstName.Replace(",", "&comma") & separateur & liste(i).patientLastName.Replace(",", "&comma")
                 StrBuild.Append(liste(i).patientID).Append(separateur)
                 StrBuild.Append(fullname).Append(separateur).Append(separateur)
                 StrBuild.Append(liste(i).BirthDate).Append(separateur)
@@ -1363,7 +1387,7 @@ clot_split:
                 StrBuild.Append(Format(liste(i).startDate, "yyyy-MM-dd")).Append(separateur)
                 StrBuild.Append(liste(i).nbDays.ToString).Append(separateur)
                 StrBuild.Append(liste(i).Language).Append(separateur)
-                StrBuild.Append(liste(i).Location).Append(separateur)
+                StrBuild.Append(liste(i).Location.Replace(",", "&comma")).Append(separateur)
                 StrBuild.Append(liste(i).Facility)
                 StrBuild.AppendLine()
 
