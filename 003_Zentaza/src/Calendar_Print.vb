@@ -110,7 +110,7 @@ StartingOverPage:
                 ' page break without advancing Calendar_Pos. The same entry is then handled again
                 ' on the new page, where Last_Facility already matches.
                 If Not CalFile(Calendar_Pos).Facility = Last_Facility And Cal_Facility_Page Then
-                    YPos = 1100
+                    If YPos >= 100 Then YPos = 1100
                     Last_Facility = CalFile(Calendar_Pos).Facility
                 Else
                     ' The facility heading prints only on a fresh page, while YPos is still below
@@ -177,10 +177,14 @@ StartingOverPage:
                     Insert_Label_Cell_Info()
                     Add_Report_Page()
                     Label_Cell_Info_Indiv.Page = Label_Page_Definition.Count
+                    fnt_small.Dispose()
+                    ArialNarrow12Reg_FN.Dispose()
                     GoTo StartingOverPage
                 End If
             Loop
             Insert_Label_Cell_Info()
+            fnt_small.Dispose()
+            ArialNarrow12Reg_FN.Dispose()
 
         Catch ex As Exception
             Dim trace As New system.Diagnostics.StackTrace(ex, True)
