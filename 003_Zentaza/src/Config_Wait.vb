@@ -55,4 +55,12 @@ Public Class Config_Wait
 
         Me.Timer1.Start()
     End Sub
+
+    Private Sub Config_Wait_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        Me.Timer1.Stop()
+    End Sub
+
+    Private Sub Config_Wait_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        Me.Timer1.Dispose()
+    End Sub
 End Class 'Config_Wait
