@@ -87,7 +87,8 @@ Public Class Conversion_Error_Dlg
                 RowArr(1) = "N/A"
             End If
 
-            Me.DataGridView2.Rows.Add(RowArr)
+            Dim New_Row As Integer = Me.DataGridView2.Rows.Add(RowArr)
+            Me.DataGridView2.Rows(New_Row).Tag = Row_Idx
         Next
 
     End Sub
@@ -118,9 +119,9 @@ Public Class Conversion_Error_Dlg
     Private Sub DataGridView2_SelectionChanged(sender As Object, e As EventArgs) Handles DataGridView2.SelectionChanged
 
         If DataGridView2.SelectedRows.Count > 0 Then
-            ' The row index is taken as the warning index, which holds while rows stay in load
-            ' order.
-            Load_Field_Grid(DataGridView2.SelectedRows(0).Index)
+            ' Each row's Tag holds its warning index, so it stays correct after the rows are sorted.
+            ' The first row is selected before its Tag is set; an empty Tag gives 0, its index.
+            Load_Field_Grid(CInt(DataGridView2.SelectedRows(0).Tag))
         End If
 
     End Sub
