@@ -15,8 +15,8 @@ Public Class Conversion_Progress
 
 
         Me.Icon = Main_Module.Common.Get_App_Icon(False)
-        ' Turns the close box back on, overriding the designer setting that hides it.
-        Me.ControlBox = True
+        ' Keeps the close box off, matching the designer setting that hides it.
+        Me.ControlBox = False
 
     End Sub
 End Class
