@@ -3,6 +3,8 @@ Imports System.Runtime.InteropServices
 
 Module CustomFont
     Private _pfc As PrivateFontCollection = Nothing
+    ' Font data must stay allocated for as long as _pfc uses it.
+    Private _fontMem As IntPtr = IntPtr.Zero
     ''' <summary>
     ''' The first call decides which font is loaded, and later calls return that family whatever
     ''' Name they pass. Any name other than "Code 128" loads the 3 of 9 font.
@@ -31,7 +33,7 @@ Module CustomFont
 
             Marshal.Copy(My.Resources.FRE3OF9X, 0, fontMemPointer, My.Resources.FRE3OF9X.Length)
             _pfc.AddMemoryFont(fontMemPointer, My.Resources.FRE3OF9X.Length)
-            Marshal.FreeCoTaskMem(fontMemPointer)
+            _fontMem = fontMemPointer
         Catch ex As Exception
         End Try
     End Sub
@@ -43,7 +45,7 @@ Module CustomFont
 
             Marshal.Copy(My.Resources.code128, 0, fontMemPointer, My.Resources.code128.Length)
             _pfc.AddMemoryFont(fontMemPointer, My.Resources.code128.Length)
-            Marshal.FreeCoTaskMem(fontMemPointer)
+            _fontMem = fontMemPointer
         Catch ex As Exception
         End Try
     End Sub
