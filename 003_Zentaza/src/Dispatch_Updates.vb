@@ -50,6 +50,12 @@ Public Class Thread_BAA
                                         ex.Message,
                                         Config.Common.Zentaza_Service_URL)
             BAA_Timer_Count = BAA_Timer_Max_Count + 1
+            If Reader IsNot Nothing Then Reader.Close()
+            If DataStream IsNot Nothing Then DataStream.Close()
+            If Response IsNot Nothing Then Response.Close()
+            If Not (BAA_Response) Then
+                RaiseEvent BAA_Success(False)
+            End If
         End Try
     End Sub
 
@@ -57,8 +63,12 @@ Public Class Thread_BAA
         Dim Data As Byte()
         Data = System.Text.Encoding.UTF8.GetBytes(Cmn_NonSQL.Return_Key_Response(Xmit_Key))
         If Not (Key_client.SendBinaryMessage(Data)) Then
+            BAA_Timer_Count = BAA_Timer_Max_Count
             RaiseEvent BAA_Success(False)
-            Common.Delete_Local_Web_Error(ThreadName)
+            Common.Save_Local_Web_Error(ThreadName,
+                                        System.Reflection.MethodInfo.GetCurrentMethod().Name,
+                                        "",
+                                        "Socket Fail")
             Key_client.CloseSession()
         End If
     End Sub
@@ -89,6 +99,7 @@ Public Class Thread_BAA
 
         BAA_Timer_Count = 0
         BAA_Response = False
+        Key_Timer.Start()
         Xmit_Key.Task = ThreadName
         Xmit_Key.Parameters = Params
         Xmit_Key.CPU_Id = Machine_GUID
@@ -143,9 +154,13 @@ Public Class Thread_BAA
         Key_Timer.Stop()
 
         If Not (BAA_Response) Then
-            BAA_Timer_Count += 1
-            If BAA_Timer_Count >= BAA_Timer_Max_Count Then
-                RaiseEvent BAA_Success(False)
+            If BAA_Timer_Count < BAA_Timer_Max_Count Then
+                BAA_Timer_Count += 1
+                If BAA_Timer_Count >= BAA_Timer_Max_Count Then
+                    RaiseEvent BAA_Success(False)
+                Else
+                    Key_Timer.Start()
+                End If
             End If
         End If
     End Sub
@@ -158,6 +173,7 @@ Public Class Thread_BAA
             If disposing Then
                 Thread_Web.Dispose()
                 Thread_Socket.Dispose()
+                Key_Timer.Dispose()
             End If
         End If
         Me.disposedValue = True
@@ -212,6 +228,9 @@ Public Class Thread_Download
         Catch ex As Exception
             HTTP_Return = False
         End Try
+        If Not HTTP_Return Then
+            Download_Fail()
+        End If
     End Sub
 
     Public Sub Run_Thread() Handles Thread.DoWork
