@@ -17,7 +17,7 @@ Public Class ForgetPW
         ControlBox = True
         usrProfile = LoginForm1.usrProfile
 
-        First_Char.Text = usrProfile.pUserProfile.Password.Substring(0, 1)
+        First_Char.Text = String.Empty
         userName_TB.Text = usrProfile.pUserProfile.Logon_User_Id
         email_TB.Text = usrProfile.pUserProfile.Email_addr
 
@@ -28,7 +28,12 @@ Public Class ForgetPW
     End Sub
 
     Public Sub Async_Message_Completed(ByVal Sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+        Dim client As SmtpClient = TryCast(Sender, SmtpClient)
+        If client IsNot Nothing Then client.Dispose()
+        Dim msg As MailMessage = TryCast(e.UserState, MailMessage)
+        If msg IsNot Nothing Then msg.Dispose()
         If (Not (e.Error Is Nothing)) Then
+            Send_to_email.Enabled = True
             MsgBox("Error Sending New password to your email : " & e.Error.Message)
         Else
             usrProfile.pUserProfile.Password = new_Pw
@@ -60,6 +65,7 @@ Public Class ForgetPW
 
 
             Button1.Enabled = False
+            Send_to_email.Enabled = False
             emailMessage.Subject = "Zentaza-USA: Password Reset"
             SmtpClient.Credentials = New System.Net.NetworkCredential(lxd_Config_Rec.MAil_Userid, lxd_Config_Rec.Mail_password)
 
@@ -70,11 +76,15 @@ Public Class ForgetPW
 
             Try
                 AddHandler SmtpClient.SendCompleted, AddressOf Async_Message_Completed
-                SmtpClient.SendAsync(emailMessage, UserState)
+                SmtpClient.SendAsync(emailMessage, emailMessage)
             Catch ex As SmtpException
+                emailMessage.Dispose()
+                SmtpClient.Dispose()
+                Send_to_email.Enabled = True
                 MsgBox(ex.Message)
             End Try
         Else
+            SmtpClient.Dispose()
             MsgBox("You don't have a valid email address. Please contact your administrator to reset your password.")
             Close()
         End If
