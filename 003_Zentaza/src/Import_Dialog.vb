@@ -20,10 +20,10 @@ Public Class Import_Dialog
 
         ' Joins every listed message, each followed by a line break, into one clipboard text.
         For i = 0 To Warning_Lst.Items.Count - 1
-            msg = msg + Warning_Lst.Items(i).ToString + ControlChars.Lf + ControlChars.Cr
+            msg = msg + Warning_Lst.Items(i).ToString + ControlChars.CrLf
         Next
 
-        Clipboard.SetText(msg)
+        If msg <> "" Then Clipboard.SetText(msg)
 
     End Sub
 
