@@ -85,10 +85,6 @@ Public Class Install_Update
         If Not n2 Is Nothing Then
             Try
                 n2.ExpandAll()
-                n2 = New TreeNode(Header, n1)
-                n2.NodeFont = New Font("Arial Narrow", 11, FontStyle.Bold)
-                n2.Text = n2.Text
-                TreeView1.Nodes.Add(n2)
             Catch ex As Exception
 
             End Try
