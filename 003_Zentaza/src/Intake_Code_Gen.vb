@@ -389,6 +389,10 @@ Public Class Intake_Code_Gen
         RemoveHandler Bed_ListBox.SelectedIndexChanged, AddressOf AM_ListBox_SelectedIndexChanged
         RemoveHandler Special_Instr_Check.CheckedChanged, AddressOf AM_Qty_TextChanged
         RemoveHandler PRN_Qty.ValueChanged, AddressOf PRN_Qty_ValueChanged
+        RemoveHandler AM_xxdays.ValueChanged, AddressOf AM_Qty_TextChanged
+        RemoveHandler PM_xxdays.ValueChanged, AddressOf AM_Qty_TextChanged
+        RemoveHandler SP_xxdays.ValueChanged, AddressOf AM_Qty_TextChanged
+        RemoveHandler HS_xxdays.ValueChanged, AddressOf AM_Qty_TextChanged
     End Sub
 
     ''' <summary>
@@ -419,6 +423,10 @@ Public Class Intake_Code_Gen
         AddHandler Bed_ListBox.SelectedIndexChanged, AddressOf AM_ListBox_SelectedIndexChanged
         AddHandler Special_Instr_Check.CheckedChanged, AddressOf AM_Qty_TextChanged
         AddHandler PRN_Qty.ValueChanged, AddressOf PRN_Qty_ValueChanged
+        AddHandler AM_xxdays.ValueChanged, AddressOf AM_Qty_TextChanged
+        AddHandler PM_xxdays.ValueChanged, AddressOf AM_Qty_TextChanged
+        AddHandler SP_xxdays.ValueChanged, AddressOf AM_Qty_TextChanged
+        AddHandler HS_xxdays.ValueChanged, AddressOf AM_Qty_TextChanged
     End Sub
 
     ''' <summary>
@@ -432,7 +440,7 @@ Public Class Intake_Code_Gen
         Dim idx As Integer, Times As Integer, Error_No As Integer
         ' Holds the checked indices of the slot being checked, in ascending order, so All_Times(0)
         ' is always the lowest one.
-        Dim All_Times(Chk_Thu) As Integer
+        Dim All_Times(Nb_Possible_Times) As Integer
         Dim Empty_AM As Boolean, Empty_PM As Boolean
         Dim Empty_SP As Boolean, Empty_HS As Boolean
         Dim Custom_Date As Boolean, Custom_Date_Noon As Boolean
@@ -456,8 +464,10 @@ Public Class Intake_Code_Gen
         Bed_Qty.Enabled = False
         HS_xxdays.Enabled = False
         AM_Qty.Value = Format(AM_Qty.Value, "#0.00") 'Force rounding to 2 decimals
-        AM_Qty.UpButton()
-        AM_Qty.DownButton()
+        If AM_Qty.Value + AM_Qty.Increment <= AM_Qty.Maximum Then
+            AM_Qty.UpButton()
+            AM_Qty.DownButton()
+        End If
         ' Pill fraction rule. Assigning the Decimal to an Integer rounds to nearest, with ties to
         ' even, so Frac can be negative. 1.75 gives 2 and -0.25, accepted. 1.50 gives 2 and -0.50,
         ' accepted. 0.33 gives 0 and 0.33, accepted. 0.67 gives 1 and -0.33, rejected. 1.10 gives
@@ -606,8 +616,10 @@ Process_Noon:
 
         ' Noon slot: same checks as the morning slot.
         Noon_Qty.Value = Format(Noon_Qty.Value, "#0.00") 'Force rounding to 2 decimals
-        Noon_Qty.UpButton()
-        Noon_Qty.DownButton()
+        If Noon_Qty.Value + Noon_Qty.Increment <= Noon_Qty.Maximum Then
+            Noon_Qty.UpButton()
+            Noon_Qty.DownButton()
+        End If
         If Noon_Qty.Value > 0 Then
             Error_No = Noon_Qty.Value
             If Not Noon_Qty.Value = Error_No Then
@@ -731,8 +743,10 @@ Process_Evening:
 
         ' Evening slot: same checks as the morning slot.
         Ev_Qty.Value = Format(Ev_Qty.Value, "#0.00") 'Force rounding to 2 decimals
-        Ev_Qty.UpButton()
-        Ev_Qty.DownButton()
+        If Ev_Qty.Value + Ev_Qty.Increment <= Ev_Qty.Maximum Then
+            Ev_Qty.UpButton()
+            Ev_Qty.DownButton()
+        End If
         If Ev_Qty.Value > 0 Then
             Error_No = Ev_Qty.Value
             If Not Ev_Qty.Value = Error_No Then
@@ -829,13 +843,13 @@ Process_Evening:
             End If
         End If
 
+Process_NightTime:
         MonthCalendar_SP.Visible = False
         If Custom_Date_PM And All_Times(0) = Chk_Custom Then
             MonthCalendar_SP.Visible = True
             DT_Ev.Visible = False
             Mth_Ev.Visible = False
         End If
-Process_NightTime:
         If Good_SP And Ev_Qty.Value > 0 And Empty_SP = False Then
             itimeSP = 1
             If All_Times(0) = Chk_Ev_Oth_Day Or All_Times(0) = Chk_Ev_xx_days Or Times > 0 Then
@@ -856,8 +870,10 @@ Process_NightTime:
 
         ' Bedtime slot: same checks as the morning slot.
         Bed_Qty.Value = Format(Bed_Qty.Value, "#0.00")  'Force rounding to 2 decimals
-        Bed_Qty.UpButton()
-        Bed_Qty.DownButton()
+        If Bed_Qty.Value + Bed_Qty.Increment <= Bed_Qty.Maximum Then
+            Bed_Qty.UpButton()
+            Bed_Qty.DownButton()
+        End If
         If Bed_Qty.Value > 0 Then
             Error_No = Bed_Qty.Value
             If Not Bed_Qty.Value = Error_No Then
