@@ -92,12 +92,15 @@ Public Class Intake_Code_To_SIG
         Dim SIG_Times() As String = Split(Int_Code.Text, ";")
 
         Show_AM_Intake_Time(SIG_Times(0))
-        ' With any count other than four, the noon, evening and bedtime controls keep whatever
-        ' they last showed.
+        ' With any count other than four, the noon, evening and bedtime controls are cleared.
         If SIG_Times.Length = 4 Then  ' we might have just 1 part ie one code will be used for all times
             Show_PM_Intake_Time(SIG_Times(1))
             Show_SP_Intake_Time(SIG_Times(2))
             Show_HS_Intake_Time(SIG_Times(3))
+        Else
+            Show_PM_Intake_Time("0")
+            Show_SP_Intake_Time("0")
+            Show_HS_Intake_Time("0")
         End If
         Set_buttons()
     End Sub
@@ -1384,8 +1387,10 @@ Public Class Intake_Code_To_SIG
         AM_Qty.Value = Format(AM_Qty.Value, "#0.00")
         ' Handlers are already removed, so these steps do not re-enter Set_buttons. While Value is
         ' at least one Increment below Maximum, the up and down pair leaves it where it started.
-        AM_Qty.UpButton()
-        AM_Qty.DownButton()
+        If AM_Qty.Value <= AM_Qty.Maximum - AM_Qty.Increment Then
+            AM_Qty.UpButton()
+            AM_Qty.DownButton()
+        End If
         If AM_Qty.Value > 0 Then
             ' Convert.ToInt32 rounds to the nearest whole number, so AM_Frac lies between -0.5 and
             ' 0.5. Kept: 1.25 gives 0.25, 1.33 gives 0.33, and 1.75 rounds to 2 and gives -0.25.
@@ -1567,8 +1572,10 @@ AM_Display:
         'Validating Noon_Qty.value
 
         Noon_Qty.Value = Format(Noon_Qty.Value, "#0.00")
-        Noon_Qty.UpButton()
-        Noon_Qty.DownButton()
+        If Noon_Qty.Value <= Noon_Qty.Maximum - Noon_Qty.Increment Then
+            Noon_Qty.UpButton()
+            Noon_Qty.DownButton()
+        End If
         If Noon_Qty.Value > 0 Then
             Noon_Int = Convert.ToInt32(Noon_Qty.Value)
             If Noon_Int <> Noon_Qty.Value Then
@@ -1718,8 +1725,10 @@ Noon_Display:
         'Validating Ev_Qty.value
 
         Ev_Qty.Value = Format(Ev_Qty.Value, "#0.00")
-        Ev_Qty.UpButton()
-        Ev_Qty.DownButton()
+        If Ev_Qty.Value <= Ev_Qty.Maximum - Ev_Qty.Increment Then
+            Ev_Qty.UpButton()
+            Ev_Qty.DownButton()
+        End If
         If Ev_Qty.Value > 0 Then
             Ev_Int = Convert.ToInt32(Ev_Qty.Value)
             If Ev_Int <> Ev_Qty.Value Then
@@ -1872,8 +1881,10 @@ Ev_Display:
         'Validating Bed_Qty.value
 
         Bed_Qty.Value = Format(Bed_Qty.Value, "#0.00")
-        Bed_Qty.UpButton()
-        Bed_Qty.DownButton()
+        If Bed_Qty.Value <= Bed_Qty.Maximum - Bed_Qty.Increment Then
+            Bed_Qty.UpButton()
+            Bed_Qty.DownButton()
+        End If
         If Bed_Qty.Value > 0 Then
             Bed_Int = Convert.ToInt32(Bed_Qty.Value)
             If Bed_Int <> Bed_Qty.Value Then
@@ -2460,7 +2471,7 @@ Bed_Display:
                 parts.Add(text.Substring(newstart, start + Search_TextBox.Text.Length - newstart))
                 newstart = start + Search_TextBox.Text.Length
             End If
-        Loop While start > 0
+        Loop While start >= 0
         parts.Add(text.Substring(newstart, text.Length - newstart).TrimEnd)
 
         ' formatting
@@ -2553,6 +2564,7 @@ Bed_Display:
                 ' loaded in turn and the last one's code remains.
                 If SIG_Convert_List(j).Message = Search_ListBox.SelectedItem Then
                     Int_Code.Text = SIG_Convert_List(j).Return_Code
+                    ZZT.Checked = (SIG_Convert_List(j).Drug_Form = "ZZT")
                     RemoveHandler Search_TextBox.TextChanged, AddressOf Search_TextBox_TextChanged
                     Search_TextBox.Text = SIG_Convert_List(j).Message
                     Show_Intake_Info()
@@ -2652,6 +2664,9 @@ Bed_Display:
             MySQL_Conn.Conn.Close()
         End If
         MySQL_Conn.Dispose()
+        Load_SIG_Convert_List()
+        SIG_Loaded = False
+        Set_buttons()
 
     End Sub
 
