@@ -72,7 +72,13 @@ Public Class Liberty
         Dim ln As String
 
         Dim Instream As StreamReader = New StreamReader(infile)
-        Dim outStream As StreamWriter = New StreamWriter(outputFile, False)
+        Dim outStream As StreamWriter = Nothing
+        Try
+            outStream = New StreamWriter(outputFile, False)
+        Catch
+            Instream.Close()
+            Throw
+        End Try
         Dim M_Line As M_Line_Struc = Cmn_NonSQL.Reset_M_Line
         Dim F_SIG As String = ""
         Dim Return_Struc As Return_Convert_Struc_V2
@@ -215,22 +221,24 @@ Public Class Liberty
         Loop Until Instream.EndOfStream
 
         ' The last medication has no following M or F line to trigger its output.
-        If Has_Doses(DTQ) = True Then
-            Dim x() As String = Split(Build_Intake_Code(DTQ), "||")
-            For i = 0 To x.Length - 1
-                M_Line.RX_Intake_Code = x(i)
-                M_Line.SIG_No = i + 1
-                outStream.WriteLine(Cmn_NonSQL.AES_Encrypt(Cmn_NonSQL.Build_TextLine_From_M_Line(M_Line)))
-            Next
-        End If
-
         Try
-            Instream.Close()
-            Instream.Dispose()
-            outStream.Flush()
-            outStream.Close()
-        Catch ex As Exception
-            Return_Struc.Valid = False
+            If Has_Doses(DTQ) = True Then
+                Dim x() As String = Split(Build_Intake_Code(DTQ), "||")
+                For i = 0 To x.Length - 1
+                    M_Line.RX_Intake_Code = x(i)
+                    M_Line.SIG_No = i + 1
+                    outStream.WriteLine(Cmn_NonSQL.AES_Encrypt(Cmn_NonSQL.Build_TextLine_From_M_Line(M_Line)))
+                Next
+            End If
+        Finally
+            Try
+                Instream.Close()
+                Instream.Dispose()
+                outStream.Flush()
+                outStream.Close()
+            Catch ex As Exception
+                Return_Struc.Valid = False
+            End Try
         End Try
 
 
@@ -479,8 +487,8 @@ Public Class Liberty
                 Return Qty_List(0)
             ElseIf All_same_Split_Code Then
                 F_SIG = Qty_List(0).ToString & "^"
-                For j = 0 To Day_List.Count - 1
-                    F_SIG = F_SIG & Day_List(j).ToString & ":"
+                For j = 0 To Unique_Days.Count - 1
+                    F_SIG = F_SIG & Unique_Days(j).ToString & ":"
                 Next
                 F_SIG = F_SIG.TrimEnd(":")
                 Return F_SIG
