@@ -217,8 +217,10 @@ Public Class Manual_Import
         Me.RxQty.Value = Format(Me.RxQty.Value, "#0.00")
 
         ' Up then Down makes the control parse any typed text into Value before it is read.
-        Me.RxQty.UpButton()
-        Me.RxQty.DownButton()
+        If Me.RxQty.Value + Me.RxQty.Increment <= Me.RxQty.Maximum Then
+            Me.RxQty.UpButton()
+            Me.RxQty.DownButton()
+        End If
 
         If Me.RxQty.Value > 0 Then
             itqty = CType(Me.RxQty.Value, Integer)
@@ -418,7 +420,9 @@ Validate_qty:
             End If
         End If
 
-        If Me.PRN_Qty.Value > 0 Then
+        Me.PRN_Qty.BackColor = Color.White
+
+        If Me.PRN_Check.Checked = True And Me.PRN_Qty.Value > 0 Then
 
             itqty = CType(Me.PRN_Qty.Value, Integer)
 
