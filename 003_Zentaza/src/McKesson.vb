@@ -199,7 +199,7 @@ Public Class McKesson
 
         Try
             ' The first name is the text after the first comma, so "DOE, JANE" gives "JANE".
-            FN = patient.patientName.Substring(patient.patientName.IndexOf(",") + 1, patient.patientName.Length - patient.patientName.IndexOf(",") - 1).Trim
+            FN = If(patient.patientName.IndexOf(",") < 0, "", patient.patientName.Substring(patient.patientName.IndexOf(",") + 1, patient.patientName.Length - patient.patientName.IndexOf(",") - 1).Trim)
         Catch ex As Exception
             FN = ""
         End Try
@@ -465,7 +465,7 @@ Public Class McKesson
                 Try
                     currentRow = parser.ReadFields()
 
-                    If validateLine(currentRow) Then
+                    If validateLine(currentRow) AndAlso Result.Valid Then
 
 
                         ' Grouping depends on input order. A patient's rows must be consecutive
@@ -724,11 +724,11 @@ Public Class McKesson
                     ' Day numbers are counted from the patient's start date, not the medication's,
                     ' so all medications of one patient share the same day 1.
                     createIntakefield(liste(i).medicamentLst(j), liste(i).startDate, Intake_Field)
-                    If liste(i).medicamentLst(j).Drug_form.Trim.Length >= 0 And liste(i).medicamentLst(j).Drug_form.Trim.Length <= 3 Then
+                    If liste(i).medicamentLst(j).Drug_form.Trim.Length > 0 And liste(i).medicamentLst(j).Drug_form.Trim.Length <= 3 Then
                         Drug_Form = liste(i).medicamentLst(j).Drug_form
-                    ElseIf liste(i).medicamentLst(j).orderInstructions.ToUpper.Contains(" TABLET ") Or liste(i).medicamentLst(j).orderInstructions.Contains(" TABLETS ") Then
+                    ElseIf liste(i).medicamentLst(j).orderInstructions.ToUpper.Contains(" TABLET ") Or liste(i).medicamentLst(j).orderInstructions.ToUpper.Contains(" TABLETS ") Then
                         Drug_Form = "TAB"
-                    ElseIf liste(i).medicamentLst(j).orderInstructions.ToUpper.Contains(" CAPSULE ") Or liste(i).medicamentLst(j).orderInstructions.Contains(" CAPSULES ") Then
+                    ElseIf liste(i).medicamentLst(j).orderInstructions.ToUpper.Contains(" CAPSULE ") Or liste(i).medicamentLst(j).orderInstructions.ToUpper.Contains(" CAPSULES ") Then
                         Drug_Form = "CAP"
                     Else
                         Drug_Form = liste(i).medicamentLst(j).Drug_form
@@ -787,12 +787,12 @@ Public Class McKesson
             Result.Warnings.Add(message)
             Return False
         End If
-        ' Rows shorter than 28 fields are rejected before any indexed access below.
-        If row.Length < LC_Patient_city Then
+        ' Rows shorter than 41 fields are rejected before any indexed access below.
+        If row.Length <= LC_Patient_phone Then
             Dim Message As New Interface_Conversion_Message
             Message.Error_Field = -1
             Message.Error_Row = New List(Of String)
-            Message.Message = "Line has fewer than the expected 28 fields"
+            Message.Message = "Line has fewer than the expected 41 fields"
             Message.Severity = 2
             Message.Error_Row = New List(Of String)
 
@@ -941,7 +941,7 @@ Public Class McKesson
         If isOk Then
             If medicament.noonLst.Count > 0 Then
                 If tempQty = 0 Then
-                    tempQty = medicament.noonLst(intakeLoc).qty
+                    tempQty = CDec(Format(medicament.noonLst(intakeLoc).qty, "#0.00"))
                 End If
                 Do While isOk And intakeLoc < medicament.noonLst.Count
                     If intakeLoc = 0 Then
@@ -967,7 +967,7 @@ Public Class McKesson
         If isOk Then
             If medicament.eveningLst.Count > 0 Then
                 If tempQty = 0 Then
-                    tempQty = medicament.eveningLst(intakeLoc).qty
+                    tempQty = CDec(Format(medicament.eveningLst(intakeLoc).qty, "#0.00"))
                 End If
                 Do While isOk And intakeLoc < medicament.eveningLst.Count
                     If intakeLoc = 0 Then
@@ -992,7 +992,7 @@ Public Class McKesson
         If isOk Then
             If medicament.bedtimeLst.Count > 0 Then
                 If tempQty = 0 Then
-                    tempQty = medicament.bedtimeLst(intakeLoc).qty
+                    tempQty = CDec(Format(medicament.bedtimeLst(intakeLoc).qty, "#0.00"))
                 End If
                 Do While isOk And intakeLoc < medicament.bedtimeLst.Count
                     If intakeLoc = 0 Then

@@ -84,7 +84,7 @@ Partial Public Class ExtractTests
 
     ''' <summary>
     ''' A Liberty dose on no such date is told (no warning of the extract's own format); a
-    ''' McKesson row of 30 fields throws in the translator, is told and its window closes.
+    ''' McKesson row of 30 fields is refused with its warning and the progress window closes.
     ''' </summary>
     <Fact>
     Public Sub Failed_Conversion_Is_Told_And_Its_Window_Closes()
@@ -94,7 +94,7 @@ Partial Public Class ExtractTests
         File.WriteAllText(Short_Row, String.Join("~", File.ReadAllLines(Path.Combine(Samples, "McKesson_Order1.dat"))(0).Split("~"c).Take(30)))
         Try
             Assert.Contains(Run_Extract("Liberty", Bad), Function(M) M.Contains("could not be converted") And M.Contains("D,2026-12-32 08:00,1 : "))
-            Assert.Contains(Run_Extract("Enterprise Rx", Short_Row), Function(M) M.Contains("could not be processed"))
+            Assert.Contains(Run_Extract("Enterprise Rx", Short_Row), Function(M) M = "Line has fewer than the expected 41 fields")
             Assert.False(Application.OpenForms.OfType(Of Conversion_Progress).Any(Function(F) F.Visible))
         Finally
             File.Delete(Bad)
