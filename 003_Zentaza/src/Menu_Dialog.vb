@@ -29,6 +29,9 @@ Public Class Menu_Dialog
     ''' </summary>
     Public WithEvents Wait_For_Connector As New Timers.Timer(1000)
 
+    Private Menu_Bold_Font As Font
+    Private Menu_Regular_Font As Font
+
     ''' <summary>
     ''' Not wired to the Load event, so callers must run it before showing the menu. Each call
     ''' rebuilds the logo, rows, version text, support icon state, pharmacist list and form height.
@@ -38,6 +41,7 @@ Public Class Menu_Dialog
         ' A logo in DataDir takes precedence over the application icon. Image.FromFile keeps the
         ' file locked for as long as the image is alive.
         If My.Computer.FileSystem.FileExists(DataDir & "\SmallLogo.png") = True Then
+            If About_PictureBox.Image IsNot Nothing Then About_PictureBox.Image.Dispose()
             About_PictureBox.Image = Image.FromFile(DataDir & "\SmallLogo.png")
         Else
             Me.About_PictureBox.Image = Common.Get_App_Icon(False).ToBitmap
@@ -154,7 +158,7 @@ Public Class Menu_Dialog
             Pharmacist_List.SelectedIndex = Curr_Pharmacist
         Else
             Curr_Pharmacist = 0
-            Pharmacist_List.SelectedIndex = Curr_Pharmacist 'Default to first Pharmacist
+            If Pharmacist_List.Items.Count > 0 Then Pharmacist_List.SelectedIndex = Curr_Pharmacist 'Default to first Pharmacist
         End If
         Me.Size = NewSize
 
@@ -870,14 +874,24 @@ Public Class Menu_Dialog
     ''' </summary>
     Private Sub DGV_Menu_CellMouseEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DGV_Menu.CellMouseEnter
         DGV_Menu.Rows(e.RowIndex).Selected = True
-        DGV_Menu.Rows(e.RowIndex).DefaultCellStyle.Font = New Font(DGV_Menu.DefaultCellStyle.Font, FontStyle.Bold)
+        If Menu_Bold_Font Is Nothing Then Menu_Bold_Font = New Font(DGV_Menu.DefaultCellStyle.Font, FontStyle.Bold)
+        DGV_Menu.Rows(e.RowIndex).DefaultCellStyle.Font = Menu_Bold_Font
         Set_Menu_Items_Enabled()
     End Sub
 
     Private Sub DGV_Menu_CellMouseLeave(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DGV_Menu.CellMouseLeave
         DGV_Menu.Rows(e.RowIndex).Selected = False
-        DGV_Menu.Rows(e.RowIndex).DefaultCellStyle.Font = New Font(DGV_Menu.DefaultCellStyle.Font, FontStyle.Regular)
+        If Menu_Regular_Font Is Nothing Then Menu_Regular_Font = New Font(DGV_Menu.DefaultCellStyle.Font, FontStyle.Regular)
+        DGV_Menu.Rows(e.RowIndex).DefaultCellStyle.Font = Menu_Regular_Font
         Set_Menu_Items_Enabled()
+    End Sub
+
+    Private Sub Menu_Dialog_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Disposed
+        If Menu_Bold_Font IsNot Nothing Then Menu_Bold_Font.Dispose()
+        If Menu_Regular_Font IsNot Nothing Then Menu_Regular_Font.Dispose()
+        If About_PictureBox.Image IsNot Nothing Then About_PictureBox.Image.Dispose()
+        Menu_Bold_Font = Nothing
+        Menu_Regular_Font = Nothing
     End Sub
     Private Sub Contact_Us_PictureBox_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles Contact_Us_PictureBox.MouseEnter
         Contact_Us_PictureBox.BorderStyle = Windows.Forms.BorderStyle.FixedSingle
