@@ -370,7 +370,7 @@ Public Class MicroMerchant_Cloud
         Dim Final_List As New List(Of Final_Split_SIG_Struc)
 
         If DTQ.PRN_Day.Count > 0 Then
-            intake = "PRN" & CInt(DTQ.PRN_Qty(0)).ToString
+            intake = "PRN" & DTQ.PRN_Qty(0).ToString
 
         Else
             intake = Build_Intake_1(DTQ.Morning_Day, DTQ.Morning_Qty, NbDays) & ";"
@@ -586,8 +586,8 @@ Public Class MicroMerchant_Cloud
             Else
                 If IsSameQty Then
                     TempString = Qty_List(0).ToString & "^"
-                    For I = 0 To Day_List.Count - 1
-                        TempString = TempString & Day_List(I).ToString & ":"
+                    For I = 0 To Final_Days.Count - 1
+                        TempString = TempString & Final_Days(I).ToString & ":"
                     Next
                     TempString = TempString.TrimEnd(":")
                     Return TempString
