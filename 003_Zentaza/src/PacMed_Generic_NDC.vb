@@ -592,7 +592,7 @@ Public Class PacMed_Generic_NDC
                         ' Column 1 is the patient name. A change there closes the current patient.
                         ' Within one patient, a change of the new Rx number closes the current
                         ' medication.
-                        If currentRow(1) = lastRow(1) Then
+                        If patient.medicamentLst IsNot Nothing AndAlso currentRow(1) = lastRow(1) Then
                             If currentRow(LC_NewRXNo).ToString <> lastRow(LC_NewRXNo).ToString Then
                                 If Not patient.medicamentLst Is Nothing Then
                                     patient.medicamentLst.Add(medicament) ' if same patient add medicament 
@@ -605,11 +605,13 @@ Public Class PacMed_Generic_NDC
                                 medicament.startMedDate = medTimeRead.Date
                             End If
                         Else
+                            If patient.medicamentLst IsNot Nothing Then
                             patient.medicamentLst.Add(medicament) 'last medicament of patient
                             ' nbDays counts both ends: a start on the 1st and a last dose on the
                             ' 7th give 7.
                             patient.nbDays = DateDiff("d", patient.startDate, patient.maxDate) + 1
                             patientLst.Add(patient) 'add patient to list
+                            End If
                             patient = New patientStrc 'create new patient
                             Set_Patient_Data(Cfg) 'put patient info in patient structure
                             patient.medicamentLst = New List(Of medicamentStrc) 'create a new medicamenracnt
@@ -825,7 +827,7 @@ Public Class PacMed_Generic_NDC
         Dim default_sig As String = "PRN0"
         Dim Vial_Bulk_Pack As String = "XXXX"
         Dim List_NDC As String = ""
-        Dim fileOut As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(outputFile, False)
+        Using fileOut As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(outputFile, False)
         fileOut.WriteLine(Cmn_NonSQL.AES_Encrypt(Record_Type_Start + ",,,,,,"))
         If liste.Count > 0 Then
             Dim Patient_Name As String
@@ -986,7 +988,7 @@ Public Class PacMed_Generic_NDC
 
                     List_NDC += Sep + Sep + Sep + Sep + Sep 'Col 17
                     List_NDC += Sep + Sep + Sep + Sep
-                    If liste(Cnt).medicamentLst.Item(Med_Cnt).BagType = "P" Then
+                    If liste(Cnt).medicamentLst.Item(Med_Cnt).BagType = "P" AndAlso liste(Cnt).medicamentLst.Item(Med_Cnt).qty <> 0 Then
                         ' For PRN this column holds the number of doses: qtyTotal 10 with qty 2
                         ' gives 5.
                         List_NDC += (liste(Cnt).medicamentLst.Item(Med_Cnt).qtyTotal / liste(Cnt).medicamentLst.Item(Med_Cnt).qty).ToString
@@ -1006,6 +1008,7 @@ Public Class PacMed_Generic_NDC
 
 
         fileOut.Close()
+        End Using
     End Sub
     Private Function validateLine(ByRef row() As String) As Boolean
 
