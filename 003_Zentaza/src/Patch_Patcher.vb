@@ -143,6 +143,8 @@ Public Class Patch_Patcher
         Timer1.Enabled = False
         If Can_Copy_To_Program_Folder() = True Then
             Launch_Find_Patch_Thread()
+        Else
+            CloseMe()
         End If
     End Sub
 
