@@ -225,9 +225,11 @@ Public Class Pharmaserv : Implements IDisposable
 
         Dim Line As String
         Dim strSplit() As String
-        Dim sr As StreamReader = New StreamReader(infile)
+        Using sr As StreamReader = New StreamReader(infile)
         Do While Not sr.EndOfStream
             Line = sr.ReadLine()
+            ' Blank lines are left out, as the duplicate filter leaves them out.
+            If Line.Trim.Length = 0 Then Continue Do
             Dim textFileReader As New IO.StringReader(Line)
             Dim rowParser As New FileIO.TextFieldParser(textFileReader)
             rowParser.TextFieldType = FileIO.FieldType.Delimited
@@ -242,6 +244,7 @@ Public Class Pharmaserv : Implements IDisposable
         Loop
         sr.Close()
         sr.Dispose()
+        End Using
         Sortedlist.Sort()
         ' The sorted file is overwritten on every run.
         Dim sw As StreamWriter = New StreamWriter(outfile, False)
@@ -381,6 +384,7 @@ Public Class Pharmaserv : Implements IDisposable
                     Message.Message = "Error Parsing File.  Malformed Line.  Exception = " & ex.Message
                     Message.Severity = 2
                     ret_Struc.Warnings.Add(Message)
+                    FileInput.Close()
                     Return ret_Struc
                 End Try
             End While
@@ -406,7 +410,18 @@ Public Class Pharmaserv : Implements IDisposable
         End If
 
         ' After this call outfile names the sorted file, not the file chosen above.
-        Sort_File(outfile)
+        Try
+            Sort_File(outfile)
+        Catch ex As Exception
+            ret_Struc.Valid = False
+            Dim Message As Interface_Conversion_Message
+            Message.Error_Field = -1
+            Message.Error_Row = New List(Of String)
+            Message.Message = "Error Parsing File.  Malformed Line.  Exception = " & ex.Message
+            Message.Severity = 2
+            ret_Struc.Warnings.Add(Message)
+            Return ret_Struc
+        End Try
 
         Dim MyListingsReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(outfile)
 
@@ -419,6 +434,7 @@ Public Class Pharmaserv : Implements IDisposable
 
             Try
                 currentRow = MyListingsReader.ReadFields()
+                If currentRow Is Nothing Then currentRow = New String() {}
                 If currentRow.Length >= 7 Then
                     currentRow(6) = currentRow(6).Replace("/", "")
                 End If
@@ -461,6 +477,11 @@ Public Class Pharmaserv : Implements IDisposable
                     medicament.PM_Time = ""
                     medicament.SP_Time = ""
                     medicament.HS_Time = ""
+                    Try
+                        medicament.startMedDate = DateTime.ParseExact(currentRow(6).ToString, PHServ_DateFormat, culture_US)
+                    Catch ex As Exception
+                        medicament.startMedDate = New DateTime(599266080000000000)
+                    End Try
                     Get_Med_Data(currentRow)
 
                     'Intake input
@@ -616,6 +637,11 @@ Public Class Pharmaserv : Implements IDisposable
                             medicament.SP_Time = ""
                             medicament.HS_Time = ""
                             '--------------------------------------------------------------------------------
+                            Try
+                                medicament.startMedDate = DateTime.ParseExact(currentRow(6).ToString, PHServ_DateFormat, culture_US)
+                            Catch ex As Exception
+                                medicament.startMedDate = New DateTime(599266080000000000)
+                            End Try
                             Get_Med_Data(currentRow)
 
                         End If
@@ -871,11 +897,11 @@ Public Class Pharmaserv : Implements IDisposable
 
 
                     '--------------------------------------------------------------------------------
-                    If liste(i).medicamentLst(j).orderInstructions.ToUpper.Contains(" TABLET ") Or liste(i).medicamentLst(j).orderInstructions.Contains(" TABLETS ") Then
+                    If liste(i).medicamentLst(j).orderInstructions.ToUpper.Contains(" TABLET ") Or liste(i).medicamentLst(j).orderInstructions.ToUpper.Contains(" TABLETS ") Then
                         ' The words are matched with a space on each side, so a form name at the
                         ' very start or end of the instructions is not found.
                         tmp_Alphabetic_Tabs = "TAB"
-                    ElseIf liste(i).medicamentLst(j).orderInstructions.ToUpper.Contains(" CAPSULE ") Or liste(i).medicamentLst(j).orderInstructions.Contains(" CAPSULES ") Then
+                    ElseIf liste(i).medicamentLst(j).orderInstructions.ToUpper.Contains(" CAPSULE ") Or liste(i).medicamentLst(j).orderInstructions.ToUpper.Contains(" CAPSULES ") Then
                         tmp_Alphabetic_Tabs = "CAP"
                     Else
                         tmp_Alphabetic_Tabs = ""
