@@ -207,6 +207,13 @@ Public Class Pioneer_Rx : Implements IDisposable
                         SoftFile.Add(line)
                     End If
                 Catch ex As Exception
+                    Result.Valid = False
+                    Dim msg As Interface_Conversion_Message
+                    msg.Error_Field = -1
+                    msg.Error_Row = New List(Of String)
+                    msg.Message = "Invalid Line : " & ex.Message
+                    msg.Severity = 2
+                    Result.Warnings.Add(msg)
                 End Try
             End While
         Catch ex As Exception
@@ -594,8 +601,8 @@ Public Class Pioneer_Rx : Implements IDisposable
 
         medicament.lotno_batchno = CurrentRow(Pioneer_Rx.LC_lotno_batchno).Replace(",", Repl_Comma)
         medicament.refills = CurrentRow(Pioneer_Rx.LC_refills).Replace(",", Repl_Comma)
-        ' Manufacturer sits at index 36 and is read only when the row reaches that index.
-        If CurrentRow.Length >= 37 Then
+        ' Manufacturer sits at index 36 and is read only when the appended split Rx number follows it.
+        If CurrentRow.Length >= 38 Then
             medicament.manufacturer = CurrentRow(LC_Manufacturer)
         Else
             medicament.manufacturer = ""
@@ -737,6 +744,10 @@ Public Class Pioneer_Rx : Implements IDisposable
                 Else
                     Result.Valid = False
                     row = currentRow
+                    medicament.morningLst = New List(Of intakeTimeStrc)
+                    medicament.eveningLst = New List(Of intakeTimeStrc)
+                    medicament.bedtimeLst = New List(Of intakeTimeStrc)
+                    medicament.noonLst = New List(Of intakeTimeStrc)
                 End If
             End If
 
@@ -802,8 +813,8 @@ Public Class Pioneer_Rx : Implements IDisposable
                     Else
                         '    'update medicament list for the patient, update birthdate of patient, increase variable patern for the Do Loop
                         '    ...start with medicament
-                        patient.medicamentLst.Add(medicament)
-                        If Not isPRN(patient.startDate, currentRow(Pioneer_Rx.LC_Time)) Then patient.nbDays = CInt(DateAndTime.DateDiff("d", patient.startDate, patient.maxDate, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1)
+                        If Not patient.medicamentLst Is Nothing Then patient.medicamentLst.Add(medicament)
+                        If Not isPRN(patient.startDate, "") Then patient.nbDays = CInt(DateAndTime.DateDiff("d", patient.startDate, patient.maxDate, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1)
 
                         '    ...then patient
                         patientLst.Add(patient)
@@ -816,6 +827,7 @@ Public Class Pioneer_Rx : Implements IDisposable
 
                         patient.medicamentLst = New List(Of medicamentStrc)
 
+                        patient.startDate = datePRN
                         If Not isPRN(medTimeRead.Date, currentRow(Pioneer_Rx.LC_Time)) Then patient.startDate = medTimeRead.Date
                         patient.maxDate = patient.startDate
                         medicament = Nothing
