@@ -228,10 +228,12 @@ Public Class Prism
                 currentRow = Split(Ligne, "~")
 
                 If currentRow.Length >= 26 Then
-                    ' Needs field 9 as a four-digit 24-hour time, because no time conversion is
-                    ' applied here. Any parse failure stops the sort and returns "ERROR" as the
-                    ' path.
-                    datelecture = Date.ParseExact(currentRow(8).ToString.Trim & currentRow(9).ToString.Trim, "yyyyMMddHHmm", Nothing)
+                    ' Reads field 9 as a four-digit 24-hour time, because no time conversion is
+                    ' applied here. A date and time that do not parse this way give the minimum
+                    ' date, and the row is kept for validateLine to check.
+                    If Not Date.TryParseExact(currentRow(8).ToString.Trim & currentRow(9).ToString.Trim, "yyyyMMddHHmm", Nothing, Globalization.DateTimeStyles.None, datelecture) Then
+                        datelecture = Date.MinValue
+                    End If
                     Sort_String = currentRow(0).Trim & currentRow(1).Trim & currentRow(6).Trim & currentRow(10).Trim & currentRow(8).Trim & currentRow(9).Trim
                     Sort_String = Sort_String & Format(datelecture, "yyMMddHHmm")
                     Infile_Array.Add(Sort_String & "#####" & Ligne)
@@ -243,6 +245,9 @@ Public Class Prism
         End While
         Sr.Close()
         Sr.Dispose()
+        If New_Infile = "ERROR" Then
+            Return New_Infile
+        End If
         Infile_Array.Sort()
 
         SW = New System.IO.StreamWriter(New_Infile, False)
@@ -278,6 +283,16 @@ Public Class Prism
 
         ' From here infile names the sorted work file, not the caller's file.
         infile = Sort_File(infile)
+        If infile = "ERROR" Then
+            Result.Valid = False
+            Dim Temp_Struc As Interface_Conversion_Message
+            Temp_Struc.Error_Field = -1
+            Temp_Struc.Error_Row = New List(Of String)
+            Temp_Struc.Message = "Unable to read input file. Process aborted"
+            Temp_Struc.Severity = 2
+            Result.Warnings.Add(Temp_Struc)
+            Return Result
+        End If
 
         Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(infile)
 
@@ -370,7 +385,7 @@ Public Class Prism
             While Not MyReader.EndOfData
                 Try
                     currentRow = MyReader.ReadFields()
-                    If validateLine(currentRow) Then
+                    If validateLine(currentRow) AndAlso Result.Valid Then
                         ' A new patient starts whenever name plus ID differs from the previous
                         ' row. A new medication starts only when the NDC changes, so rows with the
                         ' same NDC but another Rx number add to the current medication and keep
