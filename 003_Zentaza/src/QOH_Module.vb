@@ -83,6 +83,7 @@ Module QOH_Module
                 ' Footer lines are not wrapped; each one advances by its measured height plus 2.
                 ltp_w = ev.Graphics.MeasureString(ltp, printfont).Height
                 Y_Start += ltp_w + 2
+                printfont.Dispose()
             End If
         Next
 
@@ -677,6 +678,11 @@ Module QOH_Module
 
         Mar_Line_Spacing = 2
 
+        For Each Old_Info As MAR_Box_Info_Struc In QOH_Box_Infos
+            For Each Old_Font As Font In Old_Info.Font_Info
+                Old_Font.Dispose()
+            Next
+        Next
         QOH_Box_Infos.Clear()
 
         Nb_Page = 0
@@ -852,7 +858,7 @@ Module QOH_Module
             If Pic_box IsNot Nothing Then
                 Mar.Line_Loc.Add(Y_Start)
                 Mar.Line_Info.Add("--MED_PHOTO--" & RX_NDC(Y))
-                Mar.Font_Info.Add(Narrow9Reg)
+                Mar.Font_Info.Add(CType(Narrow9Reg.Clone, Font))
             End If
 
             ' Intake_List holds slots 0-3 for the main code and 4-7 for the additional code (slot
@@ -916,7 +922,7 @@ Module QOH_Module
             If Total_Height < Mar_Height Then
                 Nb_Page += 1
                 ' 850 is the same page height set as Max_H in CalcPage_QOH.
-                Total_Height = (850 - Margin_Left - Margin_Right - Top_Height - Bottom_Section_Space)
+                Total_Height = (850 - Margin_Top - Margin_Bottom - Top_Height - Bottom_Section_Space)
             End If
             Mar.Page = Nb_Page
             Total_Height -= Mar_Height
@@ -986,11 +992,14 @@ Module QOH_Module
 
             Set_Label_Page_Def_QOH()
 
+            Dim Date_Row_H As Single = Box_H
+
             'Loop for 1 line/pages
             For Pg As Integer = 1 To Label_Page_Definition.Count
                 Label_Cell_Info_Indiv.Print_Info.Clear()
                 Label_Cell_Info_Indiv.Page = Pg
                 Label_Cell_Info_Indiv.Cell_No = 0
+                Box_H = Date_Row_H
 
                 Y_Start = Print_QOH_Header(ev, False)
                 Y_Start += ev.Graphics.MeasureString("W", Narrow9Reg).Height
@@ -1131,7 +1140,7 @@ Module QOH_Module
                     Box.Height = QOH_Box_Infos(Y - 1).RX_H
 
                     ' Box_H is overwritten here with this Rx's row height. The date row on a later
-                    ' page is drawn with whatever value it holds then.
+                    ' page uses the height restored at the start of each page.
                     RX_H = QOH_Box_Infos(Y - 1).RX_H
                     Box_H = QOH_Box_Infos(Y - 1).Box_H
 
@@ -1153,6 +1162,7 @@ Module QOH_Module
                             Dim Img As Image = My.Resources.No_Image
                             Img.Tag = "MED_PHOTO" & RX_NDC(Y)
                             Print_Boxed_Image_Soft(ev, Img, Left_Boundary + RX_W - 35, Y_Start, 35, 35, "")
+                            Img.Dispose()
                             WriteText = False
                         End If
 
@@ -1376,6 +1386,7 @@ Module QOH_Module
 
         Catch ex As Exception
             Common.Send_Error(MethodBase.GetCurrentMethod.Name, "", ex.Message, New StackTrace(ex, True))
+            Dispose_Objects()
         End Try
 
     End Sub
