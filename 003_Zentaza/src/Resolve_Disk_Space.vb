@@ -77,7 +77,7 @@ Public Class Resolve_Disk_Space
             ' Top-level directories go first with their whole contents, so the file pass below
             ' only sees what survived. Each delete has its own Try, so a locked item is skipped
             ' and the loop goes on.
-            Dim col As ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetDirectories("C:\Users\" & Environment.UserName & "\Appdata\Local\Temp", FileIO.SearchOption.SearchTopLevelOnly, "*.*")
+            Dim col As ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetDirectories(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Temp"), FileIO.SearchOption.SearchTopLevelOnly, "*.*")
 
             For count As Integer = 0 To col.Count - 1
                 Try
@@ -94,7 +94,7 @@ Public Class Resolve_Disk_Space
 
         Try
 
-            Dim col As ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles("C:\Users\" & Environment.UserName & "\Appdata\Local\Temp", FileIO.SearchOption.SearchAllSubDirectories, "*.*")
+            Dim col As ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Temp"), FileIO.SearchOption.SearchAllSubDirectories, "*.*")
 
             For count As Integer = 0 To col.Count - 1
                 Try
@@ -142,31 +142,31 @@ Public Class Resolve_Disk_Space
 
         Try
 
-            FL = My.Computer.FileSystem.GetFiles("C:\Users\" & Environment.UserName & "\Appdata\Local\Temp", FileIO.SearchOption.SearchAllSubDirectories, "*.*")
+            FL = My.Computer.FileSystem.GetFiles(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Temp"), FileIO.SearchOption.SearchAllSubDirectories, "*.*")
             For count As Integer = 0 To FL.Count - 1
                 Myfi = Get_File_Info(FL(count))
                 Disk_Space += Myfi.Length
             Next
-            ' The result is assigned back to a Long, so it is rounded to whole MiB: 3,145,728
-            ' bytes shows as 3.
-            Disk_Space = Disk_Space / (1048576)
-
         Catch ex As Exception
 
         End Try
+
+        ' The result is assigned back to a Long, so it is rounded to whole MiB: 3,145,728
+        ' bytes shows as 3.
+        Disk_Space = Disk_Space / (1048576)
 
         Temp_Space.Text = Disk_Space.ToString & " Mb"
 
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
+    Private Async Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
 
         Dim Initial_Space As Long = Get_Current_Drive_Space()
 
         W1_Gained.Text = ""
         Button3.Enabled = False
 
-        Dim pc As Process = New Process
+        Using pc As Process = New Process
         Dim si As ProcessStartInfo = New ProcessStartInfo
 
         si.WindowStyle = ProcessWindowStyle.Hidden
@@ -176,12 +176,19 @@ Public Class Resolve_Disk_Space
         si.Verb = "runas"
 
         pc.StartInfo = si
-        pc.Start()
+        Try
+            pc.Start()
+        Catch ex As System.ComponentModel.Win32Exception
+            Button3.Enabled = True
+            Return
+        End Try
 
-        ' Polls once a second until cleanmgr exits, so this handler does not return until then.
+        ' Polls once a second until cleanmgr exits without blocking the window; the rest of this
+        ' handler runs after that.
         Do While Not pc.HasExited
-            Threading.Thread.Sleep(1000)
+            Await Threading.Tasks.Task.Delay(1000)
         Loop
+        End Using
 
         Button3.Enabled = True
 
