@@ -392,8 +392,8 @@ Public Class RxGenesys
         Dim fin As New System.IO.StreamReader(infile)
         Dim fout As New System.IO.StreamWriter(outputFile, False)
 
-        ' The body runs once before EndOfStream is first checked.
-        Do
+        ' EndOfStream is checked before each pass of the body.
+        Do Until fin.EndOfStream
 
             Try
                 ln = fin.ReadLine
@@ -418,10 +418,15 @@ Public Class RxGenesys
 
             Catch ex As Exception
                 ' Any failure on any line stops the conversion at that line and reports failure.
+                fin.Close()
+                Try
+                    fout.Close()
+                Catch
+                End Try
                 Return (False)
             End Try
 
-        Loop Until fin.EndOfStream
+        Loop
 
         Try
             fin.Close()
