@@ -55,10 +55,12 @@ Module Send_Info_Module
             MsgBox("Error Sending info to Zentaza" & vbCrLf & _
                    "Your SMTP Port 587 needs to be opened to allow this function." & vbCrLf & _
                    "Error returned : " & e.Error.Message)
+            message.Attachments.Dispose()
         Else
             ' Disposing the attachments releases the attached files once the send has succeeded.
             message.Attachments.Dispose()
         End If
+        DirectCast(Sender, System.Net.Mail.SmtpClient).Dispose()
 
         ' The form is closed whether the send failed or succeeded.
         Remove_Handlers()
@@ -76,7 +78,7 @@ Module Send_Info_Module
         Else
             Support_id = "support@vendor-support.example"
         End If
-        Dim Userids() As String = Split(Support_id, ";")
+        Dim Userids() As String = Support_id.Split({";"c}, StringSplitOptions.RemoveEmptyEntries)
         ' The first address in the list goes to the MailMessage constructor. The remaining
         ' addresses are added below in order.
         Dim toAddr As New System.Net.Mail.MailAddress(Userids(0), Userids(0))
@@ -123,6 +125,12 @@ Module Send_Info_Module
             AddHandler smtp.SendCompleted, AddressOf Async_Message_Completed                'Set up Asynchronous Mail Send Completion
             smtp.SendAsync(message, User_state)
         Catch ex As Net.Mail.SmtpException
+            message.Attachments.Dispose()
+            smtp.Dispose()
+            MsgBox("Error Sending info to Zentaza" & vbCrLf & vbCrLf & ex.Message)
+        Catch ex As Exception
+            message.Attachments.Dispose()
+            smtp.Dispose()
             MsgBox("Error Sending info to Zentaza" & vbCrLf & vbCrLf & ex.Message)
         End Try
 
@@ -251,6 +259,8 @@ Module Send_Info_Module
     End Sub
 
     Private Sub DeleteAttachmentToolStripMenuItem_Click(sender As Object, e As EventArgs)
-        Send_Info_2.DataGridView1.Rows.RemoveAt(Send_Info_2.DataGridView1.SelectedRows(0).Index)
+        If Send_Info_2.DataGridView1.SelectedRows.Count > 0 Then
+            Send_Info_2.DataGridView1.Rows.RemoveAt(Send_Info_2.DataGridView1.SelectedRows(0).Index)
+        End If
     End Sub
 End Module
