@@ -72,10 +72,10 @@ Module Send_Info_eMAR_Module
         If Not (e.Error Is Nothing) Then
             ' Error
             MsgBox("Error Sending info to Zentaza")
-        Else
-            ' Disposing the attachments releases the files they opened.
-            message.Attachments.Dispose()
         End If
+        ' Disposing the attachments releases the files they opened.
+        message.Attachments.Dispose()
+        DirectCast(Sender, SmtpClient).Dispose()
         Remove_Handlers()
         Send_Info_eMAR.Close()
     End Sub
@@ -89,7 +89,7 @@ Module Send_Info_eMAR_Module
         End If
         ' The first address becomes the message's To recipient and any further entries are added
         ' after it.
-        Dim Emails() As String = Split(SUPPORT_EMAILS, ";")
+        Dim Emails() As String = SUPPORT_EMAILS.Split({";"c}, StringSplitOptions.RemoveEmptyEntries)
         Dim toAddr As New MailAddress(Emails(0), Emails(0))
 
         message = New MailMessage(fromAddr, toAddr)
@@ -136,7 +136,12 @@ Module Send_Info_eMAR_Module
             ' form.
             smtp.SendAsync(message, G)
         Catch smtpex As SmtpException
-
+            message.Dispose()
+            smtp.Dispose()
+        Catch ex As Exception
+            MsgBox("Error Sending info to Zentaza")
+            message.Dispose()
+            smtp.Dispose()
         End Try
     End Sub
 
@@ -249,7 +254,9 @@ Module Send_Info_eMAR_Module
 
     Private Sub DeleteAttachmentToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Deletes only the first selected row.
-        Send_Info_eMAR.DataGridView1.Rows.RemoveAt(Send_Info_eMAR.DataGridView1.SelectedRows(0).Index)
+        If Send_Info_eMAR.DataGridView1.SelectedRows.Count > 0 Then
+            Send_Info_eMAR.DataGridView1.Rows.RemoveAt(Send_Info_eMAR.DataGridView1.SelectedRows(0).Index)
+        End If
     End Sub
 
 End Module
