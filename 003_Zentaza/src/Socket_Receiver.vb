@@ -49,16 +49,18 @@ Public Class Socket_Receiver
     End Sub
     Public Function StartListening_Socket(ip As String, Port As Integer) As Boolean
         ' Binds only the first address DNS returns for ip, which may be IPv6.
-        Dim hostip As System.Net.IPAddress = System.Net.Dns.GetHostEntry(ip).AddressList(0)
-        ipAddress = New System.Net.IPEndPoint(hostip, Port)
         Try     ' starts a listening thread
+            Dim hostip As System.Net.IPAddress = System.Net.Dns.GetHostEntry(ip).AddressList(0)
+            ipAddress = New System.Net.IPEndPoint(hostip, Port)
             ' An existing listener is reused, so a new ip or Port is ignored until it has been
             ' dropped.
             If Listener_Socket Is Nothing Then Listener_Socket = New TcpListener(ipAddress)
+            Listener_Socket.Start()
             Bgw_Thread_Socket = New BackgroundWorker
             Bgw_Thread_Socket.WorkerSupportsCancellation = True
             Bgw_Thread_Socket.RunWorkerAsync()
         Catch ex As Exception
+            Listener_Socket = Nothing
             Return False
         End Try
         Return True         ' we have managed to start a socket
