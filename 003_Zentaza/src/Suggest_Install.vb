@@ -9,6 +9,7 @@ Public NotInheritable Class Suggest_Install
         Try
             System.Diagnostics.Process.Start(SQL_Cls.DataDir & "\" & "Zentaza_Installer_" & Config.Common.MAX_Version & ".exe")
             Close()
+            Return
         Catch ex As Exception
             Update_Now.Visible = False
             MsgBox("Error Executing the Zentaza Installer Program. Please install Manually")
