@@ -24,25 +24,28 @@ Public Class Thread_Config_Settings
         Dim L_SQL_Connector As New SQL_Cls.SQL_Connectors(1)
         ' Stays empty if the connection fails, so only the header part of Parameters is sent.
         Get_Settings = ""
-        If Common.OpenConnection2(L_SQL_Connector.Conn, Common.Config_DataBase, True, True) Then
-            L_SQL_Connector.Cmd.CommandText = "SELECT ITEM, VALUECHAR, VALUEINT, CONFIG_NO FROM CONFIG WHERE KEEP = 'N' "
-            L_SQL_Connector.Cmd.CommandText &= " UNION ALL "
-            ' CMN_CONFIG rows have no number of their own, so 0 fills the fourth field. LANGUAGE
-            ' and DRUG FORM are never sent.
-            L_SQL_Connector.Cmd.CommandText &= "SELECT ITEM, VALUECHAR, VALUEINT, 0 FROM CMN_CONFIG WHERE KEEP = 'N' AND ITEM <> 'LANGUAGE' AND ITEM <> 'DRUG FORM'"
-            L_SQL_Connector.Cmd.CommandText &= " UNION ALL "
-            L_SQL_Connector.Cmd.CommandText &= "SELECT ITEM, VALUECHAR, VALUEINT, STORE_NO FROM STORES"
-            L_SQL_Connector.Rdr = L_SQL_Connector.Cmd.ExecuteReader
-            While L_SQL_Connector.Rdr.Read
-                ' Each row is four fields joined by "{?}" and ended by "{-}", with "##" in
-                ' VALUECHAR changed to "~~". For example, ITEM "A", VALUECHAR "x##y", VALUEINT 5,
-                ' CONFIG_NO 2 gives "A{?}x~~y{?}5{?}2{-}".
-                Get_Settings &= CType(L_SQL_Connector.Rdr.Item(0), String) & "{?}" & CType(L_SQL_Connector.Rdr.Item(1), String).Replace("##", "~~") & "{?}" & CType(L_SQL_Connector.Rdr.Item(2), String) & "{?}" & CType(L_SQL_Connector.Rdr.Item(3), String) & "{-}"
-            End While
-            L_SQL_Connector.Rdr.Close()
-            L_SQL_Connector.Conn.Close()
-        End If
-        L_SQL_Connector.Dispose()
+        Try
+            If Common.OpenConnection2(L_SQL_Connector.Conn, Common.Config_DataBase, True, True) Then
+                L_SQL_Connector.Cmd.CommandText = "SELECT ITEM, VALUECHAR, VALUEINT, CONFIG_NO FROM CONFIG WHERE KEEP = 'N' "
+                L_SQL_Connector.Cmd.CommandText &= " UNION ALL "
+                ' CMN_CONFIG rows have no number of their own, so 0 fills the fourth field. LANGUAGE
+                ' and DRUG FORM are never sent.
+                L_SQL_Connector.Cmd.CommandText &= "SELECT ITEM, VALUECHAR, VALUEINT, 0 FROM CMN_CONFIG WHERE KEEP = 'N' AND ITEM <> 'LANGUAGE' AND ITEM <> 'DRUG FORM'"
+                L_SQL_Connector.Cmd.CommandText &= " UNION ALL "
+                L_SQL_Connector.Cmd.CommandText &= "SELECT ITEM, VALUECHAR, VALUEINT, STORE_NO FROM STORES"
+                L_SQL_Connector.Rdr = L_SQL_Connector.Cmd.ExecuteReader
+                While L_SQL_Connector.Rdr.Read
+                    ' Each row is four fields joined by "{?}" and ended by "{-}", with "##" in
+                    ' VALUECHAR changed to "~~". For example, ITEM "A", VALUECHAR "x##y", VALUEINT 5,
+                    ' CONFIG_NO 2 gives "A{?}x~~y{?}5{?}2{-}".
+                    Get_Settings &= CType(L_SQL_Connector.Rdr.Item(0), String) & "{?}" & CType(L_SQL_Connector.Rdr.Item(1), String).Replace("##", "~~") & "{?}" & CType(L_SQL_Connector.Rdr.Item(2), String) & "{?}" & CType(L_SQL_Connector.Rdr.Item(3), String) & "{-}"
+                End While
+            End If
+        Finally
+            If L_SQL_Connector.Rdr IsNot Nothing Then L_SQL_Connector.Rdr.Close()
+            If L_SQL_Connector.Conn IsNot Nothing Then L_SQL_Connector.Conn.Close()
+            L_SQL_Connector.Dispose()
+        End Try
     End Function
 
     Sub Run_Thread_Socket() Handles Thread_Socket.DoWork
@@ -85,7 +88,7 @@ Public Class Thread_Config_Settings
     Public Sub Send_Config_Settings(Cfg As Common_Config_Struc)
         Log_Events.Clear()
 
-        If Not Cfg.Equals(Nothing) Then
+        If Not Cfg.Equals(New Common_Config_Struc) Then
             Config.Common = Cfg
         Else
             Common.Exec_Load_Common_Config(Config.Common)
@@ -199,6 +202,7 @@ Public Class Thread_Config_Settings
     ''' </summary>
     Public Async Sub Do_Config_Settings_Web() Handles Thread_Web.DoWork
         Await Send_Config_Settings_Web_Async()
+        Dispose()
     End Sub
 
     End Class
