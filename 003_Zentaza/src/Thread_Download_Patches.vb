@@ -21,6 +21,7 @@ Public Class Thread_Download_Patches
     ''' </summary>
     Private Patch_Check_Completed As String = "N"
     Dim Patch_Timer_Count As Int32 = 0
+    Private ReadOnly Patch_Lock As New Object
     ''' <summary>
     ''' The timer fires every 1000 ms, so 30 ticks in state "N" give about a 30-second limit.
     ''' Because the tick marks "F" and the next tick reports it, Find_Fail comes at about 31
@@ -92,24 +93,26 @@ Public Class Thread_Download_Patches
 
 
     Private Sub Patch_Timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Patch_Find_Timer.Elapsed
-        If Patch_Check_Completed = "N" Then
-            Patch_Timer_Count += 1
-            If Patch_Timer_Count >= Patch_Timer_Max_Count Then
-                Xmit_Stats.Return_Msg = "Could Not connect to Server"
-                Patch_Find_Fail(Xmit_Stats)
+        SyncLock Patch_Lock
+            If Patch_Check_Completed = "N" Then
+                Patch_Timer_Count += 1
+                If Patch_Timer_Count >= Patch_Timer_Max_Count Then
+                    Xmit_Stats.Return_Msg = "Could Not connect to Server"
+                    Patch_Find_Fail(Xmit_Stats)
+                End If
+            ElseIf Patch_Check_Completed = "G" Then
+                ' Stopping first keeps the event from being raised twice. System.Timers.Timer raises
+                ' Elapsed on a thread-pool thread, so handlers that touch forms must marshal to the UI
+                ' thread.
+                Patch_Find_Timer.Stop()
+                RaiseEvent Find_Good()
+                Dispose()
+            ElseIf Patch_Check_Completed = "F" Then
+                Patch_Find_Timer.Stop()
+                RaiseEvent Find_Fail(Xmit_Stats.Return_Msg)
+                Dispose()
             End If
-        ElseIf Patch_Check_Completed = "G" Then
-            ' Stopping first keeps the event from being raised twice. System.Timers.Timer raises
-            ' Elapsed on a thread-pool thread, so handlers that touch forms must marshal to the UI
-            ' thread.
-            Patch_Find_Timer.Stop()
-            RaiseEvent Find_Good()
-            Dispose()
-        ElseIf Patch_Check_Completed = "F" Then
-            Patch_Find_Timer.Stop()
-            RaiseEvent Find_Fail(Xmit_Stats.Return_Msg)
-            Dispose()
-        End If
+        End SyncLock
     End Sub
 
     Public Sub VersionCompleted(ByVal Result As IAsyncResult)
@@ -124,15 +127,23 @@ Public Class Thread_Download_Patches
             Response.Close()
             Request.Abort()
 
-            Xmit_Stats = Cmn_NonSQL.Return_Stats_Response(Received_XML_String)
-            If Xmit_Stats.Processed_Ok Then
-                Patch_Find_Good(Xmit_Stats)
-            Else
-                Patch_Find_Fail(Xmit_Stats)
-            End If
+            SyncLock Patch_Lock
+                Xmit_Stats = Cmn_NonSQL.Return_Stats_Response(Received_XML_String)
+                If Xmit_Stats.Processed_Ok Then
+                    Patch_Find_Good(Xmit_Stats)
+                Else
+                    Patch_Find_Fail(Xmit_Stats)
+                End If
+            End SyncLock
         Catch ex As Exception
-            ' Return_Msg keeps its last value, which is empty unless set earlier.
-            Patch_Find_Fail(Xmit_Stats)
+            If DataStream IsNot Nothing Then DataStream.Close()
+            If Reader IsNot Nothing Then Reader.Close()
+            If Response IsNot Nothing Then Response.Close()
+            If Request IsNot Nothing Then Request.Abort()
+            SyncLock Patch_Lock
+                Xmit_Stats.Return_Msg = "Error Reading Web Service Response :  " & ex.Message
+                Patch_Find_Fail(Xmit_Stats)
+            End SyncLock
         End Try
     End Sub
 
@@ -187,12 +198,14 @@ Public Class Thread_Download_Patches
         ' Messages arriving in any session state other than open are ignored.
         If Patch_BS_Client.SessionState = pritaNex.ESessionState.ssOpen Then
             Patch_BS_Client.CloseSession()
-            Xmit_Stats = Cmn_NonSQL.Return_Stats_Response(return_msg)
-            If Xmit_Stats.Processed_Ok Then
-                Patch_Find_Good(Xmit_Stats)
-            Else
-                Patch_Find_Fail(Xmit_Stats)
-            End If
+            SyncLock Patch_Lock
+                Xmit_Stats = Cmn_NonSQL.Return_Stats_Response(return_msg)
+                If Xmit_Stats.Processed_Ok Then
+                    Patch_Find_Good(Xmit_Stats)
+                Else
+                    Patch_Find_Fail(Xmit_Stats)
+                End If
+            End SyncLock
         End If
     End Sub
 
