@@ -49,6 +49,9 @@ Public Class Thread_EULA
             RaiseEvent EULA_Success(Xmit_Key.Valid_Call)
             Main_Module.Common.Delete_Local_Web_Error(ThreadName)
         Catch ex As Exception
+            If Reader IsNot Nothing Then Reader.Close()
+            If DataStream IsNot Nothing Then DataStream.Close()
+            If Response IsNot Nothing Then Response.Close()
             ' Pushing the count past the limit makes the next timer tick report failure, because
             ' the tick treats any count at or above the maximum as expired.
             EULA_Timer_Count = EULA_Timer_Max_Count + 1
@@ -64,8 +67,11 @@ Public Class Thread_EULA
         Dim msg = Main_Module.Cmn_NonSQL.Return_Key_Response(Xmit_Key), buffer = System.Text.Encoding.UTF8.GetBytes(msg)
         Dim Success = Key_client.SendBinaryMessage(buffer)
         If Not Success Then
+            EULA_Response = True
             RaiseEvent EULA_Success(False)
-            Main_Module.Common.Delete_Local_Web_Error(ThreadName)
+            Main_Module.Common.Save_Local_Web_Error(ThreadName,
+                                            System.Reflection.MethodInfo.GetCurrentMethod().Name,
+                                            "", "Socket Fail")
             Key_client.CloseSession()
         End If
 
@@ -73,11 +79,13 @@ Public Class Thread_EULA
 
     Private Sub EULA_Session_Rejected() Handles Key_client.OnSessionRejected
         Key_client.CloseSession()
+        ' The failure is reported here, so the flag keeps the timer from reporting it again.
+        EULA_Response = True
         RaiseEvent EULA_Success(False)
         Main_Module.Common.Save_Local_Web_Error(ThreadName,
                                         System.Reflection.MethodInfo.GetCurrentMethod().Name,
                                         "", "Socket Fail")
-        ' Any value at or above the 75-tick limit makes the next tick report failure.
+        ' Any value at or above the 75-tick limit also counts the call as expired.
         EULA_Timer_Count = 150
     End Sub
 
@@ -95,6 +103,7 @@ Public Class Thread_EULA
 
         EULA_Timer_Count = 0
         EULA_Response = False
+        Key_Timer.Start()
 
         Xmit_Key.Task = ThreadName
         Xmit_Key.Parameters = Params
@@ -140,8 +149,9 @@ Public Class Thread_EULA
                 DataStream.Close()
                 Request.BeginGetResponse(AddressOf EULA_Call_Completed, Key_AsyncState)
             Catch ex As Exception
-                ' At the limit, the tick increments first and so still counts the call as expired.
+                ' The failure is reported here, so the flag keeps the timer from reporting it again.
                 EULA_Timer_Count = EULA_Timer_Max_Count
+                EULA_Response = True
                 RaiseEvent EULA_Success(False)
                 Main_Module.Common.Save_Local_Web_Error(ThreadName,
                                                 System.Reflection.MethodInfo.GetCurrentMethod().Name,
@@ -160,6 +170,8 @@ Public Class Thread_EULA
             EULA_Timer_Count += 1
             If EULA_Timer_Count >= EULA_Timer_Max_Count Then
                 RaiseEvent EULA_Success(False)
+            Else
+                Key_Timer.Start()
             End If
         End If
     End Sub
@@ -170,6 +182,8 @@ Public Class Thread_EULA
             If disposing Then
                 Thread_Web.Dispose()
                 Thread_Socket.Dispose()
+                Key_Timer.Dispose()
+                Key_client.CloseSession()
             End If
         End If
         disposedValue = True
