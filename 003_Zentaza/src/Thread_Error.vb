@@ -49,6 +49,10 @@ Public Class Thread_Error
                                  "ORDER BY TO_TSTMP"
             UC.Rdr = UC.Cmd.ExecuteReader
             While UC.Rdr.Read
+               ' Caps OTH_ERROR at 1000 rows per send, but rows with the same TO_TSTMP as the last
+               ' row read are still taken. Max_Oth_Date stops at the last row read, so later rows
+               ' wait for the next send.
+               If X >= 1000 AndAlso UC.Rdr(5).ToString <> Max_Oth_Date Then Exit While
                X += 1
                Max_Oth_Date = UC.Rdr(5)
                ' A row seen once sends only its FROM_TSTMP. Rows seen more than once send the
@@ -64,9 +68,6 @@ Public Class Thread_Error
                                   UC.Rdr(0).Replace("##", "~~") + "|" +
                                   UC.Rdr(1).Replace("##", "~~") + "{-}"
                End If
-               ' Caps OTH_ERROR at 1000 rows per send. Max_Oth_Date stops at the last row read, so
-               ' later rows wait for the next send.
-               If X = 1000 Then Exit While
             End While
             UC.Rdr.Close()
          End If
@@ -138,6 +139,9 @@ Public Class Thread_Error
          End If
 
       Catch ex As Exception
+         If Reader IsNot Nothing Then Reader.Close()
+         If DataStream IsNot Nothing Then DataStream.Close()
+         If Response IsNot Nothing Then Response.Close()
       End Try
       ' Runs after success or failure, so this instance is finished after the callback.
       Dispose()
@@ -170,14 +174,17 @@ Public Class Thread_Error
          Request.BeginGetResponse(New AsyncCallback(AddressOf Error_Completed), AsyncState)
          ' The web service will return immediately so thread is not blocked.
       Catch ex As Exception
-
+         Dispose()
       End Try
    End Sub
 
    Public Sub Async_Message_Completed(ByVal Sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+      ' STEP 14: Dispose of any used resources
+      message.Attachments.Dispose()
+      message.Dispose()
+      Dim Smtp_Client As System.Net.Mail.SmtpClient = TryCast(Sender, System.Net.Mail.SmtpClient)
+      If Smtp_Client IsNot Nothing Then Smtp_Client.Dispose()
       If e.Error Is Nothing Then
-         ' STEP 14: Dispose of any used resources
-         message.Attachments.Dispose()
          ' Rows are deleted only when the mail went through.
          Delete_DB_Errors()
       End If
@@ -233,6 +240,9 @@ Public Class Thread_Error
             smtp.SendAsync(message, UserState)
 
          Catch ex As Net.Mail.SmtpException
+            message.Dispose()
+            smtp.Dispose()
+            Dispose()
          Finally
 
          End Try
@@ -271,22 +281,25 @@ Public Class Thread_Error
                      Config.Common.Pharm_City + "|" +
                      My.Application.Info.Version.ToString + "{/}"
 
+      Dim Length_OS As Integer = Error_String.Length
       Error_String += Get_DB_Errors()
       ' The name carries a 17-digit stamp down to milliseconds, for example "ERROR_" plus
       ' yyyyMMddHHmmssfff.
       Interface_File = Common.DataDir + "\ERROR_" + Format(Now, "yyyyMMddHHmmssfff") + ".txt"
-      If Error_String.Trim.Length > 0 Then
+      If Error_String.Length > Length_OS Then
          Dim objWriter As New System.IO.StreamWriter(Interface_File)
          objWriter.WriteLine(Error_String)
          objWriter.Close()
          objWriter.Dispose()
+      Else
+         Interface_File = ""
       End If
       Return Interface_File
    End Function
 
    Public Sub Send_Error_Messages(ByVal Cfg As Common.Non_SQL.Common_Config_Struc)
       ' A default (empty) structure means no config was passed, so it is loaded instead.
-      If Not Cfg.Equals(Nothing) Then
+      If Not Cfg.Equals(New Common.Non_SQL.Common_Config_Struc) Then
          Config.Common = Cfg
       Else
          Config.Common = Common.Exec_Load_Config(False, True, False, False).Common
