@@ -135,6 +135,10 @@ Public Class Thread_Patch_Patcher
             End If
         Catch Ex As Exception
             Log_Events.Add("Failure in Finding Patch Patcher with " & Config.Common.Zentaza_Service_URL & " : " & Ex.Message)
+            If DataStream IsNot Nothing Then DataStream.Close()
+            If Reader IsNot Nothing Then Reader.Close()
+            If Response IsNot Nothing Then Response.Close()
+            If Request IsNot Nothing Then Request.Abort()
             Patch_Find_Fail(Xmit_Stats)
         End Try
     End Sub
@@ -266,6 +270,7 @@ Public Class Thread_Patch_Patcher
                 fs.Dispose()
             End If
             Log_Events.Clear()
+            If Patch_BS_Client.SessionState = pritaNex.ESessionState.ssOpen Then Patch_BS_Client.CloseSession()
             Thread_Web.Dispose()
             Thread_Socket.Dispose()
         End If
