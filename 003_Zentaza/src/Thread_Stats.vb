@@ -32,11 +32,11 @@ Public Class Thread_Stats
 
     Public Sub Async_Message_Completed(Sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
 
+        ' Disposing the message and its attachments releases the open handle on the STATS_ file,
+        ' so the Delete_STATS_Files call below can remove it.
+        message.Dispose()
+        CType(Sender, SmtpClient).Dispose()
         If IsNothing(e.Error) Then
-            ' Disposing the attachments releases the open handle on the STATS_ file, so the
-            ' Delete_STATS_Files call below can remove it.
-            message.Attachments.Dispose()
-
             Delete_Stats()
         End If
         ' With an "F" support type, stats are cleared whether or not the send worked, so they
@@ -84,6 +84,11 @@ Public Class Thread_Stats
                 ' Async_Message_Completed.
                 SMTP.SendAsync(message, Tokenize)
             Catch ex As SmtpException
+                RemoveHandler SMTP.SendCompleted, AddressOf Async_Message_Completed
+                message.Dispose()
+                SMTP.Dispose()
+                Common.Save_Local_Web_Error(ThreadName, System.Reflection.MethodBase.GetCurrentMethod.Name, ex.Message, "Mail Fail")
+                Dispose()
             End Try
         Else
             Dispose()
@@ -175,9 +180,17 @@ Public Class Thread_Stats
             Common.Delete_Local_Web_Error(ThreadName)
         Catch ex As System.Exception
             Common.Save_Local_Web_Error(ThreadName, System.Reflection.MethodBase.GetCurrentMethod.Name, ex.Message, "End Stats WebService at " & Config.Common.Zentaza_Service_URL)
+        Finally
+            If Reader IsNot Nothing Then Reader.Close()
+            If DataStream IsNot Nothing Then DataStream.Close()
+            If Response IsNot Nothing Then Response.Close()
         End Try
         If License.Support_Type.Contains("F") Then Delete_Stats()
         Dispose()
+    End Sub
+
+    Private Sub Stats_Timeout(ByVal State As Object, ByVal TimedOut As Boolean)
+        If TimedOut Then CType(State, HttpWebRequest).Abort()
     End Sub
 
     Sub Do_Stats_Work_Web() Handles Thread_Web.DoWork
@@ -204,10 +217,13 @@ Public Class Thread_Stats
                 DataStream.Write(bytes, 0, bytes.Length)
                 DataStream.Close()
                 ' Disposal is deferred to Stats_Completed.
-                Request.BeginGetResponse(New AsyncCallback(AddressOf Stats_Completed), AsyncState)
+                Dim Pending As IAsyncResult = Request.BeginGetResponse(New AsyncCallback(AddressOf Stats_Completed), AsyncState)
+                System.Threading.ThreadPool.RegisterWaitForSingleObject(Pending.AsyncWaitHandle, New System.Threading.WaitOrTimerCallback(AddressOf Stats_Timeout), Request, Request.Timeout, True)
 
             Catch ex As System.Exception
                 Common.Save_Local_Web_Error(ThreadName, System.Reflection.MethodBase.GetCurrentMethod.Name, ex.Message, Config.Common.Zentaza_Service_URL)
+                If DataStream IsNot Nothing Then DataStream.Close()
+                Dispose()
             End Try
         Else
             Dispose()
