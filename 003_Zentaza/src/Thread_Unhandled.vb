@@ -41,6 +41,9 @@ Public Class Thread_Unhandled
             ' the UI thread.
             RaiseEvent Thread_Completed()
         Catch ex As Exception
+            If Reader IsNot Nothing Then Reader.Close()
+            If DataStream IsNot Nothing Then DataStream.Close()
+            If Response IsNot Nothing Then Response.Close()
             Log_Unhandled("Error :" & ex.Message)
             Common.Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, Config.Common.Comm_Method, ex.Message)
         End Try
@@ -65,6 +68,7 @@ Public Class Thread_Unhandled
         Catch ex As Exception
             Log_Unhandled("Error :" & ex.Message)
             Common.Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, Config.Common.Comm_Method, ex.Message)
+            Dispose()
         End Try
 
     End Sub
@@ -81,7 +85,7 @@ Public Class Thread_Unhandled
 
     Public Sub Send_Unhandled(ByVal Cfg As Common.Non_SQL.Common_Config_Struc, ByVal Sender As String, ByVal Msg As String, ByVal Print_Caller As String, ByVal InnerException As String, ByVal baseException As String, ByVal TargetSite As String, ByVal Stack As String)
         ' A default Cfg makes the configuration load from disk instead.
-        If Not Cfg.Equals(Nothing) Then
+        If Not Cfg.Equals(New Common.Non_SQL.Common_Config_Struc()) Then
             Config.Common = Cfg
         Else
             Config.Common = Common.Exec_Load_Config(False, True, False, False).Common
