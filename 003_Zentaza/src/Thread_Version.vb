@@ -12,6 +12,7 @@ Public Class Thread_Version : Implements IDisposable
     ''' </summary>
     Private WithEvents Version_Timer As New System.Timers.Timer(333)
     Private Version_Timer_Max_Count As Integer = 75
+    Private ReadOnly Version_Lock As New Object
     Private AsyncState As Object
     Private Request As System.Net.HttpWebRequest
     Private Response As System.Net.HttpWebResponse
@@ -22,8 +23,10 @@ Public Class Thread_Version : Implements IDisposable
 
 #Region "Web Client"
     Sub Version_Good(ByVal Return_Struc As Common.Non_SQL.Xmit_Stats_Data_Struc)
-        Version_Check_Completed = True
-        Xmit_Version = Return_Struc
+        SyncLock Version_Lock
+            Version_Check_Completed = True
+            Xmit_Version = Return_Struc
+        End SyncLock
         Common.Save_Version_Check()
         ' Support user IDs are written only when the server's list differs from the configured
         ' one.
@@ -37,33 +40,37 @@ Public Class Thread_Version : Implements IDisposable
     End Sub
 
     Sub Version_Fail(ByVal Return_Struc As Common.Non_SQL.Xmit_Stats_Data_Struc)
-        Version_Check_Completed = True
-        Xmit_Version = Return_Struc
-        ' On failure the running application's own version is recorded in place of a server value.
-        Xmit_Version.Version = My.Application.Info.Version.ToString
-        ' Pinning the count at the maximum means any later tick that finds the check incomplete
-        ' ends it at once.
-        Version_Timer_Count = Version_Timer_Max_Count
+        SyncLock Version_Lock
+            Version_Check_Completed = True
+            Xmit_Version = Return_Struc
+            ' On failure the running application's own version is recorded in place of a server value.
+            Xmit_Version.Version = My.Application.Info.Version.ToString
+            ' Pinning the count at the maximum means any later tick that finds the check incomplete
+            ' ends it at once.
+            Version_Timer_Count = Version_Timer_Max_Count
+        End SyncLock
         Me.Dispose()
     End Sub
 
     Private Sub Version_Timer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Version_Timer.Elapsed
-        If Version_Check_Completed = False Then
-            Version_Timer_Count = Version_Timer_Count + 1
-            If Version_Timer_Count >= Version_Timer_Max_Count Then
-                Version_Check_Completed = True
+        SyncLock Version_Lock
+            If Version_Check_Completed = False Then
+                Version_Timer_Count = Version_Timer_Count + 1
+                If Version_Timer_Count >= Version_Timer_Max_Count Then
+                    Version_Check_Completed = True
+                    Version_Timer.Enabled = False
+                    Xmit_Version.Return_Msg = "No Connection to Zentaza Server for Version info"
+                    Xmit_Version.Processed_Ok = False
+                    Xmit_Version.Version = My.Application.Info.Version.ToString
+                    AboutBox.Checking_Version.Text = Xmit_Version.Return_Msg
+                    AboutBox.Checking_Version.ForeColor = Color.Red
+                End If
+            Else
+                AboutBox.Checking_Version.Visible = False
                 Version_Timer.Enabled = False
-                Xmit_Version.Return_Msg = "No Connection to Zentaza Server for Version info"
-                Xmit_Version.Processed_Ok = False
-                Xmit_Version.Version = My.Application.Info.Version.ToString
-                AboutBox.Checking_Version.Text = Xmit_Version.Return_Msg
-                AboutBox.Checking_Version.ForeColor = Color.Red
+                Version_Check_Completed = True
             End If
-        Else
-            AboutBox.Checking_Version.Visible = False
-            Version_Timer.Enabled = False
-            Version_Check_Completed = True
-        End If
+        End SyncLock
         Common.DoEvents()
     End Sub
 
@@ -90,6 +97,10 @@ Public Class Thread_Version : Implements IDisposable
         Catch ex As Exception
             Version_Fail(Return_Struc)
             Common.Save_Local_Web_Error(ThreadName, System.Reflection.MethodInfo.GetCurrentMethod.Name, ex.Message, Config.Common.Zentaza_Service_URL)
+        Finally
+            If Reader IsNot Nothing Then Reader.Close()
+            If DataStream IsNot Nothing Then DataStream.Close()
+            If Response IsNot Nothing Then Response.Close()
         End Try
     End Sub
 
@@ -180,6 +191,7 @@ Public Class Thread_Version : Implements IDisposable
         Xmit_Stats.Pharm_Phone = Data.Pharm_Phone
         ' The timer starts before either worker, so a request that never answers still ends in the
         ' red notice after about 25 seconds.
+        Version_Timer.SynchronizingObject = AboutBox
         Version_Timer.Start()
         ' Comm_Method starting with "W", or blank, selects HTTP; only an exact "S" selects the
         ' socket; any other value fails at once without contacting the server.
