@@ -557,6 +557,7 @@ Public Class pharmacyRX
             For patientIndex As Integer = 0 To liste.Count - 1
 
                 line = fileType
+                ' The name's comma is written as read: "DOE, JANE" fills the last and first name fields.
                 line &= liste(patientIndex).patientID & separator & liste(patientIndex).patientName & ",,,,,,,,,"
 
                 ' A sentinel start date is written as today's date.
@@ -961,7 +962,7 @@ Public Class pharmacyRX
                         If temparray2.Length = Days Then
                             instruction = "TAKE " & tempArray(0) & " " & "TWICE A DAY IN THE MORNING AND NOON"
                         Else
-                            instruction &= "TAKE " & tempArray(0) & " " & "IN THE MORNING AND NOON" & " ON DAYS # " & tempArray(1)
+                            instruction = "TAKE " & tempArray(0) & " " & "IN THE MORNING AND NOON" & " ON DAYS # " & tempArray(1)
                         End If
                         If thriceADay.Length > 1 Then
                             tempArray = thriceADay.Split("^")
