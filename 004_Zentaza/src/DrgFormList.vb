@@ -102,9 +102,6 @@ Public Class DrgFormList
 
         rtn.Form = New_Drug_Form.Text.ToUpper
         rtn.Desc = New_Desc.Text.Trim
-        ' The list is updated before the insert, so the list and combo show the new form even if
-        ' the connection cannot be opened.
-        Drg_Form_list.Add(rtn)
 
         Dim SQL As New SQL_Connectors(1)
 
@@ -123,6 +120,12 @@ Public Class DrgFormList
 
             SQL.Cmd.ExecuteNonQuery()
             SQL.Conn.Close()
+            ' The list is updated after the insert, so the list and combo show the new form only
+            ' when the connection could be opened.
+            Drg_Form_list.Add(rtn)
+        Else
+            SQL.Dispose()
+            Exit Sub
         End If
         SQL.Dispose()
 
