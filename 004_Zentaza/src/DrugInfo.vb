@@ -43,8 +43,12 @@ Public Class DrugInfo
             Med_Edit.Enabled = True
             ' Edit sits 10 px right of the wider of the two values, measured in Arial 10 from the
             ' batch box's left edge.
-            Dim Batch_Width = TextRenderer.MeasureText(Rx_Batch.Text, New Font("Arial", 10, FontStyle.Regular)).Width
-            Dim Expiry_width = TextRenderer.MeasureText(Rx_Expiry.Text, New Font("Arial", 10, FontStyle.Regular)).Width
+            Dim Batch_Width As Integer
+            Dim Expiry_width As Integer
+            Using Measure_Font As New Font("Arial", 10, FontStyle.Regular)
+                Batch_Width = TextRenderer.MeasureText(Rx_Batch.Text, Measure_Font).Width
+                Expiry_width = TextRenderer.MeasureText(Rx_Expiry.Text, Measure_Font).Width
+            End Using
             Dim loc = Med_Edit.Location
             If Batch_Width > Expiry_width Then loc.X = Rx_Batch.Location.X + Batch_Width + 10 Else loc.X = Rx_Batch.Location.X + Expiry_width + 10
             Med_Edit.Location = loc
@@ -100,8 +104,8 @@ Public Class DrugInfo
             Dim dbinfor As System.IO.FileInfo = My.Computer.FileSystem.GetFileInfo(SQL_Cls.DataDir & Common.Config_DataBase)
             ' The drug database is re-read only when its file is newer than the last write seen.
             If dbinfor.LastWriteTime > Last_NDCDB_Upd Then
-                Last_NDCDB_Upd = dbinfor.LastWriteTime
                 ndc_Data = Common.Read_NDC(NDC_COde.Text)
+                Last_NDCDB_Upd = dbinfor.LastWriteTime
                 ' Result must be for the NDC still shown, so an edit of another drug does not
                 ' overwrite this one.
                 If ndc_Data.Valid_Search And ndc_Data.Retrieved_NDC = NDC_COde.Text Then
@@ -161,7 +165,10 @@ Public Class DrugInfo
                         instruc_SIG.Focus()
                     End If
                 Next
-                If Not fnd_SIG Then Instructions.Text += instruc_SIG.Text + " "
+                If Not fnd_SIG Then
+                    Instructions.Text += instruc_SIG.Text + " "
+                    instruc_SIG.Text = ""
+                End If
             End If
         ElseIf e.KeyCode = Keys.Space Then
             Dim fnd_SIG As Boolean = False
