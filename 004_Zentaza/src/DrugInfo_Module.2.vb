@@ -141,7 +141,7 @@ Partial Module DrugInfo_Module
         If DrugInfo.Start_Date.Value = #1/1/2100# Then
             Other_Text_Error = "Please provide a valid Start_Date"
             DrugInfo.Start_Date.BackColor = Color.Coral
-        Else
+        ElseIf Not DrugInfo.Start_Date.Value > DrugInfo.End_Date.Value Then
             DrugInfo.Start_Date.BackColor = Color.White
 
         End If
@@ -149,7 +149,7 @@ Partial Module DrugInfo_Module
         If DrugInfo.End_Date.Value = #1/1/2100# Then
             Other_Text_Error = "Please provide a valid End_Date"
             DrugInfo.End_Date.BackColor = Color.Coral
-        Else
+        ElseIf Not DrugInfo.Start_Date.Value > DrugInfo.End_Date.Value Then
             DrugInfo.End_Date.BackColor = Color.White
         End If
 
@@ -265,7 +265,7 @@ Partial Module DrugInfo_Module
         ' against Full, ignoring case and spaces.
         Dim Tmplt() As String = Split(PatientInfo.Language_Box.Text, "-")
         For i As Integer = 0 To Cmn_NonSQL.Language_List.Count - 1
-            If Cmn_NonSQL.Language_List(i).Full.ToUpper.Trim = Tmplt(1).Trim.ToUpper Then
+            If Tmplt.Length > 1 AndAlso Cmn_NonSQL.Language_List(i).Full.ToUpper.Trim = Tmplt(1).Trim.ToUpper Then
                 ' Abbrev is a module field, so when no language matches, the abbreviation from the
                 ' previous translation is reused.
                 Abbrev = Cmn_NonSQL.Language_List(i).Abbrev
@@ -370,7 +370,7 @@ Partial Module DrugInfo_Module
     Public Sub ShowTabPage(ByVal tp As TabPage, ByVal index As Integer, ByVal TabCtrl As TabControl)
         ' Skips a page already present, so repeated calls never show a tab twice.
         If Not TabCtrl.TabPages.Contains(tp) Then
-            TabCtrl.TabPages.Add(tp)
+            TabCtrl.TabPages.Insert(index, tp)
         End If
     End Sub
 
