@@ -54,8 +54,13 @@ Partial Module DrugInfo_Module
                     Dim P As Integer = Int_Time.IndexOf("MTH")
                     Dim L As Integer = Int_Time.IndexOf("DY")
                     ' For "2MTH(15DY)", P + 4 skips "MTH(" and the length L - P - 4 takes "15",
-                    ' padded and placed in the current year and month.
-                    DrugInfo.DT_Bed.Value = Cmn_NonSQL.REturn_Date(Now.Year.ToString + Now.Month.ToString.PadLeft(2, "0"c) + (Int_Time.Substring(P + 4, L - P - 4)).ToString.PadLeft(2, "0"c), #12/31/2099#)
+                    ' padded and placed in the current month, or the next month that has that day.
+                    Dim Dy As String = (Int_Time.Substring(P + 4, L - P - 4)).ToString.PadLeft(2, "0"c)
+                    Dim M As Date = Now
+                    Do While IsNumeric(Dy) AndAlso CDbl(Dy) <= 31 AndAlso Date.DaysInMonth(M.Year, M.Month) < CDbl(Dy)
+                        M = M.AddMonths(1)
+                    Loop
+                    DrugInfo.DT_Bed.Value = Cmn_NonSQL.REturn_Date(M.Year.ToString + M.Month.ToString.PadLeft(2, "0"c) + Dy, #12/31/2099#)
                 Else
                     Dim P As Integer = Int_Time.IndexOf("MTH")
                     ' Takes the two letters before the closing bracket and rebuilds "(XX)" so it
@@ -83,18 +88,25 @@ Partial Module DrugInfo_Module
 
                     Dim WC As Integer = 0
                     Dim I As Integer
-                    ' Only days 1 to 28 are scanned, so if the requested count is never reached
-                    ' DT_Bed is left on the 28th of the current month.
-                    For I = 1 To 28
-                        DrugInfo.DT_Bed.Value = Cmn_NonSQL.REturn_Date(Now.Year.ToString + Now.Month.ToString.PadLeft(2, "0"c) + (I.ToString.PadLeft(2, "0"c)), #12/31/2099#)
-                        If DrugInfo.DT_Bed.Value.DayOfWeek = Sel_Day Then
-                            WC = WC + 1
-                            ' The digit right after "MTH(" is the occurrence number; "1MTH(2TH)"
-                            ' stops on the second Thursday of the current month.
-                            If WC = (Int_Time.Substring(P + 4, 1)) Then ' select second...fifth thursday etc.
-                                Exit For
+                    ' Every day of the month is scanned; if the requested count is not reached the
+                    ' following months are tried, up to twelve, since each weekday has a fifth
+                    ' occurrence within any twelve months.
+                    Dim M As Date = Now
+                    For N As Integer = 1 To 12
+                        WC = 0
+                        For I = 1 To Date.DaysInMonth(M.Year, M.Month)
+                            DrugInfo.DT_Bed.Value = Cmn_NonSQL.REturn_Date(M.Year.ToString + M.Month.ToString.PadLeft(2, "0"c) + (I.ToString.PadLeft(2, "0"c)), #12/31/2099#)
+                            If DrugInfo.DT_Bed.Value.DayOfWeek = Sel_Day Then
+                                WC = WC + 1
+                                ' The digit right after "MTH(" is the occurrence number; "1MTH(2TH)"
+                                ' stops on the second Thursday of the current month.
+                                If WC = (Int_Time.Substring(P + 4, 1)) Then ' select second...fifth thursday etc.
+                                    Exit For
+                                End If
                             End If
-                        End If
+                        Next
+                        If I <= Date.DaysInMonth(M.Year, M.Month) Then Exit For
+                        M = M.AddMonths(1)
                     Next
                     DrugInfo.Bed_ListBox.SetItemChecked(4, True) 'select day of week of month
                 End If
