@@ -170,10 +170,11 @@ Partial Module DrugInfo_Module
         Ev_Times = "0"
         Bed_Times = "0"
 
-        ' ZZT returns before Save_Current_Intake_Data, so edits to the current intake are not
-        ' written into the lists. The lists stay as they were.
+        ' ZZT still stores the current intake into the lists before returning, so edits to the
+        ' current intake are kept.
         If DrugInfo.ZZT_chk.Checked Then
             Intake_Time = "XXXX"
+            Save_Current_Intake_Data()
             Return
         End If
 
@@ -402,8 +403,8 @@ Partial Module DrugInfo_Module
     End Function
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If Changes_Made Then
-            ' If changes were made but OK is disabled, neither branch runs and the form stays
-            ' open.
+            ' If changes were made but OK is disabled, the form closes with Cancel without
+            ' asking.
             If DrugInfo.OK_Button.Enabled Then
                 If MsgBox("Updates were made.  Do you want to save your changes ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Quit Without saving ?") = vbYes Then
                     DrugInfo.DialogResult = System.Windows.Forms.DialogResult.OK
@@ -414,6 +415,9 @@ Partial Module DrugInfo_Module
                     DrugInfo.DialogResult = System.Windows.Forms.DialogResult.Cancel
                     DrugInfo.Close()
                 End If
+            Else
+                DrugInfo.DialogResult = System.Windows.Forms.DialogResult.Cancel
+                DrugInfo.Close()
             End If
         Else
             DrugInfo.DialogResult = System.Windows.Forms.DialogResult.Cancel
