@@ -94,6 +94,7 @@ Partial Module DrugInfo_Module
         Dim LocalConn As New SQL_Cls.SQL_Connectors(SQL_Cls.Constants.SQL)
         Dim I As Integer
         Dim NDCNbr As String
+        Dim Lookup_Failed As Boolean = False
 
         I = 0
 
@@ -166,6 +167,8 @@ Partial Module DrugInfo_Module
                 LocalConn.Rdr.Close()
 
             Catch Ex As Exception
+                Lookup_Failed = True
+                MsgBox(Ex.Message.ToString)
                 Try
                     LocalConn.Rdr.Close()
                 Catch
@@ -183,7 +186,7 @@ Partial Module DrugInfo_Module
                     End If
                 Next
                 If DrugInfo.Med_Combo.SelectedIndex = -1 Then DrugInfo.Med_Combo.SelectedIndex = 0
-            Else
+            ElseIf Not Lookup_Failed Then
                 MsgBox("No Active Match for NDC")
             End If
             LocalConn.Conn.Close()
@@ -258,6 +261,7 @@ Partial Module DrugInfo_Module
                     MsgBox("No Active NDC's found that match your criteria")
                 End If
             Catch Ex As Exception
+                MsgBox(Ex.Message.ToString)
                 Try
                     LocalConn.Rdr.Close()
                 Catch
