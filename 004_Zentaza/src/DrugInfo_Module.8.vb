@@ -210,7 +210,9 @@ Partial Module DrugInfo_Module
         ' The scroll position is captured before the row is loaded and restored afterwards so the
         ' grid does not jump.
         Last_Scrolling_Index = DrugInfo.DataGrid1.FirstDisplayedScrollingRowIndex
-        Cur_Intake_No = DrugInfo.DataGrid1.SelectedRows(0).Index
+        Dim New_Intake_No As Integer = DrugInfo.DataGrid1.SelectedRows(0).Index
+        Save_Current_Intake_Data()
+        Cur_Intake_No = New_Intake_No
         Show_Intake_Info(Cur_Intake_No)
         Establish_Intake_Times()
         Set_Intake_Times_buttons()
@@ -299,7 +301,12 @@ Partial Module DrugInfo_Module
 
         Remove_Handlers()
 
-        ' The HOA lists are not trimmed here, only the seven lists below.
+        ' The HOA lists are trimmed here along with the seven lists below.
+        AM_HOA_List.RemoveAt(Cur_Intake_No)
+        PM_HOA_List.RemoveAt(Cur_Intake_No)
+        SP_HOA_List.RemoveAt(Cur_Intake_No)
+        HS_HOA_List.RemoveAt(Cur_Intake_No)
+
         AM_Intake_List.RemoveAt(Cur_Intake_No)
         PM_Intake_List.RemoveAt(Cur_Intake_No)
         SP_Intake_List.RemoveAt(Cur_Intake_No)
