@@ -9,6 +9,7 @@ Public Class Export_Dialog
         Dim Cnt, PCnt, Cnt1, Cnt2 As Integer
         Dim Backup_FilNam As String
         Dim sFil As StreamWriter
+        Dim Exp_Err As Boolean = False
 
         Reset_Auto_Logoff_Timer()
 
@@ -83,7 +84,7 @@ Public Class Export_Dialog
                                 SQL_C.Cmd.CommandText += " Select FIRSTNAME, LASTNAME, T1.PID, BIRTHDATE, T1.IDNO, ADRESS1, ADRESS2, CITY, STATE, ZIP, PHONE, BIRTHNAME, Location, FACILITY_ID, LANGUAGE,"
                                 SQL_C.Cmd.CommandText += " COMMENT, DIAGNOSIS, OTHER_INFO, ALLERGIES, SEX, PATIENT_DOCTOR, LAST_DISP_DATE, INTAKE_TIMES, CUSTOM_SET, LOCKED, LAST_TSTMP,"
                                 SQL_C.Cmd.CommandText += " '','-1','-1','','','','','','','','','','','','','',T1.AM_RECEIVED, T1.PM_RECEIVED, T1.SP_RECEIVED, T1.HS_RECEIVED, '','','','','','','','','','', "
-                                SQL_C.Cmd.CommandText += " T1.SUSPEND, T1.CONFIG_NAME, '', '', '','N','N','08:00','12:00','16:00','20:00','','-1','', "
+                                SQL_C.Cmd.CommandText += " T1.SUSPEND, T1.CONFIG_NAME, '', '', T1.CALLER,'N','N','08:00','12:00','16:00','20:00','','-1','', "
                                 SQL_C.Cmd.CommandText += " T1.LAST_IMPORT_DATE, T1.PATIENT_DR_ID, '','','',''"
                                 SQL_C.Cmd.CommandText += " FROM PATIENT T1"
                                 SQL_C.Cmd.CommandText += " WHERE T1.IDNO = @IDNO"
@@ -112,7 +113,8 @@ Public Class Export_Dialog
                                 SQL_C.Rdr.Close()
 
                             Catch ex As Exception
-
+                                If SQL_C.Rdr IsNot Nothing AndAlso Not SQL_C.Rdr.IsClosed Then SQL_C.Rdr.Close()
+                                Exp_Err = True
                             End Try
                             '******
                             '****************************************************************************************
@@ -137,7 +139,8 @@ Public Class Export_Dialog
                                 Loop
                                 SQL_C.Rdr.Close()
                             Catch ex As Exception
-
+                                If SQL_C.Rdr IsNot Nothing AndAlso Not SQL_C.Rdr.IsClosed Then SQL_C.Rdr.Close()
+                                Exp_Err = True
                             End Try
                             '******
                             '****************************************************************************************
@@ -157,7 +160,8 @@ Public Class Export_Dialog
                                 Loop
                                 SQL_C.Rdr.Close()
                             Catch ex As Exception
-
+                                If SQL_C.Rdr IsNot Nothing AndAlso Not SQL_C.Rdr.IsClosed Then SQL_C.Rdr.Close()
+                                Exp_Err = True
                             End Try
                             '******
                             '****************************************************************************************
@@ -177,7 +181,8 @@ Public Class Export_Dialog
                                 Loop
                                 SQL_C.Rdr.Close()
                             Catch ex As Exception
-
+                                If SQL_C.Rdr IsNot Nothing AndAlso Not SQL_C.Rdr.IsClosed Then SQL_C.Rdr.Close()
+                                Exp_Err = True
                             End Try
                             '******
                             '****************************************************************************************
@@ -197,6 +202,8 @@ Public Class Export_Dialog
                     Next Cnt
 
                     SQL_C.Conn.Close()
+                Else
+                    Exp_Err = True
                 End If
 
                 Try
@@ -208,8 +215,16 @@ Public Class Export_Dialog
                 End Try
                 ' The bar reaches 100 only after the file has been closed.
                 Export_B.ProgressBar1.Value = 100
-                Export_B.Backup_Success.Visible = True
+                If Exp_Err Then
+                    Export_B.Backup_Error.Visible = True
+                Else
+                    Export_B.Backup_Success.Visible = True
+                End If
             Catch ex As Exception
+                Try
+                    sFil.Close()
+                Catch
+                End Try
                 Export_B.Backup_Error.Visible = True
             End Try
         Else
