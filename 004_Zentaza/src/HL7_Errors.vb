@@ -83,9 +83,10 @@ Public Class HL7_Errors
 
             If e.ColumnIndex = 0 Then
                 If DataGridView1.Rows(e.RowIndex).Cells(0).Value = "Ignore" Then
-                    For ctr = 0 To DataGridView1.RowCount - 1
-                        DataGridView1.Rows(ctr).Cells(0).Style.BackColor = Color.LightGray
+                    For ctr = 1 To DataGridView1.ColumnCount - 1
+                        DataGridView1.Rows(e.RowIndex).Cells(ctr).Style.Font = Nothing
                     Next
+                    DataGridView1.Rows(e.RowIndex).Cells(0).Style.BackColor = Color.LightGray
                     DataGridView1.Rows(e.RowIndex).Cells(0).Value = "Action..."
                 Else
                     For ctr = 1 To DataGridView1.ColumnCount - 1
