@@ -51,6 +51,8 @@ Public Class Mail_LTC_Code
         ' Runs on both paths so the send button, disabled in Send_Data, always comes back.
         Msg.Visible = False
         Send_Mail.Enabled = True
+        message.Dispose()
+        DirectCast(Sender, System.Net.Mail.SmtpClient).Dispose()
 
     End Sub
     Dim Key As Common.Non_SQL.Zentaza_Key
@@ -107,7 +109,11 @@ Public Class Mail_LTC_Code
             ' Returns at once; the result arrives in Async_Message_Completed.
             client.SendAsync(message, userState)
         Catch ex As System.Net.Mail.SmtpException
-
+            MsgBox("Error Sending info to Zentaza : " & ex.Message & vbCrLf & vbCrLf & "Please copy to ClipBoard and send email to support@vendor.example")
+            Msg.Visible = False
+            Send_Mail.Enabled = True
+            message.Dispose()
+            client.Dispose()
         End Try
 
     End Sub
@@ -124,10 +130,9 @@ TryAgain:
         ' InputBox returns an empty string on Cancel.
         Dim email As String = InputBox("Your email address", "Return email")
 
-        ' The pattern is not anchored, so a match anywhere in the text passes and the whole text
-        ' is used.
-        If Regex.IsMatch(email, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}\b") Then
-            Send_Data(email)
+        ' The pattern is anchored, so the whole trimmed text must be a single address.
+        If Regex.IsMatch(email.Trim, "^[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}$") Then
+            Send_Data(email.Trim)
             Exit Sub
 
         Else
