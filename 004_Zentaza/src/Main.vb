@@ -116,6 +116,7 @@ Partial Public Class Main
                             L = 0 : CmdText = "" : Old_Info = Cmn_NonSQL.Reset_Med_Info() : New_Info = Cmn_NonSQL.Reset_Med_Info()
                             Old_Info.RXNO = Dialog.Rdr(3).ToString : Old_Info.IDNO = Dialog.Rdr(1).ToString
                             One_Cmd.Ref = Dialog.Rdr(14).ToString.Trim + ", " + Dialog.Rdr(13).ToString.Trim
+                            One_Cmd.Med_Name = Dialog.Rdr(2).ToString.ToUpper
                             ' Each field is compared case-insensitively. Only non-empty database
                             ' values that differ are written, so a row matched above may still
                             ' produce no update (L stays 0). L counts the SET clauses so commas go
@@ -141,7 +142,7 @@ Partial Public Class Main
                             End If
                             ' A stored DRUG_FORM of "ZZT" is never overwritten by the drug
                             ' database value.
-                            If NDC_Info.Form.Trim.Length > 0 And Dialog.Rdr(6).ToString <> "ZZT" And NDC_Info.Form.ToUpper <> Dialog.Rdr(6).ToString.ToUpper Then
+                            If NDC_Info.Form.Trim.Length > 0 And Dialog.Rdr(6).ToString <> "ZZT" And NDC_Info.Form.Trim.ToUpper <> Dialog.Rdr(6).ToString.ToUpper Then
                                 If L > 0 Then CmdText += ","
                                 CmdText += " DRUG_FORM = '" + NDC_Info.Form.Trim.Replace("'", "''") + "' " : Old_Info.DRUG_FORM = Dialog.Rdr(6).ToString.ToUpper : New_Info.DRUG_FORM = NDC_Info.Form.ToUpper : L += 1
                             End If
@@ -181,7 +182,7 @@ Partial Public Class Main
                         ' with the next.
                         Dialog.Rdr.Close()
                     Catch ex As Exception
-
+                        If Dialog.Rdr IsNot Nothing AndAlso Not Dialog.Rdr.IsClosed Then Dialog.Rdr.Close()
                     End Try
                 End If
             Next
@@ -192,6 +193,7 @@ Partial Public Class Main
                 ' statement has executed.
                 Dialog.Trx = Dialog.Conn.BeginTransaction()
                 Dialog.Cmd.Transaction = Dialog.Trx
+                Try
                 For K As Integer = 0 To List_Commands.Count - 1
                     Dialog.Cmd.CommandText = List_Commands(K).CmdText
                     Dialog.Cmd.ExecuteNonQuery()
@@ -202,7 +204,7 @@ Partial Public Class Main
                         End If
                         ' -1 from Insert_Log means no header row, so the detail lines are skipped.
                         If LastLog <> -1 Then
-                            Dim Summary As String = "Rx:" + List_Commands(K).Old_Info.RXNO + "  Med:" + List_Commands(K).Old_Info.NAME
+                            Dim Summary As String = "Rx:" + List_Commands(K).Old_Info.RXNO + "  Med:" + List_Commands(K).Med_Name
                             ' All nine fields are passed, including those left at their reset
                             ' values.
                             Common.Insert_Log_Details(LastLog, "RX NAME", List_Commands(K).Old_Info.NAME, List_Commands(K).New_Info.NAME, Summary, Config.Common.Manual_Int_Log)
@@ -218,6 +220,9 @@ Partial Public Class Main
                     End If
                 Next
                 Dialog.Trx.Commit()
+                Catch ex As Exception
+                    Dialog.Trx.Rollback()
+                End Try
             End If
             Dialog.Conn.Close()
         End If
@@ -293,10 +298,12 @@ Partial Public Class Main
                             Try
                                 Dialog.Cmd.ExecuteNonQuery()
                                 ' Commit happens only after the MEDS delete succeeds. A failure
-                                ' here is swallowed, and logging still goes ahead.
+                                ' here rolls back this patient, who is then skipped.
                                 Dialog.Trx.Commit()
                             Catch ex As Exception
-
+                                Dialog.Trx.Rollback()
+                                MsgBox("Delete failed.")
+                                Continue For
                             End Try
                             Ref = DataGridView2.SelectedRows(K).Cells(Loc_LastName).Value.ToString + ", " + DataGridView2.SelectedRows(K).Cells(Loc_FirstName).Value.ToString
                             Dim LastLog As Integer = Common.Insert_Log(DataGridView2.SelectedRows(K).Cells(IDNO_Loc).Value.ToString, Ref, usrProfile.pUserProfile.Logon_User_Id, Config.Common.Manual_Int_Log, "MANUAL INT")
@@ -342,6 +349,8 @@ Partial Public Class Main
                 Saving_Dialog.Hide()
                 Dialog.Conn.Close()
             Catch ex As Exception
+                Saving_Dialog.Hide()
+                If Dialog.Conn IsNot Nothing Then Dialog.Conn.Close()
                 MsgBox("Delete failed.")
             End Try
         End If
@@ -456,6 +465,7 @@ Partial Public Class Main
             Dim EDITFILE As New unvell.ReoGrid.Editor.ReoGridEditor(Common.DataDir & "\SS-1.xlsx", "Basic Template")
             EDITFILE.ShowDialog()
             Common.Save_SpreadSheet(-1)
+            EDITFILE.Dispose()
         End If
     End Sub
 
@@ -476,6 +486,7 @@ Partial Public Class Main
         Implements IComparable
         Dim SortSeq As Integer
         Dim Ref As String
+        Dim Med_Name As String
         Dim CmdText As String
         Dim Old_Info As Common.Non_SQL.Med_Info_Struc
         Dim New_Info As Common.Non_SQL.Med_Info_Struc
