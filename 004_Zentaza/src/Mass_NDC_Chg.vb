@@ -129,6 +129,7 @@ Public Class Mass_NDC_Chg
         Dim Pre_Med_Str As New Common.Non_SQL.NDCData_Struc
         CellStyle.Font = F2
 
+        Try
         If Main_Module.Common.OpenConnection2(SQL_con.Conn, Main_Module.Common.Manual_Interface_DataBase, True, False) Then
             SQL_con.Cmd = SQL_con.Conn.CreateCommand
             ProgressBar1.Visible = True
@@ -144,22 +145,22 @@ Public Class Mass_NDC_Chg
                     SQL_con.Cmd.CommandText &= "  AND T1.IDNO = @IDNO"
                     SQL_con.Cmd.CommandText &= "  AND  NDC = @NDC"
                     SQL_con.Cmd.Parameters.AddWithValue("@IDNO", DataGridView1.Rows(Ctr).Cells(1).Value.ToString)
-                    SQL_con.Cmd.Parameters.AddWithValue("@NDC", Srch_NDC)
+                    SQL_con.Cmd.Parameters.AddWithValue("@NDC", Srch_NDC.Trim.ToUpper)
                     SQL_con.Rdr = SQL_con.Cmd.ExecuteReader()
                     If SQL_con.Rdr.Read Then
-                        Pre_Med_Str.NDC_No = CStr(SQL_con.Rdr(0))
-                        Pre_Med_Str.Name = CStr(SQL_con.Rdr(1))
-                        Pre_Med_Str.Desc = CStr(SQL_con.Rdr(2))
-                        Pre_Med_Str.Mfg = CStr(SQL_con.Rdr(3))
-                        Pre_Med_Str.Form = CStr(SQL_con.Rdr(4))
-                        Pre_Med_Str.Side_Effects = CStr(SQL_con.Rdr(5))
-                        Pre_Med_Str.Brand = CStr(SQL_con.Rdr(6))
-                        Pre_Med_Str.Generic = CStr(SQL_con.Rdr(7))
-                        Pre_Med_Str.Imprint = CStr(SQL_con.Rdr(8))
+                        Pre_Med_Str.NDC_No = SQL_con.Rdr(0).ToString
+                        Pre_Med_Str.Name = SQL_con.Rdr(1).ToString
+                        Pre_Med_Str.Desc = SQL_con.Rdr(2).ToString
+                        Pre_Med_Str.Mfg = SQL_con.Rdr(3).ToString
+                        Pre_Med_Str.Form = SQL_con.Rdr(4).ToString
+                        Pre_Med_Str.Side_Effects = SQL_con.Rdr(5).ToString
+                        Pre_Med_Str.Brand = SQL_con.Rdr(6).ToString
+                        Pre_Med_Str.Generic = SQL_con.Rdr(7).ToString
+                        Pre_Med_Str.Imprint = SQL_con.Rdr(8).ToString
                         ' Batch holds "LASTNAME, FIRSTNAME" and Expiry holds RXNO. Both feed the
                         ' log below.
                         Pre_Med_Str.Batch = SQL_con.Rdr(9).ToString.Trim & ", " & SQL_con.Rdr(10).ToString.Trim
-                        Pre_Med_Str.Expiry = CStr(SQL_con.Rdr(11))
+                        Pre_Med_Str.Expiry = SQL_con.Rdr(11).ToString
                     Else
                         ' If no row matched, the log records empty old values.
                         Pre_Med_Str.NDC_No = ""
@@ -201,6 +202,7 @@ Public Class Mass_NDC_Chg
                     SQL_con.Cmd.Parameters.AddWithValue("@IMPRINT", MedInfo.Drug_Imprint.Text)
                     Try
                         SQL_con.Cmd.ExecuteNonQuery()
+                        CellStyle = CellStyle.Clone()
                         CellStyle.BackColor = Color.DarkGreen
                         DataGridView1.Rows(Ctr).Cells(4).Value = MedInfo.Drug_Name.Text
                         DataGridView1.Rows(Ctr).Cells(4).Style = CellStyle
@@ -211,10 +213,12 @@ Public Class Mass_NDC_Chg
                         DataGridView1.Rows(Ctr).Cells(5).Style = CellStyle
                         DataGridView1.Rows(Ctr).Cells(0).Value = 0
                     Catch ex As Exception
+                        CellStyle = CellStyle.Clone()
                         CellStyle.BackColor = Color.Red
                         ' Cell 3 (Rx No) is marked red when the update fails.
                         DataGridView1.Rows(Ctr).Cells(3).Style = CellStyle
                         DataGridView1.Rows(Ctr).Cells(0).Value = 0
+                        Continue For
                     End Try
                     ' log a change
                     Log_msg = ""
@@ -248,9 +252,11 @@ Public Class Mass_NDC_Chg
                 End If
             Next Ctr
             ProgressBar1.Value = 100
-            SQL_con.Conn.Close()
         End If
-        SQL_con.Dispose()
+        Finally
+            If SQL_con.Conn IsNot Nothing Then SQL_con.Conn.Close()
+            SQL_con.Dispose()
+        End Try
         ProgressBar1.Visible = False
         Set_Buttons()
     End Sub
