@@ -96,7 +96,7 @@ Public Class MedInfo
                 Return_Exact = True
                 Common.Cmd.CommandText = "SELECT DRUG_NAME, DRUG_DESC, MAX(NDC_NO), DRUG_FORM, DRUG_BATCH, DRUG_EXPIRY, SIDE_EFFECTS, DRUG_MFG, BRAND_NAME, SPC_PROCESS, GENERIC_NAME, CSA_SCHEDULE, IMPRINT"
                 Common.Cmd.CommandText += " FROM NDC WHERE NDC_NO = @NDC_Short"
-                Common.Cmd.Parameters.AddWithValue("@NDC_Short", NDC_Code.Text.Substring(0, 9))
+                Common.Cmd.Parameters.AddWithValue("@NDC_Short", NDC_Code.Text.Substring(0, Math.Min(9, NDC_Code.Text.Length)))
                 Common.Cmd.CommandText += "  OR NDC_NO = @NDC_Full"
                 Common.Cmd.Parameters.AddWithValue("@NDC_Full", NDC_Code.Text)
                 ' Both the 9-character prefix and the full code can match, so grouping on every
@@ -180,6 +180,7 @@ Public Class MedInfo
                 If Drug_Counter = 0 Then
                     MsgBox("No Medication matches your criteria", MsgBoxStyle.Exclamation, "Lookup Error")
                     NDC_Code.Text = ""
+                    Drug_Desc.Text = ""
                     Drug_Name.Text = ""
                     Drug_Batch.Text = ""
                     Drug_Expiry.Text = ""
@@ -190,6 +191,11 @@ Public Class MedInfo
                     Drug_Imprint.Text = ""
                 End If
             Catch ex As System.Data.SQLite.SQLiteException
+                Try
+                    Common.Rdr.Close()
+                Catch ex2 As Exception
+                End Try
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Lookup Error")
             End Try
             Common.Conn.Close()
         End If
@@ -374,7 +380,7 @@ Public Class MedInfo
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Choose_Button.Click
         Dim X As Integer
-        If Me.Med_Combo.SelectedText.Length >= 0 Then
+        If Me.Med_Combo.SelectedIndex >= 0 Then
             ' Bring in all values displayed in the combo box
             Me.Drug_Name.Text = Rx_Name.Item(Me.Med_Combo.SelectedIndex)
             Me.Drug_Desc.Text = Rx_Description.Item(Me.Med_Combo.SelectedIndex)
