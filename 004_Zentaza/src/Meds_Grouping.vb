@@ -114,16 +114,12 @@ Public Class Meds_Grouping
                 Try
                     SQL_Access.Trx = SQL_Access.Conn.BeginTransaction
                     SQL_Access.Cmd.Transaction = SQL_Access.Trx
-                    ' The delete is committed in its own transaction before the insert transaction
-                    ' begins.
+                    ' The delete and the inserts are committed together in one transaction.
                     SQL_Access.Cmd.CommandText = " DELETE FROM GROUPS "
                     SQL_Access.Cmd.CommandText &= " WHERE IDNO = " & IDNO.ToString
                     SQL_Access.Cmd.ExecuteNonQuery()
-                    SQL_Access.Trx.Commit()
 
                     'write The current records Marked For Update
-                    SQL_Access.Trx = SQL_Access.Conn.BeginTransaction
-                    SQL_Access.Cmd.Transaction = SQL_Access.Trx
                     If STD_Lv.Items.Count > 0 Then
                         SQL_Access.Cmd.CommandText = "INSERT INTO GROUPS (IDNO, SPC_PROCESS, INTAKE_TIMES, LAST_TSTMP) VALUES ( "
                         SQL_Access.Cmd.CommandText &= IDNO.ToString & ",'" & "STD" & "',@Int_Times,'" & My_Time_Stamp & "')"
@@ -192,12 +188,18 @@ Public Class Meds_Grouping
                     ' Abort tells the caller the save failed. The GoTo goes straight to disposal
                     ' and closing the form.
                     My_Result = Windows.Forms.DialogResult.Abort
+                    Try
+                        SQL_Access.Trx.Rollback()
+                    Catch
+                    End Try
                     MsgBox(ex.Message, MsgBoxStyle.Critical)
                     GoTo Close_Form
                 End Try
 
 
                 SQL_Access.Conn.Close()
+            Else
+                My_Result = Windows.Forms.DialogResult.Abort
             End If
             ' This only refreshes the combos; the form closes right after.
             Call Set_Buttons()
@@ -632,18 +634,17 @@ Close_Form:
 
             Dim My_Process As String = PatientInfo.Med_GridView.Rows(ROW_X).Cells(Loc_SPC_Process).Value.ToString
             Dim Process_Byte As New List(Of String)
-            ' Unlike Draw_Grid, empty pieces are kept here. When there are fewer pieces than
-            ' slots, every slot is reset to the first piece, or "STD" if it is blank. For example,
-            ' "GR2" with divider 3 becomes GR2, GR2, GR2 before the dropped slot is set.
+            ' Unlike Draw_Grid, empty pieces are kept here unless there are fewer pieces than
+            ' slots. Then, as in Draw_Grid, empty pieces are dropped, stored pieces stay, and only
+            ' the missing slots get the NDC table's process or "STD". For example, "GR2" with
+            ' divider 3 becomes GR2, STD, STD (no NDC record) before the dropped slot is set.
             Process_Byte.AddRange(Split(My_Process, "|"))
             If Process_Byte.Count < divider Then
                 Dim Temp_Str As String = "STD"
-                If Process_Byte.Count >= 1 Then
-                    If Process_Byte(0).ToString.Trim.Length > 0 Then Temp_Str = Process_Byte(0)
-
-                End If
-                Process_Byte.Clear()
-                For I = 1 To divider
+                Dim My_NDC_Data As Common.Non_SQL.NDCData_Struc = Common.Read_NDC(PatientInfo.Med_GridView.Rows(ROW_X).Cells(Loc_RxNDC).Value.ToString)
+                If My_NDC_Data.Valid_Search = True Then Temp_Str = My_NDC_Data.SPC_Process
+                Process_Byte.RemoveAll(Function(P As String) P.Trim.Length = 0)
+                For I = Process_Byte.Count + 1 To divider
                     Process_Byte.Add(Temp_Str)
                 Next
             End If
