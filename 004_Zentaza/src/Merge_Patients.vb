@@ -96,10 +96,10 @@ Public Class Merge_Patients
 
                             ElseIf Melds_Info.NDC = Mf_Meds_Info.NDC And Melds_Info.INTAKE_Code = Mf_Meds_Info.INTAKE_Code And Melds_Info.NDC.Trim.Length > 0 Then
                                 ' Meds Match - RXNO doesn't
-                                If Melds_Info.RXNO > Mf_Meds_Info.RXNO Then
+                                If RXNO_Is_Greater(Melds_Info.RXNO, Mf_Meds_Info.RXNO) Then
                                     ' The source RXNO is greater, so the source copy moves to the
                                     ' target and the target's own copy is deleted. RXNO is
-                                    ' compared as text, so "10" counts as less than "9".
+                                    ' compared as a number when both parse, otherwise as text.
                                     Update_SQL.Add("UPDATE MEDS Set IDNO = " & IDNO_Array(IDNO_Array.Count - 2).ToString & ", PILL_NO = |NEXT_PILL|" & IDNO_Array(IDNO_Array.Count - 2).ToString & _
                                                    "| WHERE IDNO = " & IDNO_Array(IDNO_Array.Count - 1).ToString & " And PILL_NO = " & mySQL.Rdr(0).ToString)
                                     Update_SQL.Add("DELETE FROM MEDS WHERE IDNO = " & IDNO_Array(IDNO_Array.Count - 2).ToString & " And PILL_NO = " & Mf_Meds_Info.Med_No.ToString)
@@ -111,7 +111,7 @@ Public Class Merge_Patients
 
                             ElseIf Melds_Info.NDC.Trim.Length = 0 And Melds_Info.NAME = Mf_Meds_Info.NAME And Melds_Info.INTAKE_Code = Mf_Meds_Info.INTAKE_Code Then
                                 ' Meds Match - NDC Missing and RXNO+NDC don't
-                                If Melds_Info.RXNO > Mf_Meds_Info.RXNO Then
+                                If RXNO_Is_Greater(Melds_Info.RXNO, Mf_Meds_Info.RXNO) Then
                                     ' Same rule as above, for medications without an NDC, matched
                                     ' by NAME and intake code.
                                     Update_SQL.Add("UPDATE MEDS Set IDNO = " & IDNO_Array(IDNO_Array.Count - 2).ToString & ", PILL_NO = |NEXT_PILL|" & IDNO_Array(IDNO_Array.Count - 2).ToString & _
@@ -185,6 +185,15 @@ Public Class Merge_Patients
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
+
+    Private Function RXNO_Is_Greater(First As String, Second As String) As Boolean
+        Dim N1 As Long
+        Dim N2 As Long
+        If Long.TryParse(First.Trim, N1) AndAlso Long.TryParse(Second.Trim, N2) Then
+            Return N1 > N2
+        End If
+        Return First > Second
+    End Function
 
     Public Sub Set_Delete_Button()
 
@@ -463,12 +472,12 @@ Public Class Merge_Patients
                 Current_Keep_PilL = -1
                 Pill_No_List.Clear()
 
-                ' This query has no END_DATE or MANUAL_INPUT filter. Every copy with the same
-                ' RXNO, NAME and NDC for the patient is a candidate, including copies that have
-                ' not expired or were entered manually, and all but the kept one are deleted
-                ' below.
+                ' This query repeats the END_DATE and MANUAL_INPUT filters of the grouping query,
+                ' so only expired, non-manual copies with the same RXNO, NAME and NDC for the
+                ' patient are candidates, and all but the kept one are deleted below.
                 mySQL.Cmd.CommandText = "SELECT PILL_NO, END_DATE, ORIG_RX_DATE, AM_RECEIVED,  PRESCRIBER"
                 mySQL.Cmd.CommandText &= " FROM MEDS WHERE IDNO = " & IDNO_List(i).ToString
+                mySQL.Cmd.CommandText &= " AND MANUAL_INPUT = 'N' AND END_DATE < '" & Format(Now.AddDays(-1), "yyyy-MM-dd") & "'"
                 mySQL.Cmd.CommandText &= " AND RXNO = '" & Current_Med(0).Replace("'", "''") & "'"
                 mySQL.Cmd.CommandText &= " AND NAME = '" & Current_Med(1).Replace("'", "''") & "'"
                 mySQL.Cmd.CommandText &= " AND NDC = '" & Current_Med(2).Replace("'", "''") & "'"
