@@ -26,6 +26,7 @@ Partial Module Patient_Info_Module
 
         ' If the connection cannot be opened, nothing is read or written and control falls through
         ' to Con_Close.
+        Try
         If Common.OpenConnection2(Cn1.Conn, Common.Manual_Interface_DataBase, True, False) Then
             Cn1.Cmd = Cn1.Conn.CreateCommand
             ' The stored patient and meds are read before anything is deleted or written. The
@@ -67,12 +68,12 @@ Partial Module Patient_Info_Module
                     Cn1.Cmd.Parameters.AddWithValue("@PILL" & n.ToString, Pill_List(n))
                 Next
                 Cn1.Cmd.CommandText &= ")"
-                Cn1.Cmd.ExecuteNonQuery()
                 Try
-                    ' This commit is separate from the transaction opened below. A later failure
-                    ' in the patient write or the med inserts does not bring back the rows deleted
-                    ' here. If this commit fails, nothing further is saved.
-                    Cn1.Trx.Commit()
+                    ' The delete is not committed here. It stays in the transaction that is
+                    ' committed after the med loop, so a later failure in the patient write or the
+                    ' med inserts leaves the stored meds in place. If this delete fails, nothing
+                    ' further is saved.
+                    Cn1.Cmd.ExecuteNonQuery()
                 Catch myex As Exception
                     MsgBox(myex.Message, MsgBoxStyle.Critical)
                     GoTo Con_Close
@@ -83,10 +84,13 @@ Partial Module Patient_Info_Module
             End If
 
 
-            ' The patient INSERT or UPDATE and every med INSERT share this transaction. They are
-            ' committed together after the med loop.
-            Cn1.Trx = Cn1.Conn.BeginTransaction
-            Cn1.Cmd.Transaction = Cn1.Trx
+            ' The med delete above, the patient INSERT or UPDATE and every med INSERT share one
+            ' transaction. A new one is opened here only when no delete ran. They are committed
+            ' together after the med loop.
+            If MyRxNo.Trim.Length = 0 Then
+                Cn1.Trx = Cn1.Conn.BeginTransaction
+                Cn1.Cmd.Transaction = Cn1.Trx
+            End If
 
             ' Any other Action value takes the UPDATE path, which writes only the fields that
             ' differ from the stored patient.
@@ -771,12 +775,12 @@ Partial Module Patient_Info_Module
                     Cn1.Cmd.Parameters.AddWithValue("@FACILITY_ID", Orig_Facility)
                     Cn1.Cmd.ExecuteNonQuery()
                     Clear_FAcility = True
-                ElseIf PatientInfo.Fac_ID.Text.Trim.Length > 0 And Not Orig_Facility = "" And Not PatientInfo.Fac_ID.Text = Orig_Facility And eMAR_Checker And eMAR_OrIg_Checker Then
+                ElseIf PatientInfo.Fac_ID.Text.Trim.Length > 0 And Not Orig_Facility = "" And Not PatientInfo.Fac_ID.Text.Trim.ToUpper = Orig_Facility.Trim.ToUpper And eMAR_Checker And eMAR_OrIg_Checker Then
                     Cn1.Cmd.CommandText &= "@FACILITY_ID)"
                     Cn1.Cmd.Parameters.AddWithValue("@FACILITY_ID", Orig_Facility)
                     Cn1.Cmd.ExecuteNonQuery()
                     Clear_FAcility = True
-                ElseIf PatientInfo.Fac_ID.Text.Trim.Length > 0 And Not Orig_Facility = "" And Not PatientInfo.Fac_ID.Text = Orig_Facility And Not eMAR_Checker And eMAR_OrIg_Checker Then
+                ElseIf PatientInfo.Fac_ID.Text.Trim.Length > 0 And Not Orig_Facility = "" And Not PatientInfo.Fac_ID.Text.Trim.ToUpper = Orig_Facility.Trim.ToUpper And Not eMAR_Checker And eMAR_OrIg_Checker Then
                     Cn1.Cmd.CommandText &= "@FACILITY_ID)"
                     Cn1.Cmd.Parameters.AddWithValue("@FACILITY_ID", Orig_Facility)
                     Cn1.Cmd.ExecuteNonQuery()
@@ -808,9 +812,11 @@ Partial Module Patient_Info_Module
             Cn1.Conn.Close()
         End If
 ' Con_Close is reached on success, on each handled failure and when the connection could not be
-' opened, so Cn1 is disposed on all these paths.
+' opened. Cn1 is disposed in Finally on every path, including an unhandled exception.
 Con_Close:
-        Cn1.Dispose()
+        Finally
+            Cn1.Dispose()
+        End Try
     End Sub
 
 End Module
