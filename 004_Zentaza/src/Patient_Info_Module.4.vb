@@ -273,9 +273,12 @@ Partial Module Patient_Info_Module
 
     Public Sub Form_Closing(sender As Object, e As EventArgs)
 
-        ' The answer here replaces any DialogResult set earlier, including Cancel from the Cancel
+        ' An OK result from the OK button is kept, since that button has already saved. Otherwise
+        ' the answer here replaces any DialogResult set earlier, including Cancel from the Cancel
         ' button.
-        If Updates_Made Then
+        If PatientInfo.DialogResult = Windows.Forms.DialogResult.OK Then
+            ' Already saved by the OK button.
+        ElseIf Updates_Made Then
 
             If MsgBox("Updates were made.  Do you want to save your changes ?", vbYesNo + vbQuestion, "Quit Without saving ?") = vbYes Then
                 PatientInfo.Save_Patient()
