@@ -455,6 +455,8 @@ Loop_Stop:
 
         Dim SQL_Setup As New SQL_Connectors(1)
 
+        Try
+
         ' These are the defaults when the connection cannot be opened.
         PatientInfo.Intake_Times.Visible = True
         PatientInfo.Mult_Intake_Times.Visible = False
@@ -469,11 +471,13 @@ Loop_Stop:
 
             Dim Intake_Times_Count As Integer = 0
 
-            Intake_Times_Count = CInt(SQL_Setup.Cmd.ExecuteScalar)
-
             ' The handler is detached so that setting SelectedIndex or Text below does not fire
             ' Change_Intake_Times_Index. It is attached again afterwards.
             RemoveHandler PatientInfo.Intake_Times.SelectedIndexChanged, AddressOf Change_Intake_Times_Index
+
+            Try
+
+            Intake_Times_Count = CInt(SQL_Setup.Cmd.ExecuteScalar)
 
             ' More than one distinct intake schedule shows the multi control, placed 10 pixels
             ' right of the label.
@@ -502,14 +506,22 @@ Loop_Stop:
 
             End If
 
+            Finally
+
             AddHandler PatientInfo.Intake_Times.SelectedIndexChanged, AddressOf Change_Intake_Times_Index
 
 
             SQL_Setup.Conn.Close()
 
+            End Try
+
         End If
 
+        Finally
+
         SQL_Setup.Dispose()
+
+        End Try
 
     End Sub
 
