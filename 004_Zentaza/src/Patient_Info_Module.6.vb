@@ -44,8 +44,10 @@ Partial Module Patient_Info_Module
         In_Facility_SP = False
         In_Facility_HS = False
 
-        ' Here each "##" part is read as its own four-field code, and parts without exactly four
-        ' fields add nothing. Any part starting with XXXX or PRN marks all four slots as taken.
+        ' A code with "##" holds four ";" parts for AM, PM, SP and HS, each a "##" list with one
+        ' entry per intake, as the medication screen saves it ("1##1;2##0;0##0;1##1"); any entry
+        ' other than "0" marks that slot as taken. A code without "##" is read as one four-field
+        ' code. Any part starting with XXXX or PRN marks all four slots as taken.
         Dim FoodChk = Split(Intake_Code, "##", -1, CompareMethod.Binary)
         For index = 0 To FoodChk.Length - 1
             If FoodChk(index).StartsWith("XXXX") Or FoodChk(index).StartsWith("PRN") Then
@@ -53,6 +55,18 @@ Partial Module Patient_Info_Module
                 PM_Takes = True
                 SP_Takes = True
                 HS_Takes = True
+            ElseIf FoodChk.Length > 1 Then
+                Dim Slots = Split(Intake_Code, ";", -1, CompareMethod.Binary)
+                For Slot = 0 To Math.Min(Slots.Length, 4) - 1
+                    For Each dose In Split(Slots(Slot), "##", -1, CompareMethod.Binary)
+                        If dose <> "0" Then
+                            If Slot = 0 Then AM_Takes = True
+                            If Slot = 1 Then PM_Takes = True
+                            If Slot = 2 Then SP_Takes = True
+                            If Slot = 3 Then HS_Takes = True
+                        End If
+                    Next
+                Next
             Else
                 Dim currentarray = Split(FoodChk(index), ";", -1, CompareMethod.Binary)
                 If currentarray.Length = 4 Then
