@@ -44,7 +44,7 @@ Partial Module Patient_Info_Module
             Dim Arry2 As String() = Split(CStr(PatientInfo.Med_GridView.Rows(i).Cells(Loc_RxInstr).Value), "##")
             Dim Intake_Times1(), Intake_Times2(), Intake_Times3(), Intake_Times4() As String
 
-            If Arry1.Length = 1 Then
+            If Arry1.Length <> 4 Then
                 Intake_Times1 = Split(Arry1(0), "##")
             Else
                 Intake_Times1 = Split(Arry1(0), "##")
@@ -208,6 +208,7 @@ Partial Module Patient_Info_Module
         If Resized_Image.Size.Width < image.Size.Width Then
             Return Resized_Image
         Else
+            Resized_Image.Dispose()
             Return image
         End If
     End Function
