@@ -379,7 +379,9 @@ Partial Module Patient_Info_Module
         'The change here should persist for the session.
         Dim MySQL_dat As New SQL_Connectors(1)
         ' When the connection cannot be opened, the change is dropped without notice.
+        Try
         If Common.OpenConnection2(MySQL_dat.Conn, Common.Manual_Interface_DataBase, True, False) Then
+            Try
             MySQL_dat.Cmd = MySQL_dat.Conn.CreateCommand
             ' Each selection is written to the GROUPS row at once, not when OK is pressed, so
             ' cancelling the window leaves the new value saved.
@@ -389,9 +391,13 @@ Partial Module Patient_Info_Module
             ' sign. If no row has this IDNO, nothing is updated and no error is raised.
             MySQL_dat.Cmd.CommandText += " WHERE IDNO = " & IDNO.ToString
             MySQL_dat.Cmd.ExecuteNonQuery()
+            Finally
             MySQL_dat.Conn.Close()
+            End Try
         End If
+        Finally
         MySQL_dat.Dispose()
+        End Try
     End Sub
 
 
