@@ -69,6 +69,7 @@ Public Class Post_Import
         '   reload treeview
         '
         Load_TreeView()
+        TreeView1.Size = New Size(TreeView1.Size.Width, TreeView1.Size.Height + 50)
 
     End Sub
 
@@ -172,6 +173,7 @@ Public Class Post_Import
                 ' drug repeated by both name and code is then counted once, through its NDC group.
                 SQLc2.Cmd.CommandText += "       ndc not in ( select nDC AS DUP from meds"
                 SQLc2.Cmd.CommandText += "                    where idno = @IDNO"
+                SQLc2.Cmd.CommandText += "                    and ndc > ''"
                 SQLc2.Cmd.CommandText += "                    group by nDC"
                 SQLc2.Cmd.CommandText += "                    having count(*) >= 2) "
                 SQLc2.Cmd.CommandText += "      group by name"
@@ -197,6 +199,7 @@ Public Class Post_Import
                     SQLc2.Cmd.CommandText += " where idno = @IDNO And "
                     SQLc2.Cmd.CommandText += "       ndc not in ( select nDC AS DUP from meds"
                     SQLc2.Cmd.CommandText += "                    where idno = @IDNO"
+                    SQLc2.Cmd.CommandText += "                    and ndc > ''"
                     SQLc2.Cmd.CommandText += "                    group by nDC"
                     SQLc2.Cmd.CommandText += "                    having count(*) >= 2)"
                     SQLc2.Cmd.CommandText += "       group by name"
@@ -227,6 +230,7 @@ Public Class Post_Import
                         SQLc3.Rdr = SQLc3.Cmd.ExecuteReader
                         While SQLc3.Rdr.Read
                             ArrayList.Add(SQLc3.Rdr(1) + ", " + SQLc3.Rdr(0))
+                            If Node > UBound(TreeNodes) Then ReDim Preserve TreeNodes(Node)
                             ' Text must begin with "ndc, name", the same form as the ArrayList
                             ' entry above. The exclusion matching uses StartsWith on that prefix.
                             TreeNodes(Node) = New TreeNode(SQLc3.Rdr(1).ToString & ", " & SQLc3.Rdr(0).ToString & ", " & SQLc3.Rdr(2).ToString & ", " & SQLc3.Rdr(3).ToString & ", " & SQLc3.Rdr(4).ToString & ", " & SQLc3.Rdr(5).ToString)
@@ -239,7 +243,11 @@ Public Class Post_Import
                         SQLc3.Rdr.Close()
                     End While
                     SQLc2.Rdr.Close()
+                    ReDim Preserve TreeNodes(Node - 1)
                 Catch ex As Exception
+                    If SQLc3.Rdr IsNot Nothing AndAlso Not SQLc3.Rdr.IsClosed Then SQLc3.Rdr.Close()
+                    If SQLc2.Rdr IsNot Nothing AndAlso Not SQLc2.Rdr.IsClosed Then SQLc2.Rdr.Close()
+                    TreeNodes = Nothing
                 End Try
                 '
                 '   update treeview
