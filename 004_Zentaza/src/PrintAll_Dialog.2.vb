@@ -89,7 +89,6 @@ Partial Public Class PrintAll_Dialog
                 ' PRTSEL' column-width row, which starts with 'MAN INT VIEW'.
                 Man_Connect.Cmd.CommandText = "DELETE FROM MAN_CONFIG WHERE ITEM LIKE 'MAN INT PRTSEL%'"
                 Man_Connect.Cmd.ExecuteNonQuery()
-                Man_Connect.Trx.Commit()
 
                 ' Boolean.ToString stores each choice as the text "True" or "False" in VALUECHAR.
                 ' VALUEINT is always 0.
@@ -125,6 +124,7 @@ Partial Public Class PrintAll_Dialog
 
                 Man_Connect.Cmd.CommandText = "INSERT INTO MAN_CONFIG ( ITEM, VALUECHAR, VALUEINT, KEEP ) VALUES ('MAN INT PRTSEL CTRL DRUG','" & ControlledDrugReportCDRToolStripMenuItem.Checked.ToString & "',0,'Y') "
                 Man_Connect.Cmd.ExecuteNonQuery()
+                Man_Connect.Trx.Commit()
                 Man_Connect.Conn.Close()
             End If
             ' Runs whenever something changed, even if the connection did not open, so
@@ -324,7 +324,7 @@ Partial Public Class PrintAll_Dialog
 
         'Removes Duplicate Entries from Facility array.
         FacilityList.Sort()
-        LastID = FacilityList.Item(0)
+        If FacilityList.Count > 0 Then LastID = FacilityList.Item(0)
         ID_Checker = 1
         Do Until ID_Checker >= FacilityList.Count
             ' Each name after LastID that equals it is removed. ID_Checker stays put while
