@@ -29,6 +29,7 @@ Partial Public Class PrintAll_Dialog
             For i As Integer = 0 To IDNOS.Length - 1
                 SQL.Cmd.Parameters.AddWithValue("@IDNO" & i, IDNOS(i))
             Next
+            Try
             SQL.Rdr = SQL.Cmd.ExecuteReader
             Dim temp_config As Config_List_Struc
 
@@ -57,8 +58,10 @@ Partial Public Class PrintAll_Dialog
                     List_of_configs.Add(temp_config)
                 End If
             End While
-            SQL.Rdr.Close()
-            SQL.Conn.Close()
+            Finally
+                If SQL.Rdr IsNot Nothing Then SQL.Rdr.Close()
+                SQL.Conn.Close()
+            End Try
         End If
 
         ' Only the last element after Sort is used below, so the comparison defined by
@@ -69,7 +72,7 @@ Partial Public Class PrintAll_Dialog
         ' Uses the NbDays_Default of the first standard configuration whose name matches the
         ' chosen one. A name found in no standard configuration falls back to 7 days.
         For i As Integer = 0 To Main_Module.Full_Config.Std.Count - 1
-            If Main_Module.Full_Config.Std(i).Config_Name = List_of_configs(List_of_configs.Count - 1).Config_Name Then
+            If List_of_configs.Count > 0 AndAlso Main_Module.Full_Config.Std(i).Config_Name = List_of_configs(List_of_configs.Count - 1).Config_Name Then
                 Return Main_Module.Full_Config.Std(i).NbDays_Default
             End If
         Next
