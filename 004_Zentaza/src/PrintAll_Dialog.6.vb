@@ -15,6 +15,7 @@ Partial Public Class PrintAll_Dialog
             Exit Sub
         End If
 
+        Try
         Cls.Cmd = Cls.Conn.CreateCommand
         ' The tree is cleared first, so pressing the button again rebuilds the list instead of
         ' adding duplicates.
@@ -270,9 +271,12 @@ Partial Public Class PrintAll_Dialog
 
         Set_All_change_Handlers(PrintInfo, AddressOf Main_Info_Changed, AddressOf Main_Info_Changed, AddressOf Main_Info_Changed, AddressOf Main_Info_Changed, AddressOf Main_Info_Changed)
         ' The connection stays open until the modal selection window returns.
-        Cls.Conn.Close()
+        Finally
+            If Cls.Rdr IsNot Nothing AndAlso Not Cls.Rdr.IsClosed Then Cls.Rdr.Close()
+            Cls.Conn.Close()
 
-        Cls.Dispose()
+            Cls.Dispose()
+        End Try
 
     End Sub
 
