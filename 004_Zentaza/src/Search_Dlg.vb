@@ -78,7 +78,7 @@ Public Class Search_Dlg
             ' C is set when any drug field is used, because those columns need MEDS joined.
             If C Then
                 ' The join yields one row per MEDS row; DISTINCT leaves one row per patient.
-                Conn_Def2.Cmd.CommandText &= " SELECT DISTINCT T1.IDNO FROM PATIENT T1, MEDS T2 WHERE T1.IDNO = T2.IDNO AND (" & str & ") "
+                Conn_Def2.Cmd.CommandText &= " SELECT DISTINCT T1.IDNO FROM PATIENT T1 LEFT JOIN MEDS T2 ON T1.IDNO = T2.IDNO WHERE (" & str & ") "
             Else
                 Conn_Def2.Cmd.CommandText &= " SELECT DISTINCT IDNO FROM PATIENT WHERE (" & str & ") "
             End If
