@@ -12,6 +12,7 @@ Public Class Thread_Startup : Implements IDisposable
     Public Structure DB_Updt_Struc : Implements IComparable
         Dim SortSeq As Integer
         Dim Ref As String
+        Dim Med_Name As String
         Dim CmdText As String
         Dim Old_Info As Med_Info_Struc
         Dim New_Info As Med_Info_Struc
@@ -93,6 +94,7 @@ Public Class Thread_Startup : Implements IDisposable
                             ' Ref is "LASTNAME, FIRSTNAME". It labels the log header and decides
                             ' when a new header starts.
                             DB_updt_Inst.Ref = SQL.Rdr.Item(14).ToString.Trim & ", " & SQL.Rdr.Item(13).ToString.Trim
+                            DB_updt_Inst.Med_Name = SQL.Rdr.Item(2).ToString.ToUpper
                             ' The reference value is trimmed but the stored value is not, so
                             ' trailing spaces in the stored value count as a difference.
                             If NDC_Info.Name.Trim.Length > 0 And
@@ -137,7 +139,7 @@ Public Class Thread_Startup : Implements IDisposable
                                 Change_Cnt += 1
                             End If
                             If NDC_Info.Form.Trim.Length > 0 And
-                                NDC_Info.Form.ToUpper <> SQL.Rdr.Item(6).ToString.ToUpper Then
+                                NDC_Info.Form.Trim.ToUpper <> SQL.Rdr.Item(6).ToString.ToUpper Then
                                 If Change_Cnt > 0 Then CmdText &= ","
                                 CmdText &= " DRUG_FORM = '" & NDC_Info.Form.Trim.Replace("'", "''") & "' "
                                 Old_Info.DRUG_FORM = SQL.Rdr.Item(6).ToString.ToUpper
@@ -185,6 +187,7 @@ Public Class Thread_Startup : Implements IDisposable
                         Loop
                         SQL.Rdr.Close()
                     Catch ex As Exception
+                        If SQL.Rdr IsNot Nothing AndAlso Not SQL.Rdr.IsClosed Then SQL.Rdr.Close()
 
                     End Try
 
@@ -202,6 +205,7 @@ Public Class Thread_Startup : Implements IDisposable
                 ' after the last row.
                 SQL.Trx = SQL.Conn.BeginTransaction
                 SQL.Cmd.Transaction = SQL.Trx
+                Try
                 For I = 0 To Update_List.Count - 1
                     SQL.Cmd.CommandText = Update_List(I).CmdText
                     SQL.Cmd.ExecuteNonQuery()
@@ -214,7 +218,7 @@ Public Class Thread_Startup : Implements IDisposable
                     ' Log_Index starts at -1, so no detail lines are written until a header index
                     ' other than -1 has been returned.
                     If Log_Index <> -1 Then
-                        Dim Log_Desc = "Rx:" & Update_List(I).Old_Info.RXNO & "  Med:" & Update_List(I).Old_Info.NAME
+                        Dim Log_Desc = "Rx:" & Update_List(I).Old_Info.RXNO & "  Med:" & Update_List(I).Med_Name
                         ' All nine fields are logged for every row. Fields that did not change
                         ' keep the Reset_Med_Info values for both old and new.
                         Common.Insert_Log_Details(Log_Index, "RX NAME", Update_List(I).Old_Info.NAME, Update_List(I).New_Info.NAME, Log_Desc, Config.Common.Manual_Int_Log)
@@ -230,6 +234,9 @@ Public Class Thread_Startup : Implements IDisposable
 
                 Next
                 SQL.Trx.Commit()
+                Catch ex As Exception
+                    SQL.Trx.Rollback()
+                End Try
             End If
             SQL.Conn.Close()
         End If
