@@ -73,6 +73,8 @@ Public Class Unhandled
             client.SendAsync(message, UserState)
             Timer_File.Enabled = True
         Catch ex As SmtpException
+            client.Dispose()
+            message.Dispose()
             ' 120 is already past the 30-tick limit, so a later timer tick cannot disable Close
             ' again.
             Wait_Time = 120
@@ -224,6 +226,8 @@ Public Class Unhandled
     End Sub
 
     Public Sub Async_Message_Completed(ByVal Sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+        CType(Sender, SmtpClient).Dispose()
+        message.Dispose()
         Timer_File.Enabled = False
         Wait_Label.Visible = False
         OK_Button.Enabled = True
