@@ -73,6 +73,7 @@ Public Class View_Log_Search_Dlg
 
         If Common.OpenConnection2(DBC1.Conn, Common.History_DataBase, True, False) = False Then
             DBC1.Dispose()
+            DialogResult = Windows.Forms.DialogResult.Cancel
             Close()
             Exit Sub
         End If
