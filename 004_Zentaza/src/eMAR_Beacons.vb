@@ -121,7 +121,7 @@ Public Class eMAR_Beacons
                                            Format(Cmn_NonSQL.REturn_Date(cn.Rdr(5).ToString, #12/31/2099#), "yyyy-MM-dd"),
                                            cn.Rdr(9).ToString,
                                            Pack_Status,
-                                           cn.Rdr(LTC_Loc).ToString)
+                                           cn.Rdr(11).ToString)
                 End While
                 cn.Rdr.Close()
             Catch ex As Exception
@@ -168,7 +168,7 @@ Public Class eMAR_Beacons
                 Try
                     RowsAffected += Cn.Cmd.ExecuteNonQuery
                 Catch ex As Exception
-
+                    Throw
                 End Try
             Catch ex As Exception
                 Cancel_Msg.Text = "ERROR Cancelling Pack"
@@ -241,9 +241,13 @@ Public Class eMAR_Beacons
                         MsgBox("Error Associating Pack : " & ex.Message)
                         RetVal = False
                     End Try
+                Else
+                    RetVal = False
                 End If
             End If
             Cn.Conn.Close()
+        Else
+            RetVal = False
         End If
         If RetVal Then
             If Common.OpenConnection2(Cn.Conn, Common.eMAR_DataBase, True, False) Then
