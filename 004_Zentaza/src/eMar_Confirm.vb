@@ -56,7 +56,7 @@ Public Class eMAR_Confirm
                     Next
                     ' The tick cell starts at integer 0, and the select, click and confirm code
                     ' compares it with 0 and 1.
-                    DataGridView1.Rows.Add(0, CStr(MySql_Conn.Rdr(0).ToString).Trim, FcID, CStr(MySql_Conn.Rdr(1).ToString).Trim & "," & CStr(MySql_Conn.Rdr(2).ToString).Trim, MySql_Conn.Rdr(7).ToString.Trim, CStr(MySql_Conn.Rdr(6).ToString).Trim, Format(REturn_Date(CStr(MySql_Conn.Rdr(4).ToString), #12/31/2099#), "yyyy-MM-dd"), Format(REturn_Date(CStr(MySql_Conn.Rdr(5).ToString), #12/31/2099#), "yyyy-MM-dd"), CStr(MySql_Conn.Rdr(9).ToString), St, CStr(MySql_Conn.Rdr(LTC_Loc).ToString))
+                    DataGridView1.Rows.Add(0, CStr(MySql_Conn.Rdr(0).ToString).Trim, FcID, CStr(MySql_Conn.Rdr(1).ToString).Trim & "," & CStr(MySql_Conn.Rdr(2).ToString).Trim, MySql_Conn.Rdr(7).ToString.Trim, CStr(MySql_Conn.Rdr(6).ToString).Trim, Format(REturn_Date(CStr(MySql_Conn.Rdr(4).ToString), #12/31/2099#), "yyyy-MM-dd"), Format(REturn_Date(CStr(MySql_Conn.Rdr(5).ToString), #12/31/2099#), "yyyy-MM-dd"), CStr(MySql_Conn.Rdr(9).ToString), St, CStr(MySql_Conn.Rdr(11).ToString))
                 End While
                 MySql_Conn.Rdr.Close()
             Catch ex As Exception
@@ -94,7 +94,7 @@ Public Class eMAR_Confirm
                     For i As Integer = 0 To Config.Common.Facilities.Count - 1
                         If Config.Common.Facilities(i).Facility_GUID = MySql_Conn.Rdr(11).ToString Then FcID = Config.Common.Facilities(i).Facility_ID
                     Next
-                    DataGridView2.Rows.Add(0, CStr(MySql_Conn.Rdr(0).ToString).Trim, FcID, CStr(MySql_Conn.Rdr(1).ToString).Trim & "," & CStr(MySql_Conn.Rdr(2).ToString).Trim, MySql_Conn.Rdr(7).ToString.Trim, CStr(MySql_Conn.Rdr(6).ToString).Trim, Format(REturn_Date(CStr(MySql_Conn.Rdr(4).ToString), #12/31/2099#), "yyyy-MM-dd"), Format(REturn_Date(CStr(MySql_Conn.Rdr(5).ToString), #12/31/2099#), "yyyy-MM-dd"), CStr(MySql_Conn.Rdr(9).ToString), St, CStr(MySql_Conn.Rdr(LTC_Loc).ToString))
+                    DataGridView2.Rows.Add(0, CStr(MySql_Conn.Rdr(0).ToString).Trim, FcID, CStr(MySql_Conn.Rdr(1).ToString).Trim & "," & CStr(MySql_Conn.Rdr(2).ToString).Trim, MySql_Conn.Rdr(7).ToString.Trim, CStr(MySql_Conn.Rdr(6).ToString).Trim, Format(REturn_Date(CStr(MySql_Conn.Rdr(4).ToString), #12/31/2099#), "yyyy-MM-dd"), Format(REturn_Date(CStr(MySql_Conn.Rdr(5).ToString), #12/31/2099#), "yyyy-MM-dd"), CStr(MySql_Conn.Rdr(9).ToString), St, CStr(MySql_Conn.Rdr(11).ToString))
                 End While
                 MySql_Conn.Rdr.Close()
             Catch ex As Exception
@@ -194,7 +194,7 @@ Public Class eMAR_Confirm
                 Try
                     Count += MySql_Conn.Cmd.ExecuteNonQuery
                 Catch ex As Exception
-
+                    Throw
                 End Try
                 ' LTC and PACK_ID are read after the update; the row still exists and only its
                 ' status changed.
@@ -226,7 +226,7 @@ Public Class eMAR_Confirm
             End Try
             MySql_Conn.Conn.Close()
         End If
-        Publish_Pack_to_Cloud(PACK_Guid, "DELETE")
+        If Count > 0 Then Publish_Pack_to_Cloud(PACK_Guid, "DELETE")
         MySql_Conn.Dispose()
     End Sub
     ''' <summary>
@@ -268,8 +268,8 @@ Public Class eMAR_Confirm
                 Pack_Print_Type = CStr(MySql_Conn.Rdr(3).ToString)
                 Pack_Print_Info = CStr(MySql_Conn.Rdr(4).ToString)
                 Pack_Print_Tmst = Common.Return_TimeStamp(MySql_Conn.Rdr, 5)
-                Pack_Print_Tmst_DTe = REturn_Date(Pack_Print_Tmst, #12/31/2099#).AddHours(-1)     '            'Pack_Print_Tmst is set to one hours before, to allow confirmation of repacks....i.e. When repack is triggered from Zentaza Software to the Cloud, an inprocess pack will be created...it's Print_tmst should be < then current Pack_tmst
                 Pack_Print_Tmst_DTe = REturn_Date(Pack_Print_Tmst, #12/31/2099#)
+                Pack_Print_Tmst_DTe = REturn_Date(Pack_Print_Tmst, #12/31/2099#).AddHours(-1)     '            'Pack_Print_Tmst is set to one hours before, to allow confirmation of repacks....i.e. When repack is triggered from Zentaza Software to the Cloud, an inprocess pack will be created...it's Print_tmst should be < then current Pack_tmst
             End If
             MySql_Conn.Rdr.Close()
             MySql_Conn.Cmd.Parameters.AddWithValue("@PRINT_TYPE", Pack_Print_Type)
@@ -344,6 +344,8 @@ Public Class eMAR_Confirm
             End If
             MySql_Conn.Conn.Close()
 
+        Else
+            Success = False
         End If
         If Success Then
 
@@ -802,6 +804,7 @@ Public Class eMAR_Confirm
     ''' </summary>
     Private Sub Delete_Execute_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Delete_Execute.Click
         Dim MySql_Conn As New Common.SQL_Cls.SQL_Connectors(1)
+        Dim Deleted_Guids As New List(Of String)
 
 
         Dim Count As Integer = 0
@@ -837,7 +840,7 @@ Public Class eMAR_Confirm
 
                             MySql_Conn.Cmd.CommandText = "DELETE FROM PACK "
                             MySql_Conn.Cmd.CommandText += " WHERE PACK_GUID = @PACK_GUID"
-                            Publish_Pack_to_Cloud(DataGridView3.Rows(i).Cells(1).Value.ToString, "DELETE")
+                            Deleted_Guids.Add(DataGridView3.Rows(i).Cells(1).Value.ToString)
 
                             Count += MySql_Conn.Cmd.ExecuteNonQuery
                             ' Cell 9 holds the status text set by Fill_Grid_Can_Be_Deleted, and
@@ -868,8 +871,12 @@ Public Class eMAR_Confirm
                 MySql_Conn.Trx.Commit()
             Catch ex As Exception
                 MsgBox("Error Deleting Packs :" & ex.Message)
-
+                Count = 0
+                Deleted_Guids.Clear()
             End Try
+            For Each Deleted_Guid As String In Deleted_Guids
+                Publish_Pack_to_Cloud(Deleted_Guid, "DELETE")
+            Next
 
             ProgressBar1.Value = 100
 
@@ -929,7 +936,7 @@ Public Class eMAR_Confirm
 
             MySql_Conn.Conn.Close()
         End If
-        Publish_Pack_to_Cloud(Pack_GUID, "DELETE")
+        If Count > 0 Then Publish_Pack_to_Cloud(Pack_GUID, "DELETE")
         MySql_Conn.Dispose()
         ProgressBar1.Visible = False
         MsgBox(Count.ToString & " Packs Deleted !")
