@@ -219,7 +219,8 @@ Module Reprint_Module
                 Conn.Cmd.CommandText &= "WHERE LABEL_TYPE IN ('STD','PRN') AND CALLER = @PC_Name"
                 Conn.Cmd.Parameters.AddWithValue("@PC_Name", PC_Name)
                 Conn.Cmd.CommandText &= " ORDER BY CALL_TSTMP DESC"
-                Conn1.Cmd.CommandText = "SELECT COUNT(*) FROM HISTORY "
+                Conn1.Cmd.CommandText = "SELECT COUNT(*) FROM HISTORY WHERE LABEL_TYPE IN ('STD','PRN') AND CALLER = @PC_Name"
+                Conn1.Cmd.Parameters.AddWithValue("@PC_Name", PC_Name)
             End If
 
 
@@ -346,7 +347,8 @@ Module Reprint_Module
                         written = False
                         If Not Written_M Then
                             If org_rep.Count > 0 Then
-                                If org_rep(org_rep.Count - 1).StartsWith("F") Or org_rep(org_rep.Count - 1).StartsWith("T") Then
+                                If org_rep(org_rep.Count - 1).StartsWith("I") Then
+                                    org_rep.RemoveAt(org_rep.Count - 1) 'Remove the I line of the patient header
                                     org_rep.RemoveAt(org_rep.Count - 1) 'Remove F_Line in Reprint List to be overwritten to insert the M_Line if No M_Line is present in the F line
                                     org_rep.RemoveAt(org_rep.Count - 1) 'Remove the T line in the reprint LIst to be overwritten to insert Printdetail line below.
                                 End If
@@ -375,7 +377,8 @@ Module Reprint_Module
 
                 If Not Written_M Then
                     If org_rep.Count > 0 Then
-                        If org_rep(org_rep.Count - 1).StartsWith("F") Or org_rep(org_rep.Count - 1).StartsWith("T") Then
+                        If org_rep(org_rep.Count - 1).StartsWith("I") Then
+                            org_rep.RemoveAt(org_rep.Count - 1)
                             org_rep.RemoveAt(org_rep.Count - 1)
                             org_rep.RemoveAt(org_rep.Count - 1)
                         End If
@@ -836,6 +839,7 @@ Module Reprint_Module
             MVR_Gen.File = Reprint.DataGridView2.SelectedRows(i).Cells(6).Value.ToString
             MVR_Gen.Fline = Reprint.DataGridView2.SelectedRows(i).Cells(7).Value.ToString
             MVR_Gen.Label_Type = Reprint.MVR_Select.Text
+            org_fn.Add(MVR_Gen)
         Next
 
         Dim All_F_Line_has_GUID As Boolean = True
@@ -1070,10 +1074,11 @@ Module Reprint_Module
 
 
         'Open orig_reprint file to write into
+        Dim sw As StreamWriter = Nothing
+        Dim conn As New SQL_Cls.SQL_Connectors(1)
         Try
             fname = Common.DataDir & DispOrig
-            Dim sw As StreamWriter = New StreamWriter(fname)
-            Dim conn As New SQL_Cls.SQL_Connectors(1)
+            sw = New StreamWriter(fname)
             If Common.OpenConnection2(conn.Conn, DB_To_Use, True) Then
                 conn.Cmd = conn.Conn.CreateCommand
                 sw.WriteLine(Cmn_Nonsql.AES_Encrypt(Hdr_Only.ToString))
@@ -1101,6 +1106,12 @@ Module Reprint_Module
             sw.Close()
             sw.Dispose()
         Catch x As Exception
+            If sw IsNot Nothing Then
+                sw.Close()
+                sw.Dispose()
+            End If
+            conn.Dispose()
+            If File.Exists(fname) Then File.Delete(fname)
             MsgBox("Error Generating Original Reprint Request", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical)
         End Try
     End Sub
@@ -1538,7 +1549,7 @@ Module Reprint_Module
                         Try
                             Conn.Trx.Commit()
                         Catch ex As Exception
-
+                            MsgBox("Error Removing Entry " & tmp_l(i) & vbCrLf & "MSg:" & ex.Message)
                         End Try
                     Else
                         Try
@@ -1546,6 +1557,7 @@ Module Reprint_Module
                         Catch ex As Exception
 
                         End Try
+                        MsgBox("Error Removing Entry " & tmp_l(i))
                     End If
                 Next
             End If
