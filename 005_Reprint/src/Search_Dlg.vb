@@ -22,10 +22,9 @@ Public Class Search_Dlg
         If AND_Facility.Visible Then Res += " " & AND_Facility.Text & " "
 
         If SerNo.Text.Trim.Length > 0 Then
-            ' The join on CALL_TSTMP sits inside the parentheses so it stays tied to the serial
-            ' match when the next connector is OR.
-            Res += " (SERIAL LIKE '%" & MySqlHelper.EscapeString(SerNo.Text.Trim) & "%' AND T1.CALL_TSTMP = T2.CALL_TSTMP) "
-            Tables = "HISTORY T1, HIST_SERIAL T2 "
+            ' The serial match is an EXISTS on HIST_SERIAL tied to its own HISTORY row, so it
+            ' stays correct when the next connector is OR.
+            Res += " EXISTS (SELECT 1 FROM HIST_SERIAL T2 WHERE T2.CALL_TSTMP = T1.CALL_TSTMP AND SERIAL LIKE '%" & MySqlHelper.EscapeString(SerNo.Text.Trim) & "%') "
         End If
         If And_Serno.Visible Then Res += " " & And_Serno.Text & " "
 
@@ -47,27 +46,32 @@ Public Class Search_Dlg
 
         Dim Connector As New Global.Common.SQL_Cls.SQL_Connectors(1)
         Dim NB_Rec As Integer = 0
-        If Common.OpenConnection2(Connector.Conn, Common.Archive_DataBase, True, False) Then
-            Connector.Cmd = Connector.Conn.CreateCommand
-            Connector.Cmd.CommandText += " SELECT COUNT(*) " & Res
-            NB_Rec = CInt(Connector.Cmd.ExecuteScalar)
+        Try
+            If Common.OpenConnection2(Connector.Conn, Common.Archive_DataBase, True, False) Then
+                Try
+                    Connector.Cmd = Connector.Conn.CreateCommand
+                    Connector.Cmd.CommandText += " SELECT COUNT(*) " & Res
+                    NB_Rec = CInt(Connector.Cmd.ExecuteScalar)
 
-            If NB_Rec = 0 Then
-                Err_Label.Text = "No Records match your criteria, please verify"
-                Err_Label.ForeColor = Color.Red
+                    If NB_Rec = 0 Then
+                        Err_Label.Text = "No Records match your criteria, please verify"
+                        Err_Label.ForeColor = Color.Red
 
-            ElseIf NB_Rec > 1000 Then
-                Err_Label.Text = "More than 1000 Records match your criteria, please be more specific"
-                Err_Label.ForeColor = Color.Red
+                    ElseIf NB_Rec > 1000 Then
+                        Err_Label.Text = "More than 1000 Records match your criteria, please be more specific"
+                        Err_Label.ForeColor = Color.Red
 
-            Else
-                Err_Label.Text = "Valid Criterias : " & NB_Rec.ToString & " Records found.  Click OK to continue"
-                Err_Label.ForeColor = Color.Green
+                    Else
+                        Err_Label.Text = "Valid Criterias : " & NB_Rec.ToString & " Records found.  Click OK to continue"
+                        Err_Label.ForeColor = Color.Green
+                    End If
+                Finally
+                    Connector.Conn.Close()
+                End Try
             End If
-
-            Connector.Conn.Close()
-        End If
-        Connector.Dispose()
+        Finally
+            Connector.Dispose()
+        End Try
         Err_Label.Visible = True
 
         ' Red means zero or more than 1000 matches; OK is enabled only for 1 to 1000.
@@ -122,6 +126,7 @@ Public Class Search_Dlg
     End Sub
 
     Sub Set_Buttons()
+        OK_Button.Enabled = False
         Dim AND_Facility_Visible As Boolean = False
         Dim AND_Patient_Visible As Boolean = False
         Dim And_Serno_visible As Boolean = False
@@ -167,16 +172,19 @@ Public Class Search_Dlg
     Private Sub AND_Patient_Click(sender As Object, e As EventArgs) Handles AND_Patient.Click
         Call Reset_Auto_Logoff_Timer()
         If AND_Patient.Text = "AND" Then AND_Patient.Text = "OR" Else AND_Patient.Text = "AND"
+        OK_Button.Enabled = False
     End Sub
 
     Private Sub AND_Facility_Click(sender As Object, e As EventArgs) Handles AND_Facility.Click
         Call Reset_Auto_Logoff_Timer()
         If AND_Facility.Text = "AND" Then AND_Facility.Text = "OR" Else AND_Facility.Text = "AND"
+        OK_Button.Enabled = False
     End Sub
 
     Private Sub AND_Serno_Click(sender As Object, e As EventArgs) Handles And_Serno.Click
         Call Reset_Auto_Logoff_Timer()
         If And_Serno.Text = "AND" Then And_Serno.Text = "OR" Else And_Serno.Text = "AND"
+        OK_Button.Enabled = False
     End Sub
 
     Sub DateRange_Changing() Handles DateRange_Incl.CheckedChanged
