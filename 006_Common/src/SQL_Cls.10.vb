@@ -27,11 +27,8 @@ Partial Public Class SQL_Cls
                         ' Text of 100 characters or fewer counts as no photo.
                         If cnt.Rdr(0).ToString.Length > 100 Then
                             Dim byt As Byte() = Cmn_NonSQL.hexToByteArray(Img_Str)
-                            Using ms As New System.IO.MemoryStream(byt)
-                                Img = Image.FromStream(ms)
-                                ms.Flush()
-                                ms.Dispose()
-                            End Using
+                            ' The stream stays open, as Image.FromStream needs it for the image's lifetime.
+                            Img = Image.FromStream(New System.IO.MemoryStream(byt))
                         End If
                     Catch ex As Exception
                         Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name, "Error converting image to String", ex.Message)
@@ -48,11 +45,7 @@ Partial Public Class SQL_Cls
                                 Dim Img_Str As String = cnt.Rdr(0)
                                 If cnt.Rdr(0).ToString.Length > 100 Then
                                     Dim byt As Byte() = Cmn_NonSQL.hexToByteArray(Img_Str)
-                                    Using ms As New System.IO.MemoryStream(byt)
-                                        Img = Image.FromStream(ms)
-                                        ms.Flush()
-                                        ms.Dispose()
-                                    End Using
+                                    Img = Image.FromStream(New System.IO.MemoryStream(byt))
                                 End If
                             Catch ex As Exception
                                 Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name, "Error converting image to String", ex.Message)
@@ -87,7 +80,9 @@ Cleanup:
                 cnt.Cmd = cnt.Conn.CreateCommand
                 cnt.Cmd.CommandText = "SELECT PHOTO_ID FROM NDC WHERE NDC_NO = @NDC"
                 cnt.Cmd.Parameters.AddWithValue("@NDC", NDC)
-                Photo_ID = cnt.Cmd.ExecuteScalar
+                ' A NULL PHOTO_ID leaves Photo_ID as passed, so nothing is loaded.
+                Dim Found_ID As Object = cnt.Cmd.ExecuteScalar
+                If Not IsDBNull(Found_ID) Then Photo_ID = Found_ID
                 cnt.Conn.Close()
             End If
         End If
@@ -105,11 +100,10 @@ Cleanup:
                         Try
                             Dim Img_Str As String = cnt.Rdr(0)
                             Dim byt As Byte() = Cmn_NonSQL.hexToByteArray(Img_Str)
-                            Using ms As New System.IO.MemoryStream(byt)
-                                Pill_Photo = Image.FromStream(ms)
-                                ' Tag keeps the decoded bytes together with the image.
-                                Pill_Photo.Tag = byt
-                            End Using
+                            ' The stream stays open, as Image.FromStream needs it for the image's lifetime.
+                            Pill_Photo = Image.FromStream(New System.IO.MemoryStream(byt))
+                            ' Tag keeps the decoded bytes together with the image.
+                            Pill_Photo.Tag = byt
                             Exit While
                         Catch ex As Exception
 
@@ -219,11 +213,12 @@ Cleanup:
     Public Function Clear_Pill_Photo(ByVal NDC As String) As Boolean
         Dim cnt_Search As New SQL_Connectors(1)
         Dim SQL_List As New List(Of String)
+        Dim RV As Boolean = True
 
         NDC = NDC.Trim
 
-        ' False is returned only for an NDC shorter than nine characters. A null NDC throws at
-        ' Trim.
+        ' False is returned for an NDC shorter than nine characters and when clearing fails. A
+        ' null NDC throws at Trim.
         If NDC.Length < 9 Then
             Return False
 
@@ -254,15 +249,18 @@ Cleanup:
                 cnt_Search.Trx.Commit()
             Catch ex As Exception
                 Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name, cnt_Search.Cmd.CommandText, ex.Message)
+                RV = False
                 GoTo Cleanup
             End Try
             cnt_Search.Conn.Close()
             cnt_Search.Conn.Close()
+        Else
+            RV = False
         End If
 
 Cleanup:
         cnt_Search.Dispose()
-        Return True
+        Return RV
 
     End Function
 
@@ -561,6 +559,7 @@ Cleanup:    cnt.Dispose()
         ' the chosen file, which is empty when no file matched.
         If What = "V" Then Return Ver
 
+        If Full_Name = "" Then Return Full_Name
         Dim RTF_File As IO.FileInfo = Nothing
         If File_Prefix <> "" Or Extension <> "" Then
             RTF_File = My.Computer.FileSystem.GetFileInfo(Full_Name)
