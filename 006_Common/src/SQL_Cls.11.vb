@@ -208,6 +208,7 @@ Partial Public Class SQL_Cls
                 Med_Info.Med_No = -1
                 GoTo Fast_Read
             End Try
+            Try
             While MySQL_Connectors.Rdr.Read
                 Med_Info.IDNO = CInt(MySQL_Connectors.Rdr.Item(0))
                 Med_Info.Med_No = CInt(MySQL_Connectors.Rdr.Item(1))
@@ -299,8 +300,14 @@ Partial Public Class SQL_Cls
                 ' them.
                 Old_Meds_Info.Add(Med_Info)
             End While
+            Catch ex As Exception
+                MySQL_Connectors.Rdr.Close()
+                MySQL_Connectors.Conn.Close()
+                MySQL_Connectors.Dispose()
+                Throw
+            End Try
 Fast_Read:
-            MySQL_Connectors.Rdr.Close()
+            If MySQL_Connectors.Rdr IsNot Nothing Then MySQL_Connectors.Rdr.Close()
             MySQL_Connectors.Conn.Close()
         End If
         MySQL_Connectors.Dispose()
@@ -382,7 +389,7 @@ Fast_Read:
                 Med_Info.Custom3 = MySQL_Connectors.Rdr.Item(40).ToString
             End While
 Fast_Read:
-            MySQL_Connectors.Rdr.Close()
+            If MySQL_Connectors.Rdr IsNot Nothing Then MySQL_Connectors.Rdr.Close()
             MySQL_Connectors.Conn.Close()
         End If
         MySQL_Connectors.Dispose()
