@@ -69,6 +69,7 @@ Partial Public Class SQL_Cls
                         SQL.Cmd.ExecuteNonQuery()
                     Catch ex As Exception
                         Send_Error(Reflection.MethodBase.GetCurrentMethod.Name, SQL.Cmd.CommandText, ex.Message)
+                        Log_ID = -1
                     End Try
                 End If
                 SQL.Conn.Close()
@@ -186,6 +187,7 @@ Partial Public Class SQL_Cls
             ' NEXTPILL stores the number handed out, and the next call adds one to it.
             SQL.Trx = SQL.Conn.BeginTransaction
             SQL.Cmd.Transaction = SQL.Trx
+            Try
             SQL.Cmd.CommandText = "SELECT PILL_NO FROM NEXTPILL WHERE IDNO = " & ID.ToString
             SQL.Rdr = SQL.Cmd.ExecuteReader
             If SQL.Rdr.Read Then
@@ -229,6 +231,12 @@ Partial Public Class SQL_Cls
             End Try
 
             SQL.Trx.Commit()
+            Catch ex2 As Exception
+                If SQL.Rdr IsNot Nothing AndAlso Not SQL.Rdr.IsClosed Then SQL.Rdr.Close()
+                SQL.Trx.Rollback()
+                SQL.Conn.Close()
+                Throw
+            End Try
             SQL.Conn.Close()
         End If
         SQL.Dispose()
@@ -353,7 +361,7 @@ Partial Public Class SQL_Cls
                 Import_Rtn.Warning_Msg = ex.Message
             End Try
             ' A patient that is not found is still a success, but carries a warning.
-            If Records_Affected = 0 Then
+            If Records_Affected = 0 And Import_Rtn.Success Then
                 Import_Rtn.Success = True
                 Import_Rtn.Warning_Msg = "Patient not Found.  IDNO = " & ID.ToString
             End If
@@ -464,7 +472,7 @@ Partial Public Class SQL_Cls
             SQL.Cmd.CommandText = " SELECT IDNO, RXNO, NAME FROM MEDS"
             SQL.Cmd.CommandText &= In_Clause
             ' Only imported rows with KEEP = 'N' and a pill number below 500 are candidates.
-            SQL.Cmd.CommandText &= " AND MANUAL_INPUT <> 'Y' AND KEEP ='N' AND PILL_NO < 500 AND IDNO = " & ID.ToString
+            SQL.Cmd.CommandText &= " AND PROFILE_ONLY <> 'Y' AND MANUAL_INPUT <> 'Y' AND KEEP ='N' AND PILL_NO < 500 AND IDNO = " & ID.ToString
             SQL.Rdr = SQL.Cmd.ExecuteReader
             While SQL.Rdr.Read
                 One_Deleted_Med.IDNO = SQL.Rdr(0)
@@ -484,7 +492,7 @@ Partial Public Class SQL_Cls
             SQL.Rdr.Close()
             SQL.Cmd.CommandText = " DELETE FROM MEDS"
             SQL.Cmd.CommandText &= In_Clause
-            ' Unlike the select above, this also keeps PROFILE_ONLY = 'Y' rows. Meds_Affected
+            ' Like the select above, this also keeps PROFILE_ONLY = 'Y' rows. Meds_Affected
             ' counts only the rows removed here, while the log details below come from the select
             ' list. Rows whose flag columns are NULL fail the <> tests and are neither selected
             ' nor deleted.
@@ -539,8 +547,8 @@ Partial Public Class SQL_Cls
 
             SQL.Cmd.CommandText = " SELECT PILL_NO FROM MEDS"
             SQL.Cmd.CommandText &= In_Clause
-            ' Uses the same filter as the select in Delete_Orphan_Meds, so the list can include
-            ' profile-only meds that Delete_Orphan_Meds keeps.
+            ' Uses the filter of the select in Delete_Orphan_Meds without its PROFILE_ONLY test, so
+            ' the list can include profile-only meds that Delete_Orphan_Meds keeps.
             SQL.Cmd.CommandText &= " AND MANUAL_INPUT <> 'Y' AND KEEP ='N' AND PILL_NO < 500 AND IDNO = " & ID.ToString
             SQL.Rdr = SQL.Cmd.ExecuteReader
             While SQL.Rdr.Read
