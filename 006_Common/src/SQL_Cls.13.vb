@@ -167,7 +167,7 @@ finish:
 
         ' New values are trimmed before comparing, but old values are not, except for COMMENT,
         ' DIAGNOSIS, ALLERGIES and OTHER_INFO. An old value with trailing spaces therefore counts
-        ' as changed even if the text is the same.
+        ' as changed once, and the compared columns are written trimmed.
         If PatientInfo.FirstName.Trim <> Old_Patient_Info.FirstName Then
             Query &= "FIRSTNAME = @FIRSTNAME,"
             Params.Add(New MySqlParameter("@FIRSTNAME", PatientInfo.FirstName.Trim))
@@ -182,13 +182,13 @@ finish:
 
         If PatientInfo.BIRTHNAME.Trim <> Old_Patient_Info.BIRTHNAME Then
             Query &= "BIRTHNAME = @BIRTHNAME,"
-            Params.Add(New MySqlParameter("@BIRTHNAME", PatientInfo.BIRTHNAME))
+            Params.Add(New MySqlParameter("@BIRTHNAME", PatientInfo.BIRTHNAME.Trim))
             Updates += 1
         End If
 
         If (PatientInfo.FileNo.Trim <> Old_Patient_Info.FileNo) Then  ' Compare NEW to OLD
             Query &= "PID = @PID,"
-            Params.Add(New MySqlParameter("@PID", PatientInfo.FileNo))
+            Params.Add(New MySqlParameter("@PID", PatientInfo.FileNo.Trim))
             Updates += 1
         End If
 
@@ -203,45 +203,45 @@ finish:
 
         If (PatientInfo.ADRESS1.Trim <> Old_Patient_Info.ADRESS1) Then
             Query &= "ADRESS1 = @ADRESS1,"
-            Params.Add(New MySqlParameter("@ADRESS1", PatientInfo.ADRESS1))
+            Params.Add(New MySqlParameter("@ADRESS1", PatientInfo.ADRESS1.Trim))
             Updates += 1
         End If
 
         If (PatientInfo.ADRESS2.Trim <> Old_Patient_Info.ADRESS2) Then
             Query &= "ADRESS2 = @ADRESS2,"
-            Params.Add(New MySqlParameter("@ADRESS2", PatientInfo.ADRESS2))
+            Params.Add(New MySqlParameter("@ADRESS2", PatientInfo.ADRESS2.Trim))
             Updates += 1
         End If
 
         If (PatientInfo.CITY.Trim <> Old_Patient_Info.CITY) Then
             Query &= "CITY = @CITY,"
-            Params.Add(New MySqlParameter("@CITY", PatientInfo.CITY))
+            Params.Add(New MySqlParameter("@CITY", PatientInfo.CITY.Trim))
             Updates += 1
         End If
 
 
         If (PatientInfo.STATE.Trim <> Old_Patient_Info.STATE) Then
             Query &= "STATE = @STATE,"
-            Params.Add(New MySqlParameter("@STATE", PatientInfo.STATE))
+            Params.Add(New MySqlParameter("@STATE", PatientInfo.STATE.Trim))
             Updates += 1
         End If
 
 
         If (PatientInfo.ZIP.Trim <> Old_Patient_Info.ZIP) Then
             Query &= "ZIP = @ZIP,"
-            Params.Add(New MySqlParameter("@ZIP", PatientInfo.ZIP))
+            Params.Add(New MySqlParameter("@ZIP", PatientInfo.ZIP.Trim))
             Updates += 1
         End If
 
         If (PatientInfo.PHONE.Trim <> Old_Patient_Info.PHONE) Then
             Query &= "PHONE = @PHONE,"
-            Params.Add(New MySqlParameter("@PHONE", PatientInfo.PHONE))
+            Params.Add(New MySqlParameter("@PHONE", PatientInfo.PHONE.Trim))
             Updates += 1
         End If
 
         If (PatientInfo.LOCATION.Trim <> Old_Patient_Info.LOCATION) Then
             Query &= "LOCATION = @LOCATION,"
-            Params.Add(New MySqlParameter("@LOCATION", PatientInfo.LOCATION))
+            Params.Add(New MySqlParameter("@LOCATION", PatientInfo.LOCATION.Trim))
             Updates += 1
         End If
 
@@ -281,9 +281,8 @@ finish:
             Updates += 1
         End If
 
-        ' Substring(0, 1) throws when SEX is empty, before any database work. The first character
-        ' is compared as given, but it is written in upper case.
-        If (PatientInfo.SEX.Substring(0, 1) <> Old_Patient_Info.SEX) Then
+        ' An empty SEX is skipped. The first character is compared and written in upper case.
+        If (PatientInfo.SEX.Length > 0 AndAlso PatientInfo.SEX.Substring(0, 1).ToUpper() <> Old_Patient_Info.SEX) Then
             Query &= "SEX = @SEX,"
             Params.Add(New MySqlParameter("@SEX", PatientInfo.SEX.Substring(0, 1).ToUpper()))
             Updates += 1
@@ -306,8 +305,8 @@ finish:
         Ret_Struc.Success = True
         Ret_Struc.IDNOS = New List(Of Integer)
         Ret_Struc.Patients_Affected = 0
-        ' When there are no changes, or the connection cannot be opened, nothing runs and the
-        ' result still reports Success with zero patients affected.
+        ' When there are no changes, nothing runs and the result still reports Success with zero
+        ' patients affected. If the connection cannot be opened, Success is False.
         If (Updates > 0) AndAlso OpenConnection2(SQLObjects.Conn, Manual_Interface_DataBase, True, False) Then
             SQLObjects.Cmd = SQLObjects.Conn.CreateCommand
 
@@ -325,8 +324,12 @@ finish:
             End Try
 
             SQLObjects.Conn.Close()
+        ElseIf Updates > 0 Then
+            Ret_Struc.Success = False
+            Ret_Struc.Warning_Msg = "Unable to Open DB"
         End If
 
+        SQLObjects.Dispose()
         Return Ret_Struc
     End Function
 
