@@ -177,6 +177,29 @@ Public Class Custom_Set_MakerTests
     End Sub
 
     <Fact>
+    Public Sub Failed_Save_Over_A_Set_Keeps_Its_Stored_Rows()
+        Open_Form()
+        ' A position cell left empty makes the insert fail.
+        F.dgvTopHD.Rows(0).Cells(1).Value = Nothing
+        F.Save_Btn.PerformClick()
+        Assert.Contains(Msgs, Function(M) M.Contains("Error Saving Set"))
+        Assert.Equal("BLIST FILEID 20 Code 128|TOPHD FILEID 20 Code 128", Rows(8))
+        Assert.Equal(Set_Name, Sql("SELECT SET_NAME FROM SETS WHERE SET_NO = 8", "DISPCUST"))
+    End Sub
+
+    <Fact>
+    Public Sub Removing_The_Only_Header_Field_Empties_The_Grid()
+        Sql("INSERT INTO CUSTOMSET (SET_NO, SECTION, INFO, LOC_X, LOC_Y, JUSTIFY, FORMAT, FONTSTYLE, FONTNAME, FONTSIZE, MAX_WIDTH, TEXT) VALUES " &
+            "(8, 'HDR1', 'RXNAME', 0, 0, 'LEFT', '', 'REGULAR', 'Arial', 8, 800, '')", "DISPCUST")
+        Open_Form()
+        F.TabControl1.SelectedIndex = 1
+        Assert.Equal(1, F.HeaderGrid1.RowCount)
+        F.HeaderGrid1.Rows(0).Selected = True
+        F.but_Remove.PerformClick()
+        Assert.Equal(0, F.HeaderGrid1.RowCount)
+    End Sub
+
+    <Fact>
     Public Sub Added_Field_Joins_The_Grid_And_Remove_Takes_It_Out()
         Open_Form()
         F.TabControl1.SelectedIndex = 0
