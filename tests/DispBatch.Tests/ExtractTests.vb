@@ -111,6 +111,7 @@ Public Class ExtractTests
     <Theory>
     <InlineData("Enterprise Rx", "McKesson_Order1.dat", "ZZTEST, JANE", "ASPIRIN", "METFORMIN", "20260105~0800", "20260X05~0800", "DateTime Format invalid")>
     <InlineData("Prism", "Prism_Extract.dat", "ZZTESTPRI, PAUL", "SIMVASTATIN", "METOPROLOL", "~00093715310~", "~123~", "Invalid NDC : 123")>
+    <InlineData("Prism", "Prism_Extract.dat", "ZZTESTPRI, PAUL", "SIMVASTATIN", "METOPROLOL", "ZZTESTPRI, PAUL~", "~", "Patient Name is empty")>
     <InlineData("PioneerRx", "Pioneer_20260105.DAT", "ZZTESTPIO, LINDA", "LEVOTHYROXINE", "WARFARIN", "~20260105~", "~2026X105~", "Time Format is invalid")>
     <InlineData("Pharmaserv", "pacmed_order1.dat", "ZZTESTPHS, MARK", "00093101901", "00904201359", "01/05/2026", "13/45/2026", "Invalid Date and Time")>
     <InlineData("Axys", "Axys_Extract.txt", "ZZTESTAXY", "LOSARTAN", "OMEPRAZOLE", "|20260105|", "|2026X105|", "Time Format is invalid")>
@@ -138,20 +139,59 @@ Public Class ExtractTests
 
     ''' <summary>
     ''' MicroMerchant's extract is the whole text AES-encrypted (ECB, base64) with the key and IV
-    ''' the code holds (placeholders); its dated doses become intake codes.
+    ''' the code holds (placeholders); its dated doses become intake codes, and an as-needed dose
+    ''' keeps its fraction.
     ''' </summary>
-    <Fact>
-    Public Sub MicroMerchant_Decrypts_And_Converts_Doses()
+    <Theory>
+    <InlineData("2026-01-05@08:00^1;2026-01-06@08:00^1", ",1;0;0;0,")>
+    <InlineData("1@PRN0.5", ",PRN0.5,")>
+    Public Sub MicroMerchant_Decrypts_And_Converts_Doses(Doses As String, Intake As String)
         Dim Extract As String = Path.Combine(Path.GetTempPath(), "MicroMerchant.dat")
         Using Aes As New Security.Cryptography.AesManaged With {.Mode = Security.Cryptography.CipherMode.ECB, .Padding = Security.Cryptography.PaddingMode.PKCS7}
-            Dim Plain As Byte() = Text.Encoding.UTF8.GetBytes(File.ReadAllText(Path.Combine(Samples, "MicroMerchant_Plain.txt")))
+            Dim Plain As Byte() = Text.Encoding.UTF8.GetBytes(File.ReadAllText(Path.Combine(Samples, "MicroMerchant_Plain.txt")).Replace("2026-01-05@08:00^1;2026-01-06@08:00^1", Doses))
             Dim Enc As Byte() = Aes.CreateEncryptor(Text.Encoding.UTF8.GetBytes("YOUR_16_BYTE_KEY"), Text.Encoding.ASCII.GetBytes("YOUR_16_BYTE_IV_")).TransformFinalBlock(Plain, 0, Plain.Length)
             File.WriteAllText(Extract, Convert.ToBase64String(Enc))
         End Using
         Try
             Assert.Empty(Run_Extract("MicroMerchant", Extract))
             Assert_Converted("ZZTESTMM,ANNA", "LISINOPRIL")
-            Assert.Contains(SoftFile, Function(L) L.StartsWith("MRX400,") And L.Contains(",1;0;0;0,00093111101,"))
+            Assert.Contains(SoftFile, Function(L) L.StartsWith("MRX400,") And L.Contains(Intake & "00093111101,"))
+        Finally
+            File.Delete(Extract)
+        End Try
+    End Sub
+
+    ''' <summary>An Axys location with a comma keeps the patient's facility in its own field.</summary>
+    <Fact>
+    Public Sub Axys_Location_With_Comma_Keeps_The_Facility()
+        Dim Extract As String = Path.Combine(Path.GetTempPath(), "Axys_Location.txt")
+        File.WriteAllLines(Extract, File.ReadAllLines(Path.Combine(Samples, "Axys_Extract.txt")).Select(Function(L) L.Replace("|W1|", "|W1, ROOM 12|")))
+        Try
+            Assert.Empty(Run_Extract("Axys", Extract))
+            Dim F_Line As Global.Common.Non_SQL.F_Line_Struc = Main_Module.Common.Read_F_Line(SoftFile.First(Function(L) L.StartsWith("F")).Substring(1), False, 7)
+            Assert.Equal("FAC1", F_Line.Facility)
+        Finally
+            File.Delete(Extract)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A sample with one line edited to a form the translator reads converts whole: a Prism dose time
+    ''' in 12-hour form ("8:00 PM") does not stop the sort, and a PacMed as-needed medication (bag
+    ''' type P) with a quantity of 0 is written.
+    ''' </summary>
+    <Theory>
+    <InlineData("Prism", "Prism_Extract.dat", 0, "~20260105~2000~", "~20260105~8:00 PM~", "ZZTESTPRI, PAUL", "SIMVASTATIN", "METOPROLOL")>
+    <InlineData("PacMed Generic with NDC", "PacMed_Order.drg", 1, "~2000~1~DR SMITH~RX1101~~TAKE ONE TABLET~20260104~~~~M~", "~2000~0~DR SMITH~RX1101~~TAKE ONE TABLET~20260104~~~~P~", "ZZTESTPAC, HENRY", "GABAPENTIN", "SERTRALINE")>
+    Public Sub Edited_Sample_Line_Converts(Interface_Name As String, Sample As String, Line_No As Integer, Old_Text As String, New_Text As String,
+                                           Patient As String, Drug1 As String, Drug2 As String)
+        Dim Extract As String = Path.Combine(Path.GetTempPath(), Sample)
+        Dim Lines As String() = File.ReadAllLines(Path.Combine(Samples, Sample))
+        Lines(Line_No) = Lines(Line_No).Replace(Old_Text, New_Text)
+        File.WriteAllLines(Extract, Lines)
+        Try
+            Assert.Empty(Run_Extract(Interface_Name, Extract))
+            Assert_Converted(Patient, Drug1, Drug2)
         Finally
             File.Delete(Extract)
         End Try
