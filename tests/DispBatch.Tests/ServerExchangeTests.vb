@@ -180,21 +180,8 @@ Public Class ServerExchangeTests
         Dim Before As Integer = If(Directory.Exists(Mail_Dir), Directory.GetFiles(Mail_Dir, "*.eml").Length, 0)
         Dim Attachment As String = Path.Combine(Temp_Dir, "screen_note.txt")
         File.WriteAllText(Attachment, "what the screen showed")
-        Dim Comment As String = "Labels print blank since " & Now.Ticks
-        ' The form fills the contact from the configured pharmacists.
-        For Each P As String In {"T. Pharm One", "T. Pharm Two"}
-            Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMACIST', @VALUE, 0, 'Y')", P, "DISPCFG")
-        Next
-        Load_Config(False)
         Try
-            Dim F As Send_Info_2 = Zentaza.My.MyProject.Forms.Send_Info_2
-            F.Show()
-            Application.DoEvents()
-            F.email.Text = "pharmacist@pharmacy.example"
-            F.Telno.Text = "(555) 123-4567"
-            F.Contact.Text = "T. Pharm One"
-            F.Problem_Area.SelectedIndex = 1
-            F.Comment_Box.Text = Comment
+            Dim F As Send_Info_2 = Open_Contact_Us("Labels print blank since " & Now.Ticks)
             Send_Info_Module.Add_Attachment(Attachment)
             Assert.True(F.Send_Info_Button.Enabled)
             Dim Boxes As New List(Of String)
@@ -223,5 +210,94 @@ Public Class ServerExchangeTests
         Assert.Equal("1 Message", F.Nb_Messages.Text)
         F.Button1.PerformClick()
         Assert.Equal(0L, CLng(Sql("SELECT COUNT(*) FROM MAIL WHERE WS_ID = @VALUE", Machine_GUID)))
+    End Sub
+
+    ''' <summary>Contact us filled as a user fills it, with the configured pharmacists it takes its contact from.</summary>
+    Private Shared Function Open_Contact_Us(Comment As String) As Send_Info_2
+        For Each P As String In {"T. Pharm One", "T. Pharm Two"}
+            Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMACIST', @VALUE, 0, 'Y')", P, "DISPCFG")
+        Next
+        Load_Config(False)
+        Dim F As Send_Info_2 = Zentaza.My.MyProject.Forms.Send_Info_2
+        F.Show()
+        Application.DoEvents()
+        F.email.Text = "pharmacist@pharmacy.example"
+        F.Telno.Text = "(555) 123-4567"
+        F.Contact.Text = "T. Pharm One"
+        F.Problem_Area.SelectedIndex = 1
+        F.Comment_Box.Text = Comment
+        Return F
+    End Function
+
+    ''' <summary>An attachment moved away before Send is told, not a crash of the send.</summary>
+    <Fact>
+    Public Sub Contact_Us_With_A_Moved_Attachment_Tells_The_Error()
+        Dim Attachment As String = Path.Combine(Temp_Dir, "moved_note.txt")
+        File.WriteAllText(Attachment, "what the screen showed")
+        Try
+            Dim F As Send_Info_2 = Open_Contact_Us("Labels print blank since " & Now.Ticks)
+            Send_Info_Module.Add_Attachment(Attachment)
+            File.Delete(Attachment)
+            Dim Boxes As New List(Of String)
+            Dim Tm = Answer_Message_Boxes(Boxes)
+            F.Send_Info_Button.PerformClick()
+            Tm.Stop()
+            Assert.Contains(Boxes, Function(B) B.Contains("Error Sending info to Zentaza"))
+        Finally
+            Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'PHARMACIST' AND VALUECHAR LIKE 'T. Pharm%'", "", "DISPCFG")
+            Load_Config(False)
+        End Try
+    End Sub
+
+    ''' <summary>Errors logged in the same second as the 1000th sent one are not deleted unsent.</summary>
+    <Fact>
+    Public Sub Error_Rows_Deleted_After_A_Send_Were_All_Sent()
+        Const Marker As String = "Test_Cutoff_Row"
+        Using Conn As New System.Data.SQLite.SQLiteConnection("Data Source=" & Path.Combine(Global.Common.SQL_Cls.DataDir, "DISPERR.DB3"))
+            Conn.Open()
+            Using Trx = Conn.BeginTransaction, Cmd = Conn.CreateCommand
+                Cmd.CommandText = "INSERT INTO OTH_ERROR (METHOD, ERROR, ARG, FROM_TSTMP, TO_TSTMP, CNT) VALUES ('Test_Method', 'Printer offline', @ARG, '1999-01-01 08:00:00', '1999-01-01 08:00:00', 1)"
+                Cmd.Parameters.AddWithValue("@ARG", Marker)
+                For I As Integer = 1 To 1005
+                    Cmd.ExecuteNonQuery()
+                Next
+                Trx.Commit()
+            End Using
+        End Using
+        Dim T As New Thread_Error
+        Dim Sent As Integer = Split(T.Get_DB_Errors(), Marker).Length - 1
+        T.Delete_DB_Errors()
+        Using Conn As New System.Data.SQLite.SQLiteConnection("Data Source=" & Path.Combine(Global.Common.SQL_Cls.DataDir, "DISPERR.DB3"))
+            Conn.Open()
+            Using Cmd = Conn.CreateCommand
+                Cmd.Parameters.AddWithValue("@ARG", Marker)
+                Cmd.CommandText = "SELECT COUNT(*) FROM OTH_ERROR WHERE ARG = @ARG"
+                Dim Kept As Integer = CInt(Cmd.ExecuteScalar)
+                Cmd.CommandText = "DELETE FROM OTH_ERROR WHERE ARG = @ARG"
+                Cmd.ExecuteNonQuery()
+                Assert.Equal(1005, Sent + Kept)
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>The patcher row closes its window when ProgramDir cannot be written.</summary>
+    <Fact>
+    Public Sub Patch_Patcher_Closes_When_ProgramDir_Is_Not_Writable()
+        ' A file where the folder should be: nothing can be copied into it.
+        Global.Common.SQL_Cls.ProgramDir = Path.Combine(Temp_Dir, "not_a_folder")
+        File.WriteAllText(Global.Common.SQL_Cls.ProgramDir, "")
+        Using F As New Patch_Patcher
+            Dim Closed_By_Test As Boolean = False
+            Dim Tm As New Windows.Forms.Timer With {.Interval = 15000}
+            AddHandler Tm.Tick, Sub()
+                                    Tm.Stop()
+                                    Closed_By_Test = True
+                                    F.Close()
+                                End Sub
+            Tm.Start()
+            F.ShowDialog()
+            Tm.Stop()
+            Assert.False(Closed_By_Test)
+        End Using
     End Sub
 End Class
