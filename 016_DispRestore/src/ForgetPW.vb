@@ -14,7 +14,7 @@ Public Class ForgetPW
         Me.Icon = Common.Get_App_Icon(False)
         Me.ControlBox = True
         usrProfile = LoginForm1.usrProfile
-        First_Char.Text = usrProfile.pUserProfile.Password.Substring(0, 1)
+        First_Char.Text = String.Empty
         userName_TB.Text = usrProfile.pUserProfile.Logon_User_Id
         email_TB.Text = usrProfile.pUserProfile.Email_addr
         If usrProfile.pUserProfile.Logon_User_Id = "Public" Or
@@ -31,8 +31,12 @@ Public Class ForgetPW
         ' Determine whether an error occurred during message deliveery,
         ' and if so, inform the user.
 
+        CType(Sender, SmtpClient).Dispose()
+        CType(e.UserState, MailMessage).Dispose()
+
         ' Let the user know the message was sent.
         If Not e.Error Is Nothing Then
+            Send_to_email.Enabled = True
             MsgBox("Error Sending New password to your email : " + e.Error.Message)
         Else
             usrProfile.pUserProfile.Password = new_Pw
@@ -65,6 +69,7 @@ Public Class ForgetPW
             FROM_eMail = New MailAddress(Common.MAil_Userid, "Zentaza Support")
             MailMsg = New MailMessage(FROM_eMail, TO_eMail)
             Button1.Enabled = False
+            Send_to_email.Enabled = False
             MailMsg.Subject = "Zentaza-USA: Password Reset"
 
             SmtpMail.Credentials = New System.Net.NetworkCredential(Common.MAil_Userid, Common.Mail_password)
@@ -77,12 +82,16 @@ Public Class ForgetPW
             ' Finally, we can send the message.
             Try
                 AddHandler SmtpMail.SendCompleted, AddressOf Async_Message_Completed
-                SmtpMail.SendAsync(MailMsg, UserState)
+                SmtpMail.SendAsync(MailMsg, MailMsg)
             Catch ex As SmtpException
+                MailMsg.Dispose()
+                SmtpMail.Dispose()
+                Send_to_email.Enabled = True
                 MsgBox(ex.Message)
             End Try
 
         Else
+            SmtpMail.Dispose()
             MsgBox("You don't have a valid email address. Please contact your administrator to reset your password.",
                    MsgBoxStyle.OkOnly)
             Me.Close()
