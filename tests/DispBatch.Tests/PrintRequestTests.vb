@@ -115,6 +115,19 @@ Public Class PrintRequestTests
     End Sub
 
     <Fact>
+    Public Sub Calendar_Page_Per_Facility_Starts_With_The_First_Facilitys_Entries()
+        Dim Request As String = Global.Common.SQL_Cls.DataDir & "\DSPCALENDAR.TXT"
+        File.WriteAllText(Request, Cmn_NonSQL.AES_Encrypt("False|True" & vbCrLf &
+            "QUILLBY|MARTA||2026-12-20|Birch Manor|17|" & vbCrLf &
+            "ABERNATHY|COLE||2026-12-22|Cedar House|18|"))
+        Dim Pages As String() = Print_And_Read(Request).Split(ChrW(12))
+        Assert.Contains("Facility : Birch Manor", Pages(0))
+        Assert.Contains("QUILLBY, MARTA", Pages(0))
+        Assert.Contains("Facility : Cedar House", Pages(1))
+        Assert.Contains("ABERNATHY, COLE", Pages(1))
+    End Sub
+
+    <Fact>
     Public Sub Conversion_Warnings_Print_Their_Messages()
         Dim Grid As DataGridView = Zentaza.My.MyProject.Forms.Conversion_Zentaza_Error_Dlg.DataGridView2
         Grid.Rows.Clear()

@@ -129,6 +129,20 @@ Public Class TrayStartTests
     End Sub
 
     <Fact>
+    Public Sub Menu_Builds_With_No_Pharmacist_Configured()
+        Start_Tray()
+        Dim Saved As New List(Of String)(Config.Common.Pharmacist)
+        Config.Common.Pharmacist.Clear()
+        Try
+            Dim M As Menu_Dialog = Zentaza.My.MyProject.Forms.Menu_Dialog
+            M.Menu_Dialog_Load()
+            Assert.Equal(-1, M.Pharmacist_List.SelectedIndex)
+        Finally
+            Config.Common.Pharmacist.AddRange(Saved)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Refresh_Sent_To_The_Tray_Socket_Reloads_The_Configuration()
         Start_Tray()
         DispBatchTests.Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMACIST', @VALUE, 0, 'Y')", Pharmacist & " Refresh")
