@@ -253,8 +253,8 @@ Public Class PatientEditingTests
         Assert.Equal("TRUE 2099-12-31", SA("SELECT CONCAT(ON_HOLD, ' ', DATE(HOLD_DATE)) FROM MEDS WHERE IDNO = 99201"))
         ' an eMAR facility's medication is discontinued through Delete_Discontinue
         Restart()
-        ' an eMAR facility of this test's own (2D eMAR from company D)
-        MM.Config.Common.Facilities.Add(New Common.Non_SQL.Facility_Struc With {.Facility_ID = "MIEDIT EMAR", .Facility_name = "Miedit eMAR", .Facility_eMAR_Cie = "D", .Facility_eMAR_2D = True})
+        ' an eMAR facility of this test's own (2D eMAR from company D), with the GUID ZentazaConfig gives every facility it saves
+        MM.Config.Common.Facilities.Add(New Common.Non_SQL.Facility_Struc With {.Facility_ID = "MIEDIT EMAR", .Facility_name = "Miedit eMAR", .Facility_eMAR_Cie = "D", .Facility_eMAR_2D = True, .Facility_GUID = Guid.NewGuid.ToString})
         Dim Fac As Common.Non_SQL.Facility_Struc = MM.Config.Common.Facilities.FirstOrDefault(Function(X) X.Facility_ID = "MIEDIT EMAR")
         Assert.False(Fac.Facility_ID Is Nothing, "a facility is configured")
         Try
