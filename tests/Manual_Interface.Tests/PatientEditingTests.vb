@@ -522,4 +522,32 @@ Public Class PatientEditingTests
         Assert.Equal("MIDRUGA MIBRAND", SA("SELECT CONCAT(NAME, ' ', BRAND_NAME) FROM MEDS WHERE IDNO = 99201"))
         Assert.Equal("OLDNAME", DB("SELECT T2.OLD_VALUE FROM MANUAL_LOG_DETAILS T2, MANUAL_LOG T1 WHERE T1.CHANGE_ID = T2.CHANGE_ID AND T1.IDNO = 99201 AND T1.SOURCE = 'MED SYNCHRO' AND T2.FIELD = 'RX NAME'", "ZENTAZAHIST"))
     End Sub
+
+    <Fact>
+    Public Sub A_Medication_Whose_Save_Fails_Is_Kept_As_It_Was()
+        Start()
+        ' four intakes a day: their four morning hours (23 characters) do not fit AM_HOA, so the insert fails
+        Open_Med("MIDRUGA", Sub(D)
+                                For I As Integer = 1 To 3
+                                    D.New_Time.PerformClick()
+                                    D.AM_Qty.Value = 1
+                                    Check(D.AM_ListBox, 0)
+                                Next
+                                D.OK_Button.PerformClick()
+                            End Sub)
+        Assert.DoesNotContain("UNHANDLED", Messages)
+        Assert.Equal("MIDRUGA 1;0;0;1", SA("SELECT GROUP_CONCAT(CONCAT(NAME, ' ', INTAKE_TIME)) FROM MEDS WHERE IDNO = 99201"))
+    End Sub
+
+    <Fact>
+    Public Sub Deleting_The_First_Intake_Keeps_The_Hours_Of_The_Other()
+        SA("UPDATE MEDS SET INTAKE_TIME = '1##2;0##0;0##0;0##0', INSTRUCTIONS = 'TAKE ONE##TAKE TWO', AM_HOA = '08:00|09:00' WHERE IDNO = 99201")
+        Start()
+        Open_Med("MIDRUGA", Sub(D)
+                                D.Delete_Current.PerformClick()
+                                D.OK_Button.PerformClick()
+                            End Sub)
+        Assert.DoesNotContain("UNHANDLED", Messages)
+        Assert.Equal("2;0;0;0 TAKE TWO 09:00", SA("SELECT CONCAT_WS(' ', INTAKE_TIME, INSTRUCTIONS, AM_HOA) FROM MEDS WHERE IDNO = 99201"))
+    End Sub
 End Class
