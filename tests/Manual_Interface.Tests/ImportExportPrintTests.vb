@@ -132,13 +132,12 @@ Public Class ImportExportPrintTests
         Return Zentaza.My.MyProject.Forms.Import_Dialog
     End Function
 
-    <Fact>
-    Public Sub Export_Then_Import_Into_An_Emptied_Database_Gives_Back_The_Same_Patients()
-        Dim Before_P As String = Rows(Patient_Data), Before_O As String = Rows(Other_Data)
+    ''' <summary>Export of the given patients into DataDir: the file written.</summary>
+    Private Shared Function Export(ParamArray IDs As String()) As String
         Actions("Export_Dialog") = Function(Fm)
                                        Dim Grid = CType(Fm, Zentaza.Export_Dialog).DataGridView2
                                        For Each R As DataGridViewRow In Grid.Rows
-                                           R.Selected = {"99401", "99402"}.Contains(R.Cells(6).Value.ToString)
+                                           R.Selected = IDs.Contains(R.Cells(6).Value.ToString)
                                        Next
                                        CType(Fm, Zentaza.Export_Dialog).OK_Button.Enabled = True
                                        Fm.BeginInvoke(Sub() CType(Fm, Zentaza.Export_Dialog).OK_Button.PerformClick())
@@ -151,7 +150,13 @@ Public Class ImportExportPrintTests
                                 End Function
         Actions("Export_B") = AddressOf Click_OK
         F.Export_Data.PerformClick()
-        Dim Exported = IO.Directory.GetFiles(DataDir, "EXPORT ZENTAZA *.dat").Single
+        Return IO.Directory.GetFiles(DataDir, "EXPORT ZENTAZA *.dat").Single
+    End Function
+
+    <Fact>
+    Public Sub Export_Then_Import_Into_An_Emptied_Database_Gives_Back_The_Same_Patients()
+        Dim Before_P As String = Rows(Patient_Data), Before_O As String = Rows(Other_Data)
+        Dim Exported = Export("99401", "99402")
         Assert.Matches("EXPORT ZENTAZA \d{4}-\d\d-\d\d \d\d\.\d\d\.\d\d\.dat$", Exported)
 
         Clean_Up_Rows()
@@ -172,6 +177,15 @@ Public Class ImportExportPrintTests
         Assert.Equal("1", Dlg.Med_Delete.Text)
         Assert.Equal("RX4011,RX4012", SA("SELECT GROUP_CONCAT(RXNO ORDER BY PILL_NO) FROM MEDS WHERE IDNO = 99401"))
         Assert.Equal(0, CInt(SA("SELECT COUNT(*) FROM PATIENT WHERE IDNO = 99402")))
+    End Sub
+
+    <Fact>
+    Public Sub Export_Keeps_The_Caller_Of_A_Patient_Without_Medications()
+        SA("UPDATE PATIENT SET CALLER = 'JANE MIXP' WHERE IDNO = 99402")
+        Dim Exported = Export("99402")
+        Clean_Up_Rows()
+        Assert.Equal("1", Import(Exported, "Imp_Standard").Rec_Insert.Text)
+        Assert.Equal("JANE MIXP", SA("SELECT CALLER FROM PATIENT WHERE LASTNAME = 'MIXP2'"))
     End Sub
 
     Private Shared Sub Clean_Up_Rows()

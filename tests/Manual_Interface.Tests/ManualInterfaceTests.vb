@@ -196,6 +196,20 @@ Public Class ManualInterfaceTests
     End Sub
 
     <Fact>
+    Public Sub Search_By_Name_Or_Drug_Finds_A_Patient_Without_Medications()
+        Start()
+        Dialog_Actions("Search_Dlg") = Sub(Dlg)
+                                           Dim S = CType(Dlg, Zentaza.Search_Dlg)
+                                           S.PAtient.Text = "MITEST2"
+                                           S.Drug_Name.Text = "MITESTOL"
+                                           S.AND_Patient.PerformClick()
+                                           S.OK_Button.PerformClick()
+                                       End Sub
+        F.Search_Button.PerformClick()
+        Assert.Equal("MITEST|MITEST2", Listed())
+    End Sub
+
+    <Fact>
     Public Sub Delete_Removes_A_Free_Patient_With_Its_Data_And_Refuses_One_In_Use()
         Start()
         MM.Config.Common.Manual_Int_Log = True
