@@ -176,20 +176,17 @@ Partial Public Class SQL_Cls : Implements IDisposable
                     Try
                         Dim img As String = conn.Rdr.Item(0).ToString
                         Dim newimg() As Byte = Cmn_NonSQL.hexToByteArray(img)
-                        Using ms As MemoryStream = New MemoryStream(newimg)
-                            lImg = Image.FromStream(ms)
-                            ' Only for Zentaza_Employee, and never for "2D-" names, an image read
-                            ' from the database is written to DataDir as the uppercase name plus
-                            ' .jpg. An existing file is never overwritten.
-                            If Cmn_NonSQL.Zentaza_Employee And Not FN.Contains("2D-") Then
-                                TmpFN = DataDir & "\" & TmpFN & ".jpg"
-                                If Not My.Computer.FileSystem.FileExists(TmpFN) Then
-                                    lImg.Save(TmpFN, ImageFormat.Jpeg)
-                                End If
+                        ' The stream stays open, as Image.FromStream needs it for the image's lifetime.
+                        lImg = Image.FromStream(New MemoryStream(newimg))
+                        ' Only for Zentaza_Employee, and never for "2D-" names, an image read
+                        ' from the database is written to DataDir as the uppercase name plus
+                        ' .jpg. An existing file is never overwritten.
+                        If Cmn_NonSQL.Zentaza_Employee And Not FN.Contains("2D-") Then
+                            TmpFN = DataDir & "\" & TmpFN & ".jpg"
+                            If Not My.Computer.FileSystem.FileExists(TmpFN) Then
+                                lImg.Save(TmpFN, ImageFormat.Jpeg)
                             End If
-                            ms.Flush()
-                            ms.Dispose()
-                        End Using
+                        End If
                     Catch ex As Exception
                         ' A bad hex string or undecodable bytes leave lImg as Nothing, so the disk
                         ' fallbacks below still run.
