@@ -67,16 +67,17 @@ Module Backup_Module
             ' it must not change until the worker has started.
             DoLog_Debug("Error Backing Up : " & Tbl_List(Tbl_No).DB_Name & "." & Tbl_List(Tbl_No).Tb_Name)
         End If
-        D.Dispose()
-        ' Doit replaces the worker it runs on, so the next table starts on a fresh instance. The
-        ' Handles clause follows the field, so that instance still runs Doit.
-        D = New System.ComponentModel.BackgroundWorker
         If Args IsNot Nothing Then
             ' Rows of the finished table are added to the running total. Args is then cleared so
             ' the next table cannot add the same rows twice.
             Cur_Total_Rows = Cur_Total_Rows + Args.TotalRowsInCurrentTable
         End If
         Args = Nothing
+        D.Dispose()
+        ' Doit replaces the worker it runs on, so the next table starts on a fresh instance. The
+        ' Handles clause follows the field, so that instance still runs Doit. The swap comes
+        ' last: Backup_Databases starts the next table as soon as the new worker shows idle.
+        D = New System.ComponentModel.BackgroundWorker
     End Sub
 
     ''' <summary>
@@ -493,7 +494,7 @@ exit_for:
 
                 DoLog_Debug("Saving Main Backup in Zip File Completed")
                 File_Info = My.Computer.FileSystem.GetFileInfo(Temp_File)
-                DoLog_Debug(Bkp_Files.Count.ToString & " Files Backed Up, Backup File Size = " & CInt(File_Info.Length / 1048576).ToString & " MB")
+                DoLog_Debug(files_backedup.ToString & " Files Backed Up, Backup File Size = " & CInt(File_Info.Length / 1048576).ToString & " MB")
             Catch ex As Exception
                 allok = False
                 Err_Found = True
