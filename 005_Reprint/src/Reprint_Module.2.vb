@@ -234,7 +234,8 @@ Module Reprint_Module
                 SQL_Conn1.Cmd.CommandText += "FROM HISTORY "
                 SQL_Conn1.Cmd.CommandText += "WHERE LABEL_TYPE IN ('STD','PRN') AND CALLER = '" + PC_Name.Replace("'", "''") + "'"
                 SQL_Conn1.Cmd.CommandText += " ORDER BY CALL_TSTMP DESC"
-                SQL_Conn2.Cmd.CommandText = "SELECT COUNT(*) FROM HISTORY "
+                SQL_Conn2.Cmd.CommandText = "SELECT COUNT(*) FROM HISTORY WHERE LABEL_TYPE IN ('STD','PRN') AND CALLER = @PC_Name"
+                SQL_Conn2.Cmd.Parameters.AddWithValue("@PC_Name", PC_Name)
             End If
             Nbre = 0
             Try
@@ -1349,7 +1350,7 @@ Module Reprint_Module
                         Try
                             SQL_Conn1.Trx.Commit()
                         Catch ex As Exception
-
+                            MsgBox("Error Removing Entry " + Times_Lst(i) + vbCrLf + "MSg:" + ex.Message)
                         End Try
                     Else
                         Try
@@ -1357,6 +1358,7 @@ Module Reprint_Module
                         Catch ex As Exception
 
                         End Try
+                        MsgBox("Error Removing Entry " + Times_Lst(i))
                     End If
                 Next
 
