@@ -436,12 +436,13 @@ Fast_Read:
                 MySQL_Connectors.Cmd.Parameters.AddWithValue("@PC_NAME", My.Computer.Name)
                 MySQL_Connectors.Cmd.Parameters.AddWithValue("@PATIENT_NAME", Patient)
                 MySQL_Connectors.Cmd.Parameters.AddWithValue("@SOURCE", Source)
-                ' An INSERT failure is only reported through Send_Error. The computed ID is still
-                ' returned as if the row had been written.
+                ' An INSERT failure is reported through Send_Error and returns -1, so no detail row
+                ' is written against a header that does not exist.
                 Try
                     MySQL_Connectors.Cmd.ExecuteNonQuery()
                 Catch ex As Exception
                     Send_Error(MethodBase.GetCurrentMethod.Name, MySQL_Connectors.Cmd.CommandText, ex.Message)
+                    ID = -1
                 End Try
                 MySQL_Connectors.Conn.Close()
             End If
