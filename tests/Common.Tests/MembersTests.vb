@@ -202,4 +202,90 @@ Public Class MembersTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Runs Test on a SQL_Cls whose manual-interface and history databases are the scratch database
+    ''' Name, laid by Stmts, and drops it after.
+    ''' </summary>
+    Private Shared Sub With_Scratch_Base(Name As String, Test As Action(Of SQL_Cls), ParamArray Stmts As String())
+        Dim Cls As New SQL_Cls(Nothing)
+        Cls.Manual_Interface_DataBase = Name
+        Cls.History_DataBase = Name
+        Zentaza.TestSupport.Query("DROP DATABASE IF EXISTS " & Name)
+        Zentaza.TestSupport.Query("CREATE DATABASE " & Name)
+        Try
+            For Each Stmt As String In Stmts
+                Zentaza.TestSupport.Query(Stmt)
+            Next
+            Test(Cls)
+        Finally
+            Zentaza.TestSupport.Query("DROP DATABASE " & Name)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Patient_Import_Without_Sex_Saves_The_Other_Changes()
+        Dim Stored As Non_SQL.Patient_Info_Struc = Cmn.Reset_PAtient_Info
+        Stored.IDNO = 7 : Stored.CITY = "SALEM" : Stored.SEX = "F"
+        ' The extract gives a new city and no sex.
+        Dim Imported As Non_SQL.Patient_Info_Struc = Stored
+        Imported.CITY = "BOSTON" : Imported.SEX = ""
+        With_Scratch_Base("ZT_MEMBERS_IMPORT",
+            Sub(Cls)
+                Assert.True(Cls.DO_Import_Update(Imported, Stored).Success)
+                Assert.Equal("BOSTON|F", Zentaza.TestSupport.Query("SELECT CONCAT_WS('|', CITY, SEX) FROM ZT_MEMBERS_IMPORT.PATIENT").Single)
+            End Sub,
+            "CREATE TABLE ZT_MEMBERS_IMPORT.PATIENT (IDNO INT, CITY VARCHAR(50), SEX VARCHAR(1), LAST_TSTMP VARCHAR(30))",
+            "INSERT INTO ZT_MEMBERS_IMPORT.PATIENT VALUES (7, 'SALEM', 'F', '')")
+    End Sub
+
+    <Fact>
+    Public Sub Patient_Import_That_Cannot_Open_Its_Database_Reports_A_Failure()
+        Dim Cls As New SQL_Cls(Nothing)
+        Cls.Manual_Interface_DataBase = "ZT_MEMBERS_GONE"
+        Zentaza.TestSupport.Query("DROP DATABASE IF EXISTS ZT_MEMBERS_GONE")
+        Dim Stored As Non_SQL.Patient_Info_Struc = Cmn.Reset_PAtient_Info
+        Stored.IDNO = 7 : Stored.CITY = "SALEM" : Stored.SEX = "F"
+        Dim Imported As Non_SQL.Patient_Info_Struc = Stored
+        Imported.CITY = "BOSTON"
+        Dim Texts As New List(Of String)
+        Dim Boxes = Zentaza.TestSupport.Answer_Message_Boxes(Texts)
+        Try
+            Dim Ret = Cls.DO_Import_Update(Imported, Stored)
+            Assert.False(Ret.Success)
+            Assert.Equal(0, Ret.Patients_Affected)
+        Finally
+            Boxes.Stop()
+        End Try
+        Assert.Contains("ZT_MEMBERS_GONE", Texts.Single)
+    End Sub
+
+    <Fact>
+    Public Sub Current_Meds_Of_A_Failing_Query_Come_Back_Empty()
+        ' A database without the MEDS table: the query fails.
+        With_Scratch_Base("ZT_MEMBERS_NOMEDS",
+            Sub(Cls)
+                Dim Meds As New List(Of Non_SQL.Med_Info_Struc) From {Cmn.Reset_Med_Info}
+                Cls.Read_Current_Meds(7, Meds)
+                Assert.Empty(Meds)
+                Assert.Equal(-1, Cls.Read_Current_Med(7, 1).Med_No)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Orphan_Meds_Log_Only_The_Meds_Deleted()
+        ' The import still holds med 3: med 1 is an orphan, med 2 (profile only) stays.
+        With_Scratch_Base("ZT_MEMBERS_ORPHAN",
+            Sub(Cls)
+                Assert.True(Cls.Delete_Orphan_Meds(7, New List(Of Integer) From {3}, True, "TESTER").Success)
+                Assert.Equal("2|3", String.Join("|", Zentaza.TestSupport.Query("SELECT PILL_NO FROM ZT_MEMBERS_ORPHAN.MEDS ORDER BY PILL_NO")))
+                Assert.Equal({"Rx:RX1  Med:ASPIRIN"}, Zentaza.TestSupport.Query("SELECT OLD_VALUE FROM ZT_MEMBERS_ORPHAN.MANUAL_LOG_DETAILS WHERE FIELD = 'DELETE ORPHAN MED'").ToArray)
+            End Sub,
+            "CREATE TABLE ZT_MEMBERS_ORPHAN.MEDS (IDNO INT, PILL_NO INT, RXNO VARCHAR(20), NAME VARCHAR(50), PROFILE_ONLY VARCHAR(1), MANUAL_INPUT VARCHAR(1), KEEP VARCHAR(1))",
+            "INSERT INTO ZT_MEMBERS_ORPHAN.MEDS VALUES (7, 1, 'RX1', 'ASPIRIN', 'N', 'N', 'N'), (7, 2, 'RX2', 'TYLENOL', 'Y', 'N', 'N'), (7, 3, 'RX3', 'VITAMIN D', 'N', 'N', 'N')",
+            "CREATE TABLE ZT_MEMBERS_ORPHAN.PATIENT (IDNO INT, LASTNAME VARCHAR(50), FIRSTNAME VARCHAR(50))",
+            "INSERT INTO ZT_MEMBERS_ORPHAN.PATIENT VALUES (7, 'DOE', 'JANE')",
+            "CREATE TABLE ZT_MEMBERS_ORPHAN.MANUAL_LOG (CHANGE_ID INT, IDNO INT, USERID VARCHAR(50), PC_NAME VARCHAR(50), PATIENT_NAME VARCHAR(100), SOURCE VARCHAR(50), TSTMP VARCHAR(30))",
+            "CREATE TABLE ZT_MEMBERS_ORPHAN.MANUAL_LOG_DETAILS (CHANGE_ID INT, REFERENCE VARCHAR(200), FIELD VARCHAR(50), OLD_VALUE VARCHAR(200), NEW_VALUE VARCHAR(200))")
+    End Sub
+
 End Class
