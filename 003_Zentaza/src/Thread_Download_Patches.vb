@@ -224,10 +224,10 @@ Public Class Thread_Download_Patches
         ' The timer starts before dispatch, so even the immediate failure in the Else branch is
         ' reported by a tick rather than synchronously.
         Patch_Find_Timer.Start()
+        Xmit_Stats.Parameters = ""
         If Common.Run_In_LTC_Mode Then
             Xmit_Stats.Parameters = "EMAR"
         End If
-        Xmit_Stats.Parameters = ""
         Xmit_Stats.Processed_Ok = True
         Xmit_Stats.Return_Msg = ""
         Xmit_Stats.Status_Active = True
