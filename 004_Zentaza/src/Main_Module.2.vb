@@ -165,11 +165,13 @@ Partial Module Main_Module
         DrugInfo.GroupBox1.BackColor = ListBox_Color(Cur_Intake_No)
 
         ' The up step followed by the down step makes the control take its typed text and snap to
-        ' its range. It is a no-op away from the bounds. Near the 99.75 maximum the up step is
-        ' clamped, so 99.5 ends as 99.25.
+        ' its range. It is a no-op away from the bounds, and skipped at the maximum, where the
+        ' up step would be clamped.
         DrugInfo.AM_Qty.Value = CType(Format(DrugInfo.AM_Qty.Value, "#0.00"), Decimal)
-        DrugInfo.AM_Qty.UpButton()
-        DrugInfo.AM_Qty.DownButton()
+        If DrugInfo.AM_Qty.Value + DrugInfo.AM_Qty.Increment <= DrugInfo.AM_Qty.Maximum Then
+            DrugInfo.AM_Qty.UpButton()
+            DrugInfo.AM_Qty.DownButton()
+        End If
         Dim AM_Qty_Val As Integer
         If DrugInfo.AM_Qty.Value > 0 Then
             ' Convert.ToInt32 rounds to the nearest whole number, with halves going to even, so
@@ -327,8 +329,10 @@ Dum_Label_AM:
 
         DrugInfo.Noon_Qty.Value = CType(Format(DrugInfo.Noon_Qty.Value, "#0.00"), Decimal)
         ' This repeats the quantity normalisation and fraction rule used for the AM section.
-        DrugInfo.Noon_Qty.UpButton()
-        DrugInfo.Noon_Qty.DownButton()
+        If DrugInfo.Noon_Qty.Value + DrugInfo.Noon_Qty.Increment <= DrugInfo.Noon_Qty.Maximum Then
+            DrugInfo.Noon_Qty.UpButton()
+            DrugInfo.Noon_Qty.DownButton()
+        End If
         If DrugInfo.Noon_Qty.Value > 0 Then
             AM_Qty_Val = Convert.ToInt32(DrugInfo.Noon_Qty.Value)
             If AM_Qty_Val <> DrugInfo.Noon_Qty.Value Then
@@ -459,8 +463,10 @@ Dum_Label_PM:
         '----------------------------
 
         DrugInfo.Ev_Qty.Value = CType(Format(DrugInfo.Ev_Qty.Value, "#0.00"), Decimal)
-        DrugInfo.Ev_Qty.UpButton()
-        DrugInfo.Ev_Qty.DownButton()
+        If DrugInfo.Ev_Qty.Value + DrugInfo.Ev_Qty.Increment <= DrugInfo.Ev_Qty.Maximum Then
+            DrugInfo.Ev_Qty.UpButton()
+            DrugInfo.Ev_Qty.DownButton()
+        End If
         If DrugInfo.Ev_Qty.Value > 0 Then
             AM_Qty_Val = Convert.ToInt32(DrugInfo.Ev_Qty.Value)
             If AM_Qty_Val <> DrugInfo.Ev_Qty.Value Then
@@ -591,8 +597,10 @@ Dum_Label_SP:
         '----------------------------
 
         DrugInfo.Bed_Qty.Value = CType(Format(DrugInfo.Bed_Qty.Value, "#0.00"), Decimal)
-        DrugInfo.Bed_Qty.UpButton()
-        DrugInfo.Bed_Qty.DownButton()
+        If DrugInfo.Bed_Qty.Value + DrugInfo.Bed_Qty.Increment <= DrugInfo.Bed_Qty.Maximum Then
+            DrugInfo.Bed_Qty.UpButton()
+            DrugInfo.Bed_Qty.DownButton()
+        End If
         If DrugInfo.Bed_Qty.Value > 0 Then
             AM_Qty_Val = Convert.ToInt32(DrugInfo.Bed_Qty.Value)
             If AM_Qty_Val <> DrugInfo.Bed_Qty.Value Then

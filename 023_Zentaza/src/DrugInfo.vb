@@ -1102,11 +1102,13 @@ Public Class DrugInfo
         GroupBox1.BackColor = ListBox_Color(Cur_Intake_No)
 
         ' The up step followed by the down step makes the control take its typed text and snap to
-        ' its range. It is a no-op away from the bounds. Near the 99.75 maximum the up step is
-        ' clamped, so 99.5 ends as 99.25.
+        ' its range. It is a no-op away from the bounds, and skipped at the maximum, where the
+        ' up step would be clamped.
         AM_Qty.Value = CType(Format(AM_Qty.Value, "#0.00"), Decimal)
-        AM_Qty.UpButton()
-        AM_Qty.DownButton()
+        If AM_Qty.Value + AM_Qty.Increment <= AM_Qty.Maximum Then
+            AM_Qty.UpButton()
+            AM_Qty.DownButton()
+        End If
         Dim AM_Qty_Val As Integer
         If AM_Qty.Value > 0 Then
             ' Convert.ToInt32 rounds to the nearest whole number, with halves going to even, so
@@ -1264,8 +1266,10 @@ Dum_Label_AM:
 
         Noon_Qty.Value = CType(Format(Noon_Qty.Value, "#0.00"), Decimal)
         ' This repeats the quantity normalisation and fraction rule used for the AM section.
-        Noon_Qty.UpButton()
-        Noon_Qty.DownButton()
+        If Noon_Qty.Value + Noon_Qty.Increment <= Noon_Qty.Maximum Then
+            Noon_Qty.UpButton()
+            Noon_Qty.DownButton()
+        End If
         If Noon_Qty.Value > 0 Then
             AM_Qty_Val = Convert.ToInt32(Noon_Qty.Value)
             If AM_Qty_Val <> Noon_Qty.Value Then
@@ -1396,8 +1400,10 @@ Dum_Label_PM:
         '----------------------------
 
         Ev_Qty.Value = CType(Format(Ev_Qty.Value, "#0.00"), Decimal)
-        Ev_Qty.UpButton()
-        Ev_Qty.DownButton()
+        If Ev_Qty.Value + Ev_Qty.Increment <= Ev_Qty.Maximum Then
+            Ev_Qty.UpButton()
+            Ev_Qty.DownButton()
+        End If
         If Ev_Qty.Value > 0 Then
             AM_Qty_Val = Convert.ToInt32(Ev_Qty.Value)
             If AM_Qty_Val <> Ev_Qty.Value Then
@@ -1528,8 +1534,10 @@ Dum_Label_SP:
         '----------------------------
 
         Bed_Qty.Value = CType(Format(Bed_Qty.Value, "#0.00"), Decimal)
-        Bed_Qty.UpButton()
-        Bed_Qty.DownButton()
+        If Bed_Qty.Value + Bed_Qty.Increment <= Bed_Qty.Maximum Then
+            Bed_Qty.UpButton()
+            Bed_Qty.DownButton()
+        End If
         If Bed_Qty.Value > 0 Then
             AM_Qty_Val = Convert.ToInt32(Bed_Qty.Value)
             If AM_Qty_Val <> Bed_Qty.Value Then
