@@ -38,4 +38,12 @@ Public Class Config_Wait
         ' Started on Shown so the dialog never closes before appearing.
         Timer1.Start()
     End Sub
+
+    Private Sub Config_Wait_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        Timer1.Stop()
+    End Sub
+
+    Private Sub Config_Wait_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        Timer1.Dispose()
+    End Sub
 End Class
