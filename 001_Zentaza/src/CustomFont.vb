@@ -35,7 +35,7 @@ Module CustomFont
             Dim fontMemPointer As IntPtr = Runtime.InteropServices.Marshal.AllocCoTaskMem(My.Resources.FRE3OF9X.Length)
             Runtime.InteropServices.Marshal.Copy(My.Resources.FRE3OF9X, 0, fontMemPointer, My.Resources.FRE3OF9X.Length)
             _pfc.AddMemoryFont(fontMemPointer, My.Resources.FRE3OF9X.Length)
-            Runtime.InteropServices.Marshal.FreeCoTaskMem(fontMemPointer)
+            ' The font memory stays allocated: the collection, kept for later calls, still uses it.
         Catch ex As Exception
         End Try
     End Sub
@@ -47,7 +47,7 @@ Module CustomFont
             Runtime.InteropServices.Marshal.AllocCoTaskMem(My.Resources.code128.Length)
             Runtime.InteropServices.Marshal.Copy(My.Resources.code128, 0, fontMemPointer, My.Resources.code128.Length)
             _pfc.AddMemoryFont(fontMemPointer, My.Resources.code128.Length)
-            Runtime.InteropServices.Marshal.FreeCoTaskMem(fontMemPointer)
+            ' The font memory stays allocated: the collection, kept for later calls, still uses it.
         Catch ex As Exception
         End Try
     End Sub
