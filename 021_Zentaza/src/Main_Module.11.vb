@@ -130,9 +130,9 @@ Partial Module Main_Module
         ' Line order is "P" first, then the patient line, then "T" with the layout name, then one
         ' "M" line per medication.
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("P"))
-        ' Form1.Config_List.Text goes in as the last field before the trailing comma. A comma in
-        ' that text would add a field and shift the rest of the record.
-        sw.WriteLine(Cmn_NonSQL.AES_Encrypt("FID_12345,BLOW,JOE,,1990/11/16,111 STREET RD.,,THATCITY,CA,12345,,2018-05-08,7,EN,,Preview Facility,,,,M,,,,Morning,Noon,Evening,BedTime,," & Form1.Config_List.Text & ","))
+        ' Form1.Config_List.Text goes in as the last field before the trailing comma, its commas
+        ' written as "&comma" so they do not shift the rest of the record.
+        sw.WriteLine(Cmn_NonSQL.AES_Encrypt("FID_12345,BLOW,JOE,,1990/11/16,111 STREET RD.,,THATCITY,CA,12345,,2018-05-08,7,EN,,Preview Facility,,,,M,,,,Morning,Noon,Evening,BedTime,," & Form1.Config_List.Text.Replace(",", "&comma") & ","))
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("T MAR"))
         ' Commas inside a value are written as "&comma" (as in the prescriber and description
         ' fields) so they do not split this comma-separated record.
@@ -155,7 +155,7 @@ Partial Module Main_Module
 
         Dim sw As New StreamWriter(SQL_Cls.DataDir & "\CFGPREVIEW.TXT")
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("P"))
-        sw.WriteLine(Cmn_NonSQL.AES_Encrypt("FID_12345,BLOW,JOE,,1990/11/16,111 STREET RD.,,THATCITY,CA,12345,,2018-05-08,7,EN,,Preview Facility,,,,M,,,,Morning,Noon,Evening,BedTime,," & Form1.Config_List.Text & ","))
+        sw.WriteLine(Cmn_NonSQL.AES_Encrypt("FID_12345,BLOW,JOE,,1990/11/16,111 STREET RD.,,THATCITY,CA,12345,,2018-05-08,7,EN,,Preview Facility,,,,M,,,,Morning,Noon,Evening,BedTime,," & Form1.Config_List.Text.Replace(",", "&comma") & ","))
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("T MOR"))
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("M,LITHIUM CARB 300MG,CAP,PINK CAP,28,Take 2 capsules by mouth twice a day.,DR. HALVERSON,PRN1,00054252731,0,1,Roxane,,,,,,,,,,,,,,28,,,54 463/54 463,,,Morning,Noon,Evening,Bedtime,,"))
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("M,MINOCYCLINE 100MG,CAP,WHITE/GREEN CAP,14,Take 1 capsule by mouth twice a day. ,DR. PELLWOOD,1.0;0;0;1.0,00115701813,0,1,Global,,,,,,,,,,,,,,28,,,,,,,,,,,"))
@@ -176,7 +176,7 @@ Partial Module Main_Module
 
         Dim sw As New StreamWriter(SQL_Cls.DataDir & "\CFGPREVIEW.TXT")
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("P"))
-        sw.WriteLine(Cmn_NonSQL.AES_Encrypt("FID_12345,BLOW,JOE,,1990/11/16,111 STREET RD.,,THATCITY,CA,12345,,2018-05-08,7,EN,,Preview Facility,,,,M,,,,Morning,Noon,Evening,BedTime,," & Form1.Config_List.Text & ","))
+        sw.WriteLine(Cmn_NonSQL.AES_Encrypt("FID_12345,BLOW,JOE,,1990/11/16,111 STREET RD.,,THATCITY,CA,12345,,2018-05-08,7,EN,,Preview Facility,,,,M,,,,Morning,Noon,Evening,BedTime,," & Form1.Config_List.Text.Replace(",", "&comma") & ","))
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("T POS"))
         ' POS, POC, PROFILE and RXLIST write the same medication lines in the same order. A change
         ' to one sample should be made in all four handlers.
@@ -198,7 +198,7 @@ Partial Module Main_Module
 
         Dim sw As New StreamWriter(SQL_Cls.DataDir & "\CFGPREVIEW.TXT")
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("P"))
-        sw.WriteLine(Cmn_NonSQL.AES_Encrypt("FID_12345,BLOW,JOE,,1990/11/16,111 STREET RD.,,THATCITY,CA,12345,,2013-05-08,7,EN,,Preview Facility,,,,M,,,,Morning,Noon,Evening,BedTime,," & Form1.Config_List.Text & ","))
+        sw.WriteLine(Cmn_NonSQL.AES_Encrypt("FID_12345,BLOW,JOE,,1990/11/16,111 STREET RD.,,THATCITY,CA,12345,,2013-05-08,7,EN,,Preview Facility,,,,M,,,,Morning,Noon,Evening,BedTime,," & Form1.Config_List.Text.Replace(",", "&comma") & ","))
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("T POC"))
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("M,MINOCYCLINE 100MG,CAP,WHITE/GREEN CAP,14,Take 1 capsule by mouth twice a day. ,DR. PELLWOOD,1.5;0;0;1.0,00115701813,0,1,Global,,,,,,,,,,,,,,28,,,,,,,,,,,"))
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("M,HYDROXYZINE HCL 25MG,TAB,BLUE ROUND M/H25,70,Take 2 tablets by mouth 3 times a day and 4 tablets by mouth at bedTime. ,DR. HALVERSON,2.0;2.0;2.0;4.0,00378258701,0,1,Mylan,,,,,,,,,,,,,,28,,,,,,,,,,,"))
@@ -218,7 +218,7 @@ Partial Module Main_Module
 
         Dim sw As New StreamWriter(SQL_Cls.DataDir & "\CFGPREVIEW.TXT")
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("P"))
-        sw.WriteLine(Cmn_NonSQL.AES_Encrypt("FID_12345,BLOW,JOE,,1990/11/16,111 STREET RD.,,THATCITY,CA,12345,,2018-05-08,7,EN,,Preview Facility,,,,M,,,,Morning,Noon,Evening,BedTime,," & Form1.Config_List.Text & ","))
+        sw.WriteLine(Cmn_NonSQL.AES_Encrypt("FID_12345,BLOW,JOE,,1990/11/16,111 STREET RD.,,THATCITY,CA,12345,,2018-05-08,7,EN,,Preview Facility,,,,M,,,,Morning,Noon,Evening,BedTime,," & Form1.Config_List.Text.Replace(",", "&comma") & ","))
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("T PROFILE"))
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("M,MINOCYCLINE 100MG,CAP,WHITE/GREEN CAP,14,Take 1 capsule by mouth twice a day. ,DR. PELLWOOD,1.5;0;0;1.0,00115701813,0,1,Global,,,,,,,,,,,,,,28,,,,,,,,,,,"))
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("M,HYDROXYZINE HCL 25MG,TAB,BLUE ROUND M/H25,70,Take 2 tablets by mouth 3 times a day and 4 tablets by mouth at bedTime. ,DR. HALVERSON,2.0;2.0;2.0;4.0,00378258701,0,1,Mylan,,,,,,,,,,,,,,28,,,,,,,,,,,"))
@@ -239,7 +239,7 @@ Partial Module Main_Module
 
         Dim sw As New StreamWriter(SQL_Cls.DataDir & "\CFGPREVIEW.TXT")
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("P"))
-        sw.WriteLine(Cmn_NonSQL.AES_Encrypt("FID_12345,BLOW,JOE,,1990/11/16,111 STREET RD.,,THATCITY,CA,12345,,2018-05-08,7,EN,,Preview Facility,,,,M,,,,Morning,Noon,Evening,BedTime,," & Form1.Config_List.Text & ","))
+        sw.WriteLine(Cmn_NonSQL.AES_Encrypt("FID_12345,BLOW,JOE,,1990/11/16,111 STREET RD.,,THATCITY,CA,12345,,2018-05-08,7,EN,,Preview Facility,,,,M,,,,Morning,Noon,Evening,BedTime,," & Form1.Config_List.Text.Replace(",", "&comma") & ","))
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("T RXLIST"))
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("M,MINOCYCLINE 100MG,CAP,WHITE/GREEN CAP,14,Take 1 capsule by mouth twice a day. ,DR. PELLWOOD,1.5;0;0;1.0,00115701813,0,1,Global,,,,,,,,,,,,,,28,,,,,,,,,,,"))
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("M,HYDROXYZINE HCL 25MG,TAB,BLUE ROUND M/H25,70,Take 2 tablets by mouth 3 times a day and 4 tablets by mouth at bedTime. ,DR. HALVERSON,2.0;2.0;2.0;4.0,00378258701,0,1,Mylan,,,,,,,,,,,,,,28,,,,,,,,,,,"))
@@ -259,7 +259,7 @@ Partial Module Main_Module
 
         Dim sw As New StreamWriter(SQL_Cls.DataDir & "\CFGPREVIEW.TXT")
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("P"))
-        sw.WriteLine(Cmn_NonSQL.AES_Encrypt("FID_12345,BLOW,JOE,,1990/11/16,111 STREET RD.,,THATCITY,CA,12345,,2018-05-08,7,EN,,Preview Facility,,,,M,,,,Morning,Noon,Evening,BedTime,," & Form1.Config_List.Text & ","))
+        sw.WriteLine(Cmn_NonSQL.AES_Encrypt("FID_12345,BLOW,JOE,,1990/11/16,111 STREET RD.,,THATCITY,CA,12345,,2018-05-08,7,EN,,Preview Facility,,,,M,,,,Morning,Noon,Evening,BedTime,," & Form1.Config_List.Text.Replace(",", "&comma") & ","))
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("T SHEET"))
         ' Only the single PRN medication line is written for this sheet.
         sw.WriteLine(Cmn_NonSQL.AES_Encrypt("M,TYLENOL W/CODEINE TABS NO 3MG,TAB,RED&comma ROUND,28,Take as Needed,,PRN1,551541908,0,1,,,214798237-2,2012/04,,,,,,,,,,,28,,,,,,Morning,Noon,Evening,Bedtime,Acetaminophen & Codeine,"))
