@@ -229,7 +229,7 @@ Public Class Thread_Error
     Public Sub Send_Error_Messages(Cfg As Common_Config_Struc)
 
         Log_Events.Clear()
-        If Not Cfg.Equals(Nothing) Then
+        If Not Cfg.Equals(New Common_Config_Struc) Then
             Config.Common = Cfg
         Else
             Common.Exec_Load_Common_Config(Config.Common, True)

@@ -139,8 +139,8 @@ Public Class Thread_Unhandled
         str_out.Dispose()
     End Sub
     Public Sub Send_Unhandled(ByVal Cfg As Common.Non_SQL.Common_Config_Struc, ByVal Sender As String, ByVal Msg As String, ByVal Print_Caller As String, ByVal InnerException As String, ByVal baseException As String, ByVal TargetSite As String, ByVal Stack As String)
-        ' A Cfg equal to Nothing makes the common config load from storage instead.
-        If Not Cfg.Equals(Nothing) Then
+        ' A default (empty) Cfg makes the common config load from storage instead.
+        If Not Cfg.Equals(New Common.Non_SQL.Common_Config_Struc) Then
             Config.Common = Cfg
         Else
             Common.Exec_Load_Common_Config(Config.Common, True)
