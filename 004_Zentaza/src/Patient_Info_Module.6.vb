@@ -55,19 +55,7 @@ Partial Module Patient_Info_Module
                 PM_Takes = True
                 SP_Takes = True
                 HS_Takes = True
-            ElseIf FoodChk.Length > 1 Then
-                Dim Slots = Split(Intake_Code, ";", -1, CompareMethod.Binary)
-                For Slot = 0 To Math.Min(Slots.Length, 4) - 1
-                    For Each dose In Split(Slots(Slot), "##", -1, CompareMethod.Binary)
-                        If dose <> "0" Then
-                            If Slot = 0 Then AM_Takes = True
-                            If Slot = 1 Then PM_Takes = True
-                            If Slot = 2 Then SP_Takes = True
-                            If Slot = 3 Then HS_Takes = True
-                        End If
-                    Next
-                Next
-            Else
+            ElseIf FoodChk.Length = 1 Then
                 Dim currentarray = Split(FoodChk(index), ";", -1, CompareMethod.Binary)
                 If currentarray.Length = 4 Then
                     If currentarray(0) <> "0" Then AM_Takes = True
@@ -77,6 +65,19 @@ Partial Module Patient_Info_Module
                 End If
             End If
         Next
+        If FoodChk.Length > 1 Then
+            Dim Slots = Split(Intake_Code, ";", -1, CompareMethod.Binary)
+            For Slot = 0 To Math.Min(Slots.Length, 4) - 1
+                For Each dose In Split(Slots(Slot), "##", -1, CompareMethod.Binary)
+                    If dose <> "0" Then
+                        If Slot = 0 Then AM_Takes = True
+                        If Slot = 1 Then PM_Takes = True
+                        If Slot = 2 Then SP_Takes = True
+                        If Slot = 3 Then HS_Takes = True
+                    End If
+                Next
+            Next
+        End If
 
         ScheduleStrings = Split(Facility_Sched, "|", -1, CompareMethod.Binary)
 
