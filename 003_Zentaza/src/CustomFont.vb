@@ -3,8 +3,6 @@ Imports System.Runtime.InteropServices
 
 Module CustomFont
     Private _pfc As PrivateFontCollection = Nothing
-    ' Font data must stay allocated for as long as _pfc uses it.
-    Private _fontMem As IntPtr = IntPtr.Zero
     ''' <summary>
     ''' The first call decides which font is loaded, and later calls return that family whatever
     ''' Name they pass. Any name other than "Code 128" loads the 3 of 9 font.
@@ -33,7 +31,7 @@ Module CustomFont
 
             Marshal.Copy(My.Resources.FRE3OF9X, 0, fontMemPointer, My.Resources.FRE3OF9X.Length)
             _pfc.AddMemoryFont(fontMemPointer, My.Resources.FRE3OF9X.Length)
-            _fontMem = fontMemPointer
+            ' The font memory stays allocated: the collection still uses it.
         Catch ex As Exception
         End Try
     End Sub
@@ -45,7 +43,7 @@ Module CustomFont
 
             Marshal.Copy(My.Resources.code128, 0, fontMemPointer, My.Resources.code128.Length)
             _pfc.AddMemoryFont(fontMemPointer, My.Resources.code128.Length)
-            _fontMem = fontMemPointer
+            ' The font memory stays allocated: the collection still uses it.
         Catch ex As Exception
         End Try
     End Sub
