@@ -46,7 +46,7 @@ Partial Public Class SQL_Cls
                 Case "SIDE_EFFECTS"
                     Sql8 = Sql8 & "SIDE_EFFECTS = '" & Med_Info.Side_Effects.ToString.Replace("'", "''") & "',"
                 Case "PRN_QTY"
-                    Sql8 = Sql8 & "PRN_QTY = " & Med_Info.PRN_QTY.ToString.Replace("'", "''") & ","
+                    Sql8 = Sql8 & "PRN_QTY = '" & Med_Info.PRN_QTY.ToString.Replace("'", "''") & "',"
                 Case "ON_HOLD"
                     Sql8 = Sql8 & "ON_HOLD = '" & Med_Info.ON_HOLD.ToString.Replace("'", "''") & "',"
                 Case "PROFILE_ONLY"
@@ -109,6 +109,11 @@ Partial Public Class SQL_Cls
         ret_struc.IDNOS = New List(Of Integer)
         ret_struc.Meds_Affected = 0
 
+        If Sql8.StartsWith("UPDATE MEDS SET  WHERE ") Then
+            Conns.Dispose()
+            Return ret_struc
+        End If
+
         If OpenConnection2(Conns.Conn, Manual_Interface_DataBase, True, False) = True Then
             Conns.Cmd = Conns.Conn.CreateCommand
             Conns.Cmd.CommandText = Sql8
@@ -122,6 +127,9 @@ Partial Public Class SQL_Cls
                 ret_struc.Warning_Msg = ex.Message
             End Try
             Conns.Conn.Close()
+        Else
+            ret_struc.Success = False
+            ret_struc.Warning_Msg = "Unable to Open DB Connection"
         End If
 
         Conns.Dispose()
