@@ -209,13 +209,12 @@ Partial Public Class SQL_Cls
                 End If
                 If Med_Line.RXNO.Trim.Length > 0 And Record_Cnt <> 1 Then
                     If Interface_Name.StartsWith("QS") Then
-                        ' Suffix match on the prescription number with leading zeros removed.
-                        ' For example "000123" becomes "%123", which matches "123" and "0123"
-                        ' but also "4123". An all-zero RXNO becomes "%" and matches every row
-                        ' for the patient.
-                        SrchStr = " RXNO LIKE @SRCH"
+                        ' Match on the prescription number with leading zeros removed on both
+                        ' sides. For example "000123" matches "123" and "0123" but not "4123".
+                        ' An all-zero RXNO matches only stored all-zero numbers.
+                        SrchStr = " TRIM(LEADING '0' FROM RXNO) = @SRCH"
                         SQL.Cmd.Parameters.Clear()
-                        SQL.Cmd.Parameters.AddWithValue("@SRCH", "%" & Med_Line.RXNO.TrimStart("0"c))
+                        SQL.Cmd.Parameters.AddWithValue("@SRCH", Med_Line.RXNO.TrimStart("0"c))
                         SQL.Cmd.CommandText = Line & SrchStr
                         Record_Cnt = SQL.Cmd.ExecuteScalar
                     Else
