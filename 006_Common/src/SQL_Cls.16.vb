@@ -27,7 +27,11 @@ Partial Public Class SQL_Cls
         ' A non-positive IDNO returns the input unchanged, without opening a connection and
         ' without setting Med_No to -1.
         If Med_Line.IDNO <= 0 Then GoTo 7000
-        If OpenConnection2(SCC_SQL.Conn, Manual_Interface_DataBase, True, False) = False Then GoTo 7000
+        If OpenConnection2(SCC_SQL.Conn, Manual_Interface_DataBase, True, False) = False Then
+            rv.Med_No = -1
+            GoTo 7000
+        End If
+        Try
         SCC_SQL.Cmd = SCC_SQL.Conn.CreateCommand
 
         SQl_String = "SELECT COUNT(*) FROM MEDS WHERE IDNO = " & Med_Line.IDNO.ToString & " AND "
@@ -119,7 +123,6 @@ Partial Public Class SQL_Cls
 
                     rv.REFILLS = 0
                 End Try
-            End If
             rv.INSTRUCTIONS = SCC_SQL.Rdr(9)
             rv.INTAKE_Code = SCC_SQL.Rdr(10)
             rv.DRUG_FORM = SCC_SQL.Rdr(11)
@@ -156,11 +159,15 @@ Partial Public Class SQL_Cls
             ' read from index 7.
             rv.PRESCRIBER = SCC_SQL.Rdr(37).ToString.Trim
             rv.Lng_Instr = SCC_SQL.Rdr(38).ToString.Trim
+            End If
             SCC_SQL.Rdr.Close()
         Else
             ' -1 tells the caller that no single row matched.
             rv.Med_No = -1
         End If
+        Finally
+            SCC_SQL.Conn.Close()
+        End Try
 6000:   SCC_SQL.Conn.Close()
 7000:   SCC_SQL.Dispose()
         Log_Debug(System.Reflection.MethodBase.GetCurrentMethod().Name, Start_Time, "")
@@ -460,7 +467,7 @@ Partial Public Class SQL_Cls
                     rv.Custom3 = SCC_SQL.Rdr(40).ToString
                 End If
             End If
-6000:       SCC_SQL.Rdr.Close()
+6000:       If SCC_SQL.Rdr IsNot Nothing Then SCC_SQL.Rdr.Close()
             SCC_SQL.Conn.Close()
         Else
             rv.Med_No = -1
