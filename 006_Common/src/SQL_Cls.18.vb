@@ -152,11 +152,11 @@ Not_Optimal:
             '---------------------
             Connect.Trx = Connect.Conn.BeginTransaction
             Connect.Cmd.Transaction = Connect.Trx
-            ' The delete is committed on its own before the inserts run.
+            ' The delete and the inserts are committed together.
             Connect.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM = 'DRUG FORM'"
-            Connect.Cmd.ExecuteNonQuery()
-            Connect.Trx.Commit()
             Dim Display As Integer = 1
+            Try
+            Connect.Cmd.ExecuteNonQuery()
             For Form = 0 To Str_Form.Count - 1
                 Connect.Cmd.CommandText = "INSERT INTO CMN_CONFIG  (ITEM, VALUECHAR, VALUEINT, KEEP) " &
                                      " VALUES ('DRUG FORM',@VALUECHAR," & Display.ToString & ",'N')"
@@ -165,7 +165,15 @@ Not_Optimal:
                 ' parse above reads back by comparing against "TRUE" after ToUpper.
                 Connect.Cmd.Parameters.AddWithValue("@VALUECHAR", Str_Form(Form).Form.Trim.ToUpper & "|" & Str_Form(Form).Desc & "|" & Str_Form(Form).In_Pack.ToString)
                 Connect.Cmd.ExecuteNonQuery()
+                Display += 1
             Next
+            Connect.Trx.Commit()
+            Catch ex As Exception
+                Connect.Trx.Rollback()
+                Connect.Conn.Close()
+                Connect.Dispose()
+                Throw
+            End Try
             Connect.Conn.Close()
         End If
         If DBMS_Table_Exists(Manual_Interface_DataBase, "FORMS") Then
