@@ -119,9 +119,8 @@ Partial Public Class SQL_Cls
 
                     ' "T SERIAL_LIST" is the title line. The file is written only when SN_List
                     ' holds more than this line.
-                    SN_List.Add("T SERIAL_LIST")
+                    If SN_List.Count = 0 Then SN_List.Add("T SERIAL_LIST")
                     While SQL_Connector_2.Reader.Read
-                        Sheet_No = Sheet_No + 1
                         PrevCall_Tstmp_1 = Return_TimeStamp(SQL_Connector_2.Reader, 6)
 
                         SQL_Connector_1.Cmd.Parameters.Clear()
@@ -135,6 +134,7 @@ Partial Public Class SQL_Cls
                                 SQL_Connector_1.Cmd.CommandText = "select count(*) / count(distinct daterange)  from hist_detail where call_tstmp = @CALL_TSTMP"
                                 NB_Sheets = SQL_Connector_1.Cmd.ExecuteScalar
 
+                                Sheet_No = Sheet_No + 1
                                 Serials_Line = Serials_Line + (SQL_Connector_2.Reader(5) + " ")
                                 ' Sheet_No counts rows since the last HDR. Resetting it here
                                 ' starts the next group of NB_Sheets serials.
@@ -182,6 +182,7 @@ Partial Public Class SQL_Cls
                                     ' with the same timestamp are skipped, because
                                     ' PrevCall_Tstmp_2 is set to it once the block finishes.
                                     Dim Prev_Drug_Name As String = ""
+                                    PRN_Serials_List.Clear()
                                     Prn_Details.Serials = ""
                                     Prn_Details.NB_Cells = 0
                                     ' ORDER BY 2 sorts by PRN_DRUG_NAME so each drug's rows are
