@@ -228,9 +228,11 @@ Partial Public Class SQL_Cls
                             If (DDL.Reader(3)).ToString.Trim.Length > 0 Then
                                 Build_Create_Table_Stmt = Build_Create_Table_Stmt & " DEFAULT " & (DDL.Reader(3)).ToString
                             End If
+                        ElseIf (DDL.Reader(3)).ToString.Trim.ToUpper = "NULL" Then
+                            Build_Create_Table_Stmt = Build_Create_Table_Stmt & " DEFAULT NULL"
                         Else
-                            ' A column with a width always gets a quoted DEFAULT. An empty default
-                            ' becomes DEFAULT ''.
+                            ' A column with a width and a non-NULL default gets a quoted DEFAULT. An
+                            ' empty default becomes DEFAULT ''.
                             Build_Create_Table_Stmt = Build_Create_Table_Stmt & " DEFAULT '" & (DDL.Reader(3)).ToString & "'"
                         End If
                     End If
@@ -296,7 +298,9 @@ Partial Public Class SQL_Cls
                     ' BIGINT in the INT branch, and MEDIUMTEXT or LONGTEXT in the TEXT branch. A
                     ' column type matching none of the branches adds no value for that column.
                     If DDL_List(i).Col_Type.Trim.ToUpper.Contains("CHAR") Then
-                        If (Rdr(rdr_fld)).GetType Is GetType(System.DBNull) Then
+                        If (Rdr(rdr_fld)).GetType Is GetType(System.DBNull) AndAlso UCase(Trim(DDL_List(i).Col_Default)) = "NULL" Then
+                            Build_Insert_Stmt &= "NULL,"
+                        ElseIf (Rdr(rdr_fld)).GetType Is GetType(System.DBNull) Then
                             Build_Insert_Stmt = Build_Insert_Stmt & "'" & DDL_List(i).Col_Default & "',"
                         ElseIf (Rdr(rdr_fld)).ToString.Length > DDL_List(i).Col_Length Then
                             Log_Err.Add("Field too long and will be truncated for " & Tb_Name & "." & DDL_List(i).Col_Name & ", length = " & (Rdr(rdr_fld)).ToString.Length.ToString & ", Max_Length = " & DDL_List(i).Col_Length.ToString)
@@ -309,11 +313,16 @@ Partial Public Class SQL_Cls
                     ElseIf DDL_List(i).Col_Type.Trim.ToUpper.Contains("INT") Then
 
                         Dim IE As Integer = 0
+                        Dim IE_Null As Boolean = False
 
                         If (Rdr(rdr_fld)).GetType Is GetType(System.DBNull) Then
                             ' This runs outside the Try. A null value in a column whose default
-                            ' does not convert to Integer throws out of the function.
-                            IE = CType(DDL_List(i).Col_Default, Integer)
+                            ' is neither NULL nor convertible to Integer throws out of the function.
+                            If UCase(Trim(DDL_List(i).Col_Default)) = "NULL" Then
+                                IE_Null = True
+                            Else
+                                IE = CType(DDL_List(i).Col_Default, Integer)
+                            End If
                         Else
                             Try
                                 IE = CType((Rdr(rdr_fld)), Integer)
@@ -322,7 +331,7 @@ Partial Public Class SQL_Cls
                                 IE = 0
                             End Try
                         End If
-                        Build_Insert_Stmt = Build_Insert_Stmt & IE.ToString & ","
+                        Build_Insert_Stmt = Build_Insert_Stmt & If(IE_Null, "NULL", IE.ToString) & ","
                     ElseIf DDL_List(i).Col_Type.Trim.ToUpper.Contains("DATETIME") Then
 
                         Dim IE As String = ""
@@ -368,16 +377,16 @@ Partial Public Class SQL_Cls
                         Build_Insert_Stmt = Build_Insert_Stmt & "'" & IE & "',"
                     ElseIf DDL_List(i).Col_Type.Trim.ToUpper.Contains("REAL") Or DDL_List(i).Col_Type.Trim.ToUpper.Contains("FLOAT") Then
 
-                        Dim IE As Single = 0
+                        Dim IE As Double = 0
                         ' A DBNull value fails the cast, so a null REAL or FLOAT is logged and
                         ' written as 0.
                         Try
-                            IE = CType((Rdr(rdr_fld)), Single)
+                            IE = CType((Rdr(rdr_fld)), Double)
                         Catch ex As Exception
                             Log_Err.Add("Value cannot be converted to Real/Float for " & Tb_Name & "." & DDL_List(i).Col_Name & ", Value = " & (Rdr(rdr_fld)).ToString)
                             IE = 0
                         End Try
-                        ' Single.ToString follows the current culture. Replacing the comma keeps
+                        ' Double.ToString follows the current culture. Replacing the comma keeps
                         ' the SQL decimal point under a decimal-comma culture, so 3,5 becomes 3.5.
                         Build_Insert_Stmt = Build_Insert_Stmt & IE.ToString.Replace(",", ".") & ","
 
