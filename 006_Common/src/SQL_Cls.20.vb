@@ -40,8 +40,8 @@ Partial Public Class SQL_Cls
             SQL_C2.Cmd = SQL_C2.Conn.CreateCommand
 
             Dim sdate As String
-            ' First pass builds the date-range strings. Only a PACK_DATES value with exactly one
-            ' "-" adds an entry to F_List.
+            ' First pass builds the date-range strings. A PACK_DATES value without exactly one
+            ' "-" adds an empty entry to F_List.
             For i As Integer = 0 To liste.Count - 1
                 'Read Pack_Dates from VFA_PAGES Table
                 SQL_C.Cmd.CommandText = " SELECT PACK_DATES FROM VFA_PAGES "
@@ -62,10 +62,13 @@ Partial Public Class SQL_Cls
                     ' past is taken to mean next year.
                     If start < Now.AddDays(-180) Then start = start.AddYears(1)
                     If [end] < Now.AddDays(-180) Then [end] = [end].AddYears(1)
+                    If [end] < start Then [end] = [end].AddYears(1)
                     ' The resulting text must match HIST_DETAIL.DATERANGE exactly, because it is
                     ' compared with "=" in the second pass.
                     sdate = Format(start, "yyyy/MM/dd") & " - " & Format([end], "yyyy/MM/dd")
                     F_List.Add(sdate)
+                Else
+                    F_List.Add("")
                 End If
             Next
 
@@ -160,6 +163,8 @@ Partial Public Class SQL_Cls
                         Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, SQL_C.Cmd.CommandText, ex.Message)
                         ' A failed query is reported, and processing goes on with the next entry.
                         MsgBox("Error creating MDC File : " & ex.Message & vbCrLf & SQL_C2.Cmd.CommandText)
+                        If SQL_C2.Rdr IsNot Nothing AndAlso Not SQL_C2.Rdr.IsClosed Then SQL_C2.Rdr.Close()
+                        If SQL_C.Rdr IsNot Nothing AndAlso Not SQL_C.Rdr.IsClosed Then SQL_C.Rdr.Close()
                     End Try
 
                 Catch ex As Exception
@@ -197,6 +202,8 @@ Write_File:
                 objwriter.Close()
                 objwriter.Dispose()
             Catch ex As Exception
+                Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, filename, ex.Message)
+                Throw
             End Try
 
             MDC_List.Clear()
@@ -356,6 +363,8 @@ Write_File:
                     Catch ex As Exception
                         Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, SQL_C.Cmd.CommandText, ex.Message)
                         MsgBox("Error creating MDC File : " & ex.Message & vbCrLf & SQL_C2.Cmd.CommandText)
+                        If SQL_C2.Rdr IsNot Nothing AndAlso Not SQL_C2.Rdr.IsClosed Then SQL_C2.Rdr.Close()
+                        If SQL_C.Rdr IsNot Nothing AndAlso Not SQL_C.Rdr.IsClosed Then SQL_C.Rdr.Close()
                     End Try
 
                 Catch ex As Exception
