@@ -159,7 +159,7 @@ Write_File:
                                 ' 1900-01-01 on the stored side, so two unreadable birth dates
                                 ' never match. Only an F line whose patient and fill period equal
                                 ' the requested Fline lets the M lines below it through.
-                                If OK_LNE.LastName = F_Record.LastName And Cmn_NonSQL.REturn_Date(OK_LNE.BirthDate, #12/31/2099#) = Cmn_NonSQL.REturn_Date(F_Record.BirthDate, #1/1/1900#) And OK_LNE.Facility = F_Record.Facility And OK_LNE.FirstName = F_Record.FirstName And OK_LNE.FirstDay = F_Record.FirstDay And OK_LNE.NbDays = F_Record.NbDays And Rec2 <> Rec1 Then
+                                If OK_LNE.LastName = F_Record.LastName And Cmn_NonSQL.REturn_Date(OK_LNE.BirthDate, #12/31/2099#) = Cmn_NonSQL.REturn_Date(F_Record.BirthDate, #1/1/1900#) And OK_LNE.Facility = F_Record.Facility And OK_LNE.FirstName = F_Record.FirstName And OK_LNE.FirstDay = F_Record.FirstDay And OK_LNE.NbDays = F_Record.NbDays And Rec_Type <> Rec1 Then
                                     Counter += 1
                                     Rec1 = Rec_Type
                                 End If
