@@ -482,7 +482,7 @@ Partial Public Class SQL_Cls
     End Function
 
     ''' <summary>
-    ''' Returns False and rolls back all four updates when any of them fails.
+    ''' Returns False and rolls back all the updates when any of them fails.
     ''' </summary>
     Public Function Renumber_Security_ID() As Boolean
         Dim Connector As New SQL_Cls.SQL_Connectors(1)
@@ -493,7 +493,7 @@ Partial Public Class SQL_Cls
             With Connector
                 Try
                     .Cmd = .Conn.CreateCommand
-                    ' All four updates share one transaction, so if any of them fails, none is
+                    ' All the updates share one transaction, so if any of them fails, none is
                     ' kept. Users, roles and their links are shifted together or not at all.
                     .Trx = .Conn.BeginTransaction
                     .Cmd.Transaction = .Trx
@@ -507,13 +507,18 @@ Partial Public Class SQL_Cls
                                        " AND USER_ID < 100"
                     .Cmd.ExecuteNonQuery()
 
-                    ' Rows here are chosen by USER_ID only, and ROLE_ID is shifted by 100 in those
-                    ' same rows.
+                    ' USER_ID and ROLE_ID are shifted in two statements, each by its own range
+                    ' test.
                     .Cmd.CommandText = " UPDATE USER_BY_ROLES" + _
-                                       " SET USER_ID = USER_ID + 100," + _
-                                       "     ROLE_ID = ROLE_ID + 100" + _
+                                       " SET USER_ID = USER_ID + 100" + _
                                        " WHERE USER_ID > 3" + _
                                        " AND USER_ID < 100"
+                    .Cmd.ExecuteNonQuery()
+
+                    .Cmd.CommandText = " UPDATE USER_BY_ROLES" + _
+                                       " SET ROLE_ID = ROLE_ID + 100" + _
+                                       " WHERE ROLE_ID > 3" + _
+                                       " AND ROLE_ID < 100"
                     .Cmd.ExecuteNonQuery()
 
                     .Cmd.CommandText = " UPDATE ROLES" + _
@@ -628,7 +633,9 @@ Partial Public Class SQL_Cls
     Public Sub Change_Default_To_Standard_Cfg()
         Dim Connector As New SQL_Cls.SQL_Connectors(1)
 
+        Try
         If OpenConnection2(Connector.Conn, Config_DataBase, True, False) Then
+            Try
 
             With Connector
                 .Cmd = .Conn.CreateCommand
@@ -666,11 +673,15 @@ Partial Public Class SQL_Cls
                 End Try
             End With
 
+            Finally
             Connector.Conn.Close()
+            End Try
         End If
 
 
+        Finally
         Connector.Dispose()
+        End Try
 
 
 
@@ -679,7 +690,9 @@ Partial Public Class SQL_Cls
     Public Sub Change_Default_To_Standard_MI()
         Dim Connector As New SQL_Cls.SQL_Connectors(1)
 
+        Try
         If OpenConnection2(Connector.Conn, Manual_Interface_DataBase, True, False) Then
+            Try
 
             With Connector
                 .Cmd = .Conn.CreateCommand
@@ -697,11 +710,15 @@ Partial Public Class SQL_Cls
                 .Cmd.CommandText = " UPDATE PATIENT SET LANGUAGE = 'EL' WHERE LANGUAGE = 'GR'"
                 .Cmd.ExecuteNonQuery()
             End With
+            Finally
             Connector.Conn.Close()
+            End Try
         End If
 
 
+        Finally
         Connector.Dispose()
+        End Try
 
     End Sub
 
