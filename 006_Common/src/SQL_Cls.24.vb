@@ -17,7 +17,7 @@ Partial Public Class SQL_Cls
         Dim SC As New SQL_Connectors(1)
         Dim Img_ID As Integer = 0
         Dim Result As Boolean = True
-        Dim Img As System.Drawing.Image
+        Dim Img As System.Drawing.Image = Nothing
         Dim ImageString As String = ""
 
         If My.Computer.FileSystem.FileExists(FN) Then
@@ -46,6 +46,7 @@ Partial Public Class SQL_Cls
                             ' ResizeImage. Over 5x the limit uses 0.5, over 3x uses 0.75, over 2x
                             ' uses 0.82, and anything else uses 0.9. For example, 1,200,000
                             ' characters against a 100 KB limit is over 1,000,000, so 0.5 is used.
+                            Dim Old_Img As System.Drawing.Image = Img
                             If ImageString.Length > Max_KB_Size * 10000 Then
                                 Img = Cmn_NonSQL.ResizeImage(Img, 0.5)
                             ElseIf ImageString.Length > Max_KB_Size * 6000 Then
@@ -55,6 +56,7 @@ Partial Public Class SQL_Cls
                             Else
                                 Img = Cmn_NonSQL.ResizeImage(Img, 0.9)
                             End If
+                            If Old_Img IsNot Img Then Old_Img.Dispose()
                             Img.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
                             Dim byteImage() As Byte = ms.ToArray
                             ImageString = BitConverter.ToString(byteImage).Replace("-", "")
@@ -79,7 +81,6 @@ Partial Public Class SQL_Cls
                         ' one row for this file.
                         SC.Cmd.CommandText = "DELETE FROM IMAGES WHERE FILENAME = '" & FN.Replace("'", "''") & "'"
                         SC.Cmd.ExecuteNonQuery()
-                        SC.Trx.Commit()
 
                         ' The new ID is the current maximum plus one. COALESCE makes the first
                         ' image in an empty table get ID 1.
@@ -91,6 +92,7 @@ Partial Public Class SQL_Cls
                         ' TSTMP stores the date only, with no time of day.
                         SC.Cmd.CommandText += "'" & Format(Now, "yyyy-MM-dd") & "')"
                         SC.Cmd.ExecuteNonQuery()
+                        SC.Trx.Commit()
                     End If
                     SC.Conn.Close()
                 End If
@@ -100,6 +102,7 @@ Partial Public Class SQL_Cls
             End Try
             ' Runs after the Try so the connection is also closed when an exception was caught.
             SC.Conn.Close()
+            If Img IsNot Nothing Then Img.Dispose()
         End If
         SC.Dispose()
         Log_Debug(System.Reflection.MethodBase.GetCurrentMethod().Name, Start_Time, "")
@@ -176,6 +179,7 @@ Done:
         Dim Field As Non_SQL.Report_Fields_Struc
         Dim Config_No As Integer
 
+        Try
         If OpenConnection2(SC.Conn, Config_DataBase, True, False) Then
             SC.Cmd = SC.Conn.CreateCommand
             For i = 0 To Config.Rpt.Count - 1
@@ -310,16 +314,17 @@ Done:
                     Field.Field_Width = 100
                     MS.Add(Field)
 
+                    SC.Trx = SC.Conn.BeginTransaction : SC.Cmd.Transaction = SC.Trx
                     Dim Val_Char_Value As String = ""
                     For ii = 0 To MS.Count - 1
                         ' VALUECHAR layout: index|name|width|font|size|style, for example
                         ' "0|<name>|65|Arial Narrow|9|Regular".
                         Val_Char_Value = ii.ToString & "|"
-                        Val_Char_Value += MS(ii).Field_Name.Replace("'", "''") & "|"
+                        Val_Char_Value += MS(ii).Field_Name & "|"
                         Val_Char_Value += MS(ii).Field_Width.ToString & "|"
-                        Val_Char_Value += MS(ii).Field_Font.Replace("'", "''") & "|"
+                        Val_Char_Value += MS(ii).Field_Font & "|"
                         Val_Char_Value += MS(ii).Font_Size.ToString & "|"
-                        Val_Char_Value += MS(ii).Font_Style.Replace("'", "''")
+                        Val_Char_Value += MS(ii).Font_Style
                         SC.Cmd.CommandText = "INSERT INTO REPORTING (ITEM, VALUECHAR, VALUEINT, KEEP, CONFIG_NO) VALUES ('RXLIST FIELD','" & Val_Char_Value.Replace("'", "''") & "'," & ii.ToString & ",'N'," & Config_No.ToString & ")"
                         SC.Cmd.ExecuteNonQuery()
                     Next
@@ -327,11 +332,15 @@ Done:
                     ' config have been inserted.
                     SC.Cmd.CommandText = "DELETE FROM REPORTING WHERE ITEM IN ('RXLIST RXNO','RXLIST ORIG RXDATE','RXLIST MFG','RXLIST NDC','RXLIST BATCH EXPIRY','RXLIST MAIN IND') AND CONFIG_NO = " & Config_No.ToString
                     SC.Cmd.ExecuteNonQuery()
+                    SC.Trx.Commit()
                 End If
             Next
             SC.Conn.Close()
         End If
-        SC.Dispose()
+        Finally
+            SC.Conn.Close()
+            SC.Dispose()
+        End Try
         Return Result
     End Function
     ''' <summary>
@@ -415,7 +424,7 @@ Done:
                     Next
                     LSC.Transaction.Commit()
 
-                    TSC.Trx = TSC.Conn.BeginTransaction
+                    TSC.Trx = TSC.Conn.BeginTransaction : TSC.Cmd.Transaction = TSC.Trx
                     TSC.Cmd.CommandText = "DELETE FROM CONFIG " & Common_Config_Not_Add_Where : TSC.Cmd.ExecuteNonQuery()
                     TSC.Cmd.CommandText = "DELETE FROM CMN_CONFIG " & Common_Config_Not_Add_Where : TSC.Cmd.ExecuteNonQuery()
                     TSC.Trx.Commit()
@@ -441,14 +450,19 @@ Done:
                         LSC.Cmd.CommandText = List_Of_PSP_Statements(i) : LSC.Cmd.ExecuteNonQuery()
                     Next
 
-                    TSC.Trx = TSC.Conn.BeginTransaction
+                    TSC.Trx = TSC.Conn.BeginTransaction : TSC.Cmd.Transaction = TSC.Trx
                     TSC.Cmd.CommandText = "DELETE FROM CMN_CONFIG " & Common_Config_Not_Add_Where : TSC.Cmd.ExecuteNonQuery()
                     TSC.Trx.Commit()
                 End If
             Catch ex As Exception
                 Send_Error(MethodBase.GetCurrentMethod().Name, TSC.Cmd.CommandText, ex.Message)
                 Result = False
-                TSC.Trx.Rollback()
+                If TSC.Trx IsNot Nothing Then
+                    Try
+                        TSC.Trx.Rollback()
+                    Catch
+                    End Try
+                End If
             End Try
             List_Of_PSP_Statements.Clear()
             TSC.Conn.Close()
@@ -478,7 +492,12 @@ Done:
             Catch ex As Exception
                 Send_Error(MethodBase.GetCurrentMethod().Name, LSC.Cmd.CommandText, ex.Message)
                 Result = False
-                LSC.Transaction.Rollback()
+                If LSC.Transaction IsNot Nothing Then
+                    Try
+                        LSC.Transaction.Rollback()
+                    Catch
+                    End Try
+                End If
             End Try
             LSC.Conn.Close()
         End If
@@ -498,7 +517,12 @@ Done:
             Catch ex As Exception
                 Send_Error(MethodBase.GetCurrentMethod().Name, LSC.Cmd.CommandText, ex.Message)
                 Result = False
-                LSC.Transaction.Rollback()
+                If LSC.Transaction IsNot Nothing Then
+                    Try
+                        LSC.Transaction.Rollback()
+                    Catch
+                    End Try
+                End If
             End Try
             LSC.Conn.Close()
         End If
