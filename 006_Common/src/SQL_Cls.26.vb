@@ -20,8 +20,8 @@ Partial Public Class SQL_Cls : Implements IDisposable
         Dim Answer As Boolean = True
         Dim NbrRows As Integer = 0
 
-        ' The result is True on every path, including a failed open and caught errors, so failures
-        ' show up only through Send_Error and not in the return value.
+        ' The result is False when the open fails or a statement raises an error, and the error
+        ' is also reported through Send_Error.
         If OpenConnection2(MyConn.Conn, Config_DataBase, True, False) = True Then
             MyConn.Cmd = MyConn.Conn.CreateCommand
             MyConn.Cmd.CommandText = " UPDATE CMN_CONFIG SET "
@@ -50,15 +50,19 @@ Partial Public Class SQL_Cls : Implements IDisposable
                         ' CommandText now holds the INSERT, so the logged text shows which of the
                         ' two statements failed.
                         Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, MyConn.Cmd.CommandText, tExcept.Message)
+                        Answer = False
                     End Try
                 End If
             Catch tExcept As Exception
                 ' This catches only a failed UPDATE, because the INSERT has its own handler. The
                 ' logged text is the UPDATE.
                 Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, MyConn.Cmd.CommandText, tExcept.Message)
+                Answer = False
             End Try
             ' Close runs only when the open succeeded, but Dispose below runs either way.
             MyConn.Conn.Close()
+        Else
+            Answer = False
         End If
         MyConn.Dispose()
         ' MyStartTime is taken at entry, so the logged duration covers the open, both statements
