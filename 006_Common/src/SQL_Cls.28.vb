@@ -624,10 +624,10 @@ Partial Public Class SQL_Cls
             LangParam.Value = If(Language, "")
             Conns.Cmd.Parameters.Add(LangParam)
             Try
-                ' A missing row makes ExecuteScalar return Nothing, and CStr(Nothing) is
-                ' Nothing, so the caller then gets Nothing rather than Term. A NULL
+                ' A missing row makes ExecuteScalar return Nothing, and Term is then kept. A NULL
                 ' TRANSLATION makes CStr throw; that is caught and Term is kept.
-                Translate = CStr(Conns.Cmd.ExecuteScalar)
+                Dim Result As Object = Conns.Cmd.ExecuteScalar
+                If Result IsNot Nothing Then Translate = CStr(Result)
             Catch ex As Exception
 
             End Try
