@@ -93,22 +93,29 @@ Partial Public Class SQL_Cls
                 SqlStrEsc.Add("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) " & _
                                       "VALUES ('REPORT DEFAULTS ADDED','',0,'Y')")
 
-                If OpenConnection2(SC.Conn, Me.Config_DataBase, True, False) Then
-                    SC.Cmd = SC.Conn.CreateCommand
-                    SC.Trx = SC.Conn.BeginTransaction
-                    SC.Cmd.Transaction = SC.Trx
+                Try
+                    If OpenConnection2(SC.Conn, Me.Config_DataBase, True, False) Then
+                        SC.Cmd = SC.Conn.CreateCommand
+                        SC.Trx = SC.Conn.BeginTransaction
+                        SC.Cmd.Transaction = SC.Trx
 
-                    ' A failing statement throws before Commit, so the transaction is never
-                    ' committed.
-                    For nI = 0 To SqlStrEsc.Count - 1
-                        SC.Cmd.CommandText = SqlStrEsc.Item(nI)
-                        SC.Cmd.ExecuteNonQuery()
-                    Next
+                        ' A failing statement throws before Commit, so the transaction is never
+                        ' committed.
+                        For nI = 0 To SqlStrEsc.Count - 1
+                            SC.Cmd.CommandText = SqlStrEsc.Item(nI)
+                            SC.Cmd.ExecuteNonQuery()
+                        Next
 
-                    SC.Trx.Commit()
-                    SC.Conn.Close()
-                End If
-                SC.Dispose()
+                        SC.Trx.Commit()
+                        SC.Conn.Close()
+                    End If
+                Catch
+                    If SC.Trx IsNot Nothing Then SC.Trx.Rollback()
+                    Throw
+                Finally
+                    If SC.Conn IsNot Nothing Then SC.Conn.Close()
+                    SC.Dispose()
+                End Try
                 SqlStrEsc.Clear()
 
             End If
