@@ -71,7 +71,7 @@ Partial Public Class SQL_Cls : Implements IDisposable
             End Try
 
             'Get number of manual logs to delete
-            sqc.Cmd.CommandText = "SELECT COALESCE(MAX(CHANGE_ID),-1) FROM MANUAL_LOG WHERE TSTMP < '" & cutoff & "'"
+            sqc.Cmd.CommandText = "SELECT COALESCE(MAX(CHANGE_ID)+1,-1) FROM MANUAL_LOG WHERE TSTMP < '" & cutoff & "'"
             Dim ml_vlk As Integer = 0
             Try
                 ml_vlk = sqc.Cmd.ExecuteScalar
@@ -79,6 +79,7 @@ Partial Public Class SQL_Cls : Implements IDisposable
                 Send_Error(Reflection.MethodBase.GetCurrentMethod().Name, sqc.Cmd.CommandText, ex.Message)
             End Try
 
+            Try
             For i As Integer = 0 To items_list.Count - 1
                 sqc.Cmd.Parameters.Clear()
                 sqc.Cmd.Parameters.AddWithValue("@FILENAME", items_list(i))
@@ -114,6 +115,11 @@ Partial Public Class SQL_Cls : Implements IDisposable
             total += sqc.Cmd.ExecuteScalar
             sqc.Cmd.CommandText = "SELECT COUNT(*) FROM MANUAL_LOG_DETAILS WHERE CHANGE_ID < " & ml_vlk.ToString
             total += sqc.Cmd.ExecuteScalar
+            Catch ex As Exception
+                sqc.Conn.Close()
+                sqc.Dispose()
+                Throw
+            End Try
 
             ' When nothing qualifies, no transaction is opened and nothing is deleted.
             If total > 0 Then
