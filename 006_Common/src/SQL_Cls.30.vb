@@ -42,20 +42,21 @@ Partial Public Class SQL_Cls
             Try
                 SQL.Trx = SQL.Conn.BeginTransaction()
                 SQL.Cmd.Transaction = SQL.Trx
-                ' All existing LANGUAGE rows are cleared in their own transaction, which commits
-                ' before the inserts start, so the table ends up holding exactly Lng_List.
+                ' All existing LANGUAGE rows are cleared in the same transaction as the inserts,
+                ' so the table ends up holding exactly Lng_List.
                 SQL.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM = 'LANGUAGE'"
                 SQL.Cmd.ExecuteNonQuery()
-                SQL.Trx.Commit()
 
-                SQL.Trx = SQL.Conn.BeginTransaction()
-                SQL.Cmd.Transaction = SQL.Trx
                 For i = 0 To Stmts.Count - 1
                     SQL.Cmd.CommandText = Stmts.Item(i)
                     SQL.Cmd.ExecuteNonQuery()
                 Next
                 SQL.Trx.Commit()
             Catch ex As Exception
+                If SQL.Trx IsNot Nothing Then SQL.Trx.Rollback()
+                SQL.Conn.Close()
+                SQL.Dispose()
+                Throw
             End Try
             SQL.Conn.Close()
         End If
