@@ -22,19 +22,14 @@ Partial Public Class SQL_Cls
             SQLite.Cmd.CommandText = "DELETE FROM MAN_CONFIG WHERE ITEM IN ('MED NO','MED STATUS')"
             Try
                 SQLite.Cmd.ExecuteNonQuery()
-                ' The delete is committed in its own transaction before the inserts start, so a
-                ' rollback further down undoes only the inserts and leaves both MED NO and MED
-                ' STATUS removed.
-                SQLite.Transaction.Commit()
+                ' The delete stays in the same transaction as the inserts, so a rollback further
+                ' down restores both MED NO and MED STATUS.
             Catch ex As Exception
                 Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name(), SQLite.Cmd.CommandText, ex.Message)
                 Cont_Process = False
             End Try
 
             If Cont_Process = True Then
-                ' A fresh transaction is needed because the one above is already committed.
-                SQLite.Transaction = SQLite.Conn.BeginTransaction
-                SQLite.Cmd.Transaction = SQLite.Transaction
                 Try
                     SQLite.Cmd.CommandText = "INSERT INTO MAN_CONFIG  (ITEM, VALUECHAR, VALUEINT, KEEP)  " &
                         "VALUES ('MED STATUS',''," & Med_Status.ToString & ",'Y')"
@@ -53,8 +48,8 @@ Partial Public Class SQL_Cls
                 End Try
 
             End If
-            ' This is also false when the delete failed. The rollback then acts on a transaction
-            ' that has already ended, and its error is ignored.
+            ' This is also false when the delete failed. The rollback then undoes the delete, and
+            ' its error is ignored.
             If Cont_Process = True Then
                 Try
                     SQLite.Transaction.Commit()
@@ -198,14 +193,15 @@ Partial Public Class SQL_Cls
             Try
                 SQL_Server.Rdr = SQL_Server.Cmd.ExecuteReader
                 If SQL_Server.Rdr.Read = True Then
-                    ' Only the first group is read, and its IDNO is used only when exactly one
-                    ' matching patient row carries it. Otherwise pid stays -1 and the default
-                    ' result is kept.
+                    ' The IDNO is used only when it is the only group and exactly one matching
+                    ' patient row carries it. Otherwise pid stays -1 and the default result is
+                    ' kept.
                     If SQL_Server.Rdr(1).ToString = "1" Then
                         If IsDBNull(SQL_Server.Rdr(0)) = False Then
                             pid = SQL_Server.Rdr(0).ToString
                         End If
                     End If
+                    If SQL_Server.Rdr.Read = True Then pid = -1
                 End If
                 SQL_Server.Rdr.Close()
             Catch ex As Exception
@@ -233,6 +229,7 @@ Partial Public Class SQL_Cls
                     Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name(), SQL_Server.Cmd.CommandText, ex.Message)
                     GoTo Close_Conn
                 End Try
+                Try
                 SQL_Server.Cmd.CommandText = " SELECT COUNT(*) FROM GROUPS WHERE IDNO = " & pid.ToString
                 ' Medication-specific times are looked up only for patients that have GROUPS rows.
                 If SQL_Server.Cmd.ExecuteScalar > 0 Then
@@ -275,17 +272,22 @@ Partial Public Class SQL_Cls
                     If row_count = 1 Then
                         SQL_Server.Cmd.CommandText = "SELECT SPC_PROCESS FROM MEDS "
                         SQL_Server.Cmd.CommandText &= Where_Clause
-                        SPC_Process = SQL_Server.Cmd.ExecuteScalar
+                        Dim Spc_Value As Object = SQL_Server.Cmd.ExecuteScalar
+                        If IsDBNull(Spc_Value) = False Then SPC_Process = Spc_Value
                         ' A special-processing value containing "|" is not looked up in GROUPS, so
                         ' the patient-level intake times are kept.
                         If SPC_Process.Contains("|") = False Then
                             SQL_Server.Cmd.CommandText = "SELECT INTAKE_TIMES FROM GROUPS WHERE IDNO = " & pid.ToString & " AND SPC_PROCESS = @SPC"
                             SQL_Server.Cmd.Parameters.AddWithValue("@SPC", SPC_Process)
-                            Search_Med_Intake_Times = SQL_Server.Cmd.ExecuteScalar
+                            Dim Grp_Times As Object = SQL_Server.Cmd.ExecuteScalar
+                            If IsDBNull(Grp_Times) = False Then Search_Med_Intake_Times = Grp_Times
                         End If
                     End If
 
                 End If
+                Catch ex As Exception
+                    Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name(), SQL_Server.Cmd.CommandText, ex.Message)
+                End Try
             End If
 ' Query failures jump here and skip the remaining lookups. The result keeps whatever value it had
 ' reached.
