@@ -373,7 +373,7 @@ Next_It:
                     ' "VARCHAR ( 20 )", and the default is passed as a string.
                     If SQL.Reader(2) = 0 Then
                         Col_Type = CStr(SQL.Reader(1))
-                        Errors.Add(Validate_SQLite_DB_Field(DB, TbName, CStr(SQL.Reader(0)), Col_Type, Nothing, SQL.Reader(3).ToString))
+                        Errors.Add(Validate_SQLite_DB_Field(DB, TbName, CStr(SQL.Reader(0)), Col_Type, Nothing, If(SQL.Reader(3).ToString.Trim.Length > 0, SQL.Reader(3).ToString, Nothing)))
                     Else
                         Col_Type = CStr(SQL.Reader(1) + " ( " + SQL.Reader(2).ToString + " )")
                         Errors.Add(Validate_SQLite_DB_Field(DB, TbName, CStr(SQL.Reader(0)), Col_Type, SQL.Reader(3).ToString, Nothing))
@@ -500,7 +500,7 @@ Next_It:
 
     Public Function Create_SQLite_Table(ByVal DB As String, ByVal TbName As String, ByVal Restore_DB As String) As List(Of String)
 
-        Dim Cmd_str As String
+        Dim Cmd_str As String = ""
         Dim SQL As New SQLite_Connectors(1)
         Dim Errors As New List(Of String)
         Dim Primary_Key_List As New List(Of String)
