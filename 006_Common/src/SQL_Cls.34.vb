@@ -31,28 +31,28 @@ Partial Public Class SQL_Cls
                 If Rdr.FieldCount >= Fld_Idx + 1 Then
                     ' The checks run in this order, and any type containing CHAR (VARCHAR
                     ' included) is handled here before the INT, DATETIME, REAL and TEXT checks. A
-                    ' type matching none of them appends no value.
+                    ' type matching none of them is written from the reader value as it stands.
                     If DDL_List(I).Col_Type.Trim.ToUpper.Contains("CHAR") Then
                         If Rdr.Item(Fld_Idx) Is DBNull.Value = True Then
                             ErrMsgs.Add("Null Value in Sqlite Table.  Value Set to Default in MYSQL for " & Tb_Name & "." & DDL_List(I).Col_Name & ", length = " & Rdr.Item(Fld_Idx).ToString.Length.ToString & ", Default = " & DDL_List(I).Col_Default.ToString)
                             TSql = TSql & "'" & DDL_List(I).Col_Default & "',"
                         ElseIf Rdr.Item(Fld_Idx).ToString.Length > DDL_List(I).Col_Length Then
                             ErrMsgs.Add("Field too long and will be truncated for " & Tb_Name & "." & DDL_List(I).Col_Name & ", length = " & Rdr.Item(Fld_Idx).ToString.Length.ToString & ", Max_Length = " & DDL_List(I).Col_Length.ToString)
-                            TSql = TSql & "'" & Rdr.Item(Fld_Idx).ToString.Substring(0, DDL_List(I).Col_Length - 1).Replace("'", "''") & "',"
+                            TSql = TSql & "'" & Rdr.Item(Fld_Idx).ToString.Substring(0, DDL_List(I).Col_Length).Replace("'", "''") & "',"
                         Else
                             ' Single quotes are doubled so the value stays inside its SQL string
                             ' literal. Defaults inserted from Col_Default are not escaped.
                             TSql = TSql & "'" & Rdr.Item(Fld_Idx).ToString.Replace("'", "''") & "',"
                         End If
                     ElseIf DDL_List(I).Col_Type.Trim.ToUpper.Contains("INT") Then
-                        Dim Int_Val As Integer = 0
+                        Dim Int_Val As Long = 0
                         If Rdr.Item(Fld_Idx) Is DBNull.Value = True Then
                             ErrMsgs.Add("Null Value in Sqlite Table.  Value Set to Default in MYSQL for " & Tb_Name & "." & DDL_List(I).Col_Name & ", length = " & Rdr.Item(Fld_Idx).ToString.Length.ToString & ", Default = " & DDL_List(I).Col_Default.ToString)
                             Int_Val = DDL_List(I).Col_Default
                         Else
                             Try
                                 ' Relies on implicit conversion from the reader value. A value
-                                ' that does not fit in an Integer lands in the Catch and becomes
+                                ' that does not fit in a Long lands in the Catch and becomes
                                 ' 0.
                                 Int_Val = Rdr.Item(Fld_Idx)
                             Catch ex As Exception
@@ -88,12 +88,12 @@ Partial Public Class SQL_Cls
                                     End If
                                 Else
                                     ' Col_Length selects the precision: 0 writes whole seconds and
-                                    ' 2 appends two fractional digits (ff). Any other length
-                                    ' leaves Dte_Value empty, so '' is inserted.
+                                    ' any other length appends that many fractional digits, e.g.
+                                    ' 2 gives ff.
                                     If DDL_List(I).Col_Length = 0 Then
                                         Dte_Value = Format(Cmn_NonSQL.REturn_Date(Rdr.Item(Fld_Idx).ToString, Min_Date), "yyyy-MM-dd HH:mm:ss")
-                                    ElseIf DDL_List(I).Col_Length = 2 Then
-                                        Dte_Value = Format(Cmn_NonSQL.REturn_Date(Rdr.Item(Fld_Idx).ToString, Min_Date), "yyyy-MM-dd HH:mm:ss.ff")
+                                    Else
+                                        Dte_Value = Format(Cmn_NonSQL.REturn_Date(Rdr.Item(Fld_Idx).ToString, Min_Date), "yyyy-MM-dd HH:mm:ss." & New String("f"c, DDL_List(I).Col_Length))
                                     End If
                                 End If
                                 ' A result that lands on Min_Date is logged as unconvertible
@@ -111,7 +111,7 @@ Partial Public Class SQL_Cls
                         End If
                         TSql = TSql & "'" & Dte_Value & "',"
                     ElseIf DDL_List(I).Col_Type.Trim.ToUpper.Contains("REAL") Or DDL_List(I).Col_Type.Trim.ToUpper.Contains("FLOAT") Then
-                        Dim Real_Val As Single = 0
+                        Dim Real_Val As Double = 0
                         Try
                             Real_Val = Rdr.Item(Fld_Idx)
 
@@ -119,7 +119,7 @@ Partial Public Class SQL_Cls
                             ErrMsgs.Add("Value cannot be converted to Real/Float for " & Tb_Name & "." & DDL_List(I).Col_Name & ", Value = " & Rdr.Item(Fld_Idx).ToString)
                             Real_Val = 0
                         End Try
-                        ' Single.ToString follows the current culture, so a comma decimal
+                        ' Double.ToString follows the current culture, so a comma decimal
                         ' separator is swapped for a period, e.g. 3,5 becomes 3.5. A DBNull fails
                         ' the conversion and is written as 0.
                         TSql = TSql & Real_Val.ToString.Replace(",", ".") & ","
@@ -137,9 +137,20 @@ Partial Public Class SQL_Cls
                             TSql = TSql & "'" & Rdr.Item(Fld_Idx).ToString.Replace("'", "''") & "',"
                         End If
 
+                    Else
+                        If Rdr.Item(Fld_Idx) Is DBNull.Value = True Then
+                            TSql = TSql & "DEFAULT,"
+                        ElseIf TypeOf Rdr.Item(Fld_Idx) Is Date Then
+                            TSql = TSql & "'" & Format(Rdr.Item(Fld_Idx), "yyyy-MM-dd HH:mm:ss") & "',"
+                        ElseIf TypeOf Rdr.Item(Fld_Idx) Is Byte() Then
+                            TSql = TSql & "X'" & BitConverter.ToString(CType(Rdr.Item(Fld_Idx), Byte())).Replace("-", "") & "',"
+                        Else
+                            TSql = TSql & "'" & Convert.ToString(Rdr.Item(Fld_Idx), System.Globalization.CultureInfo.InvariantCulture).Replace("'", "''") & "',"
+                        End If
                     End If
                 Else
                     ErrMsgs.Add("Missing Field in Reader : " & Tb_Name & "." & DDL_List(I).Col_Name)
+                    TSql = TSql & "DEFAULT,"
                 End If 'Count>=fld+1
 
                 Fld_Idx = Fld_Idx + 1
@@ -222,7 +233,8 @@ Partial Public Class SQL_Cls
         Dim Conns As New SQL_Connectors(1)
         Dim Curr_Fld_Type As String = ""
         Dim Curr_Fld_Len As String = ""
-        If MySQL_Auth.Store_ID.Trim.Length > 0 And DB.Contains("_") = False Then
+        Dim Not_Null As String = ""
+        If MySQL_Auth.Store_ID IsNot Nothing AndAlso MySQL_Auth.Store_ID.Trim.Length > 0 And DB.Contains("_") = False Then
             DB = DB & "_" & MySQL_Auth.Store_ID
         End If
         If OpenConnection2(Conns.Conn, DB, False, False) = True Then
@@ -243,7 +255,9 @@ Partial Public Class SQL_Cls
             Conns.Cmd.Parameters.Clear()
             ' No row means the column does not exist in this schema, so it is added with the
             ' requested type and default.
-            If Conns.Rdr.Read() = False And OK = True Then
+            If OK = False Then
+                ' The schema could not be read, so there is nothing to check or change.
+            ElseIf Conns.Rdr.Read() = False Then
                 Conns.Rdr.Close()
                 Conns.Cmd.CommandText = "ALTER TABLE " & Table & " ADD COLUMN " & Field & " " & Type
                 If Default_Val_Str IsNot Nothing Then
@@ -277,7 +291,8 @@ Partial Public Class SQL_Cls
                     Max_Len = -1
                 End Try
                 Try
-                    If Conns.Rdr(1).ToString.ToUpper.Trim = "YES" Then
+                    If Conns.Rdr(1).ToString.ToUpper.Trim <> "YES" Then
+                        Not_Null = " NOT NULL"
                     End If
                 Catch ex As Exception
 
@@ -397,6 +412,7 @@ Partial Public Class SQL_Cls
 
                         If Use_Default_Val IsNot Nothing Then
                             Conns.Cmd.CommandText = "ALTER TABLE " & Table & " MODIFY COLUMN " & Field & " " & Type
+                            If Use_Default_Val <> "NULL" Then Conns.Cmd.CommandText &= Not_Null
                             ' NULL and CURRENT... defaults are keywords and stay unquoted. Other
                             ' string defaults are wrapped in double quotes. Integer defaults are
                             ' never quoted.
