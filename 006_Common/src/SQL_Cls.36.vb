@@ -512,6 +512,7 @@ Partial Public Class SQL_Cls : Implements IDisposable
                             End While
                             Old_SQL.Rdr.Close()
                         Catch ex As Exception
+                            Error_Count += 1
                             Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, Old_SQL.Cmd.CommandText, ex.Message)
                         End Try
                     End If
@@ -547,6 +548,8 @@ Same_Done:
                     End If
                     Old_SQL.Conn.Close()
                     New_SQL.Conn.Close()
+                Else
+                    Error_Count += 1
                 End If
             ElseIf OpenConnection2(Old_Lite.Conn, Old_DB, True, True) And OpenConnection2(New_SQL.Conn, New_DB, True, False) Then
                 Old_Lite.Cmd = Old_Lite.Conn.CreateCommand
@@ -592,13 +595,18 @@ Convert_Done:
                 End If
                 Old_Lite.Conn.Close()
                 New_SQL.Conn.Close()
+            Else
+                Error_Count += 1
             End If
+        Else
+            Error_Count += 1
         End If
 
         DDL_Conn.Dispose()
         New_SQL.Dispose()
         Old_SQL.Dispose()
         Old_Lite.Dispose()
+        Result = (Error_Count = 0)
         Return Result
     End Function
 
