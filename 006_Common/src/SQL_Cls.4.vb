@@ -102,12 +102,14 @@ ExitTry:            SqlCmd.Conn.Close()
                 flgret = False
             End If
 
-            ' The file is deleted even when the connection or a statement failed, so a failed
-            ' save leaves no local copy.
-            Try
-                My.Computer.FileSystem.DeleteFile(FN)
-            Catch ex As Exception
-            End Try
+            ' The file is deleted only when the save succeeded, so a failed save keeps the
+            ' local copy.
+            If flgret Then
+                Try
+                    My.Computer.FileSystem.DeleteFile(FN)
+                Catch ex As Exception
+                End Try
+            End If
         End If
         SqlCmd.Dispose()
         Return flgret
@@ -263,8 +265,9 @@ ExitTry:            SqlCmd.Conn.Close()
 
 
         Debug_Mode = False
-        ' Debug_File was built from DataDir when the fields were initialised, before the LTC
-        ' branch above could change DataDir. Debug mode needs both files to exist.
+        ' Debug_File is rebuilt here so it follows any DataDir change made by the LTC
+        ' branch above. Debug mode needs both files to exist.
+        Debug_File = DataDir & "\ZENTAZA_DEBUG.TXT"
         If My.Computer.FileSystem.FileExists(Debug_File) Then
             If My.Computer.FileSystem.FileExists(DataDir & "\DISPDEBUG.DB3") Then
                 Debug_Mode = True
