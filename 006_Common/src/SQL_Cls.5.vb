@@ -48,6 +48,9 @@ Partial Public Class SQL_Cls
                         MOR_Convert.Med_Date_Bloc_Qty = 0
                     End If
                     MOR_CONVERT_List.Add(MOR_Convert)
+                    MOR_Convert = New MOR_CONVERT_Struc
+                    MOR_Convert.Repeat_DAte_Block = False
+                    MOR_Convert.Date_Block_Qty = 1
                 End If
                 MOR_Convert.Config_No = CInt(SQLConnector.Rdr.Item(3))
                 LastConfig_No = CInt(SQLConnector.Rdr.Item(3))
