@@ -163,6 +163,7 @@ Partial Public Class SQL_Cls
                 ' connection.
                 Conns.Rdr.Close()
             Catch ex As Exception
+                If Conns.Rdr IsNot Nothing Then Conns.Rdr.Close()
                 MsgBox("Database Error : " & ex.Message)
             End Try
 
