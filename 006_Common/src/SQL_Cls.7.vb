@@ -231,7 +231,7 @@ Partial Public Class SQL_Cls
             Dim Safe_LTC As String = If(LTC, "").Replace("'", "''")
             Dim SQL_Command As String = In_SQL.Cmd.CommandText
             Dim Add_Entry As Boolean = True
-            If (SQL_Command.Trim.StartsWith("DELETE") Or SQL_Command.StartsWith("UPDATE")) Then
+            If (SQL_Command.Trim.ToUpper.StartsWith("DELETE") Or SQL_Command.Trim.ToUpper.StartsWith("UPDATE")) Then
                 If SQL_Command.ToUpper.Contains(" WHERE ") Then
                     SQL_Command &= " AND LTC = '" & Safe_LTC & "'"
                 Else
