@@ -34,6 +34,7 @@ Partial Public Class SQL_Cls : Implements IDisposable
         ' We will process only Meds that are  not in packaging
 
         For i As Integer = 0 To Patient_Med_List.Count - 1
+            Dim Row_Error As Boolean = False
 
             If OpenConnection2(Std_Non_Disp.Conn, Manual_Interface_DataBase, True, False) Then
                 Std_Non_Disp.Cmd = Std_Non_Disp.Conn.CreateCommand()
@@ -51,6 +52,8 @@ Partial Public Class SQL_Cls : Implements IDisposable
 
                     If Meds.Trim.Length = 1 Then
                         Meds = ""
+                        Std_Non_Disp.Conn.Close()
+                        Continue For
                     Else
                         Meds = Meds.TrimEnd(CChar(","))
                         Meds = Meds & ")"
@@ -75,6 +78,7 @@ Partial Public Class SQL_Cls : Implements IDisposable
                 Std_Non_Disp.Cmd.CommandText &= " AND DRUG_FORM <> 'ZZT'"
 
                 Std_Non_Disp.Cmd.CommandText &= " ORDER BY T1.IDNO"
+                Try
                 Std_Non_Disp.Rdr = Std_Non_Disp.Cmd.ExecuteReader
                 While Std_Non_Disp.Rdr.Read
 
@@ -177,13 +181,19 @@ Partial Public Class SQL_Cls : Implements IDisposable
 
                     Catch ex As Exception
                         Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name, Std_Non_Disp.Cmd.CommandText, ex.Message)
+                        Row_Error = True
                     End Try
 
                 End While
 
-                Std_Non_Disp.Rdr.Close()
-                Std_Non_Disp.Conn.Close()
+                Finally
+                    If Std_Non_Disp.Rdr IsNot Nothing Then Std_Non_Disp.Rdr.Close()
+                    Std_Non_Disp.Conn.Close()
+                End Try
+            Else
+                Continue For
             End If
+            If Row_Error Then Continue For
 
             '=================================
             Dim hour_test As String = Format(Now, Std_Hour)
@@ -198,6 +208,7 @@ Partial Public Class SQL_Cls : Implements IDisposable
             Next
 
             If OpenConnection2(Std_Non_Disp.Conn, Dispenser_DB, True, False) Then
+                Try
                 Std_Non_Disp.Cmd = Std_Non_Disp.Conn.CreateCommand()
                 Std_Non_Disp.Trx = Std_Non_Disp.Conn.BeginTransaction()
                 Std_Non_Disp.Cmd.Transaction = Std_Non_Disp.Trx
@@ -296,7 +307,11 @@ skip_print:
 
                     Std_Non_Disp.Trx.Commit()
                 End If
-                Std_Non_Disp.Conn.Close()
+                Finally
+                    If Std_Non_Disp.Rdr IsNot Nothing Then Std_Non_Disp.Rdr.Close()
+                    If Std_Non_Disp.Trx IsNot Nothing Then Std_Non_Disp.Trx.Dispose()
+                    Std_Non_Disp.Conn.Close()
+                End Try
             End If
 
         Next
