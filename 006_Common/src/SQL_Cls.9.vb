@@ -41,6 +41,7 @@ Partial Public Class SQL_Cls
         Form_Excls = Form_Excls.TrimEnd(",")
         Form_Excls = Form_Excls & ")"
 
+        Try
         If OpenConnection2(SQL.Conn, Dispenser_DB, True, False) = True Then
             SQL.Cmd = SQL.Conn.CreateCommand
 
@@ -73,9 +74,9 @@ Partial Public Class SQL_Cls
         End If
 
         For A = 0 To Intakes.Count - 1
+            OTH_List.Clear()
             If OpenConnection2(SQL.Conn, Manual_Interface_DataBase, True, False) = True Then
                 SQL.Cmd = SQL.Conn.CreateCommand
-                OTH_List.Clear()
 
                 Meds = "("
                 For B = 0 To Intakes(A).Meds.Count - 1
@@ -91,7 +92,7 @@ Partial Public Class SQL_Cls
                 SQL.Cmd.CommandText = SQL.Cmd.CommandText & " AND T1.PILL_NO IN " & Meds
                 ' In-pack forms are left out unless the med is profile-only. Form ZZT is always
                 ' left out.
-                SQL.Cmd.CommandText = SQL.Cmd.CommandText & " AND (DRUG_FORM NOT IN " & Form_Excls & " OR PROFILE_ONLY = 'Y')"
+                If Form_Excls <> "()" Then SQL.Cmd.CommandText = SQL.Cmd.CommandText & " AND (DRUG_FORM NOT IN " & Form_Excls & " OR PROFILE_ONLY = 'Y')"
                 SQL.Cmd.CommandText = SQL.Cmd.CommandText & " AND DRUG_FORM <> 'ZZT'"
                 SQL.Cmd.CommandText = SQL.Cmd.CommandText & " ORDER BY T1.IDNO"
 
@@ -284,7 +285,9 @@ L3:
                 End If
             End If
         Next
-        SQL.Dispose()
+        Finally
+            SQL.Dispose()
+        End Try
         EXC_List.Clear()
         OTH_List.Clear()
     End Sub
