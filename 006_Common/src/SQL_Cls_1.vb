@@ -45,7 +45,7 @@ Partial Public Class SQL_Cls : Implements IDisposable
             ' PatientInfo_Size gets its default here and can be replaced later by a "PATIENTINFO"
             ' row. Because Size is a structure, this assignment copies it, so reusing locSize
             ' below does not change the stored value.
-            Return_Var.Main_Loc = New Point(CInt((My.Computer.Screen.Bounds.Width - locSize.Width) / 2), CInt((My.Computer.Screen.Bounds.Height - locSize.Height) / 2))
+            Return_Var.PatientInfo_Loc = New Point(CInt((My.Computer.Screen.Bounds.Width - locSize.Width) / 2), CInt((My.Computer.Screen.Bounds.Height - locSize.Height) / 2))
             locSize.Width = 880
             locSize.Height = 511
             Return_Var.Main_Size = locSize
