@@ -218,7 +218,8 @@ Partial Public Class SQL_Cls : Implements IDisposable
                             ' Unlike the other fields, HD group is overwritten whenever the
                             ' 9-character row has one, not only when this row's value is blank.
                             If Last_HD.Trim.Length > 0 Then DHD_Group = Last_HD
-                            If DPhoto > -1 AndAlso Last_Photo > -1 Then DPhoto = Last_Photo
+                            ' A photo ID of 0 (or -1) is blank.
+                            If DPhoto <= 0 AndAlso Last_Photo > 0 Then DPhoto = Last_Photo
                         End If
 
                         Remote.Cmd.CommandText = " SELECT NDC_NO, DRUG_NAME, DRUG_DESC, DRUG_MFG, IMPRINT, GENERIC_NAME, VERIFIED_STATUS, SOURCE, BRAND_NAME, MANUAL_STATUS, CSA_SCHEDULE, SIDE_EFFECTS, DRUG_FORM, PHOTO_ID, MATCH11, HD_GROUP"
