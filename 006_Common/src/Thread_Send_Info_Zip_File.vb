@@ -59,7 +59,12 @@ Public Class Thread_Send_Info_Zip_File
                 Exit Sub
             End Try
         Next
-        Backup_DB()
+        Try
+            Backup_DB()
+        Catch ex As Exception
+            RaiseEvent File_Creation_Error(ex.Message)
+            Exit Sub
+        End Try
         RaiseEvent File_Success()
     End Sub
 
