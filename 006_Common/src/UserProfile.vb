@@ -118,7 +118,7 @@ DISPOSE_EXIT:
             pUserProfile.Logon_User_Id = user
             Load_User_Profile(pUserProfile)
         End If
-        If PW_Rules.Security_Revoke_Tries > 0 And pUserProfile.Failed_Attempts >= PW_Rules.Security_Revoke_Tries - 1 Then
+        If PW_Rules.Security_Revoke_Tries > 0 And pUserProfile.Failed_Attempts >= PW_Rules.Security_Revoke_Tries Then
             pUserProfile.Error_Message = "Userid BLOCKED.  Please contact your Security Administrator to reset your password"
             GoTo Exit_Function
         End If
@@ -279,8 +279,9 @@ Exit_Function:
                 Dim Pw_cnt As Integer = 0
                 If Common.OpenConnection2(sqlCons.Conn, SQL_Cls.SECURITY_DB, True, False) Then
                     sqlCons.Cmd = sqlCons.Conn.CreateCommand
-                    sqlCons.Cmd.CommandText = "SELECT COUNT(*) FROM USERS WHERE PASSWORD = @pw"
+                    sqlCons.Cmd.CommandText = "SELECT COUNT(*) FROM USERS WHERE PASSWORD = @pw AND USER_ID = @uid"
                     sqlCons.Cmd.Parameters.AddWithValue("@pw", pw)
+                    sqlCons.Cmd.Parameters.AddWithValue("@uid", UserProfile.User_Id)
 
                     Try
                         Pw_cnt = sqlCons.Cmd.ExecuteScalar
@@ -293,7 +294,7 @@ CloseDB:
                 End If
                 sqlCons.Dispose()
                 If Pw_cnt > 0 Then
-                    Return "This Password is already used by another User"
+                    Return "Password must be different than the current password"
                 End If
             End If
 
