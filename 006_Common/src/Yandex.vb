@@ -15,7 +15,7 @@ Public Class Yandex
         Try
             ' Build the request URL
             Dim requestP As String = String.Format("https://translate.yandex.net/api/v1.5/tr/translate?lang=en-{0}&key=YOUR_YANDEX_API_KEY&text={1}",
-            targetLanguage, sourceText)
+            targetLanguage, Uri.EscapeDataString(sourceText))
 
             ' Compute a temp file to the response
             Dim temp As String = System.IO.Path.GetTempFileName()
@@ -29,7 +29,9 @@ Public Class Yandex
 
                     ' Access the XML to parse the output
                     Dim xmlDoc As New XmlDataDocument()
-                    xmlDoc.LoadXml(File.ReadAllText(temp))
+                    Dim content As String = File.ReadAllText(temp)
+                    File.Delete(temp)
+                    xmlDoc.LoadXml(content)
                     If xmlDoc.InnerXml.ToString.Contains("200") Then translated = xmlDoc.InnerText
 
                 End If ' If file exists
