@@ -75,6 +75,8 @@ Public Class Form1
                     ' Regsvr32 is not awaited and its result is never checked.
                     RegSvr.Start()
                 Catch ex As Exception
+                Finally
+                    RegSvr.Dispose()
                 End Try
             End If
 
@@ -108,7 +110,7 @@ Public Class Form1
                     End If
                 End If
             Next
-            Error_Box.SelectedIndex = 0
+            If Error_Box.Items.Count > 0 Then Error_Box.SelectedIndex = 0
             Button1.Enabled = True
             Me.Show()
             Focus()
