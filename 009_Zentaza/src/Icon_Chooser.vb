@@ -18,11 +18,10 @@ Public Class Icon_Chooser
                 GoTo exiter
             End Try
             Try
-                ' Every row whose ITEM starts with 'ICON ' is removed and committed before the
+                ' Every row whose ITEM starts with 'ICON ' is removed in the same transaction as the
                 ' inserts below, so each save leaves one row per slot.
                 SC.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM LIKE 'ICON %'"
                 SC.Cmd.ExecuteNonQuery()
-                SC.Trx.Commit()
             Catch exp As Exception
                 MsgBox("Error :" & exp.Message)
                 SC.Trx.Rollback()
@@ -31,6 +30,7 @@ Public Class Icon_Chooser
             End Try
             ' The inserts reuse SC.Cmd, and Set_Icon_Param clears its parameters each time. The
             ' value saved is the image Tag: an empty string means the built-in default icon.
+            Try
             SC.Cmd.CommandText = "INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('ICON AM',@VALUECHAR,0,'Y')"
             Set_Icon_Param(SC.Cmd, AM_Sel.BackgroundImage.Tag.ToString)
             SC.Cmd.ExecuteNonQuery()
@@ -52,6 +52,11 @@ Public Class Icon_Chooser
                 SC.Cmd.CommandText = "INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('ICON PRN','',0,'N')"
             End If
             SC.Cmd.ExecuteNonQuery()
+                SC.Trx.Commit()
+            Catch exp As Exception
+                MsgBox("Error :" & exp.Message)
+                SC.Trx.Rollback()
+            End Try
 
 ' Both GoTo jumps land here, skipping the inserts. The connection is closed on every path that
 ' opened it.
