@@ -382,7 +382,8 @@ Partial Module Main_Module
             End If
 
         Next
-        ' Handlers are reattached here only when the new entry was not found in the combo.
+        ' Handlers are reattached here only when the new entry was not found in the combo. When it
+        ' was, selecting it above went through Config_Changed, which reattached them.
         If Not Found Then
             Add_Prescribers_Handlers()
         End If
@@ -542,9 +543,10 @@ Partial Module Main_Module
         If Not e.Error Is Nothing Then
 
             MsgBox("Error Sending info to Zentaza : " & e.Error.Message & vbNewLine & vbNewLine & "Please copy to ClipBoard and send email to support@vendor.example")
+            message.Dispose()
 
         Else
-            ' Attachments are disposed only after a successful send, which releases their streams.
+            ' Attachments are disposed after a successful send, which releases their streams.
             message.Attachments.Dispose()
 
         End If
