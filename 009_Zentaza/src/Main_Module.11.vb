@@ -45,14 +45,16 @@ Partial Module Main_Module
             ' UserState.
             SMTP.SendAsync(message, userstate)
         Catch ex As SmtpException
+            Form1.eMail_LTC_Guid_Btn.Enabled = True
+            MsgBox("Mail NOT Sent.  " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
     Private Sub Send_Mail_Click(sender As Object, e As EventArgs)
 Get_Email:
         Dim email As String = InputBox("Your email address", "Return email")
-        If Text.RegularExpressions.Regex.IsMatch(email, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}\b") Then
-            Send_Data(email)
+        If Text.RegularExpressions.Regex.IsMatch(email.Trim, "^[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,}$") Then
+            Send_Data(email.Trim)
         Else
             ' InputBox gives an empty string on Cancel, so Cancel, a blank entry and spaces all
             ' end here.
