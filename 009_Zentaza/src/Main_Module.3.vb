@@ -74,34 +74,37 @@ Partial Module Main_Module
                 SQL_Form.Cmd.ExecuteNonQuery()
             Next
 
-            ' The delete is committed on its own, before any insert runs. A failed insert
-            ' therefore leaves the table without that row rather than bringing back the old one.
-            SQL_Form.Trx.Commit()
-            SQL_Form.Trx = SQL_Form.Conn.BeginTransaction
-            SQL_Form.Cmd.Transaction = SQL_Form.Trx
+            ' The delete and the inserts run in one transaction, so the old rows stay until
+            ' all new rows are written.
 
             For j As Integer = 0 To My_Commands_Insert.Count - 1
 
                 SQL_Form.Cmd.CommandText = My_Commands_Insert(j)
 
-                ' A failing row is reported along with its SQL and then skipped. The remaining
-                ' rows still run and are committed together.
+                ' A failing row is reported along with its SQL and the whole save, delete
+                ' included, is rolled back.
                 Try
                     SQL_Form.Cmd.ExecuteNonQuery()
                 Catch ex As Exception
                     MsgBox("Error Saving Intake Times : " & ex.Message & SQL_Form.Cmd.CommandText)
+                    SQL_Form.Trx.Rollback()
+                    SQL_Form.Conn.Close()
+                    SQL_Form.Dispose()
+                    Exit Sub
                 End Try
 
             Next
             SQL_Form.Trx.Commit()
             SQL_Form.Conn.Close()
 
+        Else
+            SQL_Form.Dispose()
+            Exit Sub
         End If
         SQL_Form.Dispose()
 
 
-        ' The tooltip and the folder copy run even when the connection did not open and nothing
-        ' was saved.
+        ' The tooltip and the folder copy run only when the save was committed.
         Form1.ToolTip1.Show("Intake Times Saved in Database", Form1.Update_Intake_Btn, 50, 0, 2000)
 
         Cmn_NonSQL.Save_File_In_Comm_Folder(Config.Common.Comm_Folder)
