@@ -7,16 +7,15 @@ Partial Module Main_Module
 #Region "Save Configuration"
 
     ''' <summary>
-    ''' Builds every statement first, then writes them in two transactions (deletes, then inserts),
+    ''' Builds every statement first, then writes them in one transaction (deletes, then inserts),
     ''' saves the local settings and copies the settings file. Rows marked KEEP 'Y' survive every
     ''' save because all rows written here carry 'N'.
     ''' </summary>
     Public Sub Save_Config()
 
-        ' Statements run in the order they are added here, all in the second transaction.
+        ' Statements run in the order they are added here, all after the deletes, in the same transaction.
         Dim sql_List As New List(Of String)
-        ' Deletes are held apart so they run and commit in their own transaction before any insert
-        ' runs.
+        ' Deletes are held apart so they all run before any insert runs, in the same transaction.
         Dim Delete_SQL As New List(Of String)
 
         Dim Update_Default_hoa As Boolean = False
@@ -373,8 +372,8 @@ Partial Module Main_Module
         sql_List.Add(INSERT_Config_String & "HEADER GRID CAPS','" & Form1.Grid_Hdr_Caps.SelectedItem.ToString &
                      "',0,'N'," & Curr_Cfg_No.ToString & ")")
         ' The box text is placed unquoted into VALUEINT, so it must be a whole number. Empty or
-        ' other text makes this insert fail, and the failure only shows the message in the insert
-        ' loop.
+        ' other text makes this insert fail, which shows the message and rolls back the whole
+        ' save.
         sql_List.Add(INSERT_Config_String & "GRID FONT SIZE','" & "" & "'," & Form1.Top_Grid_Font_Size.Text &
                     ",'N'," & Curr_Cfg_No.ToString & ")")
         sql_List.Add(INSERT_Config_String & "INSTR LANGUAGE',''," & Form1.Instr_Language.SelectedIndex.ToString &
@@ -504,10 +503,13 @@ Partial Module Main_Module
                 sql_List.Add(INSERT_Facility_Config_String & "FAC SMART CARD','" & Config.Common.Facilities(Counter).Facility_Smart_Card.ToString & "'," & Counter.ToString & ")")
 
 
-                ' An empty GUID gets a new one only in the table. Facility_GUID stays empty in
-                ' memory, so another save before a reload writes a different GUID.
+                ' An empty GUID gets a new one, kept in memory too, so a later save writes the
+                ' same GUID.
                 If Config.Common.Facilities(Counter).Facility_GUID = "" Then
-                    sql_List.Add(INSERT_Facility_Config_String & "FAC GUID','" & System.Guid.NewGuid.ToString & "'," & Counter.ToString & ")")
+                    Dim N As Facility_Struc = Config.Common.Facilities(Counter)
+                    N.Facility_GUID = System.Guid.NewGuid.ToString
+                    Config.Common.Facilities(Counter) = N
+                    sql_List.Add(INSERT_Facility_Config_String & "FAC GUID','" & Config.Common.Facilities(Counter).Facility_GUID.ToString & "'," & Counter.ToString & ")")
                 Else
                     sql_List.Add(INSERT_Facility_Config_String & "FAC GUID','" & Config.Common.Facilities(Counter).Facility_GUID.ToString & "'," & Counter.ToString & ")")
                 End If
@@ -575,6 +577,7 @@ Partial Module Main_Module
         End If
 
         Dim cmn_SQL As New SQL_Cls.SQL_Connectors(1)
+        Dim Save_Failed As Boolean = False
 
         ' If the connection does not open, nothing is deleted or inserted. The local save, the
         ' folder copy and the change-flag reset below still run.
@@ -584,30 +587,27 @@ Partial Module Main_Module
             cmn_SQL.Trx = cmn_SQL.Conn.BeginTransaction()
             cmn_SQL.Cmd.Transaction = cmn_SQL.Trx
 
-            ' The deletes commit before any insert runs. If the inserts then fail, the old rows
-            ' are already gone.
-            For counter = 0 To Delete_SQL.Count - 1
-                cmn_SQL.Cmd.CommandText = Delete_SQL(counter)
-                cmn_SQL.Cmd.ExecuteNonQuery()
-            Next
-            cmn_SQL.Trx.Commit()
-
-            cmn_SQL.Trx = cmn_SQL.Conn.BeginTransaction()
-            cmn_SQL.Cmd.Transaction = cmn_SQL.Trx
-
-            ' A failed insert shows a message with its SQL and the loop goes on. The remaining
-            ' inserts still run and commit in the same transaction.
-            For counter = 0 To sql_List.Count - 1
-                cmn_SQL.Cmd.CommandText = sql_List(counter)
-                Try
+            ' The deletes and inserts share one transaction. A failed statement shows a message
+            ' with its SQL and every delete and insert is rolled back.
+            Try
+                For counter = 0 To Delete_SQL.Count - 1
+                    cmn_SQL.Cmd.CommandText = Delete_SQL(counter)
                     cmn_SQL.Cmd.ExecuteNonQuery()
-                Catch ex As Exception
-                    MsgBox("Error Saving Config : " & ex.Message & cmn_SQL.Cmd.CommandText)
-                End Try
-            Next
+                Next
 
-            cmn_SQL.Trx.Commit()
-            cmn_SQL.Conn.Close()
+                For counter = 0 To sql_List.Count - 1
+                    cmn_SQL.Cmd.CommandText = sql_List(counter)
+                    cmn_SQL.Cmd.ExecuteNonQuery()
+                Next
+
+                cmn_SQL.Trx.Commit()
+            Catch ex As Exception
+                Save_Failed = True
+                MsgBox("Error Saving Config : " & ex.Message & cmn_SQL.Cmd.CommandText)
+                cmn_SQL.Trx.Rollback()
+            Finally
+                cmn_SQL.Conn.Close()
+            End Try
         End If
 
         ' Disposed on both paths, whether the connection opened or not.
@@ -631,8 +631,10 @@ Partial Module Main_Module
         Cmn_NonSQL.Save_File_In_Comm_Folder(Config.Common.Comm_Folder)
 
 
-        ' Cleared on every path, including a failed connection or failed inserts.
-        Configuration_Change = False
+        ' Cleared on every path except a failed database write, which is rolled back.
+        If Not Save_Failed Then
+            Configuration_Change = False
+        End If
     End Sub
 
 #End Region
