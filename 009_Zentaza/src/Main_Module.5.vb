@@ -80,7 +80,7 @@ Partial Module Main_Module
             ' Unlike the address and file rules, the cell rules uncheck options on the form and
             ' show the message at once, and apply only when Blister_Limit_Meds is above 1.
             Form1.Cells_Imprint.Checked = False
-            Form1.Cells_Mfg.Checked = False : Form1.Cells_RX.Checked = False
+            Form1.Cells_Mfg.Checked = False : Form1.Cells_RX.Checked = False : Form1.Cells_Presc.Checked = False
             Not_Ok_Msg = "Imprint / Manufacturer / RxNo / Prescriber can not be used with Expiry and/or Batch in Cells"
             MsgBox(Not_Ok_Msg)
         ElseIf (Form1.Cells_Imprint.Checked And Form1.Cells_Mfg.Checked) And Form1.Blister_Limit_Meds.Value > 1 Then
