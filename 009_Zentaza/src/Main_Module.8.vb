@@ -90,7 +90,9 @@ Partial Module Main_Module
 
                     If Config.Common.Intake_Times(I).Int_Name = Form1.Intake_Name.SelectedItem Then
 
-                        If Config.Common.Intake_Times(I).Defaut Then
+                        Dim Was_Default As Boolean = Config.Common.Intake_Times(I).Defaut
+                        Config.Common.Intake_Times.RemoveAt(I)
+                        If Was_Default AndAlso Config.Common.Intake_Times.Count > 0 Then
                             ' When the removed entry is the default, the default flag moves to the
                             ' first entry. That entry is read out, changed and put back at index
                             ' 0, so the list order is kept.
@@ -99,7 +101,6 @@ Partial Module Main_Module
                             Config.Common.Intake_Times.RemoveAt(0)
                             Config.Common.Intake_Times.Insert(0, Default_Change)
                         End If
-                        Config.Common.Intake_Times.RemoveAt(I)
                         Exit For
                     End If
                 Next
