@@ -304,9 +304,9 @@ Partial Module Main_Module
         If nw.Trim.Length > 0 Then
 
             For J = 0 To Config.Common.Facilities.Count - 1
-                ' The duplicate check is exact: an ID differing only in case or spaces counts as
-                ' new.
-                If Config.Common.Facilities(J).Facility_ID = nw Then
+                ' The duplicate check ignores case and surrounding spaces, like the match in
+                ' Adjust_to_Facility_Schedule.
+                If Config.Common.Facilities(J).Facility_ID.Trim.ToUpper = nw.Trim.ToUpper Then
                     found = True
                 End If
             Next
