@@ -67,6 +67,7 @@ Public Class New_Color_Set
         ColorDialog1.AnyColor = True
         ColorDialog1.SolidColorOnly = False
         ColorDialog1.FullOpen = True
+        Set_Buttons()
     End Sub
 
     Private Sub AM_Sel_Click(sender As System.Object, e As System.EventArgs) Handles AM_Sel.Click
