@@ -4,11 +4,12 @@ Imports System.Collections.Generic
 Imports Common_Module
 Public Class New_Language
     Private Sub Set_Buttons()
-        ' OK is enabled only when all six captions are non-blank, a real item is selected, and
-        ' Err_Msg is empty.
+        ' OK is enabled only when all six captions are non-blank, a real item is selected,
+        ' Err_Msg is empty, and any shown name boxes are filled.
         If AM.Text.Trim.Length < 1 Or PM.Text.Trim.Length < 1 Or SP.Text.Trim.Length < 1 Or _
             HS.Text.Trim.Length < 1 Or unused.Text.Trim.Length < 1 Or _
-            PRN.Text.Trim.Length < 1 Or Lang.SelectedIndex = 0 Or Err_Msg.Text.Trim.Length > 0 Then
+            PRN.Text.Trim.Length < 1 Or Lang.SelectedIndex = 0 Or Err_Msg.Text.Trim.Length > 0 Or _
+            (Lng_Name.Visible And (Lng_Name.Text.Trim.Length <= 3 Or Abbrev_Name.Text.Trim.Length < 2)) Then
             OK_Button.Enabled = False
         Else
             OK_Button.Enabled = True
@@ -122,7 +123,8 @@ Public Class New_Language
                 Try
                     ' A failed lookup falls back to the untranslated term, so the list keeps one
                     ' entry per term in the same order.
-                    Output.Add(CType(Zentaza_SQL_Connection.Cmd.ExecuteScalar, String))
+                    Dim Result As Object = Zentaza_SQL_Connection.Cmd.ExecuteScalar
+                    If Result Is Nothing Then Output.Add(terms(x)) Else Output.Add(CType(Result, String))
                 Catch ex As Exception
                     Output.Add(terms(x))
                 End Try
@@ -151,7 +153,9 @@ Public Class New_Language
             Next
             Dim output As New List(Of String)
             If Abbrev.Trim.Length > 0 Then
+                Err_Msg.Text = ""
                 output.AddRange(Translate(Terms, Abbrev))
+                If output.Count = 0 Then output.AddRange(Terms)
                 AM.Text = output(0)
                 ' ProperCase capitalises each word, so "as needed" becomes "As Needed".
                 AM.Text = StrConv(AM.Text, VbStrConv.ProperCase)
@@ -165,6 +169,7 @@ Public Class New_Language
                 PRN.Text = StrConv(PRN.Text, VbStrConv.ProperCase)
                 unused.Text = output(5)
                 unused.Text = StrConv(unused.Text, VbStrConv.ProperCase)
+                Set_Buttons()
             Else
                 AM.Text = ""
                 PM.Text = ""
