@@ -125,9 +125,9 @@ Public Class SQL_Query
                 Else
                     Try
                         ' The count query reuses everything from the first FROM to the end,
-                        ' upper-cased: "select a from t where x=1" becomes "SELECT COUNT(*) FROM T
-                        ' WHERE X=1". A SELECT with no FROM throws here and ends in the Catch.
-                        CmdText_count = "SELECT COUNT(*) " & CmdText.ToUpper.Substring(CmdText.ToUpper.IndexOf("FROM"), CmdText.Length - CmdText.ToUpper.IndexOf("FROM"))
+                        ' as typed: "select a from t where x=1" becomes "SELECT COUNT(*) from t
+                        ' where x=1". A SELECT with no FROM throws here and ends in the Catch.
+                        CmdText_count = "SELECT COUNT(*) " & CmdText.Substring(CmdText.ToUpper.IndexOf("FROM"), CmdText.Length - CmdText.ToUpper.IndexOf("FROM"))
                         DB.Cmd.CommandText = CmdText_count
                         Row_Count_Begin = DB.Cmd.ExecuteScalar
                         ' Capping at the row limit lets the bar reach 100 when reading stops at
@@ -199,12 +199,12 @@ Public Class SQL_Query
 
 
                     For Col_Idx = 0 To DB.Rdr.FieldCount - 1
-                        ' Values that parse as dates, other than String and Single, are rewritten
+                        ' Values that parse as dates, other than String, Single, Double and Decimal, are rewritten
                         ' in year-month-day order. The precision comes from the length of the
                         ' provider's text: up to 10 characters gives the date only, up to 15
                         ' minutes, up to 19 seconds, and up to 23 hundredths. Longer text is kept
                         ' as it is.
-                        If IsDate(DB.Rdr(Col_Idx).ToString) And Not (DB.rdr(Col_Idx).GetType.Equals(GetType(String))) And Not (DB.rdr(Col_Idx).GetType.Equals(GetType(System.Single))) Then
+                        If IsDate(DB.Rdr(Col_Idx).ToString) And Not (DB.rdr(Col_Idx).GetType.Equals(GetType(String))) And Not (DB.rdr(Col_Idx).GetType.Equals(GetType(System.Single))) And Not (DB.rdr(Col_Idx).GetType.Equals(GetType(System.Double))) And Not (DB.rdr(Col_Idx).GetType.Equals(GetType(System.Decimal))) Then
                             If DB.Rdr(Col_Idx).ToString.Trim.Length <= 10 Then
                                 objArray(Col_Idx) = Format(CDate(DB.Rdr(Col_Idx).ToString), "yyyy-MM-dd")
                             ElseIf DB.Rdr(Col_Idx).ToString.Trim.Length <= 15 Then
@@ -246,9 +246,8 @@ Public Class SQL_Query
                         Result_Grid.Columns(Grid_Col).Width = 200
                     End If
                 Next Grid_Col
-                ' This shows the pre-count, capped at the limit, not the rows read. It is -1 if
-                ' the count failed and 1 for COUNT( queries.
-                Row_Affected.Text = Row_Count_Begin.ToString
+                ' This shows the rows actually read into the grid.
+                Row_Affected.Text = Row_Count.ToString
                 TabControl1.SelectedIndex = 1
             Else
                 Try
@@ -358,7 +357,7 @@ Close_Conn:
             Local_DB.Rdr.Close()
             ' Drops the comma after the last column.
             FLDS_Txt = FLDS_Txt.TrimEnd(",") & ")" & vbCrLf
-            FLDS_Txt &= "VALUES ()"
+            FLDS_Txt &= "VALUES (" & Values_Txt.Trim.TrimEnd(",") & ")"
 
             Local_DB.Conn.Close()
         End If
@@ -449,9 +448,13 @@ Close_Conn:
                             FLDS_Txt &= " DEFAULT " & Local_DB.Rdr(3).ToString
                         End If
                     Else
-                        ' When a width is set the default is always quoted, which gives DEFAULT ''
+                        ' When a width is set a default other than NULL is quoted, which gives DEFAULT ''
                         ' when it is blank.
-                        FLDS_Txt &= " DEFAULT '" & Local_DB.Rdr(3).ToString & "'"
+                        If Local_DB.Rdr(3).ToString.Trim.ToUpper = "NULL" Then
+                            FLDS_Txt &= " DEFAULT NULL"
+                        Else
+                            FLDS_Txt &= " DEFAULT '" & Local_DB.Rdr(3).ToString & "'"
+                        End If
                     End If
                 End If
 
