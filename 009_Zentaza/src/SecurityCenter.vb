@@ -53,6 +53,7 @@ Public Class SecurityCenter
             param = Split(User_TV.SelectedNode.Text, "(", , CompareMethod.Binary)
             Dim usr_cls As Users_Struc = Get_User_Info(param(0).Trim())
             Dim rol_cls As Roles_Struc = Get_Role_Info(Role1_LB.SelectedItem.ToString)
+            Dim saved As Boolean = False
             If rol_cls.Role_Id > 0 And usr_cls.User_Id > 0 Then
                 Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
                 If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
@@ -64,6 +65,7 @@ Public Class SecurityCenter
                     Sql_cls.Cmd.Parameters.AddWithValue("@userid", usrProfile.pUserProfile.Logon_User_Id)
                     Try
                         Sql_cls.Cmd.ExecuteNonQuery()
+                        saved = True
                         ' commit connection
                         Sql_cls.Conn.Close()
                     Catch ex As Exception
@@ -71,6 +73,7 @@ Public Class SecurityCenter
                     End Try
                 End If
                 Sql_cls.Dispose()
+                If Not saved Then Exit Sub
 
                 Dim a As New User_By_Roles_Struc
                 a.User_Id = usr_cls.User_Id
@@ -124,6 +127,7 @@ Public Class SecurityCenter
         If Valid_User_creation() Then
             Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
             Dim next_user_id As Integer = 0
+            Dim saved As Boolean = False
             If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
                 Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
                 Sql_cls.Cmd.CommandText = "SELECT MAX(USER_ID) FROM USERS "
@@ -135,6 +139,8 @@ Public Class SecurityCenter
                     next_user_id += 1
                 Catch ex As Exception
                     MsgBox("Database Error : " & ex.Message)
+                    Sql_cls.Dispose()
+                    Exit Sub
                 End Try
                 Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
                 Sql_cls.Cmd.CommandText = "INSERT INTO USERS (USER_ID, LOGON_USER_ID, USER_NAME, PASSWORD, NEW_FLG, KEEP_FLG, EMAIL_ADDR, LAST_TMST, MOD_USERID) VALUES("
@@ -150,11 +156,16 @@ Public Class SecurityCenter
                 Sql_cls.Cmd.Parameters.AddWithValue("@mod_userid", usrProfile.pUserProfile.Logon_User_Id)
                 Try
                     Sql_cls.Cmd.ExecuteNonQuery()
+                    saved = True
                     ' commit connection
                     Sql_cls.Conn.Close()
                 Catch ex As Exception
                     MsgBox("Database Error : " & ex.Message)
                 End Try
+            End If
+            If Not saved Then
+                Sql_cls.Dispose()
+                Exit Sub
             End If
             Dim u As New Users_Struc
             u.User_Id = next_user_id
@@ -640,6 +651,7 @@ Label1:
         param = Split(uNode.Text, "(", , CompareMethod.Binary)
         Dim usr_cls As Users_Struc = Get_User_Info(param(0).Trim())
         Dim rol_cls As Roles_Struc = Get_Role_Info(User_TV.SelectedNode.Text)
+        Dim saved As Boolean = False
         If rol_cls.Role_Id > 0 And usr_cls.User_Id > 0 Then
             Dim Sql_cls As New SQL_Cls.SQL_Connectors(1)
             If Common.OpenConnection2(Sql_cls.Conn, Common.SECURITY_DB, True, False) Then
@@ -649,6 +661,7 @@ Label1:
                 Sql_cls.Cmd.CommandText &= " AND ROLE_ID = " & rol_cls.Role_Id.ToString
                 Try
                     Sql_cls.Cmd.ExecuteNonQuery()
+                    saved = True
                     ' commit connection
                     Sql_cls.Conn.Close()
                 Catch ex As Exception
@@ -656,6 +669,7 @@ Label1:
                 End Try
             End If
             Sql_cls.Dispose()
+            If Not saved Then Exit Sub
             Dim a As New User_By_Roles_Struc
             For i As Integer = 0 To User_Roles_lst.Count - 1
                 a = User_Roles_lst(i)
@@ -1013,6 +1027,7 @@ Label2:
             Sql_cls.Cmd = Sql_cls.Conn.CreateCommand
             Sql_cls.Trx = Sql_cls.Conn.BeginTransaction
             Sql_cls.Cmd.Transaction = Sql_cls.Trx
+            Try
             Sql_cls.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM = 'SECURITY USE' "
             Sql_cls.Cmd.ExecuteNonQuery()
             Sql_cls.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM = 'SECURITY AUTO_LOGOFF' "
@@ -1021,7 +1036,6 @@ Label2:
             Sql_cls.Cmd.ExecuteNonQuery()
             Sql_cls.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM LIKE 'PASSWORD %' "
             Sql_cls.Cmd.ExecuteNonQuery()
-            Sql_cls.Trx.Commit()
             Sql_cls.Cmd.CommandText = "INSERT INTO CMN_CONFIG  (ITEM, VALUECHAR, VALUEINT, KEEP) "
             Sql_cls.Cmd.CommandText &= " VALUES ('SECURITY USE','" & Me.Use_Security.Checked.ToString & "',0,'Y')"
             Sql_cls.Cmd.ExecuteNonQuery()
@@ -1060,6 +1074,11 @@ Label2:
             Sql_cls.Cmd.CommandText = "INSERT INTO CMN_CONFIG  (ITEM, VALUECHAR, VALUEINT, KEEP) "
             Sql_cls.Cmd.CommandText &= " VALUES ('PASSWORD CONSECUTIVE',''," & Me.Num_Consec.Value.ToString & ",'Y')"
             Sql_cls.Cmd.ExecuteNonQuery()
+            Sql_cls.Trx.Commit()
+            Catch ex As Exception
+                Sql_cls.Trx.Rollback()
+                MsgBox("Database Error : " & ex.Message)
+            End Try
             Sql_cls.Conn.Close()
         End If
         Sql_cls.Dispose()
@@ -1081,7 +1100,7 @@ Label2:
             MsgBox("Please enter a User Name")
             UserName_TB.Focus()
             result = False
-        ElseIf Userid2_TB.Text.Trim = "Zentaza" Or Userid2_TB.Text.Trim = "ADMIN" Or Userid2_TB.Text.Trim = "Public" Then
+        ElseIf Userid2_TB.Text.Trim.ToUpper = "ZENTAZA" Or Userid2_TB.Text.Trim.ToUpper = "ADMIN" Or Userid2_TB.Text.Trim.ToUpper = "PUBLIC" Then
             MsgBox("ZENTAZA, ADMIN and Public are reserved. Please enter another Logon User Id. ")
             Userid2_TB.Focus()
             result = False
@@ -1141,7 +1160,7 @@ Label2:
 
     Private Sub Email_TB_TextChanged(sender As Object, e As EventArgs) Handles Email_TB.TextChanged
         If Me.Email_TB.Text.Trim.Length > 0 Then
-            If Regex.IsMatch(Me.Email_TB.Text, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}\b") Then
+            If Regex.IsMatch(Me.Email_TB.Text, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,}\b") Then
                 Me.Email_TB.BackColor = Color.White
             Else
                 Me.Email_TB.BackColor = Color.Coral
@@ -1151,9 +1170,13 @@ Label2:
     End Sub
 
     Private Sub Userid2_TB_TextChanged(sender As Object, e As EventArgs) Handles Userid2_TB.TextChanged
-        Userid2_TB.Text = Userid2_TB.Text.Replace(" ", "")
+        If Userid2_TB.Text.Contains(" ") Then
+            Dim caretPos As Integer = Userid2_TB.Text.Substring(0, Userid2_TB.SelectionStart).Replace(" ", "").Length
+            Userid2_TB.Text = Userid2_TB.Text.Replace(" ", "")
+            Userid2_TB.SelectionStart = caretPos
+        End If
         If Me.Userid2_TB.Text.Length > 0 Then
-            If Regex.IsMatch(Userid2_TB.Text, "[A-Za-z0-9]{2,30}") Then
+            If Regex.IsMatch(Userid2_TB.Text, "^[A-Za-z0-9]{2,30}$") Then
                 Userid2_TB.BackColor = Color.White
             Else
                 Userid2_TB.BackColor = Color.Coral
@@ -1163,9 +1186,9 @@ Label2:
     End Sub
 
     Public Sub Set_Create_Button()
-        If Not Regex.IsMatch(Userid2_TB.Text, "[A-Za-z0-9]{2,30}") Or Me.UserName_TB.Text.Trim.Length = 0 Then
+        If Not Regex.IsMatch(Userid2_TB.Text, "^[A-Za-z0-9]{2,30}$") Or Me.UserName_TB.Text.Trim.Length = 0 Then
             Me.Create_User_Btn.Enabled = False
-        ElseIf Me.Email_TB.Text.Trim.Length > 0 And Not Regex.IsMatch(Me.Email_TB.Text, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}\b") Then
+        ElseIf Me.Email_TB.Text.Trim.Length > 0 And Not Regex.IsMatch(Me.Email_TB.Text, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,}\b") Then
             Me.Create_User_Btn.Enabled = False
         Else
             Me.Create_User_Btn.Enabled = True
@@ -1246,7 +1269,7 @@ Label2:
             Sql_cls.Cmd.CommandText &= "WHERE A.USER_ID > 3 "
             Sql_cls.Cmd.CommandText &= "AND FUNC_NAME IN ('LOGON','CONFIGURATION','MANAGE_SECURITY') "
             Sql_cls.Cmd.CommandText &= "GROUP BY A.USER_ID "
-            Sql_cls.Cmd.CommandText &= "HAVING COUNT(*) >= 3 "
+            Sql_cls.Cmd.CommandText &= "HAVING COUNT(DISTINCT D.FUNC_NAME) >= 3 "
             Try
                 Sql_cls.Rdr = Sql_cls.Cmd.ExecuteReader()
                 While Sql_cls.Rdr.Read
