@@ -74,6 +74,8 @@ Public Class Static_WSID
         Else
             message.Attachments.Dispose()
         End If
+        message.Dispose()
+        DirectCast(Sender, SmtpClient).Dispose()
         Msg.Visible = False
         Send_Mail.Enabled = True
     End Sub
@@ -134,7 +136,11 @@ Public Class Static_WSID
             ' handler.
             Mail_Client.SendAsync(message, userState)
         Catch ex As SmtpException
-
+            MsgBox("Error Sending info to Zentaza : " + ex.Message + vbCrLf + vbCrLf + "Please copy to Clipboard and send email to support@helpdesk.example")
+            message.Dispose()
+            Mail_Client.Dispose()
+            Msg.Visible = False
+            Send_Mail.Enabled = True
         End Try
 
     End Sub
