@@ -36,9 +36,6 @@ Public Class Thread_BAA
             DataStream = Response.GetResponseStream
             Reader = New StreamReader(DataStream)
             Dim data As String = Reader.ReadToEnd
-            DataStream.Close()
-            Reader.Close()
-            Response.Close()
             Request.Abort()
             ' The event reports Valid_Call, so False here means the server answered but did not
             ' accept the call.
@@ -58,6 +55,10 @@ Public Class Thread_BAA
             ' failure while no response is recorded.
             BAA_Timer_Count = BAA_Timer_Max_Count + 1
             Exit Sub
+        Finally
+            If Reader IsNot Nothing Then Reader.Close()
+            If DataStream IsNot Nothing Then DataStream.Close()
+            If Response IsNot Nothing Then Response.Close()
         End Try
     End Sub
     Private Sub Send_it_Key() Handles Key_client.OnSessionOpen
@@ -65,7 +66,7 @@ Public Class Thread_BAA
         If Not Key_client.SendBinaryMessage(outMsg) Then
             Log_Events.Add("Error sending BAA Socket")
             RaiseEvent BAA_Success(False)
-            Common_Module.Common.Delete_Local_Web_Error(ThreadName)
+            Common_Module.Common.Save_Local_Web_Error(ThreadName, System.Reflection.MethodBase.GetCurrentMethod.Name, "", "Socket Fail")
             Key_client.CloseSession()
         End If
         ' Zeroes the encoded request, which carries the pharmacy identity, whether or not the send
@@ -158,9 +159,12 @@ Public Class Thread_BAA
                 DataStream.Write(byteArray, 0, byteArray.Length)
                 DataStream.Close()
                 Request.BeginGetResponse(New AsyncCallback(AddressOf BAA_Call_Completed), Key_AsyncState)
+                Key_Timer.Start()
             Catch webex As Net.WebException
                 Common_Module.Common.Save_Local_Web_Exception(ThreadName, System.Reflection.MethodBase.GetCurrentMethod.Name, webex, Config.Common.Zentaza_Service_URL)
                 Log_Events.Add("Error sending BAA on " & Config.Common.Zentaza_Service_URL & " : " & webex.Message)
+                BAA_Timer_Count = BAA_Timer_Max_Count
+                RaiseEvent BAA_Success(False)
             Catch ex As Exception
                 Log_Events.Add("Error sending BAA on " & Config.Common.Zentaza_Service_URL & " : " & ex.Message)
                 BAA_Timer_Count = BAA_Timer_Max_Count
@@ -181,6 +185,8 @@ Public Class Thread_BAA
             BAA_Timer_Count += 1
             If BAA_Timer_Count >= BAA_Timer_Max_Count Then
                 RaiseEvent BAA_Success(False)
+            Else
+                Key_Timer.Start()
             End If
         End If
     End Sub
