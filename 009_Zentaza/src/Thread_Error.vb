@@ -98,20 +98,30 @@ Public Class Thread_Error
         If DB_Did_Open = True Then
             ' Both deletes share one transaction, so either both tables are pruned or neither is.
             SQLite_Conn.Trx = SQLite_Conn.Conn.BeginTransaction
-            SQLite_Conn.Cmd.Transaction = SQLite_Conn.Trx
-            SQLite_Conn.Cmd.CommandText = "DELETE FROM WEB_ERROR" & _
-                " WHERE CNT > 1" & _
-                " AND TO_TSTMP <= @max_date"
-            SQLite_Conn.Cmd.Parameters.Clear()
-            SQLite_Conn.Cmd.Parameters.AddWithValue("@max_date", Max_Web_Date)
-            SQLite_Conn.Cmd.ExecuteNonQuery()
-            SQLite_Conn.Cmd.CommandText = "DELETE FROM OTH_ERROR" & _
-                " WHERE TO_TSTMP <= @max_date"
-            SQLite_Conn.Cmd.Parameters.Clear()
-            SQLite_Conn.Cmd.Parameters.AddWithValue("@max_date", Max_Oth_Date)
-            SQLite_Conn.Cmd.ExecuteNonQuery()
-            SQLite_Conn.Cmd.Parameters.Clear()
-            SQLite_Conn.Trx.Commit()
+            Try
+                SQLite_Conn.Cmd.Transaction = SQLite_Conn.Trx
+                SQLite_Conn.Cmd.CommandText = "DELETE FROM WEB_ERROR" & _
+                    " WHERE CNT > 1" & _
+                    " AND TO_TSTMP <= @max_date"
+                SQLite_Conn.Cmd.Parameters.Clear()
+                SQLite_Conn.Cmd.Parameters.AddWithValue("@max_date", Max_Web_Date)
+                SQLite_Conn.Cmd.ExecuteNonQuery()
+                SQLite_Conn.Cmd.CommandText = "DELETE FROM OTH_ERROR" & _
+                    " WHERE TO_TSTMP <= @max_date"
+                SQLite_Conn.Cmd.Parameters.Clear()
+                SQLite_Conn.Cmd.Parameters.AddWithValue("@max_date", Max_Oth_Date)
+                SQLite_Conn.Cmd.ExecuteNonQuery()
+                SQLite_Conn.Cmd.Parameters.Clear()
+                SQLite_Conn.Trx.Commit()
+            Catch ex As Exception
+                Try
+                    SQLite_Conn.Trx.Rollback()
+                Catch
+                End Try
+                SQLite_Conn.Conn.Close()
+                SQLite_Conn.Dispose()
+                Throw
+            End Try
             SQLite_Conn.Cmd.CommandText = "SELECT COUNT(*) FROM WEB_ERROR "
             web_cnt += SQLite_Conn.Cmd.ExecuteScalar
             SQLite_Conn.Cmd.CommandText = "SELECT COUNT(*) FROM OTH_ERROR "
@@ -151,6 +161,10 @@ Public Class Thread_Error
             End If
         Catch ex As Exception
             Log_Events.Add("Error sending Errors to " & Config.Common.Zentaza_Service_URL & " : " & ex.Message)
+            If Reader IsNot Nothing Then Reader.Close()
+            If DataStream IsNot Nothing Then DataStream.Close()
+            If Response IsNot Nothing Then Response.Close()
+            If TypeOf ex Is WebException AndAlso CType(ex, WebException).Response IsNot Nothing Then CType(ex, WebException).Response.Close()
         End Try
         ' Always reached, so the event log gets written whether the send worked or not.
         Dispose()
@@ -179,6 +193,7 @@ Public Class Thread_Error
             Request.BeginGetResponse(AddressOf Error_Completed, AsyncState)
         Catch ex As Exception
             Log_Events.Add("Error sending Errors to " & Config.Common.Zentaza_Service_URL & " : " & ex.Message)
+            Dispose()
         End Try
     End Sub
 
