@@ -69,11 +69,13 @@ Public Class View_Log_Search_Dlg
 
             Con2.Conn.Close()
 
+        Else
+            Res = ""
         End If
 
         Con2.Dispose()
 
-        ' When the query ran and matched no rows, Res is empty here.
+        ' When the connection did not open, or the query matched no rows, Res is empty here.
         If Res.Trim.Length = 0 Then
             MsgBox("No Logs found for your Criterias")
             Exit Sub
@@ -275,10 +277,10 @@ Public Class View_Log_Search_Dlg
     End Sub
 
     Private Sub DateTimePicker1_ValueChanged(sender As Object, e As EventArgs) Handles DateTimePicker1.ValueChanged
-        ' Mirror rule for the start picker: the end moves to one day after the start, and its
-        ' MinDate becomes the start.
+        ' Mirror rule for the start picker: the end moves to one day after the start, capped at its
+        ' MaxDate, and its MinDate becomes the start.
         If DateTimePicker2.Value < DateTimePicker1.Value Then
-            DateTimePicker2.Value = DateTimePicker1.Value.AddDays(1)
+            DateTimePicker2.Value = If(DateTimePicker1.Value.AddDays(1) > DateTimePicker2.MaxDate, DateTimePicker2.MaxDate, DateTimePicker1.Value.AddDays(1))
             DateTimePicker2.MinDate = DateTimePicker1.Value
         End If
     End Sub
