@@ -36,6 +36,7 @@ Module Stats_Module
         With Stats_Timer
 
             If Common.OpenConnection2(.Conn, Common.Stats_DataBase, True, False) Then
+                Try
                 '
                 ' Read the stats summary
                 '
@@ -96,7 +97,9 @@ Module Stats_Module
                     .Rdr.Close()
 
                 End If
+                Finally
                 .Conn.Close()
+                End Try
 
 
             End If
@@ -218,12 +221,20 @@ Public Sub Delete_Stats()
 
         Catch ex As Exception
             Common.Send_Error("Thread Stats", Config.Common.Comm_Method, ex.Message)
+        Finally
+            If Reader IsNot Nothing Then Reader.Close()
+            If DataStream IsNot Nothing Then DataStream.Close()
+            If Response IsNot Nothing Then Response.Close()
         End Try
 
         ' Dispose runs whether or not the service acknowledged.
         Me.Dispose()
 
     End Sub
+    Private Sub Response_Timeout(ByVal state As Object, ByVal timedOut As Boolean)
+        If timedOut Then DirectCast(state, System.Net.HttpWebRequest).Abort()
+    End Sub
+
     Public Sub Run_Thread_Web() Handles Thread_Web.DoWork
 
         Dim Data As String
@@ -251,10 +262,18 @@ Public Sub Delete_Stats()
                 DataStream.Write(byteArray, 0, byteArray.Length)
                 DataStream.Close()
 
-                Request.BeginGetResponse(AddressOf Message_Done, AsyncState)
+                Dim Pending As IAsyncResult = Request.BeginGetResponse(AddressOf Message_Done, AsyncState)
+                System.Threading.ThreadPool.RegisterWaitForSingleObject(Pending.AsyncWaitHandle, AddressOf Response_Timeout, Request, Request.Timeout, True)
 
             Catch ex As Exception
-
+                Common.Send_Error("Thread Stats", Config.Common.Comm_Method, ex.Message)
+                If DataStream IsNot Nothing Then
+                    Try
+                        DataStream.Close()
+                    Catch
+                    End Try
+                End If
+                Me.Dispose()
             End Try
 
         Else
