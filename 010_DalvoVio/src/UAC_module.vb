@@ -28,9 +28,7 @@ Module UAC_Module
             success = False
         End If
 
-        If AddFileSecurity(SQL_Cls.DataDir & "\News", account_name, "FullControl") Then
-            success = True
-        Else
+        If Not AddFileSecurity(SQL_Cls.DataDir & "\News", account_name, "FullControl") Then
             success = False
         End If
 
@@ -63,7 +61,7 @@ Module UAC_Module
                 Dim FileSecurity As System.Security.AccessControl.DirectorySecurity
                 FileSecurity = dInfo.GetAccessControl
                 FileSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(username, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.InheritanceFlags.ObjectInherit, System.Security.AccessControl.PropagationFlags.InheritOnly, Security.AccessControl.AccessControlType.Allow))
-                FileSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(username, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.InheritanceFlags.None, System.Security.AccessControl.PropagationFlags.InheritOnly, Security.AccessControl.AccessControlType.Allow))
+                FileSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(username, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.InheritanceFlags.None, System.Security.AccessControl.PropagationFlags.None, Security.AccessControl.AccessControlType.Allow))
                 FileSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(username, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.InheritanceFlags.ContainerInherit, System.Security.AccessControl.PropagationFlags.InheritOnly, Security.AccessControl.AccessControlType.Allow))
                 dInfo.SetAccessControl(FileSecurity)
                 robust_add = True
