@@ -7,7 +7,7 @@ Imports Common
 Imports Common.SQL_Cls
 Public Class Form1
 
-    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Long)
+    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
     Private WithEvents _Downloader As WebFileDownloader = New WebFileDownloader()
     Dim Common As New SQL_Cls(My.Application.CommandLineArgs)
     Dim Cmn_NonSQL As New Non_SQL
@@ -131,6 +131,7 @@ Public Class Form1
 
         Catch ex As Exception
             Error_Box.Items.Add("Error Downloading the latest Zentaza Package")
+            Set_buttons()
         End Try
 
     End Sub
@@ -238,6 +239,8 @@ Public Class Form1
 
                         SQL.Trx.Commit()
                     Catch ex As Exception
+                        ReturnStatus = False
+                        Error_Box.Items.Add("Error Installing the latest Med Photos : " & ex.Message)
                     End Try
 
                     SQL.Conn.Close()
