@@ -208,6 +208,7 @@ Public Class Form1
             If Proc_List(I).ProcessName.ToUpper.Contains("DISPBATCH") Then
                 Try
                     Proc_List(I).Kill()
+                    Proc_List(I).WaitForExit()
                 Catch ex As Exception
                     Error_Box.Items.Add("Error Stopping Zentaza Process")
                     Kill_zentaza = False
@@ -216,6 +217,7 @@ Public Class Form1
             If Proc_List(I).ProcessName.ToUpper.Contains("ZENTAZACONFIG") Then
                 Try
                     Proc_List(I).Kill()
+                    Proc_List(I).WaitForExit()
                 Catch ex As Exception
                     Error_Box.Items.Add("Error Stopping Zentaza Configuration Process")
                     Kill_zentaza = False
@@ -224,6 +226,7 @@ Public Class Form1
             If Proc_List(I).ProcessName.ToUpper.Contains("LTCCONFIG") Then
                 Try
                     Proc_List(I).Kill()
+                    Proc_List(I).WaitForExit()
                 Catch ex As Exception
                     Error_Box.Items.Add("Error Stopping Zentaza Configuration Process")
                     Kill_zentaza = False
@@ -232,6 +235,7 @@ Public Class Form1
             If Proc_List(I).ProcessName.ToUpper.Contains("ZENTAZA MANUAL INTERFACE") Then
                 Try
                     Proc_List(I).Kill()
+                    Proc_List(I).WaitForExit()
                 Catch ex As Exception
                     Error_Box.Items.Add("Error Stopping Zentaza Patient Profile Process")
                     Kill_zentaza = False
@@ -240,6 +244,7 @@ Public Class Form1
             If Proc_List(I).ProcessName.ToUpper.Contains("LTC_PATIENT_PROFILE") Then
                 Try
                     Proc_List(I).Kill()
+                    Proc_List(I).WaitForExit()
                 Catch ex As Exception
                     Error_Box.Items.Add("Error Stopping Zentaza Patient Profile Process")
                     Kill_zentaza = False
@@ -248,6 +253,7 @@ Public Class Form1
             If Proc_List(I).ProcessName.Trim.ToUpper = "ZENTAZA REPRINT" Then
                 Try
                     Proc_List(I).Kill()
+                    Proc_List(I).WaitForExit()
                 Catch ex As Exception
                     Error_Box.Items.Add("Error Stopping Zentaza Reprint Process")
                     Kill_zentaza = False
@@ -256,6 +262,7 @@ Public Class Form1
             If Proc_List(I).ProcessName.Trim.ToUpper = "CUSTOM_SET_MAKER" Then
                 Try
                     Proc_List(I).Kill()
+                    Proc_List(I).WaitForExit()
                 Catch ex As Exception
                     Error_Box.Items.Add("Error Stopping Zentaza Custom_Set_Maker Process")
                     Kill_zentaza = False
@@ -264,6 +271,7 @@ Public Class Form1
             If Proc_List(I).ProcessName.Trim.ToUpper = "MEDINFO_UPDATE" Then
                 Try
                     Proc_List(I).Kill()
+                    Proc_List(I).WaitForExit()
                 Catch ex As Exception
                     Error_Box.Items.Add("Error Stopping Zentaza Med Info Process")
                     Kill_zentaza = False
@@ -272,6 +280,7 @@ Public Class Form1
             If Proc_List(I).ProcessName.Trim.ToUpper = "RPTCONFIG" Then
                 Try
                     Proc_List(I).Kill()
+                    Proc_List(I).WaitForExit()
                 Catch ex As Exception
                     Error_Box.Items.Add("Error Stopping Reporting Config Process")
                     Kill_zentaza = False
@@ -280,6 +289,7 @@ Public Class Form1
             If Proc_List(I).ProcessName.Trim.ToUpper = "VISUAL_FILLER_AID" Then
                 Try
                     Proc_List(I).Kill()
+                    Proc_List(I).WaitForExit()
                 Catch ex As Exception
                     Error_Box.Items.Add("Error Stopping Visual Fill Board Process")
                     Kill_zentaza = False
@@ -288,6 +298,7 @@ Public Class Form1
             If Proc_List(I).ProcessName.Trim.ToUpper = "PICK_TO_LIGHT" Then
                 Try
                     Proc_List(I).Kill()
+                    Proc_List(I).WaitForExit()
                 Catch ex As Exception
                     Error_Box.Items.Add("Error Stopping Pick-To-Light Process")
                     Kill_zentaza = False
@@ -296,6 +307,7 @@ Public Class Form1
             If Proc_List(I).ProcessName.Trim.ToUpper = "SQL_EDITOR" Then
                 Try
                     Proc_List(I).Kill()
+                    Proc_List(I).WaitForExit()
                 Catch ex As Exception
                     Error_Box.Items.Add("Error Stopping SQL Editor")
                     Kill_zentaza = False
@@ -304,6 +316,7 @@ Public Class Form1
             If Proc_List(I).ProcessName.Trim.ToUpper = "EMAR_DISPENSER" Then
                 Try
                     Proc_List(I).Kill()
+                    Proc_List(I).WaitForExit()
                 Catch ex As Exception
                     Error_Box.Items.Add("Error Stopping Dispenser")
                     Kill_zentaza = False
@@ -312,6 +325,7 @@ Public Class Form1
             If Proc_List(I).ProcessName.Trim.ToUpper = "ZENTAZAEMARSERVER" Then
                 Try
                     Proc_List(I).Kill()
+                    Proc_List(I).WaitForExit()
                 Catch ex As Exception
                     Error_Box.Items.Add("Error Stopping eMAR Server")
                     Kill_zentaza = False
@@ -320,6 +334,7 @@ Public Class Form1
             If Proc_List(I).ProcessName.Trim.ToUpper = "DALVOVIO" Then
                 Try
                     Proc_List(I).Kill()
+                    Proc_List(I).WaitForExit()
                 Catch ex As Exception
                     Error_Box.Items.Add("Error Stopping Server Task")
                     Kill_zentaza = False
@@ -328,16 +343,20 @@ Public Class Form1
         Next
 
         Try
-            Dim MyService As New System.ServiceProcess.ServiceController("Zentaza_Service")
-            If MyService.Status.Equals(ServiceProcess.ServiceControllerStatus.Running) Or MyService.Status.Equals(ServiceProcess.ServiceControllerStatus.StartPending) Then
-                MyService.Stop()
-            End If
-        Catch ex As Exception
-            Try
-                Dim MyService As New System.ServiceProcess.ServiceController("ZentazaService")
+            Using MyService As New System.ServiceProcess.ServiceController("Zentaza_Service")
                 If MyService.Status.Equals(ServiceProcess.ServiceControllerStatus.Running) Or MyService.Status.Equals(ServiceProcess.ServiceControllerStatus.StartPending) Then
                     MyService.Stop()
+                    MyService.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped)
                 End If
+            End Using
+        Catch ex As Exception
+            Try
+                Using MyService As New System.ServiceProcess.ServiceController("ZentazaService")
+                    If MyService.Status.Equals(ServiceProcess.ServiceControllerStatus.Running) Or MyService.Status.Equals(ServiceProcess.ServiceControllerStatus.StartPending) Then
+                        MyService.Stop()
+                        MyService.WaitForStatus(ServiceProcess.ServiceControllerStatus.Stopped)
+                    End If
+                End Using
             Catch ex2 As Exception
             End Try
         End Try
