@@ -192,12 +192,13 @@ Public Class RunningApp
         Next index
         If runn_flag = True Then
             Me.Close()
+            Exit Sub
         End If
         Timer1.Start()
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        Dim temp_process As Process
+        Dim temp_process As Process = Nothing
         For index As Integer = 0 To Running_Apps.Count - 1
             If Running_Apps(index).Running = True Then
                 Try
@@ -208,6 +209,11 @@ Public Class RunningApp
                     temp_process.Kill()
                 Catch ex As Exception
 
+                Finally
+                    If temp_process IsNot Nothing Then
+                        temp_process.Dispose()
+                        temp_process = Nothing
+                    End If
                 End Try
             End If
 
