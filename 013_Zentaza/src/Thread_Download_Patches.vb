@@ -25,6 +25,7 @@ Public Class Thread_Download_Patches
 	Private Patch_Check_Completed As Boolean = False
 	Private Patch_Timer_Count As Integer = 0
 	Private Patch_Timer_Max_Count As Integer = 30
+	Private Patch_Lock As New Object
 
 	Private WithEvents Patch_BS_Client As New pritaNex.FileClient
 	Private AsyncState As Object
@@ -134,6 +135,8 @@ Public Class Thread_Download_Patches
 		Dim Patch_Array() As String
 		Dim look_for As Integer
 
+		Patch_Find_Timer.Stop()
+
 		'Ok Lets search for patches next
 
 		'Lets See if any Patch Returned
@@ -190,6 +193,7 @@ Public Class Thread_Download_Patches
 			Next
 		End If
 
+		If Not Try_Complete() Then Return
 		RaiseEvent Find_Good()
 		Dispose()
 	End Sub
@@ -206,10 +210,20 @@ Public Class Thread_Download_Patches
 
 	Public Sub Patch_Find_Fail(ByVal Return_Struc As Xmit_Stats_Data_Struc)
 
+		If Not Try_Complete() Then Return
+		Patch_Find_Timer.Stop()
 		RaiseEvent Find_Fail(Return_Struc.Return_Msg)
 		Dispose()
 
 	End Sub
+
+	Private Function Try_Complete() As Boolean
+		SyncLock Patch_Lock
+			If Patch_Check_Completed Then Return False
+			Patch_Check_Completed = True
+			Return True
+		End SyncLock
+	End Function
 
 	Public Event Find_Progress()
 	Public Event Find_Fail(ByVal Msg As String)
@@ -262,6 +276,11 @@ Public Class Thread_Download_Patches
 
 
 		Catch ex As Exception
+			If Reader IsNot Nothing Then Reader.Close()
+			If DataStream IsNot Nothing Then DataStream.Close()
+			If Response IsNot Nothing Then Response.Close()
+			Xmit_Stats.Return_Msg = "Error Reading Web Service Response :  " & ex.Message
+			Xmit_Stats.Processed_Ok = False
 			Patch_Find_Fail(Xmit_Stats)
 		End Try
 
@@ -345,7 +364,10 @@ Public Class Thread_Download_Patches
 		Data_Sent = System.Text.Encoding.ASCII.GetBytes(Return_Stats_Msg(Xmit_Stats))
 		If Not Patch_BS_Client.SendBinaryMessage(Data_Sent) Then
 			Send_Stats_Struc.Return_Msg = "Error sending Data to Server"
-			Stats_Session_Rejected()
+			Patch_BS_Client.CloseSession()
+			Xmit_Stats.Return_Msg = Send_Stats_Struc.Return_Msg
+			Xmit_Stats.Processed_Ok = False
+			Patch_Find_Fail(Xmit_Stats)
 		End If
 	End Sub
 
@@ -390,6 +412,7 @@ Public Class Thread_Download_Patches
 			If disposing Then
 				Thread_Web.Dispose()
 				Thread_Socket.Dispose()
+				Patch_Find_Timer.Dispose()
 
 			End If
 		End If
