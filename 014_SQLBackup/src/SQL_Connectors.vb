@@ -68,6 +68,7 @@ Public Class SQL_Connectors
                         ' Every failure on this path returns False with no message, even when
                         ' User_Msg is True.
                         Try
+                            If Conn.State <> ConnectionState.Closed Then Conn.Close()
                             Conn.SetPassword("")
                             Conn.Open()
                             Return True
