@@ -9,6 +9,7 @@ Public Class SQLiteScript : Implements IDisposable
         Dim Rows As Integer = 0
 
         ' Each call builds a new command on the shared connection, which must already be open.
+        If SQL.Cmd IsNot Nothing Then SQL.Cmd.Dispose()
         SQL.Cmd = SQL.Conn.CreateCommand
         SQL.Cmd.CommandText = Query
         Try
@@ -38,6 +39,8 @@ Public Class SQLiteScript : Implements IDisposable
     Protected Overridable Sub Dispose(disposing As Boolean)
         If Not Me.disposedValue Then
             If disposing Then
+                If SQL.Cmd IsNot Nothing Then SQL.Cmd.Dispose()
+                SQL.Cmd = Nothing
             End If
         End If
         Me.disposedValue = True
