@@ -81,15 +81,21 @@ Public Class Main
             Dim SQL As New SQL_Connectors.MySQL_Connectors(1)
             ' If the connection cannot be opened, no file is written and nothing is raised. The
             ' caller only sees that no progress events arrived.
-            If SQL_SCChain.Open_MySQL(SQL.Conn, DB, SQL_Auth) = True Then
-                SQL.Cmd = SQL.Conn.CreateCommand
-                DBMS.Command = SQL.Cmd
-                DBMS.ExportToFile(filePath)
-                SQL.Conn.Close()
-            End If
-            ' This is reached only when ExportToFile returns normally. On an exception the Using
-            ' block still disposes DBMS.
-            SQL.Dispose()
+            Try
+                If SQL_SCChain.Open_MySQL(SQL.Conn, DB, SQL_Auth) = True Then
+                    SQL.Cmd = SQL.Conn.CreateCommand
+                    DBMS.Command = SQL.Cmd
+                    Try
+                        DBMS.ExportToFile(filePath)
+                    Finally
+                        SQL.Conn.Close()
+                    End Try
+                End If
+            Finally
+                ' This runs even when ExportToFile throws. On an exception the Using
+                ' block still disposes DBMS.
+                SQL.Dispose()
+            End Try
             ''----------------------------------------------------------------------------------
             RemoveHandler DBMS.ExportProgressChanged, AddressOf Report_MySQL_Export_Progress
         End Using
@@ -130,14 +136,20 @@ Public Class Main
             ''----------------------------------------------------------------------------------
             Dim SQL_SCChain As New SQL_Connectors
             Dim SQL As New SQL_Connectors.MySQL_Connectors(1)
-            If SQL_SCChain.Open_MySQL(SQL.Conn, DB, SQL_Auth) = True Then
-                SQL.Cmd = SQL.Conn.CreateCommand
-                DBMS.Command = SQL.Cmd
-                ' Version is passed through unchanged and is not checked here.
-                Import_MySqlFile = DBMS.ImportFromFile(Version, filePath)
-                SQL.Conn.Close()
-            End If
-            SQL.Dispose()
+            Try
+                If SQL_SCChain.Open_MySQL(SQL.Conn, DB, SQL_Auth) = True Then
+                    SQL.Cmd = SQL.Conn.CreateCommand
+                    DBMS.Command = SQL.Cmd
+                    ' Version is passed through unchanged and is not checked here.
+                    Try
+                        Import_MySqlFile = DBMS.ImportFromFile(Version, filePath)
+                    Finally
+                        SQL.Conn.Close()
+                    End Try
+                End If
+            Finally
+                SQL.Dispose()
+            End Try
             ''----------------------------------------------------------------------------------
             RemoveHandler DBMS.ImportProgressChanged, AddressOf Report_MySQL_Import_Progress
         End Using
@@ -183,13 +195,19 @@ Public Class Main
             Dim SQL_SCChain As New SQL_Connectors
             Dim SQL As New SQL_Connectors.SQLite_Connectors(1)
             ' Passing True for User_Msg means some open failures show a message box to the user.
-            If SQL_SCChain.Open_Sqlite(SQL.Conn, DB, True, True) = True Then
-                SQL.Cmd = SQL.Conn.CreateCommand
-                DBMS.Command = SQL.Cmd
-                DBMS.ExportToFile(filePath)
-                SQL.Conn.Close()
-            End If
-            SQL.Dispose()
+            Try
+                If SQL_SCChain.Open_Sqlite(SQL.Conn, DB, True, True) = True Then
+                    SQL.Cmd = SQL.Conn.CreateCommand
+                    DBMS.Command = SQL.Cmd
+                    Try
+                        DBMS.ExportToFile(filePath)
+                    Finally
+                        SQL.Conn.Close()
+                    End Try
+                End If
+            Finally
+                SQL.Dispose()
+            End Try
             ''----------------------------------------------------------------------------------
             RemoveHandler DBMS.ExportProgressChanged, AddressOf Report_SQLite_Export_Progress
         End Using
