@@ -22,9 +22,8 @@ Public Class SQL_Connectors
             Cmd = New MySqlCommand
         End Sub
         Public Sub Dispose()
-            ' Conn must not be Nothing, because its State is read before the check on the next
-            ' line.
-            If Conn.State = ConnectionState.Open Then Conn.Close()
+            ' Conn may be Nothing, and its State is read only when it is set.
+            If IsNothing(Conn) = False AndAlso Conn.State = ConnectionState.Open Then Conn.Close()
             If IsNothing(Conn) = False Then Conn.Dispose()
             If IsNothing(Cmd) = False Then Cmd.Dispose()
             If IsNothing(Trx) = False Then Trx.Dispose()
@@ -47,9 +46,8 @@ Public Class SQL_Connectors
             Cmd = New SQLiteCommand
         End Sub
         Public Sub Dispose()
-            ' Conn must not be Nothing, because its State is read before the check on the next
-            ' line.
-            If Conn.State = ConnectionState.Open Then Conn.Close()
+            ' Conn may be Nothing, and its State is read only when it is set.
+            If IsNothing(Conn) = False AndAlso Conn.State = ConnectionState.Open Then Conn.Close()
             If IsNothing(Conn) = False Then Conn.Dispose()
             If IsNothing(Cmd) = False Then Cmd.Dispose()
             If IsNothing(Rdr) = False Then
@@ -117,6 +115,7 @@ Public Class SQL_Connectors
                         ' This is the last attempt, opening without a password. A file that stays
                         ' unencrypted still counts as success.
                         Try
+                            Conn.Close()
                             Conn.SetPassword("")
                             Conn.Open()
                             Open_Sqlite = True
@@ -152,11 +151,15 @@ Public Class SQL_Connectors
         ' The result defaults to True, and only a failed Open turns it False.
         Open_MySQL = True
         If Conn.State = ConnectionState.Closed Then
+            Dim csb As New MySqlConnectionStringBuilder()
+            csb("Server") = Server
+            csb("Port") = port
             If DB.Trim.Length > 0 Then
-                Conn.ConnectionString = "Server=" + Server + ";Port=" + port + ";Database=" + DB + ";User=" + user + ";Password=" + pass + ";"
-            Else
-                Conn.ConnectionString = "Server=" + Server + ";Port=" + port + ";User=" + user + ";Password=" + pass + ";"
+                csb("Database") = DB
             End If
+            csb("User") = user
+            csb("Password") = pass
+            Conn.ConnectionString = csb.ConnectionString
 
             Try : Conn.Open()
             Catch ex As Exception : Return False
