@@ -70,6 +70,13 @@ Public Class LoginForm1
         Me.Close()
     End Sub
 
+    Private Sub LoginForm1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        If Me.DialogResult <> Windows.Forms.DialogResult.OK Then
+            usrProfile.pUserProfile.Function_Authorized = False
+            usrProfile.pUserProfile.Authenticated = False
+        End If
+    End Sub
+
     Private Sub LoginForm1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = Common.Get_App_Icon(False)
         Me.ControlBox = True
