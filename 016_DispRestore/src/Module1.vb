@@ -66,7 +66,10 @@ Module Module1
         Cur_Bytes = Cur_Bytes + FI.Length
         ' DateDiff counts whole seconds. For example, 10,240,000 bytes after 20 s gives 10,000 KB
         ' / 20 = 500 KB/sec.
-        Avg_KB_Speed = (Cur_Bytes / 1024) / DateDiff(DateInterval.Second, Start_Restore_Time, Now)
+        Dim Elapsed_Secs As Long = DateDiff(DateInterval.Second, Start_Restore_Time, Now)
+        If Elapsed_Secs > 0 Then
+            Avg_KB_Speed = (Cur_Bytes / 1024) / Elapsed_Secs
+        End If
 
 
     End Sub
@@ -123,6 +126,8 @@ Module Module1
                     DB = FI.Name.Substring(0, LastDash)
                     Table = FI.Name.Substring(LastDash + 1, End_ps - LastDash - 1)
                 End If
+            Else
+                Continue For
             End If
             ' Database-only backups have Table "" and never match the skip list.
             If Skip_Restore(Table, DB) Then
@@ -152,6 +157,11 @@ Module Module1
             Common.DoEvents()
 
         Next
+        While D.IsBusy
+            System.Threading.Thread.Sleep(100)
+            Show_Table_Progress()
+            Common.DoEvents()
+        End While
     End Sub
 
     ''' <summary>
@@ -389,7 +399,8 @@ Module Module1
                 Restore_Dialog.ProgressBar1.Value = 100
                 Common.DoEvents()
             Catch ex As Exception
-
+                Restore_Dialog.Restore_Error.Visible = True
+                Restore_Dialog.Restore_Error.Rows.Add("Error Restoring Backup, Error : " + ex.Message)
             End Try
 
 
