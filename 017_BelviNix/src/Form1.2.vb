@@ -147,7 +147,7 @@ Public Class Main
                     filess_info = My.Computer.FileSystem.GetFileInfo(files__list(dummy))
                     Installers_s_Date = filess_info.CreationTime
                     If Installers_s_Date > Latest_Installer_Date Then
-                        Latest_Installer_Date = filess_info.LastWriteTime
+                        Latest_Installer_Date = Installers_s_Date
                         If Return_Value = "NAME" Then
                             MSI_Name = filess_info.Name
                         Else
