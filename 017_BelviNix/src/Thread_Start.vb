@@ -18,12 +18,24 @@ Public Class Thread_Start
         MSI_Install_Proc.StartInfo.CreateNoWindow = True
         MSI_Install_Proc.StartInfo.UseShellExecute = False
         Try
+            If Not File.Exists(Path.GetTempPath.ToString & Me.MSI_Filename) Then
+                RaiseEvent Package_Not_Found()
+                Return
+            End If
             MSI_Install_Proc.Start()
-            ' Raised as soon as msiexec starts, not when the installation ends, and on the worker
-            ' thread.
-            RaiseEvent Package_Ok()
+            MSI_Install_Proc.BeginOutputReadLine()
+            MSI_Install_Proc.BeginErrorReadLine()
+            MSI_Install_Proc.WaitForExit()
+            ' Raised when the installation ends (or the user cancels it), and on the worker thread.
+            If MSI_Install_Proc.ExitCode = 0 OrElse MSI_Install_Proc.ExitCode = 3010 OrElse MSI_Install_Proc.ExitCode = 1641 OrElse MSI_Install_Proc.ExitCode = 1602 Then
+                RaiseEvent Package_Ok()
+            Else
+                RaiseEvent Package_Not_Found()
+            End If
         Catch ex As Exception
             RaiseEvent Package_Not_Found()
+        Finally
+            MSI_Install_Proc.Dispose()
         End Try
     End Sub
     Public MSI_Filename As String = ""
