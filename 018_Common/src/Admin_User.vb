@@ -799,11 +799,12 @@ Public Class Admin_User
             ' for the local Administrators group, rather than the local Administrator 
             ' account's SID, in the access token thus preventing access to objects which 
             ' use a modified DACL."
-            Dim id As New WindowsIdentity(hTokenToCheck.DangerousGetHandle())
-            ' IsInRole tests the Administrators SID against the chosen token. That is the linked
-            ' full token when the process is limited, otherwise a duplicate of the process token.
-            Dim principal As New WindowsPrincipal(id)
-            fInAdminGroup = principal.IsInRole(WindowsBuiltInRole.Administrator)
+            Using id As New WindowsIdentity(hTokenToCheck.DangerousGetHandle())
+                ' IsInRole tests the Administrators SID against the chosen token. That is the linked
+                ' full token when the process is limited, otherwise a duplicate of the process token.
+                Dim principal As New WindowsPrincipal(id)
+                fInAdminGroup = principal.IsInRole(WindowsBuiltInRole.Administrator)
+            End Using
 
             Return fInAdminGroup
 
