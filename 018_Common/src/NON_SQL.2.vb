@@ -206,7 +206,7 @@ Partial Public Class Non_SQL
                                         ' so far.
                                         Try
                                             P2 = CType(Day_Numbers(O), Integer)
-                                            If P2 > 0 Then
+                                            If P2 = Journee.Day Then
                                                 alphierarch = Hierarch(k).IndexOf("^"c)
                                                 TEMP = Hierarch(k).Substring(0, alphierarch)
                                                 RetVal += CSng(TEMP)
@@ -514,7 +514,7 @@ again:  While True
             Name = Name.Replace(" MD.", "")
             Name = Name.Replace(" MD ", "")
             Name = Name.Replace(" MD", "")
-            While Name.IndexOf("  ") > 0
+            While Name.IndexOf("  ") >= 0
                 Name = Name.Replace("  ", " ")
             End While
             ' Leading and trailing dots are stripped, but at least one character is kept.
