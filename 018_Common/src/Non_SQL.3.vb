@@ -287,7 +287,7 @@ Partial Public Class Non_SQL
             Out_Struc.Pharm_Name = Ret_Buff(2)
             Out_Struc.Pharm_Phone = ""
             Out_Struc.CPU_Id = Ret_Buff(3)
-            Out_Struc.Pharm_ID = Ret_Buff(3)
+            Out_Struc.Pharm_ID = Ret_Buff(1)
             Out_Struc.In_Key = Ret_Buff(4)
             Out_Struc.Parameters = Ret_Buff(5)
             Out_Struc.Valid_Call = (Ret_Buff(6).ToUpper = "TRUE")
@@ -555,7 +555,7 @@ Partial Public Class Non_SQL
 			Out_Struct.Pharm_Name = Ret_Buff(2)
 			Out_Struct.Pharm_Phone = ""
 			Out_Struct.CPU_Id = Ret_Buff(3)
-			Out_Struct.Pharm_ID = Ret_Buff(3)
+			Out_Struct.Pharm_ID = Ret_Buff(1)
 			Out_Struct.In_Key = Ret_Buff(4)
 			Out_Struct.Parameters = Ret_Buff(5)
 			Out_Struct.Valid_Call = (Ret_Buff(6).ToUpper = "TRUE")
