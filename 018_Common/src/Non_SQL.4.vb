@@ -90,9 +90,12 @@ Partial Public Class Non_SQL
                 Next
             End If
             ' Late-bound member lookup ignores case, so obj.rx_name and obj.rx_no resolve to
-            ' RX_Name and Rx_No. The three parts are joined with no separator before
-            ' String.CompareTo, which compares culturally, not ordinally.
-            Return (RX_Name + Rx_No + myFlags.ToString).CompareTo(obj.rx_name + obj.rx_no + otherFlags.ToString)
+            ' RX_Name and Rx_No. The three parts are compared in turn, culturally, not
+            ' ordinally.
+            Dim result As Integer = String.Compare(RX_Name, CStr(obj.rx_name))
+            If result = 0 Then result = String.Compare(Rx_No, CStr(obj.rx_no))
+            If result = 0 Then result = String.Compare(myFlags, otherFlags)
+            Return result
         End Function
     End Structure
     ''' <summary>
@@ -182,9 +185,9 @@ Partial Public Class Non_SQL
                     v.valA = info.GetValue(val1)
                     v.valB = info.GetValue(val2)
                 End If
-                ' Equals is called on valA, so a field that is Nothing in val1 throws
-                ' NullReferenceException. Unset String fields in a Structure default to Nothing.
-                If Not (v.valA.Equals(v.valB)) Then
+                ' The shared Object.Equals is used, so a field that is Nothing on either side is
+                ' compared safely. Unset String fields in a Structure default to Nothing.
+                If Not (Object.Equals(v.valA, v.valB)) Then
                     output.Add(v)
                 End If
             Next
@@ -316,8 +319,8 @@ Partial Public Class Non_SQL
                     v.Prop = info.Name
                     v.valA = info.GetValue(val1)
                     v.valB = info.GetValue(val2)
-                    ' A field that is Nothing in val1 throws here, because Equals is called on it.
-                    If Not (v.valA.Equals(v.valB)) Then
+                    ' The shared Object.Equals handles a field that is Nothing on either side.
+                    If Not (Object.Equals(v.valA, v.valB)) Then
                         output.Add(v)
                     End If
                 End If
