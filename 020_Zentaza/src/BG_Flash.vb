@@ -26,14 +26,14 @@ Public Class BG_Flash
         The_Test = Test_to_Do
         The_Device = Device_No
         PTL.Device_No = Device_No
+        If Not Thread.IsBusy Then PTL_Flashing = True
         Thread.RunWorkerAsync()
 
     End Sub
 
     Public Sub Run_Thread() Handles Thread.DoWork
 
-        ' CancelAsync throws while this is False, so cancelling only works once DoWork has
-        ' started.
+        ' CancelAsync throws while this is False. Cleanup also sets it before cancelling.
         Thread.WorkerSupportsCancellation = True
 
         ' Names must match exactly. An unknown name runs nothing, never raises
@@ -51,6 +51,7 @@ Public Class BG_Flash
         ElseIf The_Test = "RACK FLASH" Then
             Rack_Flash_In_Order(The_Device)
         End If
+        PTL_Flashing = False
 
     End Sub
 
@@ -147,8 +148,8 @@ Public Class BG_Flash
                 ' is used in all three rows. The range is 0 to 15, or 0 to 13 when Max_Bytes
                 ' is 7.
                 Byte_No = Math.Floor(Rnd() * (Max_Bytes * 2))   'Which color to uise Red, Orange, Yellow etc
-                ' R runs 0 to Max_Bytes - 2, for example 0 to 6 on a 32 board.
-                R = Int(Rnd() * (Max_Bytes - 1)) 'Randomize byte pattern
+                ' R runs 0 to Max_Bytes - 1, for example 0 to 7 on a 32 board.
+                R = Int(Rnd() * Max_Bytes) 'Randomize byte pattern
                 Col = 0
                 For Row = 0 To 2
                     For I = 0 To 15
@@ -431,6 +432,7 @@ Stop_Flashing:
             If disposing Then
                 ' Polls every 100 ms until the worker clears PTL_Flashing. If no test set the
                 ' flag, it returns after one sleep.
+                Thread.WorkerSupportsCancellation = True
                 Thread.CancelAsync()
                 Do
                     System.Threading.Thread.Sleep(100)
