@@ -693,6 +693,13 @@ Partial Public Class Form1
 
         PTL_Pump.Device_Cleared = False
 
+        Last_Pump_Value = 0
+        Pump_On_Off_Text.Text = "Off"
+        Pump_On_Off_Text.ForeColor = Color.Red
+        Dim Pump_Loc As Point = Pump_On_Off_Text.Location
+        Pump_Loc.X = 107
+        Pump_On_Off_Text.Location = Pump_Loc
+
         If PTL_Pump.Device_No >= 0 Then
             Pump_GroupBox.Enabled = True
             Pump_On_Off.Value = 0
