@@ -19,6 +19,7 @@ Partial Public Class Form1
     Public WithEvents PTL32 As PTL_Class
     Public WithEvents PTL28 As PTL_Class
     Public WithEvents PTL_Rack As PTL_Class
+    Private Resize_Font As Font
 #End Region
 
     Public Sub PTL_Error_Handler(Err_Msg As String, Device_Index As Integer, State_Error As Integer)
@@ -232,9 +233,9 @@ Partial Public Class Form1
         Else
             PTL_Rack.Clear_PTL_Rack_Device()
             If NDC_No.Trim.Length >= 9 Then
-                If Not Result.Text.Contains("NDC : " & NDC_No & " - Not found in any Drawer") And Result_Val_Err.Trim.Length = 0 Then
-                    Result.Text += vbNewLine & "NDC : " & NDC_No & " - Not found in any Drawer"
-                Else
+                If Result_Val_Err.Trim.Length = 0 Then
+                    If Not Result.Text.Contains("NDC : " & NDC_No & " - Not found in any Drawer") Then Result.Text += vbNewLine & "NDC : " & NDC_No & " - Not found in any Drawer"
+                ElseIf Not Result.Text.Contains(Result_Val_Err) Then
                     Result.Text += vbNewLine & Result_Val_Err
                 End If
             Else
@@ -342,14 +343,17 @@ Partial Public Class Form1
         Imprint_Txt.Location = New Point(Pill_Image.Location.X, Pill_Image.Location.Y + Pill_Image.Size.Height + 25)
         Imprint.Location = New Point(Imprint_Txt.Location.X, Imprint_Txt.Location.Y + 20)
 
-        Result.Font = New Font("Segoe", Font_Size, FontStyle.Regular, GraphicsUnit.Point)
+        Dim Old_Font As Font = Resize_Font
+        Resize_Font = New Font("Segoe", Font_Size, FontStyle.Regular, GraphicsUnit.Point)
+        Result.Font = Resize_Font
 
         For Ndx As Integer = 0 To DGV_Patient.ColumnCount - 1
-            DGV_Patient.Columns(Ndx).DefaultCellStyle.Font = New Font("Segoe", Font_Size, FontStyle.Regular, GraphicsUnit.Point)
+            DGV_Patient.Columns(Ndx).DefaultCellStyle.Font = Resize_Font
         Next
         For Ndx As Integer = 0 To DGV_Med.ColumnCount - 1
-            DGV_Med.Columns(Ndx).DefaultCellStyle.Font = New Font("Segoe", Font_Size, FontStyle.Regular, GraphicsUnit.Point)
+            DGV_Med.Columns(Ndx).DefaultCellStyle.Font = Resize_Font
         Next
+        If Old_Font IsNot Nothing Then Old_Font.Dispose()
 
         Common.DoEvents()
     End Sub
