@@ -58,7 +58,7 @@ Public Class MedInfo
                 MedLookup.Cmd.CommandText += " FROM NDC WHERE NDC_NO = @NDC_Short"
                 MedLookup.Cmd.CommandText += "  OR NDC_NO = @NDC_Full"
                 MedLookup.Cmd.CommandText += " GROUP BY DRUG_NAME, DRUG_DESC, DRUG_FORM, DRUG_BATCH, DRUG_EXPIRY, SIDE_EFFECTS, DRUG_MFG, BRAND_NAME, SPC_PROCESS, GENERIC_NAME, CSA_SCHEDULE, IMPRINT, CAUTION"
-                MedLookup.Cmd.CommandText += " ORDER BY NDC_NO"
+                MedLookup.Cmd.CommandText += " ORDER BY MAX(NDC_NO)"
                 ' Substring(0, 9) needs at least nine characters. Set_buttons enables Lookup_NDC
                 ' only for 9 to 11 characters.
                 MedLookup.Cmd.Parameters.AddWithValue("@NDC_Short", NDC_Code.Text.Substring(0, 9))
@@ -119,10 +119,10 @@ Public Class MedInfo
                 End If
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Lookup Error")
             End Try
 
-            ' This is reached on both success and failure, because the Try above swallows every
+            ' This is reached on both success and failure, because the Try above catches every
             ' exception.
             MedLookup.Conn.Close()
 
