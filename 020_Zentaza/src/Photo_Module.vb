@@ -40,8 +40,8 @@ Module Photo_Module
         For I As Integer = 0 To VFA_DATA.Count - 1
             ' Get the Show_Photo.Pack_guId that corresponds to the pack
 
-            Show_Photo.Drug_Instr.Text = Show_Photo.Pack_GUID = VFA_DATA(Flash_Pass_Number - 1).Pack_Guid
-            Show_Photo.Pack_Id = VFA_DATA(Flash_Pass_Number - 1).PACK_ID
+            Show_Photo.Pack_GUID = VFA_DATA(I).Pack_Guid
+            Show_Photo.Pack_Id = VFA_DATA(I).PACK_ID
             Show_Photo.Call_TSTMP = Form1.DGV_Patient.SelectedRows(0).Cells("Prt_Date").Value
             Show_Photo.Label1.Text = "Final Photo for Pack #" & (I + 1).ToString
             Form1.View_Photo.Visible = False
@@ -370,9 +370,10 @@ Module Photo_Module
         Photo_Display.ShowDialog()
         ' Status is read again after the dialog closes, so the cell and buttons follow whatever is
         ' stored now.
-        Photo_Info = Get_Photo_Image(return_object.Guid, Single_Pack_Guid)
+        Photo_Info = Get_Camera_Image_For_Med_PackSet(return_object.Guid)
         Form1.DGV_Med.SelectedRows(0).Cells(3).Value = Photo_Info.General_Photo
         Form1.DGV_Med.SelectedRows(0).Cells(3).Tag = Photo_Info.General_Photo.Tag
+        Photo_Info = Get_Photo_Image(return_object.Guid, Single_Pack_Guid)
         Set_Photo_Buttons(Single_Pack_Guid, Single_Pack_ID, Photo_Info)
         Set_Med_Row_Status_And_Color(Form1.DGV_Med.SelectedRows(0), False)
 
@@ -583,10 +584,12 @@ Still_More:
                 logFile0.Dispose()
             End If
 
-            ' Blocks until the capture thread ends, polling every 100 ms.
+            ' Waits up to about 5 s for the capture thread to end, polling every 100 ms.
             PhotoCapture.SignalToStop()
-            While PhotoCapture.IsRunning
+            Dim Stop_Wait As Integer = 0
+            While PhotoCapture.IsRunning AndAlso Stop_Wait < 50
                 System.Threading.Thread.Sleep(100)
+                Stop_Wait = Stop_Wait + 1
             End While
             PhotoCapture.Stop()
             Curr_Resolution = PhotoCapture.VideoResolution
@@ -636,6 +639,9 @@ Still_More:
                 End Select
 Next_yI:
             Next
+            If New_Resolution = -1 Then
+                PhotoCapture.VideoResolution = Curr_Resolution
+            End If
             If ReStart Then
                 PhotoCapture.Start()
             End If
