@@ -123,7 +123,7 @@ Public Class Photo_Search
                     End If
                 End If
 
-                SQL_cls.Cmd.CommandText += " ORDER BY NAME, DRUG_NAME, T1.CALL_TSTMP"
+                SQL_cls.Cmd.CommandText += " ORDER BY NAME, T1.CALL_TSTMP"
 
                 Try
                     SQL_cls.Rdr = SQL_cls.Cmd.ExecuteReader
