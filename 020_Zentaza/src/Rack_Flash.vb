@@ -20,6 +20,7 @@ Public Class Rack_Flash
     Public Sub Flash_Them(Device_No As Integer)
         The_Device = Device_No
         ' RunWorkerAsync throws InvalidOperationException if the worker is still busy.
+        Thread.WorkerSupportsCancellation = True
         Thread.RunWorkerAsync()
 
     End Sub
@@ -38,6 +39,7 @@ Public Class Rack_Flash
     'When flashing is stopped a PTL_Stopped_Flashing event is sent.
     '**********************************************************************
     Public Sub Rack_Flash_In_Order(Device_No As Integer)
+        Try
         'Get the device status
         If PTL_Rack.Initialize_Device(Device_No) = True Then
             Rack_Flashing = True
@@ -58,6 +60,7 @@ Public Class Rack_Flash
                 End If
             Loop
         End If
+        Finally
         PTL_Rack.Close_Device()
         ' Raised from the DoWork handler, so it runs on a worker thread; handlers that touch
         ' Windows Forms controls must marshal to the UI thread.
@@ -65,6 +68,7 @@ Public Class Rack_Flash
         ' Cleared only after the device is closed and the event raised, so the wait in Cleanup
         ' returns only once both are done.
         Rack_Flashing = False
+        End Try
 
     End Sub
 
