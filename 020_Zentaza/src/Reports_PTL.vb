@@ -272,6 +272,10 @@ Public Class Reports_PTL
     ''' </summary>
     Sub New_Print_Document()
 
+        For Each Entry As Report_Info_Struc In Report_Info_List
+            If Entry.Font_Info IsNot Nothing Then Entry.Font_Info.Dispose()
+            If Entry.LineFormat IsNot Nothing Then Entry.LineFormat.Dispose()
+        Next
         Report_Info_List.Clear()
 
         PrintDocument1.Dispose()
@@ -1179,7 +1183,7 @@ Public Class Reports_PTL
                 End If
 
                 If OneLine.Trim.Length > 0 Then
-                    Print_Information_Soft(ev, OneLine, ArialNarrow8Reg, 500, Ypos, Orient)
+                    Print_Information_Soft(ev, OneLine, ArialNarrow8Reg, 400, Ypos, Orient)
                 End If
                 Ypos = Ypos + 15
 
@@ -1311,6 +1315,7 @@ Public Class Reports_PTL
         Dim OneString As String = ""
         Dim Next_Rack_Info As PTL_Rack_Struc
         Dim Image As Image = Nothing
+        Dim Printed_Rows As Integer = 0
 
         Print_Header(ev, "Pill Rack Meds to Expire within 90 Days")
 
@@ -1338,6 +1343,7 @@ Public Class Reports_PTL
             ' Kept in step with Check_About_To_Expire, which passes only if at least one entry
             ' survives this test.
             If Next_Rack_Info.Expiry.Date >= Expiry_Comp.Date Then Continue For
+            Printed_Rows += 1
 
             Draw_Rectangle_Soft(ev, Box1)
 
@@ -1367,12 +1373,12 @@ Public Class Reports_PTL
 
             If t = NDC_Rack_List.Count Then Exit For
 
-            If t Mod 46 = 0 Then
+            If Printed_Rows Mod 46 = 0 Then
                 PageNo += 1
                 Xpos = 5
                 Ypos = 65
-                Print_Header(ev, "Pill Rack Setup")
-            ElseIf t Mod 23 = 0 Then
+                Print_Header(ev, "Pill Rack Meds to Expire within 90 Days")
+            ElseIf Printed_Rows Mod 23 = 0 Then
                 Xpos += 400
                 Ypos = 65
             End If
@@ -1407,10 +1413,11 @@ Public Class Reports_PTL
         OneLine = Config.Common.Pharm_City.TrimEnd & ", " & Config.Common.Pharm_State.Trim & " " & Config.Common.Pharm_Zip.Trim & ", " & Config.Common.Pharm_Phone
         Print_Information_Soft(ev, OneLine, ArialNarrow8Reg, 10, 38, Orient)
 
-        ' Orient is shared, so the title leaves Alignment at Center for whatever is recorded next.
+        ' Orient is shared, so Alignment is set back to Near after the title for whatever is recorded next.
         Orient.Alignment = StringAlignment.Center
         Orient.LineAlignment = StringAlignment.Near
         Print_Information_Soft(ev, Rpt_Name, ArialNarrow16Bold, 425, 10, Orient)
+        Orient.Alignment = StringAlignment.Near
 
         pos = 53
         Return pos
@@ -1511,7 +1518,7 @@ Public Class Reports_PTL
 
                 OldNDC = SQL_Conn.Rdr(3).ToString
 
-                If Ypos >= 1000 And Xpos = 400 Then
+                If Ypos >= 1000 Then
                     PageNo += 1
                     Ypos = Print_Header(ev, "Batch USage")
                     Ypos = Print_Header2_Batch_Usage(ev, Ypos)
