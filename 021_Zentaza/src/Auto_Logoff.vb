@@ -16,6 +16,7 @@ Public Class Auto_Logoff
     Private Sub SetText(Result As Integer)
         Seconds.Text = Result.ToString
         If Result = 0 Then
+            Timer1.Stop()
             DialogResult = System.Windows.Forms.DialogResult.Abort
             Close()
         End If
