@@ -47,13 +47,13 @@ Partial Module Main_Module
     End Sub
 
     ''' <summary>
-    ''' Returns the chosen path, or an empty string when the dialog is cancelled or the file is too
+    ''' Returns the chosen path, or Initial_Image when the dialog is cancelled or the file is too
     ''' large. The click handlers assign the result directly, so in either of those cases the image
-    ''' text box is blanked.
+    ''' text box keeps its value.
     ''' </summary>
     Public Function Choose_Image(ByVal Initial_Image As String) As String
         Dim Image_Info As System.IO.FileInfo
-        Dim New_Image As String = ""
+        Dim New_Image As String = Initial_Image
 
         ' Filter entries are description and pattern pairs. The first entry lists all five image
         ' types, so it is the one selected by default.
@@ -111,14 +111,18 @@ Partial Module Main_Module
         If sender.SelectedIndex = e.Index Then
             br = New SolidBrush(Color.Tan)
             g.FillRectangle(br, e.Bounds)
+            br.Dispose()
             br = New SolidBrush(MyTP.ForeColor)
             g.DrawString(s, sender.Font, br, rr, sf)
         Else
             br = New SolidBrush(Color.White)
             g.FillRectangle(br, e.Bounds)
+            br.Dispose()
             br = New SolidBrush(MyTP.ForeColor)
             g.DrawString(s, sender.Font, br, r, sf)
         End If
+        br.Dispose()
+        sf.Dispose()
     End Sub
 
     Private Sub MVR_Top_Image_Choose_Click(sender As Object, e As EventArgs)
@@ -164,12 +168,13 @@ Partial Module Main_Module
                          & Form1.FontDialog1.Font.Size.ToString & "##" _
                          & Form1.FontDialog1.Font.Style
             Else
-                ' Cancelling does not keep in_Font, so the section falls back to this default.
-                Out_Font = "Arial Narrow##10##0"
+                ' Cancelling keeps in_Font, so the section keeps its current font.
+                Out_Font = in_Font
             End If
         Catch mbe As Exception
-            ' When the dialog throws, Out_Font stays empty, and the caller stores that empty
-            ' string.
+            ' When the dialog throws, in_Font is returned, so the caller keeps the current
+            ' font.
+            Out_Font = in_Font
             MsgBox("Font Not Supported.  Please choose another one")
         End Try
 
@@ -378,8 +383,8 @@ Partial Module Main_Module
             MSQLT.Cmd = MSQLT.Conn.CreateCommand
             ' The SQLite connection is opened only inside the MySQL branch. When the MySQL config
             ' database cannot be opened, no row of either engine is restored.
-            If Common.OpenConnection2(SLTT.Conn, Common.Config_DataBase, True, True) Then
-                SLTT.Cmd = SLTT.Conn.CreateCommand
+            Dim SLTT_Open As Boolean = Common.OpenConnection2(SLTT.Conn, Common.Config_DataBase, True, True)
+            If SLTT_Open Then SLTT.Cmd = SLTT.Conn.CreateCommand
                 For x As Integer = 0 To Original_Preview_Values.Count - 1
                     ' Rows with Engine "STD" go back through the MySQL connection. Every other
                     ' engine value is written through SQLite.
@@ -404,7 +409,7 @@ Partial Module Main_Module
                                                    & Original_Preview_Values.Item(x).Config_No.ToString
                         End If
                         MSQLT.Cmd.ExecuteNonQuery()
-                    Else
+                    ElseIf SLTT_Open Then
                         SLTT.Cmd.Parameters.Clear()
                         SLTT.Cmd.CommandText = "UPDATE " & Original_Preview_Values.Item(x).Table
                         SLTT.Cmd.CommandText &= " SET VALUECHAR = @VALUECHAR,"
@@ -422,8 +427,7 @@ Partial Module Main_Module
                         SLTT.Cmd.ExecuteNonQuery()
                     End If
                 Next x
-                SLTT.Conn.Close()
-            End If
+                If SLTT_Open Then SLTT.Conn.Close()
             MSQLT.Conn.Close()
         End If
         MSQLT.Dispose()
