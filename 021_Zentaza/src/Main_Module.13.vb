@@ -136,6 +136,9 @@ Partial Module Main_Module
     Private Sub selectbtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim index As Integer
         index = Form1.RxList_Avail_Fields.SelectedRows.Item(0).Index
+        For R = 0 To Form1.RxList_In_Fields.RowCount - 1 Step 1 'Keeps the order numbers matching the row positions
+            Form1.RxList_In_Fields.Rows(R).Cells(0).Value = R
+        Next
         ' The field at position 15 of Rx_List_Avail_Fields gets width 100 here. The Modify dialog
         ' also locks its width.
         If Form1.RxList_Avail_Fields.SelectedRows.Item(0).Cells(0).Value = Cmn_NonSQL.Rx_List_Avail_Fields(15) Then ' If NOTES then width is 100 else width is 50
