@@ -431,7 +431,7 @@ Partial Module Main_Module
         AddHandler Form1.MDC_Bot_Font_Choose.Click, AddressOf MDC_Bot_Font_Choose_Click
         AddHandler Form1.MDC_Top_Font_Choose.Click, AddressOf MDC_Top_Font_Choose_Click
         AddHandler Form1.MVR_Bot_Font_Choose.Click, AddressOf MVR_Bot_Font_Choose_Click
-        AddHandler Form1.MDC_Top_Font_Choose.Click, AddressOf MVR_top_Font_Choose_Click
+        AddHandler Form1.MVR_Top_Font_Choose.Click, AddressOf MVR_top_Font_Choose_Click
         AddHandler Form1.MDC_Split_Patient.CheckedChanged, AddressOf MDC_Split_Patient_CheckedChanged
 
         ' DrawItem is raised only when a tab control's DrawMode is OwnerDrawFixed, so with the
