@@ -379,7 +379,7 @@ Partial Module Main_Module
         RemoveHandler Form1.MDC_Bot_Font_Choose.Click, AddressOf MDC_Bot_Font_Choose_Click
         RemoveHandler Form1.MDC_Top_Font_Choose.Click, AddressOf MDC_Top_Font_Choose_Click
         RemoveHandler Form1.MVR_Bot_Font_Choose.Click, AddressOf MVR_Bot_Font_Choose_Click
-        RemoveHandler Form1.MDC_Top_Font_Choose.Click, AddressOf MVR_top_Font_Choose_Click
+        RemoveHandler Form1.MVR_Top_Font_Choose.Click, AddressOf MVR_top_Font_Choose_Click
 
         ' These two checkboxes have their own handlers, outside the shared MAR and MOR info
         ' handlers.
