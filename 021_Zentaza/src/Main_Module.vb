@@ -2,7 +2,7 @@ Imports Common
 
 Partial Module Main_Module
 
-    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Long)
+    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
     Public usrProfile As New UserProfile
     Public Config_Db_Ok As Boolean
     ''' <summary>
