@@ -15,6 +15,7 @@ Partial Module Main_Module
         Dim Prefix As String = "INSERT INTO REPORTING (ITEM, VALUECHAR, VALUEINT, KEEP, CONFIG_NO) VALUES ('"
         Dim _repeat As String
         Dim Val As String
+        Dim _saved As Boolean = False
 
         ' Both buttons are switched off before the save starts, so the same save cannot be started
         ' twice while it runs. This method does not switch them back on.
@@ -582,39 +583,40 @@ Partial Module Main_Module
         Inserts.Add(Prefix & "SN_LIST DATE FILLED','" & Form1.SNList_Date_Filled.Checked.ToString & "',0,'N'," & Curr_Cfg_No.ToString & ")")
 
         '***************************************************************************************
-        If Common.OpenConnection2(Rpt.Conn, Common.Config_DataBase, True, False) = True Then
-            Rpt.Cmd = Rpt.Conn.CreateCommand
-            ' The command is created on the open connection and bound to the transaction by hand,
-            ' so the delete runs inside it.
-            Rpt.Trx = Rpt.Conn.BeginTransaction
-            Rpt.Cmd.Transaction = Rpt.Trx
-            ' Only rows for Curr_Cfg_No whose KEEP is not 'Y' are removed. Every row built above
-            ' carries 'N', so the next save removes them again. Rows marked 'Y' are never touched
-            ' here and stay beside the freshly written rows, even when they share an ITEM. Rows
-            ' whose KEEP is NULL also stay, because a comparison with NULL is never true in SQL.
-            Rpt.Cmd.CommandText = "DELETE FROM REPORTING WHERE KEEP <> 'Y'  AND CONFIG_NO = " & Curr_Cfg_No.ToString
-            Rpt.Cmd.ExecuteNonQuery()
-            ' The delete is committed on its own, before the insert transaction begins. It
-            ' therefore stands even if one of the inserts below throws and the second transaction
-            ' never reaches its commit.
-            Rpt.Trx.Commit()
-            Rpt.Trx = Rpt.Conn.BeginTransaction
-            ' The first transaction ended with its commit, so the command is pointed at the new
-            ' one before any insert runs.
-            Rpt.Cmd.Transaction = Rpt.Trx
-            ' Statements run in list order, one round trip each. VALUEINT, not this order, is what
-            ' keeps the sequence of multi-row items.
-            For _count As Integer = 0 To Inserts.Count - 1
-                Rpt.Cmd.CommandText = Inserts.Item(_count)
+        Try
+            If Common.OpenConnection2(Rpt.Conn, Common.Config_DataBase, True, False) = True Then
+                Rpt.Cmd = Rpt.Conn.CreateCommand
+                ' The command is created on the open connection and bound to the transaction by hand,
+                ' so the delete runs inside it.
+                Rpt.Trx = Rpt.Conn.BeginTransaction
+                Rpt.Cmd.Transaction = Rpt.Trx
+                ' Only rows for Curr_Cfg_No whose KEEP is not 'Y' are removed. Every row built above
+                ' carries 'N', so the next save removes them again. Rows marked 'Y' are never touched
+                ' here and stay beside the freshly written rows, even when they share an ITEM. Rows
+                ' whose KEEP is NULL also stay, because a comparison with NULL is never true in SQL.
+                Rpt.Cmd.CommandText = "DELETE FROM REPORTING WHERE KEEP <> 'Y'  AND CONFIG_NO = " & Curr_Cfg_No.ToString
                 Rpt.Cmd.ExecuteNonQuery()
-            Next _count
-            ' The inserts become permanent only at this commit; an exception in the loop above
-            ' leaves all of them uncommitted.
-            Rpt.Trx.Commit()
-            Rpt.Conn.Close()
-        End If
-        ' Dispose runs whether or not the connection opened.
-        Rpt.Dispose()
+                ' The delete shares one transaction with the inserts below, so it is undone with
+                ' them if any insert throws before the commit.
+                ' Statements run in list order, one round trip each. VALUEINT, not this order, is what
+                ' keeps the sequence of multi-row items.
+                For _count As Integer = 0 To Inserts.Count - 1
+                    Rpt.Cmd.CommandText = Inserts.Item(_count)
+                    Rpt.Cmd.ExecuteNonQuery()
+                Next _count
+                ' The delete and the inserts become permanent only at this commit; an exception
+                ' above leaves all of them uncommitted.
+                Rpt.Trx.Commit()
+                _saved = True
+                Rpt.Conn.Close()
+            End If
+        Finally
+            ' An uncommitted transaction is rolled back when disposed.
+            If Rpt.Trx IsNot Nothing Then Rpt.Trx.Dispose()
+            If Rpt.Conn IsNot Nothing Then Rpt.Conn.Close()
+            ' Dispose runs whether or not the connection opened.
+            Rpt.Dispose()
+        End Try
         Inserts.Clear()
 
         ' The REFRESH1 marker is written only when the running application's major version is 10
@@ -623,7 +625,7 @@ Partial Module Main_Module
             Common.Save_Local_Config_Element("REFRESH1", "", 0, "N")
         End If
         Cmn_NonSQL.Save_File_In_Comm_Folder(Config.Common.Comm_Folder)
-        Configuration_Change = False ' Changes are saved to DB so there are no more changes to save
+        If _saved Then Configuration_Change = False ' Changes are saved to DB so there are no more changes to save
     End Sub
 
 End Module
