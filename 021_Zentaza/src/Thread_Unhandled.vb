@@ -39,6 +39,8 @@ Public Class Thread_Unhandled
             RaiseEvent Thread_Completed()
             Unhandled_Events.Add("Successfully Sent Unhandled Data to Server " & Config.Common.Comm_Method)
         Catch ex As Exception
+            If TypeOf ex Is WebException AndAlso DirectCast(ex, WebException).Response IsNot Nothing Then DirectCast(ex, WebException).Response.Close()
+            If Response IsNot Nothing Then Response.Close()
             Log_Unhandled("Error :" & ex.Message)
             Unhandled_Events.Add("Error sending Unhandled Data to Server " & Config.Common.Comm_Method & " : " & ex.Message)
             Common.Send_Error(System.Reflection.MethodBase.GetCurrentMethod().Name, Config.Common.Comm_Method, ex.Message)
