@@ -149,6 +149,8 @@ Public Class Unhandled
             ' message is blanked to avoid sending it twice.
             If Msg1 = Msg3 Then Msg3 = ""
             Thr.Send_Unhandled(Config.Common, "Reporting Config", Msg1, "", Msg2, Msg3, Msg4, Ex.Exception.StackTrace)
+        Else
+            Thread_Completed()
         End If
 
 
