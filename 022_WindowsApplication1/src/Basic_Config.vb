@@ -30,6 +30,7 @@ Public Class Basic_Config
 					' common one.
 					if UAC_Module.Common.Run_In_LTC_Mode = true then Saved_DB = UAC_Module.Common.Dispenser_CFG_DB
 
+        Try
         If UAC_Module.Common.OpenConnection2(UConn.Conn, Saved_DB, True, False) = True Then
             UConn.Cmd = UConn.Conn.CreateCommand
 
@@ -39,10 +40,7 @@ Public Class Basic_Config
             ' space and 'PHARM_EMAIL', or each save would leave an extra row.
             UConn.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM IN ('PHARMNAME','PHARMADR1','PHARMADR2','PHARMCITY','PHARMSTATE','PHARMZIP','PHARMPHONE','PHARMFAX','PHARMDEA','PHARM_EMAIL', 'PHARM NPI')"
             UConn.Cmd.ExecuteNonQuery()
-            UConn.Trx.Commit()
 
-            UConn.Trx = UConn.Conn.BeginTransaction()
-            UConn.Cmd.Transaction = UConn.Trx
             ' Text values go in VALUECHAR; VALUEINT is 0 and KEEP is 'N' for every pharmacy item.
             UConn.Cmd.CommandText = "INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMNAME',@VAL,0,'N')"
             Set_Param_Value(UConn.Cmd, Dflt_ph_name.Text)
@@ -105,8 +103,17 @@ Public Class Basic_Config
 
             UConn.Conn.Close()
         End If
-
-        UConn.Dispose()
+        Catch ex As Exception
+            Try
+                If UConn.Trx IsNot Nothing Then UConn.Trx.Rollback()
+            Catch
+            End Try
+            MessageBox.Show(ex.Message)
+            Return
+        Finally
+            If UConn.Conn IsNot Nothing Then UConn.Conn.Close()
+            UConn.Dispose()
+        End Try
         Me.Close()
     End Sub
 
