@@ -11,11 +11,12 @@ Module CS_Module
 
         Dim CN As New Common.SQL_Cls.SQLite_Connectors(1)
         Dim DBMS_Auth As Common.SQL_Cls.DBMS_Auth_Struc = UAC_Module.Common.Load_MySql_Auth()
+        Dim Transfer_Failed As Boolean = False
 
         If DBMS_Auth.Password.Trim.Length = 0 Then
             If UAC_Module.Common.OpenConnection2(CN.Conn, "DISPCFG", True, True) Then
                 CN.Cmd = CN.Conn.CreateCommand
-                CN.Cmd.CommandText = "SELECT ITEM, VALUECHAR FROM CONFIG WHERE ITEM Like 'MYSQL%'"
+                CN.Cmd.CommandText = "SELECT ITEM, VALUECHAR FROM CONFIG WHERE ITEM Like 'MYSQL%' OR ITEM = 'MACHINE_GUID'"
                 Try
                     CN.Rdr = CN.Cmd.ExecuteReader
                     Dim Item As String
@@ -40,13 +41,16 @@ Module CS_Module
                     CN.Cmd.CommandText = "DELETE FROM CONFIG WHERE ITEM LIKE 'MYSQL%'"
                     CN.Cmd.ExecuteNonQuery()
                 Catch ex As Exception
+                    Transfer_Failed = True
 
                 End Try
                 CN.Conn.Close()
             End If
-            ' Runs even when the connection failed to open or the query threw, saving whatever
-            ' DBMS_Auth holds at that point.
-            UAC_Module.Common.Save_Connection_Detail(DBMS_Auth)
+            ' Runs even when the connection failed to open, saving whatever
+            ' DBMS_Auth holds at that point; skipped when the query threw.
+            If Not Transfer_Failed Then
+                UAC_Module.Common.Save_Connection_Detail(DBMS_Auth)
+            End If
         End If
         CN.Dispose()
 
