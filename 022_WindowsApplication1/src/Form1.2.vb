@@ -148,6 +148,7 @@ Public Class Form1
             If MySQL_Setup.ShowDialog <> Windows.Forms.DialogResult.OK Then
                 MsgBox("No Connection to Database, Setup cannot Continue !", MsgBoxStyle.Critical)
                 Access_DB_Icon.Image = Security_Icon.ErrorImage
+                Error_List.Add("No Connection to Database, Setup cannot Continue !")
                 ' When the MySQL setup dialog is cancelled, all later steps are skipped as well.
                 GoTo Skip_Validate
             End If
@@ -270,16 +271,20 @@ Public Class Form1
             Dim FS As StreamReader = New StreamReader(DataDir & "\Credentials.txt")
             Dim Userid As String = ""
             Dim password As String = ""
+            Dim Decrypted As Boolean = False
             Try
                 Userid = Cmn_NonSQL.AES_Decrypt(FS.ReadLine)
                 password = Cmn_NonSQL.AES_Decrypt(FS.ReadLine)
+                Decrypted = True
             Catch ex As Exception
             End Try
             Try
                 FS.Close()
                 FS.Dispose()
-                Common.Save_Credentials(Userid, password, "", "")
-                My.Computer.FileSystem.DeleteFile(DataDir & "\Credentials.txt")
+                If Decrypted Then
+                    Common.Save_Credentials(Userid, password, "", "")
+                    My.Computer.FileSystem.DeleteFile(DataDir & "\Credentials.txt")
+                End If
             Catch ex As Exception
             End Try
         End If
@@ -554,12 +559,12 @@ Public Class Form1
             End Try
         End If
 Skip_Validate:
-' Nothing entries are removed and the scan starts over from index 0, because RemoveAt shifts the
+' Nothing and blank entries are removed and the scan starts over from index 0, because RemoveAt shifts the
 ' later items down and the For bound was fixed when the loop began. Error_Message is added at
 ' several steps whether or not that step failed, so Nothing entries can appear.
 Start_Again:
         For iErr = 0 To Error_List.Count - 1
-            If Error_List(iErr) Is Nothing Then
+            If Error_List(iErr) Is Nothing OrElse Error_List(iErr).Trim.Length = 0 Then
                 Error_List.RemoveAt(iErr)
                 GoTo Start_Again
             End If
@@ -573,7 +578,6 @@ Start_Again:
             Label1.Text = "Errors"
             Error_Box.Visible = True
             ProgressBar1.Visible = False
-            ' Blank entries are not displayed, but they still count toward Error_List.Count above.
             For Each LLine In Error_List
                 If LLine IsNot Nothing AndAlso LLine.Trim.Length > 0 Then
                     Error_Box.Items.Add(LLine)
