@@ -123,6 +123,8 @@ Public Class Form_Terminal
       If Common.Test_DBMS_Connection(False) <> "" AndAlso My.Forms.MySQL_Setup.ShowDialog() <> DialogResult.OK Then
          MsgBox("No Connection to Database, Setup cannot Continue !", MsgBoxStyle.Critical)
          Access_DB_Icon.Image = Security_Icon.ErrorImage
+         Access_DB_Icon.Visible = True
+         Error_List.Add("No Connection to Database, Setup cannot Continue !")
       Else
          Common.MySQL_Auth = Common.Load_MySql_Auth()
          Access_DB_Icon.Image = Access_DB_Icon.InitialImage
@@ -172,8 +174,9 @@ Public Class Form_Terminal
                Firewall_Icon.Image = Firewall_Icon.ErrorImage
             End If
          Catch ex As Exception
-            ' An exception from Create_Rule marks the icon but adds no entry to the error list.
+            ' An exception from Create_Rule marks the icon and adds its message to the error list.
             Firewall_Icon.Image = Firewall_Icon.ErrorImage
+            Error_List.Add(ex.Message)
          End Try
 
          Firewall_Icon.Visible = True
@@ -199,11 +202,12 @@ Public Class Form_Terminal
          ' reported through Send_Error and is not added to the error list.
          If Common.Load_MySql_Auth().Server.Trim.ToUpper() <> "LOCALHOST" Then
             Try
-               Dim SCon As New ServiceProcess.ServiceController("Zentaza_Service")
-               If SCon.Status.Equals(ServiceProcess.ServiceControllerStatus.Stopped) Or _
-                  SCon.Status.Equals(ServiceProcess.ServiceControllerStatus.StopPending) Then
-                  SCon.Start()
-               End If
+               Using SCon As New ServiceProcess.ServiceController("Zentaza_Service")
+                  If SCon.Status.Equals(ServiceProcess.ServiceControllerStatus.Stopped) Or _
+                     SCon.Status.Equals(ServiceProcess.ServiceControllerStatus.StopPending) Then
+                     SCon.Start()
+                  End If
+               End Using
             Catch ex As Exception
                Common.Send_Error(Reflection.MethodBase.GetCurrentMethod.Name, "Could Not Start Service", ex.Message)
             End Try
