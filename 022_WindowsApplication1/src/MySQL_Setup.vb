@@ -87,6 +87,7 @@ Public Class MySQL_Setup
 
             If Cfg.New_Install Then
                 Dim EE As New SQL_Cls.SQLite_Connectors(1)
+                Try
 
                 If UAC_Module.Common.OpenConnection2(EE.Conn, "DISPCFG", True, True) Then
                     EE.Cmd = EE.Conn.CreateCommand()
@@ -104,19 +105,23 @@ Public Class MySQL_Setup
                             EE.Cmd.Transaction = EE.Trx
                             EE.Cmd.CommandText = "DELETE FROM LCL_CONFIG WHERE ITEM = 'EXTRACT MANUAL PICK'"
                             EE.Cmd.ExecuteNonQuery()
-                            EE.Trx.Commit()
                             EE.Cmd.CommandText = "INSERT INTO LCL_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP, CONFIG_NO) VALUES ('EXTRACT MANUAL PICK','TERMINAL',0,'N',-1)"
                             EE.Cmd.ExecuteNonQuery()
+                            EE.Trx.Commit()
 
                             MsgBox("Workstation Configured in Terminal mode" & vbCrLf & vbCrLf & "Do the appropriate setup in ""Configuration and Settings"" if you want to process Interface files from your Pharmacy software or call ZENTAZA-USA for assistance")
                         End If
                     End If
                     EE.Conn.Close()
                 End If
-                EE.Dispose()
+                Finally
+                    If EE.Trx IsNot Nothing Then EE.Trx.Dispose()
+                    EE.Dispose()
+                End Try
             End If
 
             ' Blocks the UI thread for two seconds so the green result is seen before closing.
+            Me.Refresh()
             Threading.Thread.Sleep(2000)
 
             DialogResult = Windows.Forms.DialogResult.OK
