@@ -462,6 +462,7 @@ Module UAC_Module
             SQL_Stuff.Cmd = SQL_Stuff.Conn.CreateCommand
 
             Dim New_User_ID As Integer
+            Dim Migrate_OK As Boolean = True
 
             SQL_Stuff.Cmd.CommandText = "SELECT COUNT(*) FROM CMN_CONFIG WHERE ITEM = 'SECURITY USER';"
 
@@ -476,6 +477,7 @@ Module UAC_Module
                     While SQL_Stuff.Rdr.Read
                         Dim Temp As String() = Split(SQL_Stuff.Rdr.Item(0).ToString, "###")
                         New_User_ID = Create_New_User_id(Temp(0).ToString, Cmn_NonSQL.AES_Decrypt(Temp(1)).ToString)
+                        If New_User_ID = 0 Then Continue While
                         Add_User_Role(New_User_ID, 1)
                         If Temp.Length >= 3 Then If Temp(2).ToString = "True" Then Add_User_Role(New_User_ID, 2)
                         If Config.Common.Security_Config_Function = False Then
@@ -507,17 +509,20 @@ Module UAC_Module
                     End While
                 Catch ex As Exception
                     MsgBox("Database Error : " & ex.Message)
+                    Migrate_OK = False
                 End Try
                 SQL_Stuff.Rdr.Close()
 
             End If
 
-            SQL_Stuff.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM LIKE 'SECURITY%' AND ITEM <> 'SECURITY USE' AND ITEM <> 'SECURITY AUTO_LOGOFF' AND ITEM <> 'SECURITY DOUBLE LOGON'; "
-            Try
-                SQL_Stuff.Cmd.ExecuteNonQuery()
-            Catch ex As Exception
-                Error_List.Add("Error deleting Old Security Entry : " & ex.Message)
-            End Try
+            If Migrate_OK Then
+                SQL_Stuff.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM LIKE 'SECURITY%' AND ITEM <> 'SECURITY USE' AND ITEM <> 'SECURITY AUTO_LOGOFF' AND ITEM <> 'SECURITY DOUBLE LOGON'; "
+                Try
+                    SQL_Stuff.Cmd.ExecuteNonQuery()
+                Catch ex As Exception
+                    Error_List.Add("Error deleting Old Security Entry : " & ex.Message)
+                End Try
+            End If
 
             SQL_Stuff.Conn.Close()
         End If
@@ -554,8 +559,10 @@ Module UAC_Module
                     SQL_Stuff.Cmd.ExecuteNonQuery()
                 Catch ex As Exception
                     MsgBox("Can't insert users : " & ex.Message)
+                    New_Userid = 0
                 End Try
-
+            Else
+                New_Userid = 0
             End If
 
             SQL_Stuff.Conn.Close()
@@ -682,7 +689,7 @@ Module UAC_Module
         Else
             Do_Set_Privileges = False
         End If
-        If AddFileSecurity(SQL_Cls.DataDir & "\News", Temp_Str, "FullControl") Then
+        If AddFileSecurity(SQL_Cls.DataDir & "\News", Temp_Str, "FullControl") AndAlso Do_Set_Privileges Then
             Do_Set_Privileges = True
         Else
             Do_Set_Privileges = False
@@ -807,7 +814,7 @@ Module UAC_Module
                     Try
                         SQL_Stuff_From.Cmd.ExecuteNonQuery()
                     Catch ex As Exception
-
+                        Error_List.Add("Error Restoring NDC Entry " & NDC_Data(I).NDC_No & " : " & ex.Message)
                     End Try
 
                 Next
@@ -952,10 +959,6 @@ Module UAC_Module
             SQL_Stuff.Cmd.Transaction = SQL_Stuff.Trx
             SQL_Stuff.Cmd.CommandText = "DELETE FROM STATS_DETAIL"
             SQL_Stuff.Cmd.ExecuteNonQuery()
-            SQL_Stuff.Trx.Commit()
-
-            SQL_Stuff.Trx = SQL_Stuff.Conn.BeginTransaction
-            SQL_Stuff.Cmd.Transaction = SQL_Stuff.Trx
 
             For I = 0 To Stats_Details.Count - 1
                 SQL_Stuff.Cmd.CommandText = "INSERT INTO STATS_DETAIL (LAST_TSTMP, QTY, NDC, AGE_RANGE, INTAKE_TIME, MOIS) VALUES ( "
@@ -1126,9 +1129,10 @@ Fini:
 
             SQL_Stuff.Cmd.CommandText = " SELECT COUNT(*) FROM SIGS"
             If CType(SQL_Stuff.Cmd.ExecuteScalar, Integer) = 0 Then
+                Dim SQL_Reader As StreamReader = Nothing
                 Try
                     If My.Computer.FileSystem.FileExists(SQL_Cls.DataDir & "\" & "SIG_SQL.TXT") Then
-                        Dim SQL_Reader As New StreamReader(SQL_Cls.DataDir & "\" & "SIG_SQL.TXT")
+                        SQL_Reader = New StreamReader(SQL_Cls.DataDir & "\" & "SIG_SQL.TXT")
 
                         SQL_Stuff.Trx = SQL_Stuff.Conn.BeginTransaction
                         SQL_Stuff.Cmd.Transaction = SQL_Stuff.Trx
@@ -1146,6 +1150,7 @@ Fini:
                         End Try
                     End If
                 Catch ex As Exception
+                    If SQL_Reader IsNot Nothing Then SQL_Reader.Close()
                     SQL_Stuff.Trx.Rollback()
 
                     Create_SIGS_In_Config = False
@@ -1171,7 +1176,7 @@ Fini:
             SQL_Stuff.Conn.Close()
         End If
         Dim X() As String
-        Dim rdr As System.IO.StreamReader
+        Dim rdr As System.IO.StreamReader = Nothing
         Dim SQL_Lines As New List(Of String)
         If Current_Count < 2100 Then
             If My.Computer.FileSystem.FileExists(SQL_Cls.DataDir & "\" & "SIG_CONVERT.TXT") Then
@@ -1218,7 +1223,8 @@ Fini:
                         SQL_Stuff.Conn.Close()
                     End If
                 Catch ex As Exception
-
+                    If rdr IsNot Nothing Then rdr.Close()
+                    Create_SIGS_Convert = False
                 End Try
             End If
         End If
@@ -1383,7 +1389,7 @@ Fini:
             End Try
         End If
 
-        If Config.Common.Version <> "" And Config.Common.Version < My.Application.Info.Version.ToString Then
+        If Config.Common.Version <> "" AndAlso New Version(Config.Common.Version) < My.Application.Info.Version Then
             Dim Dest_Dir As String = SQL_Cls.DataDir & "\Backup " & Config.Common.Version
             If My.Computer.FileSystem.DirectoryExists(Dest_Dir) = False Then
                 Try
