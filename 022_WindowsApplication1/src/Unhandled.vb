@@ -7,8 +7,8 @@ Imports System.Net.Mail
 Public Class Unhandled
 
     Dim toAddr As New MailAddress("techsupport@support.example", "Technical Support")
-    Dim fromAddr As New MailAddress(UAC_Module.Config.Common.MAil_Userid, "Zentaza Unhandled Exception")
-    Dim message As New MailMessage(fromAddr, toAddr)
+    Dim fromAddr As MailAddress
+    Dim message As MailMessage
     Dim UserState As String = "Async Mail"
 
     Public Ex As Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs
@@ -26,6 +26,11 @@ Public Class Unhandled
     ''' there.
     ''' </summary>
     Private Sub Send_Data()
+
+        If message Is Nothing Then
+            fromAddr = New MailAddress(UAC_Module.Config.Common.MAil_Userid, "Zentaza Unhandled Exception")
+            message = New MailMessage(fromAddr, toAddr)
+        End If
 
         Dim MailServer As New SmtpClient("smtp.gmail.com", UAC_Module.Cmn_NonSQL.Port_eMail)
         If Type.GetType("Mono.Runtime") Is Nothing Then MailServer.UseDefaultCredentials = True
