@@ -54,6 +54,7 @@ Public Class UTF8
             ' When this returns False, steps 2 to 5 are skipped, nothing is added to ComboBox1,
             ' and the form closes after the pause below.
             If Common.OpenConnection2(ConnTyp.Conn, "", True, False) Then
+                Try
 
                 ConnTyp.Cmd = ConnTyp.Conn.CreateCommand()
                 ' Every returned row overwrites Step2_Res, so the last row's value is the one
@@ -190,17 +191,30 @@ Public Class UTF8
                     Step5_Res.Text = "0 / " + TotalCnt.ToString
 
                     ' Keep this filter identical to the COUNT above.
-                    ConnTyp.Cmd.CommandText = "SELECT TABLE_SCHEMA, TABLE_NAME, COLUMN_NAME,DATA_TYPE, CHARACTER_MAXIMUM_LENGTH FROM INFORMATION_SCHEMA.COLUMNS where table_schema like 'disp%' and (CHARACTER_SET_NAME NOT LIKE 'utf8%' or COLLATION_NAME NOT LIKE 'utf8%')"
+                    Dim ColAttr As List(Of String) = New List(Of String)
+                    ConnTyp.Cmd.CommandText = "SELECT TABLE_SCHEMA, TABLE_NAME, COLUMN_NAME,DATA_TYPE, CHARACTER_MAXIMUM_LENGTH, COLUMN_TYPE, IS_NULLABLE, COLUMN_DEFAULT, COLUMN_COMMENT FROM INFORMATION_SCHEMA.COLUMNS where table_schema like 'disp%' and (CHARACTER_SET_NAME NOT LIKE 'utf8%' or COLLATION_NAME NOT LIKE 'utf8%')"
                     ConnTyp.Rdr = ConnTyp.Cmd.ExecuteReader
                     While ConnTyp.Rdr.Read
                         Dim Str As String
                         Str = ConnTyp.Rdr(3).ToString
                         ' The column type is rebuilt from DATA_TYPE and its length. varchar with
                         ' 45 gives "varchar(45)", while the text types (tinytext to longtext) are
-                        ' left without a length.
+                        ' left without a length. enum and set take their full COLUMN_TYPE.
                         If IsNumeric(ConnTyp.Rdr(4)) And Not Str.Contains("text") Then
                             Str += "(" + ConnTyp.Rdr(4).ToString + ")"
                         End If
+                        If ConnTyp.Rdr(3).ToString = "enum" OrElse ConnTyp.Rdr(3).ToString = "set" Then Str = ConnTyp.Rdr(5).ToString
+                        Dim Attr As String = ""
+                        If ConnTyp.Rdr(6).ToString = "NO" Then Attr += " NOT NULL"
+                        ' MariaDB gives a default already quoted ('x') and no default of a nullable
+                        ' column as NULL; MySQL gives the bare value.
+                        If Not IsDBNull(ConnTyp.Rdr(7)) AndAlso ConnTyp.Rdr(7).ToString.StartsWith("'") Then
+                            Attr += " DEFAULT " + ConnTyp.Rdr(7).ToString
+                        ElseIf Not IsDBNull(ConnTyp.Rdr(7)) AndAlso ConnTyp.Rdr(7).ToString <> "NULL" Then
+                            Attr += " DEFAULT '" + ConnTyp.Rdr(7).ToString.Replace("\", "\\").Replace("'", "''") + "'"
+                        End If
+                        If ConnTyp.Rdr(8).ToString.Length > 0 Then Attr += " COMMENT '" + ConnTyp.Rdr(8).ToString.Replace("\", "\\").Replace("'", "''") + "'"
+                        ColAttr.Add(Attr)
                         CmdTxt.Add("`" + ConnTyp.Rdr(0).ToString.Replace("`", "``") + "`.`" + ConnTyp.Rdr(1).ToString.Replace("`", "``") + "` MODIFY `" + ConnTyp.Rdr(2).ToString.Replace("`", "``") + "` " + Str)
                     End While
                     ConnTyp.Rdr.Close()
@@ -210,7 +224,7 @@ Public Class UTF8
                     ConnTyp.Cmd.CommandTimeout = 90                                                 'This statement can sometimes cause a command timeout in larger databases, hence why the timeout was increased.
                     For i = 0 To CmdTxt.Count - 1
                         Step5_Res.Text = (i + 1).ToString + " / " + TotalCnt.ToString
-                        ConnTyp.Cmd.CommandText = "ALTER TABLE " + CmdTxt(i) + " CHARACTER SET 'utf8mb4' COLLATE utf8mb4_general_ci"
+                        ConnTyp.Cmd.CommandText = "ALTER TABLE " + CmdTxt(i) + " CHARACTER SET 'utf8mb4' COLLATE utf8mb4_general_ci" + ColAttr(i)
                         Label2.Text = CmdTxt(i)
                         Label1.Visible = True
                         Label2.Visible = True
@@ -236,6 +250,12 @@ Public Class UTF8
                 Label2.Visible = False
                 Common.DoEvents()
                 ConnTyp.Conn.Close()
+                Catch ex As Exception
+                    ComboBox1.Items.Add(ex.Message)
+                Finally
+                    If ConnTyp.Rdr IsNot Nothing AndAlso Not ConnTyp.Rdr.IsClosed Then ConnTyp.Rdr.Close()
+                    ConnTyp.Conn.Close()
+                End Try
             End If
         End If
 
@@ -246,6 +266,7 @@ Public Class UTF8
             Me.Close()
             Exit Sub
         End If
+        ComboBox1.Visible = True
         Button1.Visible = True
     End Sub
 
