@@ -190,6 +190,14 @@ Public Class DrugInfo
                     INTAKE_CODE = INTAKE_CODE & "MTH(" & Day_nbr.ToString & Start_Date.Value.DayOfWeek.ToString.ToUpper.Substring(0, 2) & ")"
                 End If
 
+                If Intake_checked.CheckedIndices(Day_cpt) = Chk_Odd Then
+                    INTAKE_CODE = INTAKE_CODE & "ODDS"
+                End If
+
+                If Intake_checked.CheckedIndices(Day_cpt) = Chk_Even Then
+                    INTAKE_CODE = INTAKE_CODE & "EVEN"
+                End If
+
                 If Intake_checked.CheckedIndices(Day_cpt) = Chk_Sun Then
                     INTAKE_CODE = INTAKE_CODE & Sun_Abbrev
                 End If
@@ -238,9 +246,17 @@ Public Class DrugInfo
     Public Sub Show_Intake_Info(ByVal Int_No As Integer)
 
         ' Commas are turned into dots before splitting, so ";" is the only field separator. Fields
-        ' are AM;PM;SP;HS in that order, and the code must have at least four fields or Intake(3)
-        ' throws.
+        ' are AM;PM;SP;HS in that order. A single-field code (such as PRN or XXXX) goes to the AM
+        ' decoder only; otherwise the code must have at least four fields or Intake(3) throws.
         Dim Intake = Split(MedInfo(Int_No).INTAKE_Code.ToString.Replace(",", "."), ";")
+
+        If Intake.Length = 1 Then
+            Show_AM_Intake_Time(Intake(0))
+            Show_PM_Intake_Time("0")
+            Show_SP_Intake_Time("0")
+            Show_HS_Intake_Time("0")
+            Exit Sub
+        End If
 
         Show_AM_Intake_Time(Intake(0))
         Show_PM_Intake_Time(Intake(1))
@@ -481,7 +497,7 @@ Public Class DrugInfo
                         ' fails, the error is swallowed, the quantity stays 0 and Int_Time keeps
                         ' its full text.
                         Dim SUN_Start As Integer = Int_Time.IndexOf("(")
-                        AM_Qty.Value = New Decimal(CType(Int_Time.Substring(0, SUN_Start), Integer))
+                        AM_Qty.Value = CType(Int_Time.Substring(0, SUN_Start), Decimal)
                         Int_Time = Int_Time.Substring(SUN_Start, Int_Time.Length - SUN_Start)
                     Catch ex As Exception
 
@@ -655,7 +671,7 @@ Public Class DrugInfo
 
                     Try
                         Dim SUN_Start As Integer = Int_Time.IndexOf("(")
-                        Noon_Qty.Value = New Decimal(CType(Int_Time.Substring(0, SUN_Start), Integer))
+                        Noon_Qty.Value = CType(Int_Time.Substring(0, SUN_Start), Decimal)
                         Int_Time = Int_Time.Substring(SUN_Start, Int_Time.Length - SUN_Start)
                     Catch ex As Exception
 
@@ -824,7 +840,7 @@ Public Class DrugInfo
 
                     Try
                         Dim SUN_Start As Integer = Int_Time.IndexOf("(")
-                        Ev_Qty.Value = New Decimal(CType(Int_Time.Substring(0, SUN_Start), Integer))
+                        Ev_Qty.Value = CType(Int_Time.Substring(0, SUN_Start), Decimal)
                         Int_Time = Int_Time.Substring(SUN_Start, Int_Time.Length - SUN_Start)
                     Catch ex As Exception
 
@@ -990,7 +1006,7 @@ Public Class DrugInfo
 
                     Try
                         Dim SUN_Start As Integer = Int_Time.IndexOf("(")
-                        Bed_Qty.Value = New Decimal(CType(Int_Time.Substring(0, SUN_Start), Integer))
+                        Bed_Qty.Value = CType(Int_Time.Substring(0, SUN_Start), Decimal)
                         Int_Time = Int_Time.Substring(SUN_Start, Int_Time.Length - SUN_Start)
                     Catch ex As Exception
 
@@ -1218,7 +1234,7 @@ Public Class DrugInfo
             AM_ListBox.BackColor = Color.White
         ElseIf AM_Qty_OK And AM_Qty.Value = 0 Then
             AM_Qty.BackColor = Color.Yellow
-            AM_ListBox.BackColor = ListBox_Color(Cur_Intake_No)
+            AM_ListBox.BackColor = Color.PowderBlue
         ElseIf AM_Qty.Value > 0 And AM_Empty_Intake Then
             AM_ListBox.BackColor = Color.Yellow
             AM_Qty.BackColor = Color.PowderBlue
@@ -1754,6 +1770,11 @@ Dum_Label_HS:
         ' back to Now.
         On_Hold_Date.MinDate = Today
 
+        Morning_Lbl.Text = "Morning"
+        Noon_Label.Text = "Noon"
+        Evening_Label.Text = "Evening"
+        BedTime_Label.Text = "BedTime"
+
         Set_AM_Intake_Times()
 
         NDC_COde.Text = MedInfo(0).NDC
@@ -1761,11 +1782,6 @@ Dum_Label_HS:
         Drug_Desc.Text = MedInfo(0).DESCRIPTION
         Rx_No.Text = MedInfo(0).RXNO
         Instructions.Text = MedInfo(0).INSTRUCTIONS
-
-        Morning_Lbl.Text = "Morning"
-        Noon_Label.Text = "Noon"
-        Evening_Label.Text = "Evening"
-        BedTime_Label.Text = "BedTime"
 
         ' 1/1/2013 is both the stored value shown as-is and the fallback passed to REturn_Date.
         ' Other out-of-range results are clamped to the picker's MinDate.
