@@ -152,7 +152,7 @@ Public Class Static_WSID
         ' returns on Cancel, leaves the loop.
         While 1
             Dim Email = InputBox("Your email address", "Return email")
-            If System.Text.RegularExpressions.Regex.IsMatch(Email, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}\b") Then
+            If System.Text.RegularExpressions.Regex.IsMatch(Email, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,}\b") Then
                 Send_Data(Email)
                 Exit Sub
 
