@@ -137,6 +137,9 @@ Public Class ZentazaConfigTests
         F.Pharm_NPI.Text = "12345"
         Assert.False(F.Save_Btn.Enabled)
         Assert.True(F.Why_OK_Not_Enabled.Visible)
+        ' A top-level domain of more than four letters is a valid address.
+        F.Pharm_NPI.Text = "1234567890" : F.Dflt_Ph_Email.Text = "rx@pharmacy.health"
+        Assert.True(F.Save_Btn.Enabled)
     End Sub
 
     <Fact>
