@@ -152,7 +152,7 @@ Public Class BAA
         Errors.Text = ""
         ' And binds tighter than Or, so BAA_Accepted alone enables OK; otherwise every condition
         ' must hold. And does not short-circuit, so all terms are evaluated.
-        If CheckBox1.Checked And Me.E_SIGN_FirstName.Text.Trim.Length >= 3 And Me.E_SIGN_LastNAme.Text.Trim.Length >= 3 And Regex.IsMatch(E_SIGN_eMail.Text, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}\b") And Max_USer_Scroll > 3700 Or License.BAA_Accepted Then
+        If CheckBox1.Checked And Me.E_SIGN_FirstName.Text.Trim.Length >= 3 And Me.E_SIGN_LastNAme.Text.Trim.Length >= 3 And Regex.IsMatch(E_SIGN_eMail.Text, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,}\b") And Max_USer_Scroll > 3700 Or License.BAA_Accepted Then
             OK_Button.Enabled = True
         Else
             OK_Button.Enabled = False
@@ -163,7 +163,7 @@ Public Class BAA
                 Errors.Text = "Pharmacist FirstName Required"
             ElseIf E_SIGN_LastNAme.Text.Trim.Length < 3 Then
                 Errors.Text = "Pharmacist LastName Required"
-            ElseIf Not Regex.IsMatch(E_SIGN_eMail.Text, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}\b") Then
+            ElseIf Not Regex.IsMatch(E_SIGN_eMail.Text, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,}\b") Then
                 Errors.Text = "Valid Pharmacist eMAil Required"
             ElseIf Max_USer_Scroll < 3700 Then
                 Errors.Text = "Please read the entire agreement"

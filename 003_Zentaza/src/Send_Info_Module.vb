@@ -203,7 +203,7 @@ Module Send_Info_Module
             Send_Info_2.Comment_Box.BackColor = Color.White
         End If
         ' A bad e-mail address only colours the field and does not set Disable_button.
-        If Not System.Text.RegularExpressions.Regex.IsMatch(Send_Info_2.email.Text, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}\b") Then
+        If Not System.Text.RegularExpressions.Regex.IsMatch(Send_Info_2.email.Text, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,}\b") Then
             Send_Info_2.email.BackColor = Color.LightCoral
         Else
             Send_Info_2.email.BackColor = Color.White

@@ -197,14 +197,14 @@ Module Send_Info_eMAR_Module
            _Valid_Email And
            Send_Info_eMAR.Problem_Area.SelectedIndex > 0 And
            System.Text.RegularExpressions.Regex.IsMatch(Send_Info_eMAR.email.Text,
-           "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}\b") Then
+           "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,}\b") Then
             Send_Info_eMAR.Send_Info_Button.Enabled = True
         Else
             Send_Info_eMAR.Send_Info_Button.Enabled = False
         End If
         ' The e-mail colour is set on its own, so it still shows when other fields are invalid.
         If Not System.Text.RegularExpressions.Regex.IsMatch(Send_Info_eMAR.email.Text,
-            "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}\b") Then
+            "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,}\b") Then
             Send_Info_eMAR.email.BackColor = Color.LightCoral
         Else
             Send_Info_eMAR.email.BackColor = Color.White

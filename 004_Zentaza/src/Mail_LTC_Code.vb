@@ -131,7 +131,7 @@ TryAgain:
         Dim email As String = InputBox("Your email address", "Return email")
 
         ' The pattern is anchored, so the whole trimmed text must be a single address.
-        If Regex.IsMatch(email.Trim, "^[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}$") Then
+        If Regex.IsMatch(email.Trim, "^[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,}$") Then
             Send_Data(email.Trim)
             Exit Sub
 
