@@ -46,12 +46,10 @@ Partial Public Class SQL_Cls
 
         If Med_Line.RXNO.Trim.Length > 0 And Rec_Count <> 1 Then
             If Interface_Name.StartsWith("QS") Then
-                FLine2 = " RXNO LIKE @RXNO"
-                ' For QS interfaces leading zeros are dropped and the number is matched as a
-                ' suffix, so "000123" becomes "%123" and matches any stored RXNO ending in 123,
-                ' such as "4123". Two such rows give a count of 2, and the search falls through to
-                ' the next criterion.
-                SCC_SQL.Cmd.Parameters.AddWithValue("@RXNO", "%" & Med_Line.RXNO.TrimStart("0"))
+                FLine2 = " TRIM(LEADING '0' FROM RXNO) = @RXNO"
+                ' For QS interfaces leading zeros are dropped on both sides, so "000123" matches
+                ' a stored "123" or "0123" but not "4123".
+                SCC_SQL.Cmd.Parameters.AddWithValue("@RXNO", Med_Line.RXNO.TrimStart("0"))
                 SCC_SQL.Cmd.CommandText = SQl_String & FLine2
                 Rec_Count = SCC_SQL.Cmd.ExecuteScalar
             Else
@@ -246,8 +244,8 @@ Partial Public Class SQL_Cls
         ' blank Rx_No, because this is an ElseIf.
         If Med_Line.Rx_No.Trim.Length > 0 Then
             If Interface_Name.StartsWith("QS") Then
-                FLine2 = " WHERE RXNO LIKE @RXNO AND IDNO = " & Patient_IDNO.ToString
-                SCC_SQL.Cmd.Parameters.AddWithValue("@RXNO", "%" & Med_Line.Rx_No.TrimStart("0"))
+                FLine2 = " WHERE TRIM(LEADING '0' FROM RXNO) = @RXNO AND IDNO = " & Patient_IDNO.ToString
+                SCC_SQL.Cmd.Parameters.AddWithValue("@RXNO", Med_Line.Rx_No.TrimStart("0"))
             Else
                 FLine2 = " WHERE RXNO = @RXNO AND IDNO = " & Patient_IDNO.ToString
                 SCC_SQL.Cmd.Parameters.AddWithValue("@RXNO", Med_Line.Rx_No)
