@@ -234,7 +234,11 @@ Partial Public Class SQL_Cls
         ' A Patient_IDNO of 0 still searches. Only a negative IDNO returns early, keeping Med_No
         ' as MI_MEDNO.
         If Patient_IDNO < 0 Then GoTo 7000
-        If OpenConnection2(SCC_SQL.Conn, Manual_Interface_DataBase, True, False) = False Then GoTo 7000
+        If OpenConnection2(SCC_SQL.Conn, Manual_Interface_DataBase, True, False) = False Then
+            rv.Med_No = -1
+            GoTo 7000
+        End If
+        Try
         SCC_SQL.Cmd = SCC_SQL.Conn.CreateCommand
 
         Dim Rec_Cnt As Integer = 0
@@ -466,10 +470,12 @@ Partial Public Class SQL_Cls
                 End If
             End If
 6000:       If SCC_SQL.Rdr IsNot Nothing Then SCC_SQL.Rdr.Close()
-            SCC_SQL.Conn.Close()
         Else
             rv.Med_No = -1
         End If
+        Finally
+            SCC_SQL.Conn.Close()
+        End Try
 7000:   SCC_SQL.Dispose()
         Log_Debug(System.Reflection.MethodBase.GetCurrentMethod().Name, Start_Time, "")
 
