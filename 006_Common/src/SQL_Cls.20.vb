@@ -397,6 +397,8 @@ Write_File:
                 objwriter.Close()
                 objwriter.Dispose()
             Catch ex As Exception
+                Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, filename, ex.Message)
+                Throw
             End Try
 
             MDC_List.Clear()
@@ -492,6 +494,8 @@ Write_File:
                 objwriter.Close()
                 objwriter.Dispose()
             Catch ex As Exception
+                Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, newfile, ex.Message)
+                Throw
             End Try
 
             MVR_List.Clear()
