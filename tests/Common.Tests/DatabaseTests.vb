@@ -168,4 +168,27 @@ Public Class DatabaseTests
             End Sub)
     End Sub
 
+    <Theory>
+    <InlineData("0123", 1)>
+    <InlineData("4123", -1)>
+    Public Sub QS_Prescription_Number_Matches_Only_Without_Its_Leading_Zeros(Stored_RxNo As String, Pill_No As Integer)
+        With_Fresh_Install(
+            Sub(Cmn)
+                Query("INSERT INTO ZENTAZASA_" & Store & ".MEDS (IDNO, PILL_NO, RXNO, NAME, INSTRUCTIONS, SIDE_EFFECTS, RX_NOTE, CAUTION, LNG_INSTR) VALUES (7, 1, '" & Stored_RxNo & "', 'ASPIRIN', '', '', '', '', '')")
+                Assert.Equal(Pill_No, Cmn.Search_Med_From_M_Line(Cmn.Read_M_Line("000123,OTHERDRUG,TAB,,0,TAKE ONE,,AM,"), "QS/1", 7).Med_No)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Renumbered_Role_Keeps_Its_Built_In_User()
+        With_Fresh_Install(
+            Sub(Cmn)
+                Dim Secu As String = "DISPSECU_" & Store & "."
+                Query("INSERT INTO " & Secu & "ROLES (ROLE_ID, ROLE_NAME) VALUES (5, 'CLERK')")
+                Query("INSERT INTO " & Secu & "USER_BY_ROLES (USER_ID, ROLE_ID) VALUES (1, 5)")
+                Assert.True(Cmn.Renumber_Security_ID())
+                Assert.Equal({"1|105|CLERK"}, Query("SELECT U.USER_ID, U.ROLE_ID, R.ROLE_NAME FROM " & Secu & "USER_BY_ROLES U JOIN " & Secu & "ROLES R ON R.ROLE_ID = U.ROLE_ID"))
+            End Sub)
+    End Sub
+
 End Class
