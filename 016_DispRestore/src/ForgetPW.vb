@@ -114,6 +114,6 @@ Public Class ForgetPW
         Using rng As RandomNumberGenerator = RandomNumberGenerator.Create()
             rng.GetBytes(bytes)
         End Using
-        Return minValue + CInt(BitConverter.ToUInt32(bytes, 0) Mod CUInt(maxValue - minValue))
+        Return minValue + CInt(BitConverter.ToUInt32(bytes, 0) Mod CUInt(maxValue - minValue + 1))
     End Function
 End Class
