@@ -13,6 +13,7 @@ Module Stats_Module
         Dim Msg_Cntr As Integer = 0
 
         If Common.OpenConnection2(SQL.Conn, Common.Stats_DataBase, True, True) Then
+            Try
 
             SQL.Cmd.CommandText = "SELECT LAST_TSTMP,PRINT_TYPE,AUTO,MANUAL,REPRINT, MOIS FROM STATS2"    'Used, to check last entry time.
             SQL.Rdr = SQL.Cmd.ExecuteReader
@@ -71,7 +72,9 @@ Module Stats_Module
                 SQL.Rdr.Close()
             End If
 
+            Finally
             SQL.Conn.Close()
+            End Try
         End If
 
         'Return nothing if we have no stats or are waiting for 12 hrs. of Stats.....
