@@ -216,6 +216,7 @@ Public Class Thread_Download_Patches
         If Not Patch_BS_Client.SendBinaryMessage(Return_Msg) Then
             Return_Struc1.Return_Msg = "Error sending Data to Server"
             Stats_Session_Rejected()
+            Xmit_Stats.Return_Msg = Return_Struc1.Return_Msg
             Return
         End If
     End Sub
