@@ -82,6 +82,24 @@ Public Class DispRestoreTests
     End Sub
 
     <Fact>
+    Public Sub Login_Closed_By_Its_Close_Box_After_Being_Told_To_Change_The_Password_Is_Refused()
+        Sql("UPDATE USERS SET NEW_FLG = 'Y' WHERE USER_ID = @ID")
+        Dim Messages As New List(Of String)
+        Dim Boxes = Answer_Message_Boxes(Messages, Other:=Sub(F) If TypeOf F Is ChangePW AndAlso F.Visible Then F.Close())
+        Dim Tm = When_Open(Of LoginForm1)(Sub(F)
+                                              F.UsernameTextBox.Text = User
+                                              F.PasswordTextBox.Text = Pw
+                                              F.OK.PerformClick()
+                                              F.Close()
+                                          End Sub)
+        Dim Result As Global.Common.UserProfile = DispRestore.My.MyProject.Forms.LoginForm1.Execute_Authentification("RESTORE BACKUP", 6)
+        Tm.Dispose() : Boxes.Dispose()
+
+        Assert.Contains(Messages, Function(M) M.Contains("must change their password"))
+        Assert.False(Result.pUserProfile.Function_Authorized)
+    End Sub
+
+    <Fact>
     Public Sub Restore_Brings_Back_Changed_Rows()
         Dim Restore_Dir As String = Global.Common.SQL_Cls.DataDir & "\Restore"
         Directory.CreateDirectory(Restore_Dir)
