@@ -1,6 +1,6 @@
 Public NotInheritable Class Suggest_Install
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Long)
+    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private WithEvents _Downloader As New WebFileDownloader
     Private WithEvents _Downloader2 As New WebFileDownloader
