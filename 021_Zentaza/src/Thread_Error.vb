@@ -67,6 +67,9 @@ Public Class Thread_Error
 
                 SQLite_Conn.Rdr = SQLite_Conn.Cmd.ExecuteReader
                 While SQLite_Conn.Rdr.Read
+                    ' At most 1000 rows go per send, but rows sharing the last row's TO_TSTMP are
+                    ' still taken, since the delete removes every row up to Max_Oth_Date.
+                    If Rows >= 1000 AndAlso SQLite_Conn.Rdr.Item(5).ToString <> Max_Oth_Date Then Exit While
                     Rows += 1
                     Max_Oth_Date = CType(SQLite_Conn.Rdr.Item(5), String)
                     ' Single-count OTH_ERROR rows drop the "(n)" prefix and the "- to" range and
@@ -77,9 +80,6 @@ Public Class Thread_Error
 
                         Return_Errors += "|(" + SQLite_Conn.Rdr.Item(2).ToString + ") " + SQLite_Conn.Rdr.Item(4) + " - " + SQLite_Conn.Rdr.Item(5) + "|" + SQLite_Conn.Rdr.Item(3).Replace("##", "~~") + "|" + SQLite_Conn.Rdr.Item(0).Replace("##", "~~") + "|" + SQLite_Conn.Rdr.Item(1).Replace("##", "~~") + "{-}"
                     End If
-                    ' At most 1000 OTH_ERROR rows go per send. Max_Oth_Date is then the TO_TSTMP
-                    ' of the 1000th row, so later rows stay for the next run.
-                    If Rows = 1000 Then Exit While
                 End While
                 SQLite_Conn.Rdr.Close()
             End If
@@ -102,16 +102,22 @@ Public Class Thread_Error
 
             ' Both deletes share one transaction, so either both tables are trimmed or neither is.
             SQLite_Conn.Trx = SQLite_Conn.Conn.BeginTransaction
-            SQLite_Conn.Cmd.Transaction = SQLite_Conn.Trx
-            SQLite_Conn.Cmd.CommandText = "DELETE FROM WEB_ERROR WHERE CNT > 1 AND TO_TSTMP <= @Max_Date"
-            SQLite_Conn.Cmd.Parameters.Clear()
-            SQLite_Conn.Cmd.Parameters.AddWithValue("@Max_Date", Max_Web_Date)
-            SQLite_Conn.Cmd.ExecuteNonQuery()
-            SQLite_Conn.Cmd.CommandText = "DELETE FROM OTH_ERROR WHERE TO_TSTMP <= @Max_Date"
-            SQLite_Conn.Cmd.Parameters.Clear()
-            SQLite_Conn.Cmd.Parameters.AddWithValue("@Max_Date", Max_Oth_Date)
-            SQLite_Conn.Cmd.ExecuteNonQuery()
-            SQLite_Conn.Trx.Commit()
+            Try
+                SQLite_Conn.Cmd.Transaction = SQLite_Conn.Trx
+                SQLite_Conn.Cmd.CommandText = "DELETE FROM WEB_ERROR WHERE CNT > 1 AND TO_TSTMP <= @Max_Date"
+                SQLite_Conn.Cmd.Parameters.Clear()
+                SQLite_Conn.Cmd.Parameters.AddWithValue("@Max_Date", Max_Web_Date)
+                SQLite_Conn.Cmd.ExecuteNonQuery()
+                SQLite_Conn.Cmd.CommandText = "DELETE FROM OTH_ERROR WHERE TO_TSTMP <= @Max_Date"
+                SQLite_Conn.Cmd.Parameters.Clear()
+                SQLite_Conn.Cmd.Parameters.AddWithValue("@Max_Date", Max_Oth_Date)
+                SQLite_Conn.Cmd.ExecuteNonQuery()
+                SQLite_Conn.Trx.Commit()
+            Catch
+                SQLite_Conn.Trx.Rollback()
+                SQLite_Conn.Dispose()
+                Throw
+            End Try
             SQLite_Conn.Cmd.Parameters.Clear()
             SQLite_Conn.Cmd.CommandText = "SELECT COUNT(*) FROM WEB_ERROR "
             Tot_Rows += SQLite_Conn.Cmd.ExecuteScalar
