@@ -84,19 +84,25 @@ Public Class Thread_Error
          UC.Cmd = UC.Conn.CreateCommand
          ' Both deletes commit together, so one table is never cleared without the other.
          UC.Trx = UC.Conn.BeginTransaction
-         UC.Cmd.Transaction = UC.Trx
-         UC.Cmd.CommandText = "DELETE FROM WEB_ERROR " +
-                              "WHERE CNT > 1 AND " +
-                              "TO_TSTMP <= @MAX_DATE"
-         UC.Cmd.Parameters.AddWithValue("@MAX_DATE", Max_Web_Date)
-         UC.Cmd.ExecuteNonQuery()
-         UC.Cmd.Parameters.Clear()
-         UC.Cmd.CommandText = "DELETE FROM OTH_ERROR " +
-                              "WHERE TO_TSTMP <= @MAX_DATE"
-         UC.Cmd.Parameters.AddWithValue("@MAX_DATE", Max_Oth_Date)
-         UC.Cmd.ExecuteNonQuery()
-         UC.Cmd.Parameters.Clear()
-         UC.Trx.Commit()
+         Try
+            UC.Cmd.Transaction = UC.Trx
+            UC.Cmd.CommandText = "DELETE FROM WEB_ERROR " +
+                                 "WHERE CNT > 1 AND " +
+                                 "TO_TSTMP <= @MAX_DATE"
+            UC.Cmd.Parameters.AddWithValue("@MAX_DATE", Max_Web_Date)
+            UC.Cmd.ExecuteNonQuery()
+            UC.Cmd.Parameters.Clear()
+            UC.Cmd.CommandText = "DELETE FROM OTH_ERROR " +
+                                 "WHERE TO_TSTMP <= @MAX_DATE"
+            UC.Cmd.Parameters.AddWithValue("@MAX_DATE", Max_Oth_Date)
+            UC.Cmd.ExecuteNonQuery()
+            UC.Cmd.Parameters.Clear()
+            UC.Trx.Commit()
+         Catch
+            UC.Trx.Rollback()
+            UC.Dispose()
+            Throw
+         End Try
          UC.Cmd.CommandText = "SELECT COUNT(*) FROM WEB_ERROR "
          X += UC.Cmd.ExecuteScalar
          UC.Cmd.CommandText = "SELECT COUNT(*) FROM OTH_ERROR "
