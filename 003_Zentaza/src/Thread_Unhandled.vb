@@ -41,6 +41,7 @@ Public Class Thread_Unhandled
             ' the UI thread.
             RaiseEvent Thread_Completed()
         Catch ex As Exception
+            If TypeOf ex Is WebException AndAlso DirectCast(ex, WebException).Response IsNot Nothing Then DirectCast(ex, WebException).Response.Close()
             If Reader IsNot Nothing Then Reader.Close()
             If DataStream IsNot Nothing Then DataStream.Close()
             If Response IsNot Nothing Then Response.Close()
