@@ -111,6 +111,8 @@ Public Class Unhandled
       ' avoids sending the same message twice.
       If Msg = Base_Msg Then Base_Msg = ""
       Thr.Send_Unhandled(Config.Common, "Pick-To-Light", Msg, "", Inner, Base_Msg, Method, Ex.Exception.StackTrace)
+    Else
+      Thread_Completed()
     End If
   End Sub
 
