@@ -1559,14 +1559,18 @@ Module Common_Module
         If sender.SelectedIndex = e.Index Then
             br = New System.Drawing.SolidBrush(Color.Tan)
             g.FillRectangle(br, e.Bounds)
+            br.Dispose()
             br = New System.Drawing.SolidBrush(tp.ForeColor)
             g.DrawString(strTitle, sender.Font, br, r2, sf)
         Else
             br = New System.Drawing.SolidBrush(Color.White)
             g.FillRectangle(br, e.Bounds)
+            br.Dispose()
             br = New System.Drawing.SolidBrush(tp.ForeColor)
             g.DrawString(strTitle, sender.Font, br, r, sf)
         End If
+        br.Dispose()
+        sf.Dispose()
 
     End Sub
 
@@ -1589,14 +1593,18 @@ Module Common_Module
         If sender.SelectedIndex = e.Index Then
             br = New System.Drawing.SolidBrush(Color.Tan)
             g.FillRectangle(br, e.Bounds)
+            br.Dispose()
             br = New System.Drawing.SolidBrush(tp.ForeColor)
             g.DrawString(strTitle, sender.Font, br, r, sf)
         Else
             br = New System.Drawing.SolidBrush(Color.White)
             g.FillRectangle(br, e.Bounds)
+            br.Dispose()
             br = New System.Drawing.SolidBrush(Color.Black)
             g.DrawString(strTitle, sender.Font, br, r, sf)
         End If
+        br.Dispose()
+        sf.Dispose()
     End Sub
 
     ''' <summary>
@@ -1652,8 +1660,8 @@ Module Common_Module
 
             ' The SQLite connection is opened only inside the first one. If the first connection
             ' fails, no row is restored, not even the SQLite ones.
-            If Common.OpenConnection2(Connectors2.Conn, Common.Config_DataBase, True, True) Then
-                Connectors2.Cmd = Connectors2.Conn.CreateCommand()
+            Dim SQLite_Open As Boolean = Common.OpenConnection2(Connectors2.Conn, Common.Config_DataBase, True, True)
+            If SQLite_Open Then Connectors2.Cmd = Connectors2.Conn.CreateCommand()
 
                 For RecNo As Integer = 0 To Original_Preview_Values.Count - 1
                     If Original_Preview_Values.Item(RecNo).Engine = "STD" Then
@@ -1674,7 +1682,7 @@ Module Common_Module
                             Connectors.Cmd.CommandText &= "   AND CONFIG_NO = " & Original_Preview_Values.Item(RecNo).Config_No.ToString
                         End If
                         Connectors.Cmd.ExecuteNonQuery()
-                    Else
+                    ElseIf SQLite_Open Then
                         Connectors2.Cmd.Parameters.Clear()
                         Connectors2.Cmd.CommandText = "UPDATE " & Original_Preview_Values.Item(RecNo).Table
                         Connectors2.Cmd.CommandText &= " SET VALUECHAR = @VALUECHAR,"
@@ -1691,8 +1699,7 @@ Module Common_Module
                     End If
                 Next
 
-                Connectors2.Conn.Close()
-            End If
+                If SQLite_Open Then Connectors2.Conn.Close()
             Connectors.Conn.Close()
         End If
         Connectors.Dispose()
