@@ -201,6 +201,19 @@ Public Class RptConfigTests
     End Sub
 
     <Fact>
+    Public Sub RxList_Field_Selected_After_A_Middle_One_Is_Deselected_Takes_The_Next_Order_Number()
+        Open_Form()
+        Show(F.selectbtn)
+        For I As Integer = 1 To 4
+            If I = 4 Then F.RxList_In_Fields.Rows(1).Selected = True : F.deselectBtn.PerformClick()
+            F.RxList_Avail_Fields.ClearSelection()
+            F.RxList_Avail_Fields.Rows(0).Selected = True
+            F.selectbtn.PerformClick()
+        Next
+        Assert.Equal({0, 1, 2}, F.RxList_In_Fields.Rows.Cast(Of DataGridViewRow).Select(Function(R) CInt(R.Cells(0).Value)))
+    End Sub
+
+    <Fact>
     Public Sub Preview_Writes_CFGPREVIEW_Waits_For_DispBatch_Then_Restores()
         Open_Form()
         F.MAR_Automatic.Checked = True
@@ -312,6 +325,13 @@ Public Class RptConfigTests
         Tm.Dispose()
         Assert.Equal(Small, F.MAR_Top_Image.Text)
         Assert.Equal(1, CInt(Sql("SELECT COUNT(*) FROM IMAGES WHERE FILENAME = @VALUE", "DISPIMG", Small)))
+        ' A too large file chosen later leaves the image that was there.
+        Messages.Clear()
+        Tm = Choose_File(Big, Messages)
+        F.MAr_Top_Image_Choose.PerformClick()
+        Wait_Until(Function() Messages.Count > 0)
+        Tm.Dispose()
+        Assert.Equal(Small, F.MAR_Top_Image.Text)
         F.Save_Btn.PerformClick()
         Assert.Equal(Small, Rpt("MAR TOP1 IMAGE"))
     End Sub
