@@ -190,11 +190,14 @@ Public Class InstallationTests
         Query("CREATE DATABASE dispzt22utf CHARACTER SET latin1")
         Try
             Query("CREATE TABLE dispzt22utf.T (NAME VARCHAR(20)) CHARACTER SET latin1")
+            ' a column's NOT NULL and default stay through the conversion
+            Query("CREATE TABLE dispzt22utf.K (CODE VARCHAR(5) NOT NULL DEFAULT 'x', KIND ENUM('a','b') NOT NULL DEFAULT 'a') CHARACTER SET latin1")
             Using F As New UTF8
                 F.Show()
             End Using
             Assert.Equal({"utf8mb3"}, Query("SELECT DEFAULT_CHARACTER_SET_NAME FROM INFORMATION_SCHEMA.SCHEMATA WHERE SCHEMA_NAME = 'dispzt22utf'"))
-            Assert.Equal({"utf8mb4"}, Query("SELECT CHARACTER_SET_NAME FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = 'dispzt22utf'"))
+            Assert.Equal({"utf8mb4"}, Query("SELECT DISTINCT CHARACTER_SET_NAME FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = 'dispzt22utf'"))
+            Assert.Equal({"CODE NO 'x'", "KIND NO 'a'", "NAME YES NULL"}, Query("SELECT CONCAT_WS(' ', COLUMN_NAME, IS_NULLABLE, COLUMN_DEFAULT) FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = 'dispzt22utf' ORDER BY COLUMN_NAME"))
         Finally
             Query("DROP DATABASE dispzt22utf")
         End Try
