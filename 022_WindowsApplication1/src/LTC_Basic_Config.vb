@@ -20,11 +20,6 @@ Public Class LTC_Basic_Config : Inherits Form
             ' EMAR ID rows remain, which is why Load reads a list and shows only its first item.
             ODBC_Connector.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM = 'FACILITY EMAR ID' AND VALUECHAR = '" & Facility_Emar_ID.Text.Replace("'", "''") & "'"
             ODBC_Connector.Cmd.ExecuteNonQuery()
-            ' The deletes are committed in their own transaction, so if an insert below fails, the
-            ' old rows are already gone.
-            ODBC_Connector.Trx.Commit()
-            ODBC_Connector.Trx = ODBC_Connector.Conn.BeginTransaction
-            ODBC_Connector.Cmd.Transaction = ODBC_Connector.Trx
             ODBC_Connector.Cmd.CommandText = "INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMNAME','" & Me.Dflt_ph_name.Text.Replace("'", "''") & "',0,'N')"
             ODBC_Connector.Cmd.ExecuteNonQuery()
             ODBC_Connector.Cmd.CommandText = "INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMACIST','" & Me.Pharmacist.Text.Replace("'", "''") & "',0,'N')"
