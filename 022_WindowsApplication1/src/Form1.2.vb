@@ -118,6 +118,8 @@ Public Class Form1
                 Try
                     proc.Start()
                 Catch ex As Exception
+                Finally
+                    proc.Dispose()
                 End Try
             End If
         End If
@@ -548,12 +550,13 @@ Public Class Form1
             Try
                 ' Start is called only from Stopped or StopPending, and the call does not wait for
                 ' the service to run.
-                Dim ThisService As ServiceController = New ServiceController("Zentaza_Service")
+                Using ThisService As ServiceController = New ServiceController("Zentaza_Service")
                 If ThisService.Status.Equals(ServiceProcess.ServiceControllerStatus.Stopped) Or
                     ThisService.Status.Equals(ServiceProcess.ServiceControllerStatus.StopPending) Then
                     ThisService.Start()
 
                 End If
+                End Using
             Catch ex As Exception
                 Common.Send_Error(System.Reflection.MethodInfo.GetCurrentMethod.Name, "Could Not Start Service", ex.Message)
             End Try

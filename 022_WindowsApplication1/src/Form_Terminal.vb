@@ -71,6 +71,8 @@ Public Class Form_Terminal
             Try
                BsSDK.Start()
             Catch ex As Exception
+            Finally
+               BsSDK.Dispose()
             End Try
          End If
       End If
