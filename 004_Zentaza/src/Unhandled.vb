@@ -2,14 +2,19 @@ Imports System.Net.Mail
 Public Class Unhandled
 
     Private toAddr As New MailAddress("support@vendor.example", "Support Desk")
-    Private fromAddr As New MailAddress(Config.Common.MAil_Userid, "Zentaza Unhandled Exception")
-    Private message As New MailMessage(fromAddr, toAddr)
+    Private fromAddr As MailAddress
+    Private message As MailMessage
     Private UserState As String = "Async Mail"
     Public Ex As Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs
     Private Wait_Time As Integer = 0
     Private WithEvents Thr As New Thread_Unhandled
 
     Private Sub Send_Data()
+
+        If message Is Nothing Then
+            fromAddr = New MailAddress(Config.Common.MAil_Userid, "Zentaza Unhandled Exception")
+            message = New MailMessage(fromAddr, toAddr)
+        End If
 
         Dim client As New SmtpClient("smtp.gmail.com", Cmn_NonSQL.Port_eMail)
         If Type.GetType("Mono.Runtime") Is Nothing Then client.UseDefaultCredentials = True
