@@ -141,7 +141,7 @@ Public Class Basic_Config
 
             ' The \b anchors allow a match anywhere in the text, and the last part accepts 2 to 4
             ' letters.
-            If System.Text.RegularExpressions.Regex.IsMatch(Dflt_Ph_Email.Text, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}\b") = False Then
+            If System.Text.RegularExpressions.Regex.IsMatch(Dflt_Ph_Email.Text, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,}\b") = False Then
                 Dflt_Ph_Email.BackColor = Color.Coral
                 Button1.Enabled = False
             Else

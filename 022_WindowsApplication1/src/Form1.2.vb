@@ -233,7 +233,7 @@ Public Class Form1
                 (config.Common.Pharm_Zip.Trim.Length = 0) Or
                 (config.Common.Pharm_NPI.Trim.Length < 10) Or
                 (Not Valid_Pharmacist(config.Common.Pharmacist)) Or
-                (Not Regex.IsMatch(config.Common.Pharm_eMail, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}\b")) Or
+                (Not Regex.IsMatch(config.Common.Pharm_eMail, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,}\b")) Or
                 config.Common.Pharm_Phone.Trim.Length < 10 Then
             Basic_Config.ShowDialog()
         End If

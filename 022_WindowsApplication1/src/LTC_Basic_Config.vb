@@ -68,7 +68,7 @@ Public Class LTC_Basic_Config : Inherits Form
 
         ' The pattern is not anchored, so text that contains a valid address anywhere passes. An
         ' empty field fails, which makes email mandatory.
-        If System.Text.RegularExpressions.Regex.IsMatch(Dflt_Ph_Email.Text, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}\b") = False Then
+        If System.Text.RegularExpressions.Regex.IsMatch(Dflt_Ph_Email.Text, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,}\b") = False Then
             Dflt_Ph_Email.BackColor = Drawing.Color.Coral
         Else
             Dflt_Ph_Email.BackColor = Drawing.Color.White
