@@ -150,6 +150,7 @@ Public Class Form1
             If MySQL_Setup.ShowDialog <> Windows.Forms.DialogResult.OK Then
                 MsgBox("No Connection to Database, Setup cannot Continue !", MsgBoxStyle.Critical)
                 Access_DB_Icon.Image = Security_Icon.ErrorImage
+                Access_DB_Icon.Visible = True
                 Error_List.Add("No Connection to Database, Setup cannot Continue !")
                 ' When the MySQL setup dialog is cancelled, all later steps are skipped as well.
                 GoTo Skip_Validate
