@@ -401,9 +401,10 @@ Exit_Function:
     Public Function Save_Version(ByVal Version As String, ByVal Max_Version As String) As Boolean
 
         Save_Local_Config_Element("VERSION", Version, 0, "Y")
-        ' Version and Max_Version compare as strings, not numbers. Example: "9.1" sorts after
-        ' "10.0". MAX VERSION is written only when the application's major version is 10 or more.
-        If My.Application.Info.Version.Major >= 10 And Version >= Max_Version Then
+        ' Version and Max_Version compare as version numbers ("10.0" is above "9.1"); an empty
+        ' Max_Version counts as lower. MAX VERSION is written only when the application's major
+        ' version is 10 or more.
+        If My.Application.Info.Version.Major >= 10 And (Max_Version = "" OrElse New Version(Version) >= New Version(Max_Version)) Then
             Save_Common_Config_Element("MAX VERSION", Version, 0, "Y")
         End If
 
