@@ -426,9 +426,7 @@ Exit_Function:
             Conn.Cmd.CommandText = "DELETE FROM LCL_CONFIG WHERE ITEM = '" & Item.Replace("'", "''") & "'"
             Try
                 Conn.Cmd.ExecuteNonQuery()
-                ' The DELETE is committed on its own before the INSERT. A failed INSERT therefore
-                ' leaves the item absent, and the rollback below is swallowed.
-                Conn.Transaction.Commit()
+                ' The DELETE is committed with the INSERT below, so a failed INSERT keeps the item.
             Catch ex As Exception
                 Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, Conn.Cmd.CommandText, ex.Message)
                 Bool = False
@@ -452,8 +450,12 @@ Exit_Function:
                     Conn.Transaction.Rollback()
                 Catch ex As Exception
                 End Try
+            Else
+                Conn.Transaction.Commit()
             End If
             Conn.Conn.Close()
+        Else
+            Bool = False
         End If
         Conn.Dispose()
         Log_Debug(System.Reflection.MethodBase.GetCurrentMethod.Name, ST, "")

@@ -76,11 +76,10 @@ Partial Public Class SQL_Cls
                 SqlCmd.Trx = SqlCmd.Conn.BeginTransaction
                 SqlCmd.Cmd.Transaction = SqlCmd.Trx
                 ' Deleting before inserting keeps a single S_SHEET row per IDNO. The DELETE is
-                ' committed on its own before the INSERT runs.
+                ' committed with the INSERT, so a failed INSERT keeps the stored row.
                 SqlCmd.Cmd.CommandText = "DELETE FROM PATIENT_EXTRA WHERE IDNO = " & IDNO.ToString
                 Try
                     SqlCmd.Cmd.ExecuteNonQuery()
-                    SqlCmd.Trx.Commit()
                 Catch ex As Exception
                     Send_Error(Reflection.MethodBase.GetCurrentMethod().Name, SqlCmd.Cmd.CommandText, ex.Message)
                     flgret = False
@@ -92,6 +91,7 @@ Partial Public Class SQL_Cls
                 SqlCmd.Cmd.CommandText = "INSERT INTO PATIENT_EXTRA (IDNO, S_SHEET) VALUES (" & IDNO.ToString & ",'" & HexData & "')"
                 Try
                     SqlCmd.Cmd.ExecuteNonQuery()
+                    SqlCmd.Trx.Commit()
                 Catch ex As Exception
                     Send_Error(Reflection.MethodBase.GetCurrentMethod().Name, SqlCmd.Cmd.CommandText, ex.Message)
                     flgret = False
