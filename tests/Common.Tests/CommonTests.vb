@@ -115,4 +115,28 @@ Public Class CommonTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Med_Intake_Times_Are_Taken_Only_From_The_One_Patient_Of_That_Name()
+        Dim Cmn As New SQL_Cls(Nothing)
+        Cmn.Manual_Interface_DataBase = "zentaza_ct_intake"
+        Dim Conn As MySqlConnection = Nothing
+        Assert.True(Cmn.OpenConnection2(Conn, "", False, True))
+        Using Cmd As MySqlCommand = Conn.CreateCommand
+            Cmd.CommandText = "DROP DATABASE IF EXISTS zentaza_ct_intake; CREATE DATABASE zentaza_ct_intake; " &
+                "CREATE TABLE zentaza_ct_intake.PATIENT (IDNO INT, FIRSTNAME VARCHAR(50), LASTNAME VARCHAR(50), BIRTHDATE VARCHAR(20), INTAKE_TIMES VARCHAR(50)); " &
+                "CREATE TABLE zentaza_ct_intake.GROUPS (IDNO INT, SPC_PROCESS VARCHAR(50), INTAKE_TIMES VARCHAR(50)); " &
+                "INSERT INTO zentaza_ct_intake.PATIENT VALUES (1,'JOE','BLOW','1990-11-16','Early'), (2,'JOE','BLOW','1950-01-02','Late')"
+            Cmd.ExecuteNonQuery()
+            Try
+                ' Two patients share the name: without a birth date neither one's times are used.
+                Assert.Equal("-- Standard --", Cmn.Search_Med_Intake_Times("Joe", "Blow", "", "", "", "", ""))
+                Assert.Equal("Late", Cmn.Search_Med_Intake_Times("Joe", "Blow", "1950-01-02", "", "", "", ""))
+            Finally
+                Cmd.CommandText = "DROP DATABASE zentaza_ct_intake"
+                Cmd.ExecuteNonQuery()
+            End Try
+        End Using
+        Conn.Close()
+    End Sub
+
 End Class
