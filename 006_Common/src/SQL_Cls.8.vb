@@ -74,7 +74,7 @@ Partial Public Class SQL_Cls : Implements IDisposable
                     Std_Non_Disp.Cmd.CommandText &= " AND T1.PILL_NO IN " & Meds
                 End If
 
-                Std_Non_Disp.Cmd.CommandText &= " AND (DRUG_FORM NOT IN " & Forms_Not_In_Pack & " OR PROFILE_ONLY = 'Y')"
+                If Forms_Not_In_Pack <> "()" Then Std_Non_Disp.Cmd.CommandText &= " AND (DRUG_FORM NOT IN " & Forms_Not_In_Pack & " OR PROFILE_ONLY = 'Y')"
                 Std_Non_Disp.Cmd.CommandText &= " AND DRUG_FORM <> 'ZZT'"
 
                 Std_Non_Disp.Cmd.CommandText &= " ORDER BY T1.IDNO"
