@@ -753,16 +753,16 @@ Partial Public Class Non_SQL
                         End If 'if multiple months (MTH12)
                     ElseIf s2(jj).IndexOf("^"c) > 0 Then
                         si_one = s2(jj).IndexOf("^"c)
-                        ' Text after "^" is a ":" list. The quantity before "^" is added once for
-                        ' each positive value. "1^13:14" adds 2. Zero or negative values add
-                        ' nothing. A non-numeric value drops the remaining slots.
+                        ' Text after "^" is a ":" list of days of the month. The quantity before
+                        ' "^" is added when Journee's day is listed: "1^13:14" adds 1 on the 13th
+                        ' and the 14th. A non-numeric value drops the remaining slots.
                         Tempstring3 = s2(jj).Substring(si_one + 1, Len(s2(jj)) - si_one - 1)
                         S3 = Split(Tempstring3, ":")
                         jour = 0
                         While jour <= S3.Length - 1
                             Try
                                 mois = CInt(S3(jour))
-                                If mois > 0 Then
+                                If mois = Journee.Day Then
                                     si_one = s2(jj).IndexOf("^"c)
                                     Tempstring3 = s2(jj).Substring(0, si_one)
                                     Sum_Qty += CSng(Tempstring3)
