@@ -80,7 +80,7 @@ Partial Public Class SQL_Cls
                         Name = Name.Replace(" MD.", "")
                         Name = Name.Replace(" MD ", "")
                         Name = Name.Replace(" MD", "")
-                        Do While Name.IndexOf("  ") > 0
+                        Do While Name.IndexOf("  ") >= 0
                             Name = Name.Replace("  ", " ")
                         Loop
                         Name = Name.Trim
