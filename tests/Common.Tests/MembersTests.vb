@@ -173,6 +173,12 @@ Public Class MembersTests
     End Sub
 
     <Fact>
+    Public Sub Translation_Takes_The_Whole_Text()
+        ' The web stand-in sends back the text it received, marked with the target language.
+        Assert.Equal("[es] 1 tablet & 1/2 #2 + water", New Yandex().Translate("es", "1 tablet & 1/2 #2 + water"))
+    End Sub
+
+    <Fact>
     Public Sub Old_Manual_Grid_Rows_Take_The_Saved_Form()
         Dim Cls As New SQL_Cls(Nothing)
         Cls.Manual_Interface_DataBase = "ZT_MEMBERS_MI"

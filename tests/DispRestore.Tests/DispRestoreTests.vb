@@ -100,6 +100,18 @@ Public Class DispRestoreTests
     End Sub
 
     <Fact>
+    Public Sub Fifth_Wrong_Password_Blocks_The_User()
+        ' Security_Revoke_Tries is 5: after four failures the fifth try is still checked, then blocks.
+        Sql("UPDATE USERS SET FAILED_ATTEMPTS = 4 WHERE USER_ID = @ID")
+        Dim Profile As New Global.Common.UserProfile
+        Profile.Authenticate_User(User, "Wrong9pw", "RESTORE BACKUP", Module1.Config.Common)
+        Assert.Contains("Maximum number of tries reached", Profile.pUserProfile.Error_Message)
+        Profile.Authenticate_User(User, Pw, "RESTORE BACKUP", Module1.Config.Common)
+        Assert.False(Profile.pUserProfile.Authenticated)
+        Assert.Equal(5, CInt(Sql("SELECT FAILED_ATTEMPTS FROM USERS WHERE USER_ID = @ID")))
+    End Sub
+
+    <Fact>
     Public Sub Restore_Brings_Back_Changed_Rows()
         Dim Restore_Dir As String = Global.Common.SQL_Cls.DataDir & "\Restore"
         Directory.CreateDirectory(Restore_Dir)

@@ -42,9 +42,9 @@ Public Class DrugUpdaterTests
 
     ''' <summary>
     ''' Serves MASTER_DRUG.zip: two new codes, the old one listed as obsolete, and Pad_Bytes random
-    ''' bytes in a table of their own.
+    ''' bytes in a table of their own; Extra is more SQL run on the master file before the padding.
     ''' </summary>
-    Private Sub Serve_Master(Pad_Bytes As Integer)
+    Private Sub Serve_Master(Pad_Bytes As Integer, Optional Extra As String = "")
         Using Conn As New SQLiteConnection("Data Source=" & Path.Combine(Dir, "zip", "MASTER_DRUG.DB3"))
             Conn.Open()
             Using Cmd As SQLiteCommand = Conn.CreateCommand
@@ -56,7 +56,7 @@ Public Class DrugUpdaterTests
                     INSERT INTO GENERIC VALUES (1, 'Lisinopril'), (2, 'Metformin'); INSERT INTO BRAND VALUES (1, 'Zestril'), (2, 'Glucophage');
                     INSERT INTO NDC VALUES ('990010001', 'TABLET', 'Lisinopril', '10 MG', 1, 'L10', 1, 'NDMG', 1, 'N', 1, '2026-12-01 00:00:00', 0, 'N', 'N');
                     INSERT INTO NDC VALUES ('990020002', 'TABLET', 'Metformin', '500 MG', 1, 'M500', 2, 'NDMG', 2, 'N', 1, '2026-12-01 00:00:00', 0, 'N', 'N');
-                    INSERT INTO OBSOLETE VALUES ('990030003'); INSERT INTO PAD VALUES (@PAD)"
+                    INSERT INTO OBSOLETE VALUES ('990030003');" & Extra & "; INSERT INTO PAD VALUES (@PAD)"
                 Dim Pad(Pad_Bytes - 1) As Byte
                 Call New Random(1).NextBytes(Pad)
                 Cmd.Parameters.AddWithValue("@PAD", Pad)
@@ -86,6 +86,16 @@ Public Class DrugUpdaterTests
         Assert.True(Run_Updater().IsDisposed)
         Assert.Equal({"990010001|Lisinopril|10 MG|Acme Pharma|Lisinopril|Zestril|F", "990020002|Metformin|500 MG|Acme Pharma|Metformin|Glucophage|F"},
                      Query("SELECT NDC_NO, DRUG_NAME, DRUG_DESC, DRUG_MFG, GENERIC_NAME, BRAND_NAME, SOURCE FROM ZENTAZA_" & Store & ".NDC ORDER BY 1"))
+    End Sub
+
+    <Fact>
+    Public Sub Package_Codes_Keep_Their_Own_Photo_And_Fill_A_Blank_One()
+        ' Longer codes after the 9-character 990020002 (photo 5) take its photo only where theirs is 0.
+        Serve_Master(7100000, "UPDATE NDC SET PHOTO_ID = 5 WHERE NDC_NO = '990020002';
+            INSERT INTO NDC VALUES ('99002000211', 'TABLET', '', '', 1, '', 2, 'NDMG', 2, 'N', 1, '2026-12-01 00:00:00', 7, 'N', 'N'),
+                                   ('99002000222', 'TABLET', '', '', 1, '', 2, 'NDMG', 2, 'N', 1, '2026-12-01 00:00:00', 0, 'N', 'N')")
+        Assert.True(Run_Updater().IsDisposed)
+        Assert.Equal({"990020002|5", "99002000211|7", "99002000222|5"}, Query("SELECT NDC_NO, PHOTO_ID FROM ZENTAZA_" & Store & ".NDC WHERE NDC_NO LIKE '990020002%' ORDER BY 1"))
     End Sub
 
     <Fact>
