@@ -239,10 +239,9 @@ Partial Public Class SQL_Cls
                     Dim SPC_Process As String = "Standard Processing"
                     If RxNo.Trim.Length > 0 Then
                         If interface_Name.StartsWith("QS") Then
-                            ' For QS interfaces, leading zeros are stripped and the number is
-                            ' matched as a suffix. For example, 000123 matches any RXNO ending in
-                            ' 123.
-                            Where_Clause = " WHERE RXNO LIKE CONCAT('%', @RXNO)" & " AND IDNO = " & pid.ToString
+                            ' For QS interfaces, leading zeros are stripped on both sides. For
+                            ' example, 000123 matches a stored 123 or 0123 but not 4123.
+                            Where_Clause = " WHERE TRIM(LEADING '0' FROM RXNO) = @RXNO" & " AND IDNO = " & pid.ToString
                             SQL_Server.Cmd.Parameters.AddWithValue("@RXNO", RxNo.TrimStart(CType("0", Char())))
                         Else
                             Where_Clause = " WHERE RXNO = @RXNO" & " AND IDNO = " & pid.ToString
