@@ -304,9 +304,7 @@ Partial Public Class SQL_Cls
                             Build_Insert_Stmt = Build_Insert_Stmt & "'" & DDL_List(i).Col_Default & "',"
                         ElseIf (Rdr(rdr_fld)).ToString.Length > DDL_List(i).Col_Length Then
                             Log_Err.Add("Field too long and will be truncated for " & Tb_Name & "." & DDL_List(i).Col_Name & ", length = " & (Rdr(rdr_fld)).ToString.Length.ToString & ", Max_Length = " & DDL_List(i).Col_Length.ToString)
-                            ' This keeps Col_Length - 1 characters. With Col_Length 10, a
-                            ' 12-character value is cut to 9 characters.
-                            Build_Insert_Stmt &= "'" & (Rdr(rdr_fld)).ToString.Substring(0, DDL_List(i).Col_Length - 1).Replace("'", "''") & "',"
+                            Build_Insert_Stmt &= "'" & (Rdr(rdr_fld)).ToString.Substring(0, DDL_List(i).Col_Length).Replace("'", "''") & "',"
                         Else
                             Build_Insert_Stmt = Build_Insert_Stmt & "'" & ((Rdr(rdr_fld)).ToString.Replace("'", "''") & "',")
                         End If
