@@ -295,8 +295,9 @@ Partial Public Class SQL_Cls
                 ' take in consideration the situation where the fields in the DDL Table are not all present in the reader
                 If Rdr.FieldCount >= rdr_fld + 1 Then
                     ' Type matching uses Contains, so VARCHAR and CHAR fall here, TINYINT and
-                    ' BIGINT in the INT branch, and MEDIUMTEXT or LONGTEXT in the TEXT branch. A
-                    ' column type matching none of the branches adds no value for that column.
+                    ' BIGINT in the INT branch, DOUBLE with REAL and FLOAT, and MEDIUMTEXT or
+                    ' LONGTEXT in the TEXT branch. A column type matching none of the branches
+                    ' adds no value for that column.
                     If DDL_List(i).Col_Type.Trim.ToUpper.Contains("CHAR") Then
                         If (Rdr(rdr_fld)).GetType Is GetType(System.DBNull) AndAlso UCase(Trim(DDL_List(i).Col_Default)) = "NULL" Then
                             Build_Insert_Stmt &= "NULL,"
@@ -373,7 +374,7 @@ Partial Public Class SQL_Cls
                             End Try
                         End If
                         Build_Insert_Stmt = Build_Insert_Stmt & "'" & IE & "',"
-                    ElseIf DDL_List(i).Col_Type.Trim.ToUpper.Contains("REAL") Or DDL_List(i).Col_Type.Trim.ToUpper.Contains("FLOAT") Then
+                    ElseIf DDL_List(i).Col_Type.Trim.ToUpper.Contains("REAL") Or DDL_List(i).Col_Type.Trim.ToUpper.Contains("FLOAT") Or DDL_List(i).Col_Type.Trim.ToUpper.Contains("DOUBLE") Then
 
                         Dim IE As Double = 0
                         ' A DBNull value fails the cast, so a null REAL or FLOAT is logged and
