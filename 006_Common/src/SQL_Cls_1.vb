@@ -463,19 +463,15 @@ Partial Public Class SQL_Cls : Implements IDisposable
             SQLs.Cmd.CommandText = "DELETE FROM MAN_CONFIG WHERE ITEM = @ITEM"
             SQLs.Cmd.Parameters.AddWithValue("@ITEM", View)
             Try
-                ' The delete is committed in its own transaction before the inserts begin. A later
-                ' rollback of the inserts therefore leaves View with no rows, and loading then
-                ' falls back to the defaults.
+                ' The delete stays in the same transaction as the inserts, so a later rollback
+                ' restores the rows of View.
                 SQLs.Cmd.ExecuteNonQuery()
-                SQLs.Transaction.Commit()
             Catch ex As Exception
                 Send_Error(MethodBase.GetCurrentMethod().Name, SQLs.Cmd.CommandText, ex.Message)
                 return_var = False
             End Try
 
             If return_var = True Then
-                SQLs.Transaction = SQLs.Conn.BeginTransaction
-                SQLs.Cmd.Transaction = SQLs.Transaction
                 For ii = 0 To Liste.Count - 1
                     ' Columns whose name is empty or only whitespace are not written.
                     If CStr(Liste(ii).Colname).Trim.Length > 0 Then
@@ -542,17 +538,14 @@ Partial Public Class SQL_Cls : Implements IDisposable
             SQLs.Cmd.Parameters.AddWithValue("@ITEM", Form)
             Try
                 SQLs.Cmd.ExecuteNonQuery()
-                ' As in Save_GridView, the delete is committed before the insert. A failed insert
-                ' leaves Form with no row, and its defaults apply on the next load.
-                SQLs.Transaction.Commit()
+                ' As in Save_GridView, the delete stays in the insert's transaction, so a failed
+                ' insert keeps the stored row of Form.
             Catch ex As Exception
                 Send_Error(MethodBase.GetCurrentMethod().Name, SQLs.Cmd.CommandText, ex.Message)
                 return_var = False
             End Try
 
             If return_var = True Then
-                SQLs.Transaction = SQLs.Conn.BeginTransaction
-                SQLs.Cmd.Transaction = SQLs.Transaction
                 Try
                     SQLs.Cmd.Parameters.Clear()
                     SQLs.Cmd.CommandText = "INSERT INTO MAN_CONFIG " & _
