@@ -174,8 +174,11 @@ Public Class DatabaseTests
     Public Sub QS_Prescription_Number_Matches_Only_Without_Its_Leading_Zeros(Stored_RxNo As String, Pill_No As Integer)
         With_Fresh_Install(
             Sub(Cmn)
-                Query("INSERT INTO ZENTAZASA_" & Store & ".MEDS (IDNO, PILL_NO, RXNO, NAME, INSTRUCTIONS, SIDE_EFFECTS, RX_NOTE, CAUTION, LNG_INSTR) VALUES (7, 1, '" & Stored_RxNo & "', 'ASPIRIN', '', '', '', '', '')")
+                Query("INSERT INTO ZENTAZASA_" & Store & ".MEDS (IDNO, PILL_NO, RXNO, NAME, INSTRUCTIONS, SIDE_EFFECTS, RX_NOTE, CAUTION, LNG_INSTR, SPC_PROCESS) VALUES (7, 1, '" & Stored_RxNo & "', 'ASPIRIN', '', '', '', '', '', 'X')")
                 Assert.Equal(Pill_No, Cmn.Search_Med_From_M_Line(Cmn.Read_M_Line("000123,OTHERDRUG,TAB,,0,TAKE ONE,,AM,"), "QS/1", 7).Med_No)
+                ' the medication's group times apply only to the matched medication
+                Query("INSERT INTO ZENTAZASA_" & Store & ".PATIENT (IDNO, FIRSTNAME, LASTNAME, INTAKE_TIMES) VALUES (7, 'JOE', 'BLOW', 'Early'); INSERT INTO ZENTAZASA_" & Store & ".GROUPS (IDNO, SPC_PROCESS, INTAKE_TIMES) VALUES (7, 'X', 'Late')")
+                Assert.Equal(If(Pill_No = 1, "Late", "Early"), Cmn.Search_Med_Intake_Times("Joe", "Blow", "", "QS/1", "X1", "OTHERDRUG", "000123"))
             End Sub)
     End Sub
 
