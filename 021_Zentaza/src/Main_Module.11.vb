@@ -20,17 +20,23 @@ Partial Module Main_Module
         ' Rows are copied back only when PREVIEW holds some, so an empty backup never clears
         ' REPORTING.
         If CInt(Conn_1.Cmd.ExecuteScalar) > 0 Then
-            ' The transaction covers only the DELETE, and it is committed before the INSERT runs,
-            ' so the INSERT is not part of it.
+            ' The DELETE and the INSERT are committed together, so a failed INSERT leaves
+            ' REPORTING and the PREVIEW backup as they were.
             Conn_1.Trx = Conn_1.Conn.BeginTransaction()
             Conn_1.Cmd.Transaction = Conn_1.Trx
             Conn_1.Cmd.CommandText = "DELETE FROM REPORTING"
+            Try
             Conn_1.Cmd.ExecuteNonQuery()
-            Conn_1.Trx.Commit()
             ' Both column lists name the same five columns in the same order. A column added to
             ' either table has to be added to both lists here.
             Conn_1.Cmd.CommandText = "INSERT INTO REPORTING (ITEM, VALUECHAR, VALUEINT, KEEP, CONFIG_NO) SELECT ITEM, VALUECHAR, VALUEINT, KEEP, CONFIG_NO FROM PREVIEW"
             Conn_1.Cmd.ExecuteNonQuery()
+            Conn_1.Trx.Commit()
+            Catch ex As Exception
+                Conn_1.Trx.Rollback()
+                Conn_1.Dispose()
+                Throw
+            End Try
         End If
         Conn_1.Conn.Close()
         Delete_Copy_Config()
