@@ -46,11 +46,11 @@ Public Class Qty_Color_Cfg
         If Common.OpenConnection2(Sqlite.Conn, Common.Config_DataBase, True, True) Then
             Sqlite.Cmd = Sqlite.Conn.CreateCommand
             Sqlite.Trx = Sqlite.Conn.BeginTransaction
-            ' The delete is committed on its own before any insert runs. VFA_NDC_CHK is the one
-            ' VFA_ item left in place.
+            ' The delete is committed with the inserts below, so a failed insert keeps the old
+            ' rows. VFA_NDC_CHK is the one VFA_ item left in place.
             Sqlite.Cmd.CommandText = "DELETE FROM LCL_CONFIG WHERE ITEM LIKE 'VFA_%' AND ITEM <> 'VFA_NDC_CHK'"
+            Try
             Sqlite.Cmd.ExecuteNonQuery()
-            Sqlite.Trx.Commit()
 
             ' Once Load has run, one radio button is always checked, since Load sets RB_QC before
             ' reading the config.
@@ -94,6 +94,12 @@ Public Class Qty_Color_Cfg
             ' color only when its Qty is 99.
             Sqlite.Cmd.Parameters("@VALUECHAR").Value = "99^^" & ComboBox7.Text
             Sqlite.Cmd.ExecuteNonQuery()
+            Sqlite.Trx.Commit()
+            Catch ex As Exception
+                Sqlite.Trx.Rollback()
+                Sqlite.Dispose()
+                Throw
+            End Try
 
             Sqlite.Conn.Close()
         End If
