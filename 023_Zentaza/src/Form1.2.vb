@@ -4,6 +4,7 @@ Imports System.IO.Path
 Imports MySql.Data.Types
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
+    Private Resize_Font As Font
 
     Private Sub Form1_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         tabcontrol1.Location = New Point(10, 30)
@@ -88,14 +89,17 @@ Partial Public Class Form1
         ElseIf Me.Height > 800 And Me.Width > 1100 Then
             Fnt_Sz = 10
         End If
-        Result.Font = New Font("Segoe", Fnt_Sz, FontStyle.Regular, GraphicsUnit.Point)
+        Dim Old_Font As Font = Resize_Font
+        Resize_Font = New Font("Segoe", Fnt_Sz, FontStyle.Regular, GraphicsUnit.Point)
+        Result.Font = Resize_Font
 
         For i = 0 To DGV_Patient.ColumnCount - 1
-            DGV_Patient.Columns(i).DefaultCellStyle.Font = New Font("Segoe", Fnt_Sz, FontStyle.Regular, GraphicsUnit.Point)
+            DGV_Patient.Columns(i).DefaultCellStyle.Font = Resize_Font
         Next
         For i = 0 To DGV_Med.ColumnCount - 1
-            DGV_Med.Columns(i).DefaultCellStyle.Font = New Font("Segoe", Fnt_Sz, FontStyle.Regular, GraphicsUnit.Point)
+            DGV_Med.Columns(i).DefaultCellStyle.Font = Resize_Font
         Next
+        If Old_Font IsNot Nothing Then Old_Font.Dispose()
         Common.DoEvents()
     End Sub
 
