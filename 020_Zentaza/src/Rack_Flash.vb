@@ -21,6 +21,7 @@ Public Class Rack_Flash
         The_Device = Device_No
         ' RunWorkerAsync throws InvalidOperationException if the worker is still busy.
         Thread.WorkerSupportsCancellation = True
+        If Not Thread.IsBusy Then Rack_Flashing = True
         Thread.RunWorkerAsync()
 
     End Sub
