@@ -53,7 +53,8 @@ Public Class VisualFillerAidTests
              "('" & T3 & "', 0, 'FF3,VFATEST3,ANN,,1950/01/01,,,,,,,2014/01/16,28'), ('" & T3 & "', 1, 'M301,LISINOPRIL,TAB,10MG,28,TAKE ONE DAILY,DR WHO,0;0;0;1,00000000004,2'), " &
              "('" & T4 & "', 0, 'FF4,VFATEST4,BOB,,1950/01/01,,,,,,,2014/01/16,28'), " &
              "('" & T5 & "', 0, 'FF5,VFATEST5,EVE,,1950/01/01,,,,,,,2014/01/16,28'), " &
-             "('" & T6 & "', 0, 'FF6,VFATEST6,SAM,,1950/01/01,,,,,,,2014/01/16,56'), ('" & T6 & "', 1, 'M601,ASPIRIN,TAB,81MG,56,TAKE ONE DAILY,DR WHO,0;0;0;1,00000000001,2')")
+             "('" & T6 & "', 0, 'FF6,VFATEST6,SAM,,1950/01/01,,,,,,,2014/01/16,56'), ('" & T6 & "', 1, 'M601,ASPIRIN,TAB,81MG,56,TAKE ONE DAILY,DR WHO,0;0;0;1,00000000001,2'), " &
+             "('" & T6 & "', 2, 'M602,WARFARIN,TAB,5MG,8,HALF ON MON AND WED,DR WHO,0.5(MO)(WE);0;0;0,00000000009,2')")
         Hist("INSERT INTO HIST_SOFTFILE_DETAIL (CALL_TSTAMP, NB_CELLS, PRINT_DETAIL) VALUES ('" & T1 & "', 28, 'Standard'), ('" & T2 & "', 28, 'PRN - LRB'), " &
              "('" & T3 & "', 28, 'Standard'), ('" & T4 & "', 28, 'Standard'), ('" & T5 & "', 28, 'Compressed - Morning 4:1 Column'), ('" & T6 & "', 28, 'Standard')")
         Hist("INSERT INTO HIST_DETAIL (CALL_TSTMP, DATERANGE, SERIAL, PRN_DRUG_NAME, PRN_NB_CELLS) VALUES ('" & T2 & "', '', 'SNVFA1', 'TYLENOL', 6), ('" & T2 & "', '', 'SNVFA2', 'TYLENOL', 4)")
@@ -324,18 +325,20 @@ Public Class VisualFillerAidTests
         Assert.False(MM.PTL_Matrix(0, 16))
     End Sub
 
-    <Fact>
-    Public Sub View_Med_Shows_The_Selected_Medication()
-        Select_Label("VFATEST, JOHN")
-        Select_Med(1)
+    <Theory>
+    <InlineData("VFATEST, JOHN", 1, "METFORMIN|00000000002")>
+    <InlineData("VFATEST6, SAM", 1, "WARFARIN|00000000009|False|0.5|True")>   ' half a tablet, Mondays (item 8)
+    Public Sub View_Med_Shows_The_Selected_Medication(Label As String, Med As Integer, Expected As String)
+        Select_Label(Label)
+        Select_Med(Med)
         Dim Shown As String = ""
         Using Tm = When_Open(Of Zentaza.DrugInfo)(Sub(D)
-                                                         Shown = D.Drug_Name.Text & "|" & D.NDC_COde.Text & "|" & D.MonthCalendar_AM.Visible
+                                                         Shown = D.Drug_Name.Text & "|" & D.NDC_COde.Text & "|" & D.MonthCalendar_AM.Visible & "|" & D.AM_Qty.Value & "|" & D.AM_ListBox.GetItemChecked(8)
                                                          D.Close()
                                                      End Sub)
             F.Hist_View_Med.PerformClick()
         End Using
-        Assert.StartsWith("METFORMIN|00000000002", Shown)
+        Assert.StartsWith(Expected, Shown)
     End Sub
 
     <Fact>
