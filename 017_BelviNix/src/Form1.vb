@@ -203,16 +203,16 @@ Public Class Form1
             Good = True
         ElseIf Cur_Installed_Version_Type = Installer_Version_Type And
                Installer_Version_Type = "CS" And
-               MySQL_Version <> "" And
-           (Installer_Version_No >= "11.2.0.0" And MySQL_Version < "5.7.28.0" Or
-            Installer_Version_No >= "11.3.0.0" And MySQL_Version < "5.7.31.0") Then
+               MySQL_Version <> "" AndAlso
+           (New Version(Installer_Version_No) >= New Version("11.2.0.0") And New Version(MySQL_Version) < New Version("5.7.28.0") Or
+            New Version(Installer_Version_No) >= New Version("11.3.0.0") And New Version(MySQL_Version) < New Version("5.7.31.0")) Then
             Good = False
             Invalid_MySQL.Cur_Version.Text = MySQL_Version
             ' The 11.3 rule is tested first so the stricter minimum is shown when both rules
             ' apply.
-            If Installer_Version_No >= "11.3.0.0" And MySQL_Version < "5.7.31.0" Then
+            If New Version(Installer_Version_No) >= New Version("11.3.0.0") And New Version(MySQL_Version) < New Version("5.7.31.0") Then
                 Invalid_MySQL.Installer_Version.Text = "5.7.31 or above "
-            ElseIf Installer_Version_No >= "11.2.0.0" And MySQL_Version < "5.7.28.0" Then
+            ElseIf New Version(Installer_Version_No) >= New Version("11.2.0.0") And New Version(MySQL_Version) < New Version("5.7.28.0") Then
                 Invalid_MySQL.Installer_Version.Text = "5.7.28 or above "
             End If
 
