@@ -27,7 +27,11 @@ Partial Public Class SQL_Cls
         ' A non-positive IDNO returns the input unchanged, without opening a connection and
         ' without setting Med_No to -1.
         If Med_Line.IDNO <= 0 Then GoTo 7000
-        If OpenConnection2(SCC_SQL.Conn, Manual_Interface_DataBase, True, False) = False Then GoTo 7000
+        If OpenConnection2(SCC_SQL.Conn, Manual_Interface_DataBase, True, False) = False Then
+            rv.Med_No = -1
+            GoTo 7000
+        End If
+        Try
         SCC_SQL.Cmd = SCC_SQL.Conn.CreateCommand
 
         SQl_String = "SELECT COUNT(*) FROM MEDS WHERE IDNO = " & Med_Line.IDNO.ToString & " AND "
@@ -42,12 +46,10 @@ Partial Public Class SQL_Cls
 
         If Med_Line.RXNO.Trim.Length > 0 And Rec_Count <> 1 Then
             If Interface_Name.StartsWith("QS") Then
-                FLine2 = " RXNO LIKE @RXNO"
-                ' For QS interfaces leading zeros are dropped and the number is matched as a
-                ' suffix, so "000123" becomes "%123" and matches any stored RXNO ending in 123,
-                ' such as "4123". Two such rows give a count of 2, and the search falls through to
-                ' the next criterion.
-                SCC_SQL.Cmd.Parameters.AddWithValue("@RXNO", "%" & Med_Line.RXNO.TrimStart("0"))
+                FLine2 = " TRIM(LEADING '0' FROM RXNO) = @RXNO"
+                ' For QS interfaces leading zeros are dropped on both sides, so "000123" matches
+                ' a stored "123" or "0123" but not "4123".
+                SCC_SQL.Cmd.Parameters.AddWithValue("@RXNO", Med_Line.RXNO.TrimStart("0"))
                 SCC_SQL.Cmd.CommandText = SQl_String & FLine2
                 Rec_Count = SCC_SQL.Cmd.ExecuteScalar
             Else
@@ -119,7 +121,6 @@ Partial Public Class SQL_Cls
 
                     rv.REFILLS = 0
                 End Try
-            End If
             rv.INSTRUCTIONS = SCC_SQL.Rdr(9)
             rv.INTAKE_Code = SCC_SQL.Rdr(10)
             rv.DRUG_FORM = SCC_SQL.Rdr(11)
@@ -156,11 +157,15 @@ Partial Public Class SQL_Cls
             ' read from index 7.
             rv.PRESCRIBER = SCC_SQL.Rdr(37).ToString.Trim
             rv.Lng_Instr = SCC_SQL.Rdr(38).ToString.Trim
+            End If
             SCC_SQL.Rdr.Close()
         Else
             ' -1 tells the caller that no single row matched.
             rv.Med_No = -1
         End If
+        Finally
+            SCC_SQL.Conn.Close()
+        End Try
 6000:   SCC_SQL.Conn.Close()
 7000:   SCC_SQL.Dispose()
         Log_Debug(System.Reflection.MethodBase.GetCurrentMethod().Name, Start_Time, "")
@@ -229,7 +234,11 @@ Partial Public Class SQL_Cls
         ' A Patient_IDNO of 0 still searches. Only a negative IDNO returns early, keeping Med_No
         ' as MI_MEDNO.
         If Patient_IDNO < 0 Then GoTo 7000
-        If OpenConnection2(SCC_SQL.Conn, Manual_Interface_DataBase, True, False) = False Then GoTo 7000
+        If OpenConnection2(SCC_SQL.Conn, Manual_Interface_DataBase, True, False) = False Then
+            rv.Med_No = -1
+            GoTo 7000
+        End If
+        Try
         SCC_SQL.Cmd = SCC_SQL.Conn.CreateCommand
 
         Dim Rec_Cnt As Integer = 0
@@ -239,8 +248,8 @@ Partial Public Class SQL_Cls
         ' blank Rx_No, because this is an ElseIf.
         If Med_Line.Rx_No.Trim.Length > 0 Then
             If Interface_Name.StartsWith("QS") Then
-                FLine2 = " WHERE RXNO LIKE @RXNO AND IDNO = " & Patient_IDNO.ToString
-                SCC_SQL.Cmd.Parameters.AddWithValue("@RXNO", "%" & Med_Line.Rx_No.TrimStart("0"))
+                FLine2 = " WHERE TRIM(LEADING '0' FROM RXNO) = @RXNO AND IDNO = " & Patient_IDNO.ToString
+                SCC_SQL.Cmd.Parameters.AddWithValue("@RXNO", Med_Line.Rx_No.TrimStart("0"))
             Else
                 FLine2 = " WHERE RXNO = @RXNO AND IDNO = " & Patient_IDNO.ToString
                 SCC_SQL.Cmd.Parameters.AddWithValue("@RXNO", Med_Line.Rx_No)
@@ -460,11 +469,13 @@ Partial Public Class SQL_Cls
                     rv.Custom3 = SCC_SQL.Rdr(40).ToString
                 End If
             End If
-6000:       SCC_SQL.Rdr.Close()
-            SCC_SQL.Conn.Close()
+6000:       If SCC_SQL.Rdr IsNot Nothing Then SCC_SQL.Rdr.Close()
         Else
             rv.Med_No = -1
         End If
+        Finally
+            SCC_SQL.Conn.Close()
+        End Try
 7000:   SCC_SQL.Dispose()
         Log_Debug(System.Reflection.MethodBase.GetCurrentMethod().Name, Start_Time, "")
 

@@ -80,7 +80,7 @@ Partial Public Class SQL_Cls
                         Name = Name.Replace(" MD.", "")
                         Name = Name.Replace(" MD ", "")
                         Name = Name.Replace(" MD", "")
-                        Do While Name.IndexOf("  ") > 0
+                        Do While Name.IndexOf("  ") >= 0
                             Name = Name.Replace("  ", " ")
                         Loop
                         Name = Name.Trim
@@ -401,9 +401,10 @@ Exit_Function:
     Public Function Save_Version(ByVal Version As String, ByVal Max_Version As String) As Boolean
 
         Save_Local_Config_Element("VERSION", Version, 0, "Y")
-        ' Version and Max_Version compare as strings, not numbers. Example: "9.1" sorts after
-        ' "10.0". MAX VERSION is written only when the application's major version is 10 or more.
-        If My.Application.Info.Version.Major >= 10 And Version >= Max_Version Then
+        ' Version and Max_Version compare as version numbers ("10.0" is above "9.1"); an empty
+        ' Max_Version counts as lower. MAX VERSION is written only when the application's major
+        ' version is 10 or more.
+        If My.Application.Info.Version.Major >= 10 And (Max_Version = "" OrElse New Version(Version) >= New Version(Max_Version)) Then
             Save_Common_Config_Element("MAX VERSION", Version, 0, "Y")
         End If
 
@@ -425,9 +426,7 @@ Exit_Function:
             Conn.Cmd.CommandText = "DELETE FROM LCL_CONFIG WHERE ITEM = '" & Item.Replace("'", "''") & "'"
             Try
                 Conn.Cmd.ExecuteNonQuery()
-                ' The DELETE is committed on its own before the INSERT. A failed INSERT therefore
-                ' leaves the item absent, and the rollback below is swallowed.
-                Conn.Transaction.Commit()
+                ' The DELETE is committed with the INSERT below, so a failed INSERT keeps the item.
             Catch ex As Exception
                 Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, Conn.Cmd.CommandText, ex.Message)
                 Bool = False
@@ -451,8 +450,12 @@ Exit_Function:
                     Conn.Transaction.Rollback()
                 Catch ex As Exception
                 End Try
+            Else
+                Conn.Transaction.Commit()
             End If
             Conn.Conn.Close()
+        Else
+            Bool = False
         End If
         Conn.Dispose()
         Log_Debug(System.Reflection.MethodBase.GetCurrentMethod.Name, ST, "")

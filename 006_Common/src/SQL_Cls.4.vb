@@ -76,11 +76,10 @@ Partial Public Class SQL_Cls
                 SqlCmd.Trx = SqlCmd.Conn.BeginTransaction
                 SqlCmd.Cmd.Transaction = SqlCmd.Trx
                 ' Deleting before inserting keeps a single S_SHEET row per IDNO. The DELETE is
-                ' committed on its own before the INSERT runs.
+                ' committed with the INSERT, so a failed INSERT keeps the stored row.
                 SqlCmd.Cmd.CommandText = "DELETE FROM PATIENT_EXTRA WHERE IDNO = " & IDNO.ToString
                 Try
                     SqlCmd.Cmd.ExecuteNonQuery()
-                    SqlCmd.Trx.Commit()
                 Catch ex As Exception
                     Send_Error(Reflection.MethodBase.GetCurrentMethod().Name, SqlCmd.Cmd.CommandText, ex.Message)
                     flgret = False
@@ -92,6 +91,7 @@ Partial Public Class SQL_Cls
                 SqlCmd.Cmd.CommandText = "INSERT INTO PATIENT_EXTRA (IDNO, S_SHEET) VALUES (" & IDNO.ToString & ",'" & HexData & "')"
                 Try
                     SqlCmd.Cmd.ExecuteNonQuery()
+                    SqlCmd.Trx.Commit()
                 Catch ex As Exception
                     Send_Error(Reflection.MethodBase.GetCurrentMethod().Name, SqlCmd.Cmd.CommandText, ex.Message)
                     flgret = False
@@ -102,12 +102,14 @@ ExitTry:            SqlCmd.Conn.Close()
                 flgret = False
             End If
 
-            ' The file is deleted even when the connection or a statement failed, so a failed
-            ' save leaves no local copy.
-            Try
-                My.Computer.FileSystem.DeleteFile(FN)
-            Catch ex As Exception
-            End Try
+            ' The file is deleted only when the save succeeded, so a failed save keeps the
+            ' local copy.
+            If flgret Then
+                Try
+                    My.Computer.FileSystem.DeleteFile(FN)
+                Catch ex As Exception
+                End Try
+            End If
         End If
         SqlCmd.Dispose()
         Return flgret
@@ -263,8 +265,9 @@ ExitTry:            SqlCmd.Conn.Close()
 
 
         Debug_Mode = False
-        ' Debug_File was built from DataDir when the fields were initialised, before the LTC
-        ' branch above could change DataDir. Debug mode needs both files to exist.
+        ' Debug_File is rebuilt here so it follows any DataDir change made by the LTC
+        ' branch above. Debug mode needs both files to exist.
+        Debug_File = DataDir & "\ZENTAZA_DEBUG.TXT"
         If My.Computer.FileSystem.FileExists(Debug_File) Then
             If My.Computer.FileSystem.FileExists(DataDir & "\DISPDEBUG.DB3") Then
                 Debug_Mode = True

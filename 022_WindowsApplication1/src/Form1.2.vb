@@ -118,6 +118,8 @@ Public Class Form1
                 Try
                     proc.Start()
                 Catch ex As Exception
+                Finally
+                    proc.Dispose()
                 End Try
             End If
         End If
@@ -148,6 +150,8 @@ Public Class Form1
             If MySQL_Setup.ShowDialog <> Windows.Forms.DialogResult.OK Then
                 MsgBox("No Connection to Database, Setup cannot Continue !", MsgBoxStyle.Critical)
                 Access_DB_Icon.Image = Security_Icon.ErrorImage
+                Access_DB_Icon.Visible = True
+                Error_List.Add("No Connection to Database, Setup cannot Continue !")
                 ' When the MySQL setup dialog is cancelled, all later steps are skipped as well.
                 GoTo Skip_Validate
             End If
@@ -230,7 +234,7 @@ Public Class Form1
                 (config.Common.Pharm_Zip.Trim.Length = 0) Or
                 (config.Common.Pharm_NPI.Trim.Length < 10) Or
                 (Not Valid_Pharmacist(config.Common.Pharmacist)) Or
-                (Not Regex.IsMatch(config.Common.Pharm_eMail, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,4}\b")) Or
+                (Not Regex.IsMatch(config.Common.Pharm_eMail, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,}\b")) Or
                 config.Common.Pharm_Phone.Trim.Length < 10 Then
             Basic_Config.ShowDialog()
         End If
@@ -270,16 +274,20 @@ Public Class Form1
             Dim FS As StreamReader = New StreamReader(DataDir & "\Credentials.txt")
             Dim Userid As String = ""
             Dim password As String = ""
+            Dim Decrypted As Boolean = False
             Try
                 Userid = Cmn_NonSQL.AES_Decrypt(FS.ReadLine)
                 password = Cmn_NonSQL.AES_Decrypt(FS.ReadLine)
+                Decrypted = True
             Catch ex As Exception
             End Try
             Try
                 FS.Close()
                 FS.Dispose()
-                Common.Save_Credentials(Userid, password, "", "")
-                My.Computer.FileSystem.DeleteFile(DataDir & "\Credentials.txt")
+                If Decrypted Then
+                    Common.Save_Credentials(Userid, password, "", "")
+                    My.Computer.FileSystem.DeleteFile(DataDir & "\Credentials.txt")
+                End If
             Catch ex As Exception
             End Try
         End If
@@ -543,23 +551,24 @@ Public Class Form1
             Try
                 ' Start is called only from Stopped or StopPending, and the call does not wait for
                 ' the service to run.
-                Dim ThisService As ServiceController = New ServiceController("Zentaza_Service")
+                Using ThisService As ServiceController = New ServiceController("Zentaza_Service")
                 If ThisService.Status.Equals(ServiceProcess.ServiceControllerStatus.Stopped) Or
                     ThisService.Status.Equals(ServiceProcess.ServiceControllerStatus.StopPending) Then
                     ThisService.Start()
 
                 End If
+                End Using
             Catch ex As Exception
                 Common.Send_Error(System.Reflection.MethodInfo.GetCurrentMethod.Name, "Could Not Start Service", ex.Message)
             End Try
         End If
 Skip_Validate:
-' Nothing entries are removed and the scan starts over from index 0, because RemoveAt shifts the
+' Nothing and blank entries are removed and the scan starts over from index 0, because RemoveAt shifts the
 ' later items down and the For bound was fixed when the loop began. Error_Message is added at
 ' several steps whether or not that step failed, so Nothing entries can appear.
 Start_Again:
         For iErr = 0 To Error_List.Count - 1
-            If Error_List(iErr) Is Nothing Then
+            If Error_List(iErr) Is Nothing OrElse Error_List(iErr).Trim.Length = 0 Then
                 Error_List.RemoveAt(iErr)
                 GoTo Start_Again
             End If
@@ -573,7 +582,6 @@ Start_Again:
             Label1.Text = "Errors"
             Error_Box.Visible = True
             ProgressBar1.Visible = False
-            ' Blank entries are not displayed, but they still count toward Error_List.Count above.
             For Each LLine In Error_List
                 If LLine IsNot Nothing AndAlso LLine.Trim.Length > 0 Then
                     Error_Box.Items.Add(LLine)
