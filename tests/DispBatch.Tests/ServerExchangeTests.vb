@@ -178,22 +178,16 @@ Public Class ServerExchangeTests
     Public Sub Contact_Us_Mail_Arrives_With_Its_Attachment()
         Dim Mail_Dir As String = Path.Combine(Root, ".run", "mail")
         Dim Before As Integer = If(Directory.Exists(Mail_Dir), Directory.GetFiles(Mail_Dir, "*.eml").Length, 0)
-        Dim Attachment As String = Path.Combine(Temp_Dir, "screen_note.txt")
-        File.WriteAllText(Attachment, "what the screen showed")
-        Try
-            Dim F As Send_Info_2 = Open_Contact_Us("Labels print blank since " & Now.Ticks)
-            Send_Info_Module.Add_Attachment(Attachment)
-            Assert.True(F.Send_Info_Button.Enabled)
-            Dim Boxes As New List(Of String)
-            F.Send_Info_Button.PerformClick()
-            Assert.True(Wait_Answering(Function() Directory.Exists(Mail_Dir) AndAlso Directory.GetFiles(Mail_Dir, "*.eml").Length > Before, Boxes), String.Join(" / ", Boxes))
-            Dim Eml As String = File.ReadAllText(Directory.GetFiles(Mail_Dir, "*.eml").OrderBy(Function(M) File.GetLastWriteTime(M)).Last)
-            Assert.Contains("screen_note.txt", Eml)
-            Assert.Contains("T. Pharm One", Eml)
-        Finally
-            Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'PHARMACIST' AND VALUECHAR LIKE 'T. Pharm%'", "", "DISPCFG")
-            Load_Config(False)
-        End Try
+        With_Contact_Us(Path.Combine(Temp_Dir, "screen_note.txt"),
+            Sub(F)
+                Assert.True(F.Send_Info_Button.Enabled)
+                Dim Boxes As New List(Of String)
+                F.Send_Info_Button.PerformClick()
+                Assert.True(Wait_Answering(Function() Directory.Exists(Mail_Dir) AndAlso Directory.GetFiles(Mail_Dir, "*.eml").Length > Before, Boxes), String.Join(" / ", Boxes))
+                Dim Eml As String = File.ReadAllText(Directory.GetFiles(Mail_Dir, "*.eml").OrderBy(Function(M) File.GetLastWriteTime(M)).Last)
+                Assert.Contains("screen_note.txt", Eml)
+                Assert.Contains("T. Pharm One", Eml)
+            End Sub)
     End Sub
 
     ''' <summary>Job 7: a message waiting for this workstation is shown by Mail_Inbox and removed when read.</summary>
@@ -212,41 +206,47 @@ Public Class ServerExchangeTests
         Assert.Equal(0L, CLng(Sql("SELECT COUNT(*) FROM MAIL WHERE WS_ID = @VALUE", Machine_GUID)))
     End Sub
 
-    ''' <summary>Contact us filled as a user fills it, with the configured pharmacists it takes its contact from.</summary>
-    Private Shared Function Open_Contact_Us(Comment As String) As Send_Info_2
+    ''' <summary>
+    ''' Runs Act on contact us filled as a user fills it, with the file Attachment (written here)
+    ''' attached; the configured pharmacists it takes its contact from are put back after.
+    ''' </summary>
+    Private Shared Sub With_Contact_Us(Attachment As String, Act As Action(Of Send_Info_2))
+        File.WriteAllText(Attachment, "what the screen showed")
+        ' The form fills the contact from the configured pharmacists.
         For Each P As String In {"T. Pharm One", "T. Pharm Two"}
             Sql("INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMACIST', @VALUE, 0, 'Y')", P, "DISPCFG")
         Next
         Load_Config(False)
-        Dim F As Send_Info_2 = Zentaza.My.MyProject.Forms.Send_Info_2
-        F.Show()
-        Application.DoEvents()
-        F.email.Text = "pharmacist@pharmacy.example"
-        F.Telno.Text = "(555) 123-4567"
-        F.Contact.Text = "T. Pharm One"
-        F.Problem_Area.SelectedIndex = 1
-        F.Comment_Box.Text = Comment
-        Return F
-    End Function
+        Try
+            Dim F As Send_Info_2 = Zentaza.My.MyProject.Forms.Send_Info_2
+            F.Show()
+            Application.DoEvents()
+            F.email.Text = "pharmacist@pharmacy.example"
+            F.Telno.Text = "(555) 123-4567"
+            F.Contact.Text = "T. Pharm One"
+            F.Problem_Area.SelectedIndex = 1
+            F.Comment_Box.Text = "Labels print blank since " & Now.Ticks
+            Send_Info_Module.Add_Attachment(Attachment)
+            Act(F)
+        Finally
+            Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'PHARMACIST' AND VALUECHAR LIKE 'T. Pharm%'", "", "DISPCFG")
+            Load_Config(False)
+        End Try
+    End Sub
 
     ''' <summary>An attachment moved away before Send is told, not a crash of the send.</summary>
     <Fact>
     Public Sub Contact_Us_With_A_Moved_Attachment_Tells_The_Error()
         Dim Attachment As String = Path.Combine(Temp_Dir, "moved_note.txt")
-        File.WriteAllText(Attachment, "what the screen showed")
-        Try
-            Dim F As Send_Info_2 = Open_Contact_Us("Labels print blank since " & Now.Ticks)
-            Send_Info_Module.Add_Attachment(Attachment)
-            File.Delete(Attachment)
-            Dim Boxes As New List(Of String)
-            Dim Tm = Answer_Message_Boxes(Boxes)
-            F.Send_Info_Button.PerformClick()
-            Tm.Stop()
-            Assert.Contains(Boxes, Function(B) B.Contains("Error Sending info to Zentaza"))
-        Finally
-            Sql("DELETE FROM CMN_CONFIG WHERE ITEM = 'PHARMACIST' AND VALUECHAR LIKE 'T. Pharm%'", "", "DISPCFG")
-            Load_Config(False)
-        End Try
+        With_Contact_Us(Attachment,
+            Sub(F)
+                File.Delete(Attachment)
+                Dim Boxes As New List(Of String)
+                Dim Tm = Answer_Message_Boxes(Boxes)
+                F.Send_Info_Button.PerformClick()
+                Tm.Stop()
+                Assert.Contains(Boxes, Function(B) B.Contains("Error Sending info to Zentaza"))
+            End Sub)
     End Sub
 
     ''' <summary>Errors logged in the same second as the 1000th sent one are not deleted unsent.</summary>
