@@ -242,8 +242,6 @@ Public Class Pharmaserv : Implements IDisposable
             ' given a fallback date for unreadable values.
             Sortedlist.Add(strSplit(0) & strSplit(10) & Format(Cmn_NonSQL.REturn_Date(strSplit(6), #12/31/2099#), "yyyyMMdd") & "$$$$$" & Line)
         Loop
-        sr.Close()
-        sr.Dispose()
         End Using
         Sortedlist.Sort()
         ' The sorted file is overwritten on every run.
