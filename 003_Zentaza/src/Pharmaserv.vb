@@ -455,7 +455,6 @@ Public Class Pharmaserv : Implements IDisposable
                     Try
                         '--------------------Determine the start date of treatment-----------------------
                         patient.startDate = DateTime.ParseExact(currentRow(6).ToString, PHServ_DateFormat, culture_US)
-                        medicament.startMedDate = DateTime.ParseExact(currentRow(6).ToString, PHServ_DateFormat, culture_US)
                         '--------------------------------------------------------------------------------
                     Catch ex As Exception
                         ' An unreadable first date leaves the fixed tick value used throughout as
@@ -475,11 +474,8 @@ Public Class Pharmaserv : Implements IDisposable
                     medicament.PM_Time = ""
                     medicament.SP_Time = ""
                     medicament.HS_Time = ""
-                    Try
-                        medicament.startMedDate = DateTime.ParseExact(currentRow(6).ToString, PHServ_DateFormat, culture_US)
-                    Catch ex As Exception
-                        medicament.startMedDate = New DateTime(599266080000000000)
-                    End Try
+                    ' Same column and fallback as patient.startDate above.
+                    medicament.startMedDate = patient.startDate
                     Get_Med_Data(currentRow)
 
                     'Intake input
@@ -616,7 +612,6 @@ Public Class Pharmaserv : Implements IDisposable
 
                             Try
                                 patient.startDate = DateTime.ParseExact(currentRow(6).ToString, PHServ_DateFormat, culture_US)
-                                medicament.startMedDate = DateTime.ParseExact(currentRow(6).ToString, PHServ_DateFormat, culture_US)
                             Catch ex As Exception
                                 patient.startDate = New DateTime(599266080000000000)
                             End Try
@@ -635,11 +630,8 @@ Public Class Pharmaserv : Implements IDisposable
                             medicament.SP_Time = ""
                             medicament.HS_Time = ""
                             '--------------------------------------------------------------------------------
-                            Try
-                                medicament.startMedDate = DateTime.ParseExact(currentRow(6).ToString, PHServ_DateFormat, culture_US)
-                            Catch ex As Exception
-                                medicament.startMedDate = New DateTime(599266080000000000)
-                            End Try
+                            ' Same column and fallback as patient.startDate above.
+                            medicament.startMedDate = patient.startDate
                             Get_Med_Data(currentRow)
 
                         End If
