@@ -1007,7 +1007,6 @@ Public Class PacMed_Generic_NDC
         End If
 
 
-        fileOut.Close()
         End Using
     End Sub
     Private Function validateLine(ByRef row() As String) As Boolean
