@@ -594,11 +594,7 @@ Public Class PacMed_Generic_NDC
                         ' medication.
                         If patient.medicamentLst IsNot Nothing AndAlso currentRow(1) = lastRow(1) Then
                             If currentRow(LC_NewRXNo).ToString <> lastRow(LC_NewRXNo).ToString Then
-                                If Not patient.medicamentLst Is Nothing Then
-                                    patient.medicamentLst.Add(medicament) ' if same patient add medicament 
-                                Else
-                                    patient.medicamentLst = New List(Of medicamentStrc)
-                                End If
+                                patient.medicamentLst.Add(medicament) ' if same patient add medicament 
                                 medicament = New medicamentStrc
                                 Set_Med_Data()
                                 medicament.qtyTotal = 0
