@@ -124,10 +124,6 @@ Module Send_Info_Module
             Dim User_state As String = "Async Mail"
             AddHandler smtp.SendCompleted, AddressOf Async_Message_Completed                'Set up Asynchronous Mail Send Completion
             smtp.SendAsync(message, User_state)
-        Catch ex As Net.Mail.SmtpException
-            message.Attachments.Dispose()
-            smtp.Dispose()
-            MsgBox("Error Sending info to Zentaza" & vbCrLf & vbCrLf & ex.Message)
         Catch ex As Exception
             message.Attachments.Dispose()
             smtp.Dispose()
