@@ -153,14 +153,12 @@ Public Class Thread_BAA
     Private Sub Key_Timer_Tick(sender As Object, e As EventArgs) Handles Key_Timer.Elapsed
         Key_Timer.Stop()
 
-        If Not (BAA_Response) Then
-            If BAA_Timer_Count < BAA_Timer_Max_Count Then
-                BAA_Timer_Count += 1
-                If BAA_Timer_Count >= BAA_Timer_Max_Count Then
-                    RaiseEvent BAA_Success(False)
-                Else
-                    Key_Timer.Start()
-                End If
+        If Not (BAA_Response) AndAlso BAA_Timer_Count < BAA_Timer_Max_Count Then
+            BAA_Timer_Count += 1
+            If BAA_Timer_Count >= BAA_Timer_Max_Count Then
+                RaiseEvent BAA_Success(False)
+            Else
+                Key_Timer.Start()
             End If
         End If
     End Sub
