@@ -85,15 +85,12 @@ Public Class Main
                 If SQL_SCChain.Open_MySQL(SQL.Conn, DB, SQL_Auth) = True Then
                     SQL.Cmd = SQL.Conn.CreateCommand
                     DBMS.Command = SQL.Cmd
-                    Try
-                        DBMS.ExportToFile(filePath)
-                    Finally
-                        SQL.Conn.Close()
-                    End Try
+                    DBMS.ExportToFile(filePath)
+                    SQL.Conn.Close()
                 End If
             Finally
-                ' This runs even when ExportToFile throws. On an exception the Using
-                ' block still disposes DBMS.
+                ' This runs even when ExportToFile throws, and Dispose then closes the connection
+                ' left open. On an exception the Using block still disposes DBMS.
                 SQL.Dispose()
             End Try
             ''----------------------------------------------------------------------------------
@@ -141,11 +138,8 @@ Public Class Main
                     SQL.Cmd = SQL.Conn.CreateCommand
                     DBMS.Command = SQL.Cmd
                     ' Version is passed through unchanged and is not checked here.
-                    Try
-                        Import_MySqlFile = DBMS.ImportFromFile(Version, filePath)
-                    Finally
-                        SQL.Conn.Close()
-                    End Try
+                    Import_MySqlFile = DBMS.ImportFromFile(Version, filePath)
+                    SQL.Conn.Close()
                 End If
             Finally
                 SQL.Dispose()
@@ -199,11 +193,8 @@ Public Class Main
                 If SQL_SCChain.Open_Sqlite(SQL.Conn, DB, True, True) = True Then
                     SQL.Cmd = SQL.Conn.CreateCommand
                     DBMS.Command = SQL.Cmd
-                    Try
-                        DBMS.ExportToFile(filePath)
-                    Finally
-                        SQL.Conn.Close()
-                    End Try
+                    DBMS.ExportToFile(filePath)
+                    SQL.Conn.Close()
                 End If
             Finally
                 SQL.Dispose()
