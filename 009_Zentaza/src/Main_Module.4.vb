@@ -509,10 +509,8 @@ Partial Module Main_Module
                     Dim N As Facility_Struc = Config.Common.Facilities(Counter)
                     N.Facility_GUID = System.Guid.NewGuid.ToString
                     Config.Common.Facilities(Counter) = N
-                    sql_List.Add(INSERT_Facility_Config_String & "FAC GUID','" & Config.Common.Facilities(Counter).Facility_GUID.ToString & "'," & Counter.ToString & ")")
-                Else
-                    sql_List.Add(INSERT_Facility_Config_String & "FAC GUID','" & Config.Common.Facilities(Counter).Facility_GUID.ToString & "'," & Counter.ToString & ")")
                 End If
+                sql_List.Add(INSERT_Facility_Config_String & "FAC GUID','" & Config.Common.Facilities(Counter).Facility_GUID.ToString & "'," & Counter.ToString & ")")
                 sql_List.Add(INSERT_Facility_Config_String & "FAC EMAR AM HOA','" & Config.Common.Facilities(Counter).eMAR_AM_HOA & "'," & Counter.ToString & ")")
                 sql_List.Add(INSERT_Facility_Config_String & "FAC EMAR PM HOA','" & Config.Common.Facilities(Counter).eMAR_PM_HOA & "'," & Counter.ToString & ")")
                 sql_List.Add(INSERT_Facility_Config_String & "FAC EMAR SP HOA','" & Config.Common.Facilities(Counter).eMAR_SP_HOA & "'," & Counter.ToString & ")")
