@@ -118,7 +118,6 @@ Public Class Thread_Error
                     SQLite_Conn.Trx.Rollback()
                 Catch
                 End Try
-                SQLite_Conn.Conn.Close()
                 SQLite_Conn.Dispose()
                 Throw
             End Try
