@@ -88,7 +88,6 @@ Partial Module Main_Module
                 Catch ex As Exception
                     MsgBox("Error Saving Intake Times : " & ex.Message & SQL_Form.Cmd.CommandText)
                     SQL_Form.Trx.Rollback()
-                    SQL_Form.Conn.Close()
                     SQL_Form.Dispose()
                     Exit Sub
                 End Try
