@@ -111,7 +111,6 @@ Public Class Basic_Config
             MessageBox.Show(ex.Message)
             Return
         Finally
-            If UConn.Conn IsNot Nothing Then UConn.Conn.Close()
             UConn.Dispose()
         End Try
         Me.Close()
