@@ -613,7 +613,6 @@ Partial Module Main_Module
         Finally
             ' An uncommitted transaction is rolled back when disposed.
             If Rpt.Trx IsNot Nothing Then Rpt.Trx.Dispose()
-            If Rpt.Conn IsNot Nothing Then Rpt.Conn.Close()
             ' Dispose runs whether or not the connection opened.
             Rpt.Dispose()
         End Try
