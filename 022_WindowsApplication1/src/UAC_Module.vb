@@ -689,9 +689,7 @@ Module UAC_Module
         Else
             Do_Set_Privileges = False
         End If
-        If AddFileSecurity(SQL_Cls.DataDir & "\News", Temp_Str, "FullControl") AndAlso Do_Set_Privileges Then
-            Do_Set_Privileges = True
-        Else
+        If Not AddFileSecurity(SQL_Cls.DataDir & "\News", Temp_Str, "FullControl") Then
             Do_Set_Privileges = False
         End If
         If My.Computer.FileSystem.DirectoryExists(SQL_Cls.DataDir & "\Photos") = False Then
