@@ -249,7 +249,6 @@ Public Class UTF8
                 Label1.Visible = False
                 Label2.Visible = False
                 Common.DoEvents()
-                ConnTyp.Conn.Close()
                 Catch ex As Exception
                     ComboBox1.Items.Add(ex.Message)
                 Finally
