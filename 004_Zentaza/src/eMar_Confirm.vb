@@ -268,7 +268,6 @@ Public Class eMAR_Confirm
                 Pack_Print_Type = CStr(MySql_Conn.Rdr(3).ToString)
                 Pack_Print_Info = CStr(MySql_Conn.Rdr(4).ToString)
                 Pack_Print_Tmst = Common.Return_TimeStamp(MySql_Conn.Rdr, 5)
-                Pack_Print_Tmst_DTe = REturn_Date(Pack_Print_Tmst, #12/31/2099#)
                 Pack_Print_Tmst_DTe = REturn_Date(Pack_Print_Tmst, #12/31/2099#).AddHours(-1)     '            'Pack_Print_Tmst is set to one hours before, to allow confirmation of repacks....i.e. When repack is triggered from Zentaza Software to the Cloud, an inprocess pack will be created...it's Print_tmst should be < then current Pack_tmst
             End If
             MySql_Conn.Rdr.Close()
