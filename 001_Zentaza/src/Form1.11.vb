@@ -141,13 +141,9 @@ Partial Public Class Form1
       Dim Set_No As Integer = -1
       If Common.OpenConnection2(Conn.Conn, Common.Custom_DataBase, True, False) Then
          Conn.Cmd = Conn.Conn.CreateCommand
-         Conn.Cmd.CommandText = "SELECT SET_NO FROM SETS WHERE UPPER(LTRIM(RTRIM(SET_NAME))) = @SetName"
-         Conn.Cmd.Parameters.AddWithValue("@SetName", Set_Name.ToUpper.Trim)
          Try
-            Dim Found As Object = Conn.Cmd.ExecuteScalar
-            If Found Is Nothing OrElse IsDBNull(Found) Then Throw New InvalidOperationException()
-            Set_No = CInt(Found)
-            Conn.Cmd.Parameters.Clear()
+            Set_No = Find_Set_No(Set_Name)
+            If Set_No < 0 Then Throw New InvalidOperationException()
             ' Layout rows are removed before the SETS row that names them.
             Conn.Cmd.CommandText = "DELETE FROM CUSTOMSET WHERE SET_NO = " & Set_No.ToString
             Conn.Cmd.ExecuteNonQuery()
