@@ -167,22 +167,19 @@ Partial Module DrugInfo_Module
         Dim FNDC As String = ""
         Try
             If Common.OpenConnection2(Conns.Conn, Common.Drug_DataBase, True, False) = True Then
-                Try
-                    Conns.Cmd = Conns.Conn.CreateCommand
-                    'Run Query
-                    Conns.Cmd.CommandText = "SELECT DRUG_FORM FROM NDC " & _
-                            "WHERE NDC_NO = @NDC"
-                    Dim NDC_Param = Conns.Cmd.CreateParameter()
-                    NDC_Param.ParameterName = "@NDC"
-                    ' A Nothing NDC is sent as an empty string, which matches no row unless one is stored
-                    ' with an empty NDC.
-                    NDC_Param.Value = If(NDC, "")
-                    Conns.Cmd.Parameters.Add(NDC_Param)
-                    FNDC = Conns.Cmd.ExecuteScalar
-                Finally
-                    ' Close runs only when the connection opened; Dispose runs either way.
-                    Conns.Conn.Close()
-                End Try
+                Conns.Cmd = Conns.Conn.CreateCommand
+                'Run Query
+                Conns.Cmd.CommandText = "SELECT DRUG_FORM FROM NDC " & _
+                        "WHERE NDC_NO = @NDC"
+                Dim NDC_Param = Conns.Cmd.CreateParameter()
+                NDC_Param.ParameterName = "@NDC"
+                ' A Nothing NDC is sent as an empty string, which matches no row unless one is stored
+                ' with an empty NDC.
+                NDC_Param.Value = If(NDC, "")
+                Conns.Cmd.Parameters.Add(NDC_Param)
+                FNDC = Conns.Cmd.ExecuteScalar
+                ' Close runs only when the connection opened; Dispose runs either way.
+                Conns.Conn.Close()
             End If
         Finally
             Conns.Dispose()

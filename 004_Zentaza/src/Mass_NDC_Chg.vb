@@ -254,7 +254,6 @@ Public Class Mass_NDC_Chg
             ProgressBar1.Value = 100
         End If
         Finally
-            If SQL_con.Conn IsNot Nothing Then SQL_con.Conn.Close()
             SQL_con.Dispose()
         End Try
         ProgressBar1.Visible = False

@@ -381,7 +381,6 @@ Partial Module Patient_Info_Module
         ' When the connection cannot be opened, the change is dropped without notice.
         Try
         If Common.OpenConnection2(MySQL_dat.Conn, Common.Manual_Interface_DataBase, True, False) Then
-            Try
             MySQL_dat.Cmd = MySQL_dat.Conn.CreateCommand
             ' Each selection is written to the GROUPS row at once, not when OK is pressed, so
             ' cancelling the window leaves the new value saved.
@@ -391,9 +390,7 @@ Partial Module Patient_Info_Module
             ' sign. If no row has this IDNO, nothing is updated and no error is raised.
             MySQL_dat.Cmd.CommandText += " WHERE IDNO = " & IDNO.ToString
             MySQL_dat.Cmd.ExecuteNonQuery()
-            Finally
             MySQL_dat.Conn.Close()
-            End Try
         End If
         Finally
         MySQL_dat.Dispose()

@@ -48,26 +48,24 @@ Public Class Search_Dlg
         Dim NB_Rec As Integer = 0
         Try
             If Common.OpenConnection2(Connector.Conn, Common.Archive_DataBase, True, False) Then
-                Try
-                    Connector.Cmd = Connector.Conn.CreateCommand
-                    Connector.Cmd.CommandText += " SELECT COUNT(*) " & Res
-                    NB_Rec = CInt(Connector.Cmd.ExecuteScalar)
+                Connector.Cmd = Connector.Conn.CreateCommand
+                Connector.Cmd.CommandText += " SELECT COUNT(*) " & Res
+                NB_Rec = CInt(Connector.Cmd.ExecuteScalar)
 
-                    If NB_Rec = 0 Then
-                        Err_Label.Text = "No Records match your criteria, please verify"
-                        Err_Label.ForeColor = Color.Red
+                If NB_Rec = 0 Then
+                    Err_Label.Text = "No Records match your criteria, please verify"
+                    Err_Label.ForeColor = Color.Red
 
-                    ElseIf NB_Rec > 1000 Then
-                        Err_Label.Text = "More than 1000 Records match your criteria, please be more specific"
-                        Err_Label.ForeColor = Color.Red
+                ElseIf NB_Rec > 1000 Then
+                    Err_Label.Text = "More than 1000 Records match your criteria, please be more specific"
+                    Err_Label.ForeColor = Color.Red
 
-                    Else
-                        Err_Label.Text = "Valid Criterias : " & NB_Rec.ToString & " Records found.  Click OK to continue"
-                        Err_Label.ForeColor = Color.Green
-                    End If
-                Finally
-                    Connector.Conn.Close()
-                End Try
+                Else
+                    Err_Label.Text = "Valid Criterias : " & NB_Rec.ToString & " Records found.  Click OK to continue"
+                    Err_Label.ForeColor = Color.Green
+                End If
+
+                Connector.Conn.Close()
             End If
         Finally
             Connector.Dispose()
