@@ -540,8 +540,9 @@ Module Backup_Module
             ' any optional package.
             Common.Log_Backup_History("Successful !", Bkup_Date)
             FlIfo = My.Computer.FileSystem.GetFileInfo(Dtl_BackupFile)
-            Common.Log_Backup_Detail(My.Computer.FileSystem.GetFiles(ToZip_Folder).Count.ToString & " Files Backed Up, Backup File Size = " & CInt(FlIfo.Length / (1024 * 1024)) & " MB", Bkup_Date)
-            DoLog_Debug(My.Computer.FileSystem.GetFiles(ToZip_Folder).Count.ToString & " Files Backed Up, Backup File Size = " & CInt(FlIfo.Length / (1024 * 1024)) & " MB")
+            Dim Zipped_Count As String = My.Computer.FileSystem.GetFiles(ToZip_Folder).Count.ToString
+            Common.Log_Backup_Detail(Zipped_Count & " Files Backed Up, Backup File Size = " & CInt(FlIfo.Length / (1024 * 1024)) & " MB", Bkup_Date)
+            DoLog_Debug(Zipped_Count & " Files Backed Up, Backup File Size = " & CInt(FlIfo.Length / (1024 * 1024)) & " MB")
             Common.DoEvents()
 
             If Not My.Computer.FileSystem.DirectoryExists(Backup_Folder) Then
