@@ -166,7 +166,7 @@ Partial Public Class SQL_Cls
         Finally
             SCC_SQL.Conn.Close()
         End Try
-6000:   SCC_SQL.Conn.Close()
+6000:
 7000:   SCC_SQL.Dispose()
         Log_Debug(System.Reflection.MethodBase.GetCurrentMethod().Name, Start_Time, "")
 
