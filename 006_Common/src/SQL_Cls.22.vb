@@ -635,7 +635,6 @@ Partial Public Class SQL_Cls
 
         Try
         If OpenConnection2(Connector.Conn, Config_DataBase, True, False) Then
-            Try
 
             With Connector
                 .Cmd = .Conn.CreateCommand
@@ -673,9 +672,7 @@ Partial Public Class SQL_Cls
                 End Try
             End With
 
-            Finally
             Connector.Conn.Close()
-            End Try
         End If
 
 
@@ -692,7 +689,6 @@ Partial Public Class SQL_Cls
 
         Try
         If OpenConnection2(Connector.Conn, Manual_Interface_DataBase, True, False) Then
-            Try
 
             With Connector
                 .Cmd = .Conn.CreateCommand
@@ -710,9 +706,7 @@ Partial Public Class SQL_Cls
                 .Cmd.CommandText = " UPDATE PATIENT SET LANGUAGE = 'EL' WHERE LANGUAGE = 'GR'"
                 .Cmd.ExecuteNonQuery()
             End With
-            Finally
             Connector.Conn.Close()
-            End Try
         End If
 
 
