@@ -302,7 +302,6 @@ Partial Public Class SQL_Cls
             End While
             Catch ex As Exception
                 MySQL_Connectors.Rdr.Close()
-                MySQL_Connectors.Conn.Close()
                 MySQL_Connectors.Dispose()
                 Throw
             End Try

@@ -170,7 +170,6 @@ Not_Optimal:
             Connect.Trx.Commit()
             Catch ex As Exception
                 Connect.Trx.Rollback()
-                Connect.Conn.Close()
                 Connect.Dispose()
                 Throw
             End Try

@@ -338,7 +338,6 @@ Done:
             SC.Conn.Close()
         End If
         Finally
-            SC.Conn.Close()
             SC.Dispose()
         End Try
         Return Result

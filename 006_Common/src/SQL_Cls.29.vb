@@ -113,7 +113,6 @@ Partial Public Class SQL_Cls
                     If SC.Trx IsNot Nothing Then SC.Trx.Rollback()
                     Throw
                 Finally
-                    If SC.Conn IsNot Nothing Then SC.Conn.Close()
                     SC.Dispose()
                 End Try
                 SqlStrEsc.Clear()

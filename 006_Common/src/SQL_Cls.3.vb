@@ -116,7 +116,6 @@ Partial Public Class SQL_Cls : Implements IDisposable
             sqc.Cmd.CommandText = "SELECT COUNT(*) FROM MANUAL_LOG_DETAILS WHERE CHANGE_ID < " & ml_vlk.ToString
             total += sqc.Cmd.ExecuteScalar
             Catch ex As Exception
-                sqc.Conn.Close()
                 sqc.Dispose()
                 Throw
             End Try

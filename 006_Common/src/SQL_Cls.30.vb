@@ -54,7 +54,6 @@ Partial Public Class SQL_Cls
                 SQL.Trx.Commit()
             Catch ex As Exception
                 If SQL.Trx IsNot Nothing Then SQL.Trx.Rollback()
-                SQL.Conn.Close()
                 SQL.Dispose()
                 Throw
             End Try
