@@ -456,12 +456,7 @@ Done:
             Catch ex As Exception
                 Send_Error(MethodBase.GetCurrentMethod().Name, TSC.Cmd.CommandText, ex.Message)
                 Result = False
-                If TSC.Trx IsNot Nothing Then
-                    Try
-                        TSC.Trx.Rollback()
-                    Catch
-                    End Try
-                End If
+                Rollback_Quietly(TSC.Trx)
             End Try
             List_Of_PSP_Statements.Clear()
             TSC.Conn.Close()
@@ -491,12 +486,7 @@ Done:
             Catch ex As Exception
                 Send_Error(MethodBase.GetCurrentMethod().Name, LSC.Cmd.CommandText, ex.Message)
                 Result = False
-                If LSC.Transaction IsNot Nothing Then
-                    Try
-                        LSC.Transaction.Rollback()
-                    Catch
-                    End Try
-                End If
+                Rollback_Quietly(LSC.Transaction)
             End Try
             LSC.Conn.Close()
         End If
@@ -516,12 +506,7 @@ Done:
             Catch ex As Exception
                 Send_Error(MethodBase.GetCurrentMethod().Name, LSC.Cmd.CommandText, ex.Message)
                 Result = False
-                If LSC.Transaction IsNot Nothing Then
-                    Try
-                        LSC.Transaction.Rollback()
-                    Catch
-                    End Try
-                End If
+                Rollback_Quietly(LSC.Transaction)
             End Try
             LSC.Conn.Close()
         End If
@@ -531,5 +516,16 @@ Done:
         CSC.Dispose()
         Return Result
     End Function
+    ''' <summary>
+    ''' Rolls back Trx when there is one. An error is ignored, as Trx may already be committed by
+    ''' an earlier step.
+    ''' </summary>
+    Private Shared Sub Rollback_Quietly(ByVal Trx As System.Data.IDbTransaction)
+        If Trx Is Nothing Then Return
+        Try
+            Trx.Rollback()
+        Catch
+        End Try
+    End Sub
 #End Region
 End Class
