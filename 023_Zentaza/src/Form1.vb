@@ -193,7 +193,7 @@ Partial Public Class Form1
                         ElseIf Color_Khaki = 1 / 4 Then
                             Return My.Resources.KhakiQuarter
                         ElseIf Color_Khaki = 1 / 2 Then
-                            Return My.Resources.Khaki1Half
+                            Return My.Resources.KhakiHalf
                         ElseIf Color_Khaki = 1.5 Then
                             Return My.Resources.Khaki1Half
                         Else
