@@ -91,7 +91,7 @@ Partial Module Main_Module
                                 ' shares no nonzero Pill_Days cell with the previous line's grid.
                                 ' Any overlap adds it as a separate row, so one row never holds
                                 ' two doses for the same slot and day.
-                                If M_Line.RX_Name = RX.RX_Name And M_Line.Rx_No = RX.Rx_No And M_Line.Rx_NDCNo = RX.Rx_NDCNo And M_Line.RX_Desc = RX.RX_Desc Then
+                                If M_Line.RX_Name = RX.RX_Name And M_Line.Rx_No = RX.Rx_No And M_Line.Rx_NDCNo = RX.Rx_NDCNo And M_Line.RX_Desc = RX.RX_Desc And Cmn_NonSQL.Valid_Drug_Form(M_Line.RX_Form, Config.Common) Then
                                     ' The current line's grid is computed first and copied into
                                     ' Pill_Days_Temp. Then Pill_Days is recomputed for the
                                     ' previous line. The overlap test is symmetric, so the order
@@ -197,7 +197,7 @@ Partial Module Main_Module
         Form1.DGV_Med.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
         Form1.DGV_Patient.Focus()
         If Form1.DGV_Patient.SelectedRows.Count = 1 Then
-            If Form1.DGV_Patient.SelectedRows(0).Cells(1).Style.BackColor = Color.LightGreen Then
+            If Form1.DGV_Patient.SelectedRows(0).Cells(1).Style.BackColor = Color.LightGreen Or Form1.DGV_Med.RowCount = 0 Then
                 Form1.Pack_filled.Visible = False
             Else
                 Form1.Pack_filled.Visible = True
