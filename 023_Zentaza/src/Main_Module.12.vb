@@ -139,7 +139,7 @@ Partial Module Main_Module
                         P_SQL.Cmd.CommandText += "'',-1,'',@MED_NAME,"
                         P_SQL.Cmd.CommandText += "@NDC,"
                         P_SQL.Cmd.CommandText += "@PATIENT_NAME,"
-                        P_SQL.Cmd.CommandText += Qty.ToString & ","
+                        P_SQL.Cmd.CommandText += Qty.ToString(System.Globalization.CultureInfo.InvariantCulture) & ","
                         P_SQL.Cmd.CommandText += "'" & Format(Now, "yyyy-MM-dd") & "',"
                         P_SQL.Cmd.CommandText += "'Public')"
                     Else
@@ -151,7 +151,7 @@ Partial Module Main_Module
                         P_SQL.Cmd.CommandText += "@MED_NAME,"
                         P_SQL.Cmd.CommandText += "@NDC,"
                         P_SQL.Cmd.CommandText += "@PATIENT_NAME,"
-                        P_SQL.Cmd.CommandText += Qty.ToString & ","
+                        P_SQL.Cmd.CommandText += Qty.ToString(System.Globalization.CultureInfo.InvariantCulture) & ","
                         P_SQL.Cmd.CommandText += "'" & Format(Now, "yyyy-MM-dd") & "',"
                         P_SQL.Cmd.CommandText += "'Public')"
                         P_SQL.Cmd.Parameters.AddWithValue("@BATCH", p_rack.Batch)
