@@ -177,7 +177,7 @@ Partial Module Main_Module
                                 k = CInt((NewDate - start_print_Date).TotalDays)
                                 If k > NbDays Then
                                     'Meaning that the drug is not delivered and should be removed from the list
-                                    Temp_Code = Temp_Code.Substring(0, Temp_Code.Length - 1) & "0"
+                                    Temp_Qty = "0"
                                 End If
                             Catch ex As Exception
                                 Results = -1
@@ -507,7 +507,7 @@ Partial Module Main_Module
                             q = SubSet(m).IndexOf(")")
                         Loop
                         ' This drops the trailing ", " left after the last weekday name.
-                        SIG.Add(SIG_Base.Trim.TrimEnd(","c))
+                        If CSng(Temp_Qty) > 0 Then SIG.Add(SIG_Base.Trim.TrimEnd(","c))
                         For j = 0 To Max_Days
                             p = start_print_Date.AddDays(j).DayOfWeek
                             Pill_Days(m, j) = Qty_Per_cell(p)
