@@ -142,6 +142,11 @@ Partial Module Main_Module
                                 PTL_Matrix(Matrix_Jour, Matrix_Col + 16) = True
                                 PTL_Matrix(Matrix_Jour, Matrix_Col + 32) = False
                                 Color = "Y"
+                            Case "C"
+                                PTL_Matrix(Matrix_Jour, Matrix_Col) = False
+                                PTL_Matrix(Matrix_Jour, Matrix_Col + 16) = True
+                                PTL_Matrix(Matrix_Jour, Matrix_Col + 32) = True
+                                Color = "C"
                             Case "P"
                                 PTL_Matrix(Matrix_Jour, Matrix_Col) = True
                                 PTL_Matrix(Matrix_Jour, Matrix_Col + 16) = True
