@@ -177,6 +177,7 @@ Partial Module Main_Module
                             PTL_Matrix(Matrix_Jour, Matrix_Col + 32) = True
                             Color_Letter = "W"
                     End Select
+                    If Color_Letter <> Nothing Then Exit For
                 End If
             Next
         End If
