@@ -211,7 +211,7 @@ Partial Module Main_Module
                     ' Each week takes a band of four columns, one per time, so weeks 0-3 start at
                     ' columns 0, 4, 8 and 12. The row uses Day directly, which matches Day_Index
                     ' because every pass starts at a multiple of 7 (or of 8 below).
-                    Set_PTL_Matrix(Day Mod 7, (Day_Index \ 7) * 4 Mod 14 + TP_No, TP_No, Day)
+                    Set_PTL_Matrix(Day Mod 7, (Day_Index \ 7) * 4 Mod 16 + TP_No, TP_No, Day)
                 Else
                     Set_PTL_Matrix(Day Mod 8, (Day_Index \ 8) * 4 Mod 16 + TP_No, TP_No, Day)
                 End If
@@ -451,7 +451,7 @@ Partial Module Main_Module
             Set_Matrix_View_Color(Color_AM, Color_AM, Color_AM, Color_AM, Days_Text((Pass_No - 1) * 4 + 0), Days_Text((Pass_No - 1) * 4 + 1), Days_Text((Pass_No - 1) * 4 + 2), Days_Text((Pass_No - 1) * 4 + 3), Labels_28_or_32)
         ElseIf Pill_That_TP(1, Start_Day, 99) Then
             TP_No = 1
-            Set_Matrix_View_Color(Color_PM, Color.WhiteSmoke, Color.WhiteSmoke, Color.WhiteSmoke, Days_Text((Pass_No - 1) * 4 + 0), Days_Text((Pass_No - 1) * 4 + 1), Days_Text((Pass_No - 1) * 4 + 2), Days_Text((Pass_No - 1) * 4 + 3), Labels_28_or_32)
+            Set_Matrix_View_Color(Color_PM, Color_PM, Color_PM, Color_PM, Days_Text((Pass_No - 1) * 4 + 0), Days_Text((Pass_No - 1) * 4 + 1), Days_Text((Pass_No - 1) * 4 + 2), Days_Text((Pass_No - 1) * 4 + 3), Labels_28_or_32)
         ElseIf Pill_That_TP(2, Start_Day, 99) Then
             TP_No = 2
             Set_Matrix_View_Color(Color_SP, Color_SP, Color_SP, Color_SP, Days_Text((Pass_No - 1) * 4 + 0), Days_Text((Pass_No - 1) * 4 + 1), Days_Text((Pass_No - 1) * 4 + 2), Days_Text((Pass_No - 1) * 4 + 3), Labels_28_or_32)
