@@ -31,7 +31,7 @@ Partial Module Main_Module
 
         ' Example: 60 days on 28-day labels gives passes 0–27, 28–55 and 56–59. On 32-day labels
         ' it gives 0–31 and 32–59.
-        If CInt(Form1.Num_Days.Text) <= 32 Or Special_Instructions() = True Then
+        If CInt(Form1.Num_Days.Text) <= Days_Per_Month Or Special_Instructions() = True Then
             Pass_Days(0).Max_Day = CInt(Form1.Num_Days.Text) - 1
 
         Else
@@ -301,7 +301,7 @@ Partial Module Main_Module
             Set_Matrix_View_Color(Color_AM, Color_AM, Color_AM, Color_AM, Days_Text((Pass_No - 1) * 4 + 0), Days_Text((Pass_No - 1) * 4 + 1), Days_Text((Pass_No - 1) * 4 + 2), Days_Text((Pass_No - 1) * 4 + 3), Labels_28_or_32)
         ElseIf Pill_That_TP(1, Start_Col, Start_Col + CInt(Form1.Num_Days.Text)) = True Then
             TP = 1
-            Set_Matrix_View_Color(Color_PM, Color.WhiteSmoke, Color.WhiteSmoke, Color.WhiteSmoke, Days_Text((Pass_No - 1) * 4 + 0), Days_Text((Pass_No - 1) * 4 + 1), Days_Text((Pass_No - 1) * 4 + 2), Days_Text((Pass_No - 1) * 4 + 3), Labels_28_or_32)
+            Set_Matrix_View_Color(Color_PM, Color_PM, Color_PM, Color_PM, Days_Text((Pass_No - 1) * 4 + 0), Days_Text((Pass_No - 1) * 4 + 1), Days_Text((Pass_No - 1) * 4 + 2), Days_Text((Pass_No - 1) * 4 + 3), Labels_28_or_32)
         ElseIf Pill_That_TP(2, Start_Col, Start_Col + CInt(Form1.Num_Days.Text)) = True Then
             TP = 2
             Set_Matrix_View_Color(Color_SP, Color_SP, Color_SP, Color_SP, Days_Text((Pass_No - 1) * 4 + 0), Days_Text((Pass_No - 1) * 4 + 1), Days_Text((Pass_No - 1) * 4 + 2), Days_Text((Pass_No - 1) * 4 + 3), Labels_28_or_32)
