@@ -57,6 +57,8 @@ Public Class NDC_Validation
             Reg_Exp = New Regex(Reg_GESB)
         ElseIf Regex.IsMatch(Pill_Bottle.Text, Reg_GSBE) Then
             Reg_Exp = New Regex(Reg_GSBE)
+        ElseIf Regex.IsMatch(Pill_Bottle.Text, Reg_GS) Then
+            Reg_Exp = New Regex(Reg_GS)
 
             ' Try other registered UPC formats
         ElseIf Regex.IsMatch(Pill_Bottle.Text, Reg_UPC2) Then
