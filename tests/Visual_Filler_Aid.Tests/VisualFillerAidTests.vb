@@ -307,6 +307,49 @@ Public Class VisualFillerAidTests
         Assert.Equal(Before + 2, CInt(Hist("SELECT AUTO FROM STATS2 WHERE PRINT_TYPE = 'VFA' AND MOIS = @MOIS", "DISPSTATS")))
     End Sub
 
+    ''' <summary>A 2014/01/16 label with these M lines, laid as print history stores it; the board's list is read again.</summary>
+    Private Shared Sub Add_Label(Tstamp As String, Name As String, Days As Integer, ParamArray M_Lines As String())
+        Dim F_Line As String = "FF7," & Name.Replace(", ", ",") & ",,1950/01/01,,,,,,,2014/01/16," & Days
+        Hist("INSERT INTO HISTORY (CALL_TSTMP, NAME, DATERANGE, LABEL_TYPE, RESULT, FILENAME, F_LINE, FACILITY, CALLER, PAPERTYPE, PAPERSIZE, CONFIG, NBMEDS, PTL_FILLED, VERSION) VALUES " &
+             "('" & Tstamp & "', '" & Name & "', '2014/01/16 - 2014/01/22', 'STD', 'Success', 'VFA_F7.TXT', '" & F_Line & "', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', '')")
+        Hist("INSERT INTO HIST_SOFTFILE (CALL_TSTAMP, SEQ, LINE) VALUES ('" & Tstamp & "', 0, '" & F_Line & "')")
+        For i = 0 To M_Lines.Length - 1
+            Hist("INSERT INTO HIST_SOFTFILE (CALL_TSTAMP, SEQ, LINE) VALUES ('" & Tstamp & "', " & (i + 1) & ", '" & M_Lines(i) & "')")
+        Next
+        Hist("INSERT INTO HIST_SOFTFILE_DETAIL (CALL_TSTAMP, NB_CELLS, PRINT_DETAIL) VALUES ('" & Tstamp & "', 28, 'Standard')")
+        F.Refresh_List.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub Pack_Filled_Records_A_Half_Tablet_Under_A_Comma_Decimal_Culture()
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 0.5, .Color = "Green"})
+        Add_Label("2014-01-10 09:30:00.70", "VFATEST7, LUC", 7, "M701,WARFARIN,TAB,5MG,4,HALF DAILY,DR WHO,0&COMMA5;0;0;0,00000000009,2")   ' 0,5 a day, as a comma-decimal pharmacy writes it
+        Dim Culture = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fr-FR")
+        Try
+            Select_Label("VFATEST7, LUC")
+            Select_Med(0)
+            F.Pack_filled.PerformClick()
+        Finally
+            Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+        Assert.Equal("Y", Hist("SELECT PTL_FILLED FROM HISTORY WHERE NAME = 'VFATEST7, LUC'"))
+        Assert.Equal(3.5D, CDec(Hist("SELECT QTY FROM PTL_RACK_STATS WHERE PATIENT_NAME = 'VFATEST7, LUC' AND MED_NAME = 'WARFARIN'", "DISPSTATS")))
+    End Sub
+
+    <Fact>
+    Public Sub A_Form_That_Goes_In_No_Pack_Is_Left_Out_Even_Repeated()
+        Add_Label("2014-01-10 09:35:00.80", "VFATEST8, KIM", 28, "M801,ASPIRIN,TAB,81MG,28,TAKE ONE DAILY,DR WHO,1;0;0;0,00000000001,2",
+                  "M802,VENTOLIN,INHALER,100MCG,1,TWO PUFFS,DR WHO,1;0;0;0,00000000007,2", "M802,VENTOLIN,INHALER,100MCG,1,TWO PUFFS,DR WHO,1;0;0;0,00000000007,2")
+        Add_Label("2014-01-10 09:40:00.90", "VFATEST9, TOM", 28, "M901,VENTOLIN,INHALER,100MCG,1,TWO PUFFS,DR WHO,1;0;0;0,00000000007,2")
+        Select_Label("VFATEST8, KIM")
+        Assert.Equal("ASPIRIN", Meds())
+        Select_Label("VFATEST9, TOM")
+        Assert.Equal("", Meds())
+        Assert.False(F.Pack_filled.Visible)            ' nothing to fill
+    End Sub
+
     <Fact>
     Public Sub Qty_To_Colour_Configuration_Is_Saved_And_Used_By_The_Board()
         Using Tm = When_Open(Of Zentaza.Qty_Color_Cfg)(Sub(D)
