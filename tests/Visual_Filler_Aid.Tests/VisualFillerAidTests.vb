@@ -19,6 +19,7 @@ Public Class VisualFillerAidTests
     Private Const T4 As String = "2014-01-10 09:15:00.40"  ' VFATEST4, BOB: V6 label
     Private Const T5 As String = "2014-01-10 09:20:00.50"  ' VFATEST5, EVE: compressed, from file data
     Private Const T6 As String = "2014-01-10 09:25:00.60"  ' VFATEST6, SAM: 56 days, two passes
+    Private Const T7 As String = "2014-01-10 09:30:00.70"  ' VFATEST7, KIM: interval and weekday slots
     Private Const F1 As String = "FF1,VFATEST,JOHN,,1950/01/01,,,,,,,2014/01/16,28"
     Private ReadOnly Messages As New List(Of String)
     Private ReadOnly Boxes As Windows.Forms.Timer
@@ -44,7 +45,8 @@ Public Class VisualFillerAidTests
              "('" & T3 & "', 'VFATEST3, ANN', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F3.TXT', 'FF3,VFATEST3,ANN,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'Y', ''), " &
              "('" & T4 & "', 'VFATEST4, BOB', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F4.TXT', 'FF4,VFATEST4,BOB,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', '6'), " &
              "('" & T5 & "', 'VFATEST5, EVE', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F5.TXT', 'FF5,VFATEST5,EVE,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', ''), " &
-             "('" & T6 & "', 'VFATEST6, SAM', '2014/01/16 - 2014/03/12', 'STD', 'Success', 'VFA_F6.TXT', 'FF6,VFATEST6,SAM,,1950/01/01,,,,,,,2014/01/16,56', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', '')")
+             "('" & T6 & "', 'VFATEST6, SAM', '2014/01/16 - 2014/03/12', 'STD', 'Success', 'VFA_F6.TXT', 'FF6,VFATEST6,SAM,,1950/01/01,,,,,,,2014/01/16,56', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', ''), " &
+             "('" & T7 & "', 'VFATEST7, KIM', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F7.TXT', 'FF7,VFATEST7,KIM,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 2, 'N', '')")
         Hist("INSERT INTO HIST_SOFTFILE (CALL_TSTAMP, SEQ, LINE) VALUES " &
              "('" & T1 & "', 0, '" & F1 & "'), " &
              "('" & T1 & "', 1, 'M101,ASPIRIN,TAB,81MG,28,TAKE ONE DAILY,DR WHO,1;0;0;0,00000000001,2'), " &
@@ -54,9 +56,11 @@ Public Class VisualFillerAidTests
              "('" & T4 & "', 0, 'FF4,VFATEST4,BOB,,1950/01/01,,,,,,,2014/01/16,28'), " &
              "('" & T5 & "', 0, 'FF5,VFATEST5,EVE,,1950/01/01,,,,,,,2014/01/16,28'), " &
              "('" & T6 & "', 0, 'FF6,VFATEST6,SAM,,1950/01/01,,,,,,,2014/01/16,56'), ('" & T6 & "', 1, 'M601,ASPIRIN,TAB,81MG,56,TAKE ONE DAILY,DR WHO,0;0;0;1,00000000001,2'), " &
-             "('" & T6 & "', 2, 'M602,WARFARIN,TAB,5MG,8,HALF ON MON AND WED,DR WHO,0.5(MO)(WE);0;0;0,00000000009,2')")
+             "('" & T6 & "', 2, 'M602,WARFARIN,TAB,5MG,8,HALF ON MON AND WED,DR WHO,0.5(MO)(WE);0;0;0,00000000009,2'), " &
+             "('" & T7 & "', 0, 'FF7,VFATEST7,KIM,,1950/01/01,,,,,,,2014/01/16,28'), ('" & T7 & "', 1, 'M701,DIGOXIN,TAB,125MCG,28,DAILY AT NOON,DR WHO,1SPC02140301;1;0;0,00000000005,2'), " &
+             "('" & T7 & "', 2, 'M702,WARFARIN,TAB,5MG,8,NOON ON MON AND WED,DR WHO,0;1(MO)(WE);0(FR);0,00000000009,2')")
         Hist("INSERT INTO HIST_SOFTFILE_DETAIL (CALL_TSTAMP, NB_CELLS, PRINT_DETAIL) VALUES ('" & T1 & "', 28, 'Standard'), ('" & T2 & "', 28, 'PRN - LRB'), " &
-             "('" & T3 & "', 28, 'Standard'), ('" & T4 & "', 28, 'Standard'), ('" & T5 & "', 28, 'Compressed - Morning 4:1 Column'), ('" & T6 & "', 28, 'Standard')")
+             "('" & T3 & "', 28, 'Standard'), ('" & T4 & "', 28, 'Standard'), ('" & T5 & "', 28, 'Compressed - Morning 4:1 Column'), ('" & T6 & "', 28, 'Standard'), ('" & T7 & "', 28, 'Standard')")
         Hist("INSERT INTO HIST_DETAIL (CALL_TSTMP, DATERANGE, SERIAL, PRN_DRUG_NAME, PRN_NB_CELLS) VALUES ('" & T2 & "', '', 'SNVFA1', 'TYLENOL', 6), ('" & T2 & "', '', 'SNVFA2', 'TYLENOL', 4)")
         ' The file behind EVE's compressed label holds another patient first and a PRN line.
         Hist("INSERT INTO HIST_FILEDATA_ROOT (FILE_SEQ, FILENAME) VALUES (990501, 'VFA_F5.TXT')")
@@ -382,6 +386,15 @@ Public Class VisualFillerAidTests
             F.Hist_View_Med.PerformClick()
         End Using
         Assert.StartsWith(Expected, Shown)
+    End Sub
+
+    <Theory>
+    <InlineData(0, "Noon : Qty = 1, Every Day")>        ' the morning's every other day starts past the 28 days
+    <InlineData(1, "Noon : Qty = 1 on Mon, Wed")>       ' the evening's Fridays hold no pill: no line of their own
+    Public Sub Each_Slot_Of_An_Intake_Code_Shows_Its_Own_Line(Med As Integer, Expected As String)
+        Select_Label("VFATEST7, KIM")
+        Select_Med(Med)
+        Assert.Single(F.Result.Text.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries), Function(L) L = Expected)
     End Sub
 
     <Fact>
