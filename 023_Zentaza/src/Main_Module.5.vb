@@ -159,6 +159,11 @@ Partial Module Main_Module
                             PTL_Matrix(Matrix_Jour, Matrix_Col + 16) = True
                             PTL_Matrix(Matrix_Jour, Matrix_Col + 32) = False
                             Color_Letter = "Y"
+                        Case "C"
+                            PTL_Matrix(Matrix_Jour, Matrix_Col) = False
+                            PTL_Matrix(Matrix_Jour, Matrix_Col + 16) = True
+                            PTL_Matrix(Matrix_Jour, Matrix_Col + 32) = True
+                            Color_Letter = "C"
                         ' In this fallback P and K light all three planes, unlike the unlit P and
                         ' K branches above.
                         Case "P"
