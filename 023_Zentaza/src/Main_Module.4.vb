@@ -110,9 +110,9 @@ Partial Module Main_Module
                 Color = "F"
             Else
                 ' The count matches no colour. The real count is stored, and the colour comes from
-                ' the entries whose Qty is 99; the last such entry wins. In this branch K and P
-                ' light all three parts, unlike the branch above. With no Qty 99 entry, the lights
-                ' are not written here and Color stays Chr(0).
+                ' the entries whose Qty is 99; the first one of a known colour wins. In this branch
+                ' K and P light all three parts, unlike the branch above. With no Qty 99 entry, the
+                ' lights are not written here and Color stays Chr(0).
                 x = Pill_Days(TP, Journee)
                 For I = 0 To Qty_To_Color.Count - 1
                     If Qty_To_Color(I).Qty = 99 Then
@@ -163,6 +163,7 @@ Partial Module Main_Module
                                 PTL_Matrix(Matrix_Jour, Matrix_Col + 32) = True
                                 Color = "W"
                         End Select
+                        If Color <> Nothing Then Exit For
                     End If
                 Next
             End If
