@@ -309,6 +309,16 @@ Public Class PickToLightTests
     End Sub
 
     <Fact>
+    Public Sub A_Count_Of_No_Colour_Lights_The_Other_Colour_Cyan()
+        MM.Qty_To_Color.Clear()
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 2, .Color = "Green"})
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 99, .Color = "Cyan"})
+        Select_Label()
+        Select_Med(1)                                   ' METFORMIN: one, a count no colour has
+        Assert.Equal("C.C.C.C.C.C.C.C.", Device("board28", "row1"))
+    End Sub
+
+    <Fact>
     Public Sub Close_Keeps_The_Window_Size_And_Stops_The_Pump()
         F.Pump_On_Off.Value = 1
         Assert.Equal("1", Device("pump", "on"))

@@ -122,6 +122,8 @@ Public Class VisualFillerAidTests
         Hist("DELETE FROM HIST_DETAIL WHERE CALL_TSTMP >= '2014-01-10' AND CALL_TSTMP < '2014-01-11'")
         Hist("DELETE FROM HIST_FILEDATA WHERE FILE_SEQ = 990501")
         Hist("DELETE FROM HIST_FILEDATA_ROOT WHERE FILE_SEQ = 990501")
+        Hist("DELETE FROM VFA_PAGES WHERE PACK_GUID = 'VFAPACK1'")
+        Hist("DELETE FROM VFA_BLISTER WHERE PACK_GUID = 'VFAPACK1'")
         Hist("DELETE FROM PTL_RACK_STATS WHERE PATIENT_NAME LIKE 'VFATEST%'", "DISPSTATS")
     End Sub
 
@@ -370,6 +372,25 @@ Public Class VisualFillerAidTests
         Select_Med(0)                                   ' ASPIRIN, one in the morning: blue plane only
         Assert.True(MM.PTL_Matrix(0, 32))
         Assert.False(MM.PTL_Matrix(0, 16))
+    End Sub
+
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>                                  ' from the pack pages saved for the label
+    Public Sub A_Count_Of_No_Colour_Takes_The_First_Other_Colour(Pages As Boolean)
+        If Pages Then
+            ' ASPIRIN's line carries no med guid: one page, case 1 holding one.
+            Hist("INSERT INTO VFA_PAGES (PACK_GUID, FILENO, PAGENO, PACK_DATES, MOT_TIME, TP_COLORS, DATA) VALUES ('VFAPACK1', 'VFA_F1.TXT', 1, 'Days 1-7', '1', '', '1|1')")
+            Hist("INSERT INTO VFA_BLISTER (PACK_GUID, MED_GUID) VALUES ('VFAPACK1', '')")
+        End If
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 2, .Color = "Green"})
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 99, .Color = "Red"})
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 99, .Color = "Blue"})
+        Select_Label("VFATEST, JOHN")
+        Select_Med(0)                                   ' ASPIRIN, one in the morning: red, not blue
+        Assert.Equal(Pages, MM.VFA_DATA.Count = 1)
+        Assert.True(MM.PTL_Matrix(0, 0))
+        Assert.False(MM.PTL_Matrix(0, 32))
     End Sub
 
     <Theory>
