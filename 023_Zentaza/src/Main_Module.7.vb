@@ -118,7 +118,7 @@ Partial Module Main_Module
             Days_Per_Month = 28
         End If
 
-        If CInt(Form1.Num_Days.Text) <= 32 Or Special_Instructions() = True Then
+        If CInt(Form1.Num_Days.Text) <= Days_Per_Month Or Special_Instructions() = True Then
             Pass_Days(0).Max_Day = CInt(Form1.Num_Days.Text) - 1
 
         Else
