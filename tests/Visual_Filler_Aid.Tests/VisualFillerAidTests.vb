@@ -120,8 +120,8 @@ Public Class VisualFillerAidTests
         Hist("DELETE FROM HIST_SOFTFILE WHERE CALL_TSTAMP >= '2014-01-10' AND CALL_TSTAMP < '2014-01-11'")
         Hist("DELETE FROM HIST_SOFTFILE_DETAIL WHERE CALL_TSTAMP >= '2014-01-10' AND CALL_TSTAMP < '2014-01-11'")
         Hist("DELETE FROM HIST_DETAIL WHERE CALL_TSTMP >= '2014-01-10' AND CALL_TSTMP < '2014-01-11'")
-        Hist("DELETE FROM HIST_FILEDATA WHERE FILE_SEQ = 990501")
-        Hist("DELETE FROM HIST_FILEDATA_ROOT WHERE FILE_SEQ = 990501")
+        Hist("DELETE FROM HIST_FILEDATA WHERE FILE_SEQ IN (990501, 990502)")
+        Hist("DELETE FROM HIST_FILEDATA_ROOT WHERE FILE_SEQ IN (990501, 990502)")
         Hist("DELETE FROM VFA_PAGES WHERE PACK_GUID = 'VFAPACK1'")
         Hist("DELETE FROM VFA_BLISTER WHERE PACK_GUID = 'VFAPACK1'")
         Hist("DELETE FROM PTL_RACK_STATS WHERE PATIENT_NAME LIKE 'VFATEST%'", "DISPSTATS")
@@ -219,6 +219,30 @@ Public Class VisualFillerAidTests
         Assert.Equal(1, MM.Flash_Pass_Number)
     End Sub
 
+    <Theory>
+    <InlineData("Column")>
+    <InlineData("Calendar")>
+    Public Sub Compressed_Labels_By_Time_Of_30_Days_On_28_Cells_Are_Shown_In_Two_Passes(Layout As String)
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 1, .Color = "Green"})
+        Const T7 As String = "2014-01-10 09:30:00.70", T8 As String = "2014-01-10 09:35:00.80"
+        Const F7 As String = "FF7,VFATEST7,KIM,,1950/01/01,,,,,,,2014/01/16,30"
+        Hist("INSERT INTO HISTORY (CALL_TSTMP, NAME, DATERANGE, LABEL_TYPE, RESULT, FILENAME, F_LINE, FACILITY, CALLER, PAPERTYPE, PAPERSIZE, CONFIG, NBMEDS, PTL_FILLED, VERSION) VALUES " &
+             "('" & T7 & "', 'VFATEST7, KIM', '2014/01/16 - 2014/02/14', 'STD', 'Success', 'VFA_F7.TXT', '" & F7 & "', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', ''), " &
+             "('" & T8 & "', 'VFATEST7, KIM', '2014/01/16 - 2014/02/14', 'STD', 'Success', 'VFA_F7.TXT', '" & F7 & "', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', '')")
+        Hist("INSERT INTO HIST_SOFTFILE (CALL_TSTAMP, SEQ, LINE) VALUES ('" & T7 & "', 0, '" & F7 & "'), ('" & T8 & "', 0, '" & F7 & "')")
+        Hist("INSERT INTO HIST_SOFTFILE_DETAIL (CALL_TSTAMP, NB_CELLS, PRINT_DETAIL) VALUES ('" & T7 & "', 28, 'Compressed - Morning 4:1 " & Layout & "'), ('" & T8 & "', 28, 'Compressed - Evening 4:1 " & Layout & "')")
+        Hist("INSERT INTO HIST_FILEDATA_ROOT (FILE_SEQ, FILENAME) VALUES (990502, 'VFA_F7.TXT')")
+        Hist("INSERT INTO HIST_FILEDATA (FILE_SEQ, SEQ, DATA) VALUES (990502, 1, '" & F7 & "'), (990502, 2, 'M701,METFORMIN,TAB,500MG,60,TWICE DAILY,DR WHO,1;0;1;0,00000000002,2')")
+        F.Refresh_List.PerformClick()
+        Select_Label("VFATEST7, KIM")
+        Select_Med(0)
+        Assert.Equal("Compressed - Multiple 4:1 " & Layout, F.Hist_Print_Detail.Text)
+        Assert.True(F.Next_Btn.Visible)                         ' days 1-28, then 29-30
+        F.Next_Btn.PerformClick()
+        Assert.True(MM.PTL_Matrix(0, 16))                       ' day 29, morning, in day 1's cell
+        Assert.False(MM.PTL_Matrix(2, 16))                      ' day 3 not shown on this pass
+    End Sub
+
     <Fact>
     Public Sub A_PRN_Medication_Lights_As_Many_Cells_As_Its_Label_Printed()
         MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 2, .Color = "Red"})
@@ -257,6 +281,23 @@ Public Class VisualFillerAidTests
         Assert.Equal("000000000|Invalid Pill Bottle Barcode Scanned !", Asked)
         Assert.True(MM.PTL_Matrix(0, 16))
         Assert.Equal(Color.LightGreen, F.DGV_Med.Rows(0).Cells(0).Style.BackColor)
+    End Sub
+
+    <Fact>
+    Public Sub A_GS1_Bottle_Code_Of_GTIN_And_Serial_Is_Accepted()
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 1, .Color = "Green"})
+        MM.Config.Common.Visual_Filler_NDC_Chk = True
+        Select_Label("VFATEST, JOHN")
+        Dim Shown As String = Nothing
+        Using Tm = When_Open(Of Zentaza.NDC_Validation)(Sub(D)
+                                                               D.Pill_Bottle.Text = "010030000000000121ABC123"   ' (01)00300000000001(21)ABC123
+                                                               Shown = D.Msg2.Text
+                                                               If Shown <> "" Then D.Cancel_Button.PerformClick()
+                                                           End Sub)
+            Select_Med(0)
+        End Using
+        Assert.Equal("", Shown)
+        Assert.True(MM.PTL_Matrix(0, 16))                       ' ASPIRIN's morning, day 1
     End Sub
 
     <Fact>
