@@ -224,17 +224,17 @@ Public Class VisualFillerAidTests
     <InlineData("Calendar")>
     Public Sub Compressed_Labels_By_Time_Of_30_Days_On_28_Cells_Are_Shown_In_Two_Passes(Layout As String)
         MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 1, .Color = "Green"})
-        Const T7 As String = "2014-01-10 09:30:00.70", T8 As String = "2014-01-10 09:35:00.80"
-        Const F7 As String = "FF7,VFATEST7,KIM,,1950/01/01,,,,,,,2014/01/16,30"
+        Const T10 As String = "2014-01-10 09:45:00.10", T11 As String = "2014-01-10 09:50:00.20"
+        Const F10 As String = "FF10,VFATEST10,IDA,,1950/01/01,,,,,,,2014/01/16,30"
         Hist("INSERT INTO HISTORY (CALL_TSTMP, NAME, DATERANGE, LABEL_TYPE, RESULT, FILENAME, F_LINE, FACILITY, CALLER, PAPERTYPE, PAPERSIZE, CONFIG, NBMEDS, PTL_FILLED, VERSION) VALUES " &
-             "('" & T7 & "', 'VFATEST7, KIM', '2014/01/16 - 2014/02/14', 'STD', 'Success', 'VFA_F7.TXT', '" & F7 & "', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', ''), " &
-             "('" & T8 & "', 'VFATEST7, KIM', '2014/01/16 - 2014/02/14', 'STD', 'Success', 'VFA_F7.TXT', '" & F7 & "', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', '')")
-        Hist("INSERT INTO HIST_SOFTFILE (CALL_TSTAMP, SEQ, LINE) VALUES ('" & T7 & "', 0, '" & F7 & "'), ('" & T8 & "', 0, '" & F7 & "')")
-        Hist("INSERT INTO HIST_SOFTFILE_DETAIL (CALL_TSTAMP, NB_CELLS, PRINT_DETAIL) VALUES ('" & T7 & "', 28, 'Compressed - Morning 4:1 " & Layout & "'), ('" & T8 & "', 28, 'Compressed - Evening 4:1 " & Layout & "')")
-        Hist("INSERT INTO HIST_FILEDATA_ROOT (FILE_SEQ, FILENAME) VALUES (990502, 'VFA_F7.TXT')")
-        Hist("INSERT INTO HIST_FILEDATA (FILE_SEQ, SEQ, DATA) VALUES (990502, 1, '" & F7 & "'), (990502, 2, 'M701,METFORMIN,TAB,500MG,60,TWICE DAILY,DR WHO,1;0;1;0,00000000002,2')")
+             "('" & T10 & "', 'VFATEST10, IDA', '2014/01/16 - 2014/02/14', 'STD', 'Success', 'VFA_F10.TXT', '" & F10 & "', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', ''), " &
+             "('" & T11 & "', 'VFATEST10, IDA', '2014/01/16 - 2014/02/14', 'STD', 'Success', 'VFA_F10.TXT', '" & F10 & "', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', '')")
+        Hist("INSERT INTO HIST_SOFTFILE (CALL_TSTAMP, SEQ, LINE) VALUES ('" & T10 & "', 0, '" & F10 & "'), ('" & T11 & "', 0, '" & F10 & "')")
+        Hist("INSERT INTO HIST_SOFTFILE_DETAIL (CALL_TSTAMP, NB_CELLS, PRINT_DETAIL) VALUES ('" & T10 & "', 28, 'Compressed - Morning 4:1 " & Layout & "'), ('" & T11 & "', 28, 'Compressed - Evening 4:1 " & Layout & "')")
+        Hist("INSERT INTO HIST_FILEDATA_ROOT (FILE_SEQ, FILENAME) VALUES (990502, 'VFA_F10.TXT')")
+        Hist("INSERT INTO HIST_FILEDATA (FILE_SEQ, SEQ, DATA) VALUES (990502, 1, '" & F10 & "'), (990502, 2, 'M701,METFORMIN,TAB,500MG,60,TWICE DAILY,DR WHO,1;0;1;0,00000000002,2')")
         F.Refresh_List.PerformClick()
-        Select_Label("VFATEST7, KIM")
+        Select_Label("VFATEST10, IDA")
         Select_Med(0)
         Assert.Equal("Compressed - Multiple 4:1 " & Layout, F.Hist_Print_Detail.Text)
         Assert.True(F.Next_Btn.Visible)                         ' days 1-28, then 29-30
@@ -371,25 +371,25 @@ Public Class VisualFillerAidTests
     <Fact>
     Public Sub Pack_Filled_Records_A_Half_Tablet_Under_A_Comma_Decimal_Culture()
         MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 0.5, .Color = "Green"})
-        Add_Label("2014-01-10 09:30:00.70", "VFATEST7, LUC", 7, "M701,WARFARIN,TAB,5MG,4,HALF DAILY,DR WHO,0&COMMA5;0;0;0,00000000009,2")   ' 0,5 a day, as a comma-decimal pharmacy writes it
+        Add_Label("2014-01-10 09:55:00.30", "VFATEST12, LUC", 7, "M701,WARFARIN,TAB,5MG,4,HALF DAILY,DR WHO,0&COMMA5;0;0;0,00000000009,2")   ' 0,5 a day, as a comma-decimal pharmacy writes it
         Dim Culture = Thread.CurrentThread.CurrentCulture
         Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fr-FR")
         Try
-            Select_Label("VFATEST7, LUC")
+            Select_Label("VFATEST12, LUC")
             Select_Med(0)
             F.Pack_filled.PerformClick()
         Finally
             Thread.CurrentThread.CurrentCulture = Culture
         End Try
-        Assert.Equal("Y", Hist("SELECT PTL_FILLED FROM HISTORY WHERE NAME = 'VFATEST7, LUC'"))
-        Assert.Equal(3.5D, CDec(Hist("SELECT QTY FROM PTL_RACK_STATS WHERE PATIENT_NAME = 'VFATEST7, LUC' AND MED_NAME = 'WARFARIN'", "DISPSTATS")))
+        Assert.Equal("Y", Hist("SELECT PTL_FILLED FROM HISTORY WHERE NAME = 'VFATEST12, LUC'"))
+        Assert.Equal(3.5D, CDec(Hist("SELECT QTY FROM PTL_RACK_STATS WHERE PATIENT_NAME = 'VFATEST12, LUC' AND MED_NAME = 'WARFARIN'", "DISPSTATS")))
     End Sub
 
     <Fact>
     Public Sub A_Form_That_Goes_In_No_Pack_Is_Left_Out_Even_Repeated()
-        Add_Label("2014-01-10 09:35:00.80", "VFATEST8, KIM", 28, "M801,ASPIRIN,TAB,81MG,28,TAKE ONE DAILY,DR WHO,1;0;0;0,00000000001,2",
+        Add_Label("2014-01-10 10:00:00.40", "VFATEST8, KIM", 28, "M801,ASPIRIN,TAB,81MG,28,TAKE ONE DAILY,DR WHO,1;0;0;0,00000000001,2",
                   "M802,VENTOLIN,INHALER,100MCG,1,TWO PUFFS,DR WHO,1;0;0;0,00000000007,2", "M802,VENTOLIN,INHALER,100MCG,1,TWO PUFFS,DR WHO,1;0;0;0,00000000007,2")
-        Add_Label("2014-01-10 09:40:00.90", "VFATEST9, TOM", 28, "M901,VENTOLIN,INHALER,100MCG,1,TWO PUFFS,DR WHO,1;0;0;0,00000000007,2")
+        Add_Label("2014-01-10 10:05:00.50", "VFATEST9, TOM", 28, "M901,VENTOLIN,INHALER,100MCG,1,TWO PUFFS,DR WHO,1;0;0;0,00000000007,2")
         Select_Label("VFATEST8, KIM")
         Assert.Equal("ASPIRIN", Meds())
         Select_Label("VFATEST9, TOM")
