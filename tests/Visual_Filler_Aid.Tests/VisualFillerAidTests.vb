@@ -19,6 +19,7 @@ Public Class VisualFillerAidTests
     Private Const T4 As String = "2014-01-10 09:15:00.40"  ' VFATEST4, BOB: V6 label
     Private Const T5 As String = "2014-01-10 09:20:00.50"  ' VFATEST5, EVE: compressed, from file data
     Private Const T6 As String = "2014-01-10 09:25:00.60"  ' VFATEST6, SAM: 56 days, two passes
+    Private Const T7 As String = "2014-01-10 09:30:00.70"  ' VFATEST7, KIM: interval and weekday slots
     Private Const F1 As String = "FF1,VFATEST,JOHN,,1950/01/01,,,,,,,2014/01/16,28"
     Private ReadOnly Messages As New List(Of String)
     Private ReadOnly Boxes As Windows.Forms.Timer
@@ -44,7 +45,8 @@ Public Class VisualFillerAidTests
              "('" & T3 & "', 'VFATEST3, ANN', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F3.TXT', 'FF3,VFATEST3,ANN,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'Y', ''), " &
              "('" & T4 & "', 'VFATEST4, BOB', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F4.TXT', 'FF4,VFATEST4,BOB,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', '6'), " &
              "('" & T5 & "', 'VFATEST5, EVE', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F5.TXT', 'FF5,VFATEST5,EVE,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', ''), " &
-             "('" & T6 & "', 'VFATEST6, SAM', '2014/01/16 - 2014/03/12', 'STD', 'Success', 'VFA_F6.TXT', 'FF6,VFATEST6,SAM,,1950/01/01,,,,,,,2014/01/16,56', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', '')")
+             "('" & T6 & "', 'VFATEST6, SAM', '2014/01/16 - 2014/03/12', 'STD', 'Success', 'VFA_F6.TXT', 'FF6,VFATEST6,SAM,,1950/01/01,,,,,,,2014/01/16,56', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', ''), " &
+             "('" & T7 & "', 'VFATEST7, KIM', '2014/01/16 - 2014/02/12', 'STD', 'Success', 'VFA_F7.TXT', 'FF7,VFATEST7,KIM,,1950/01/01,,,,,,,2014/01/16,28', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 2, 'N', '')")
         Hist("INSERT INTO HIST_SOFTFILE (CALL_TSTAMP, SEQ, LINE) VALUES " &
              "('" & T1 & "', 0, '" & F1 & "'), " &
              "('" & T1 & "', 1, 'M101,ASPIRIN,TAB,81MG,28,TAKE ONE DAILY,DR WHO,1;0;0;0,00000000001,2'), " &
@@ -54,9 +56,11 @@ Public Class VisualFillerAidTests
              "('" & T4 & "', 0, 'FF4,VFATEST4,BOB,,1950/01/01,,,,,,,2014/01/16,28'), " &
              "('" & T5 & "', 0, 'FF5,VFATEST5,EVE,,1950/01/01,,,,,,,2014/01/16,28'), " &
              "('" & T6 & "', 0, 'FF6,VFATEST6,SAM,,1950/01/01,,,,,,,2014/01/16,56'), ('" & T6 & "', 1, 'M601,ASPIRIN,TAB,81MG,56,TAKE ONE DAILY,DR WHO,0;0;0;1,00000000001,2'), " &
-             "('" & T6 & "', 2, 'M602,WARFARIN,TAB,5MG,8,HALF ON MON AND WED,DR WHO,0.5(MO)(WE);0;0;0,00000000009,2')")
+             "('" & T6 & "', 2, 'M602,WARFARIN,TAB,5MG,8,HALF ON MON AND WED,DR WHO,0.5(MO)(WE);0;0;0,00000000009,2'), " &
+             "('" & T7 & "', 0, 'FF7,VFATEST7,KIM,,1950/01/01,,,,,,,2014/01/16,28'), ('" & T7 & "', 1, 'M701,DIGOXIN,TAB,125MCG,28,DAILY AT NOON,DR WHO,1SPC02140301;1;0;0,00000000005,2'), " &
+             "('" & T7 & "', 2, 'M702,WARFARIN,TAB,5MG,8,NOON ON MON AND WED,DR WHO,0;1(MO)(WE);0(FR);0,00000000009,2')")
         Hist("INSERT INTO HIST_SOFTFILE_DETAIL (CALL_TSTAMP, NB_CELLS, PRINT_DETAIL) VALUES ('" & T1 & "', 28, 'Standard'), ('" & T2 & "', 28, 'PRN - LRB'), " &
-             "('" & T3 & "', 28, 'Standard'), ('" & T4 & "', 28, 'Standard'), ('" & T5 & "', 28, 'Compressed - Morning 4:1 Column'), ('" & T6 & "', 28, 'Standard')")
+             "('" & T3 & "', 28, 'Standard'), ('" & T4 & "', 28, 'Standard'), ('" & T5 & "', 28, 'Compressed - Morning 4:1 Column'), ('" & T6 & "', 28, 'Standard'), ('" & T7 & "', 28, 'Standard')")
         Hist("INSERT INTO HIST_DETAIL (CALL_TSTMP, DATERANGE, SERIAL, PRN_DRUG_NAME, PRN_NB_CELLS) VALUES ('" & T2 & "', '', 'SNVFA1', 'TYLENOL', 6), ('" & T2 & "', '', 'SNVFA2', 'TYLENOL', 4)")
         ' The file behind EVE's compressed label holds another patient first and a PRN line.
         Hist("INSERT INTO HIST_FILEDATA_ROOT (FILE_SEQ, FILENAME) VALUES (990501, 'VFA_F5.TXT')")
@@ -116,8 +120,10 @@ Public Class VisualFillerAidTests
         Hist("DELETE FROM HIST_SOFTFILE WHERE CALL_TSTAMP >= '2014-01-10' AND CALL_TSTAMP < '2014-01-11'")
         Hist("DELETE FROM HIST_SOFTFILE_DETAIL WHERE CALL_TSTAMP >= '2014-01-10' AND CALL_TSTAMP < '2014-01-11'")
         Hist("DELETE FROM HIST_DETAIL WHERE CALL_TSTMP >= '2014-01-10' AND CALL_TSTMP < '2014-01-11'")
-        Hist("DELETE FROM HIST_FILEDATA WHERE FILE_SEQ = 990501")
-        Hist("DELETE FROM HIST_FILEDATA_ROOT WHERE FILE_SEQ = 990501")
+        Hist("DELETE FROM HIST_FILEDATA WHERE FILE_SEQ IN (990501, 990502)")
+        Hist("DELETE FROM HIST_FILEDATA_ROOT WHERE FILE_SEQ IN (990501, 990502)")
+        Hist("DELETE FROM VFA_PAGES WHERE PACK_GUID = 'VFAPACK1'")
+        Hist("DELETE FROM VFA_BLISTER WHERE PACK_GUID = 'VFAPACK1'")
         Hist("DELETE FROM PTL_RACK_STATS WHERE PATIENT_NAME LIKE 'VFATEST%'", "DISPSTATS")
     End Sub
 
@@ -213,6 +219,30 @@ Public Class VisualFillerAidTests
         Assert.Equal(1, MM.Flash_Pass_Number)
     End Sub
 
+    <Theory>
+    <InlineData("Column")>
+    <InlineData("Calendar")>
+    Public Sub Compressed_Labels_By_Time_Of_30_Days_On_28_Cells_Are_Shown_In_Two_Passes(Layout As String)
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 1, .Color = "Green"})
+        Const T10 As String = "2014-01-10 09:45:00.10", T11 As String = "2014-01-10 09:50:00.20"
+        Const F10 As String = "FF10,VFATEST10,IDA,,1950/01/01,,,,,,,2014/01/16,30"
+        Hist("INSERT INTO HISTORY (CALL_TSTMP, NAME, DATERANGE, LABEL_TYPE, RESULT, FILENAME, F_LINE, FACILITY, CALLER, PAPERTYPE, PAPERSIZE, CONFIG, NBMEDS, PTL_FILLED, VERSION) VALUES " &
+             "('" & T10 & "', 'VFATEST10, IDA', '2014/01/16 - 2014/02/14', 'STD', 'Success', 'VFA_F10.TXT', '" & F10 & "', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', ''), " &
+             "('" & T11 & "', 'VFATEST10, IDA', '2014/01/16 - 2014/02/14', 'STD', 'Success', 'VFA_F10.TXT', '" & F10 & "', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', '')")
+        Hist("INSERT INTO HIST_SOFTFILE (CALL_TSTAMP, SEQ, LINE) VALUES ('" & T10 & "', 0, '" & F10 & "'), ('" & T11 & "', 0, '" & F10 & "')")
+        Hist("INSERT INTO HIST_SOFTFILE_DETAIL (CALL_TSTAMP, NB_CELLS, PRINT_DETAIL) VALUES ('" & T10 & "', 28, 'Compressed - Morning 4:1 " & Layout & "'), ('" & T11 & "', 28, 'Compressed - Evening 4:1 " & Layout & "')")
+        Hist("INSERT INTO HIST_FILEDATA_ROOT (FILE_SEQ, FILENAME) VALUES (990502, 'VFA_F10.TXT')")
+        Hist("INSERT INTO HIST_FILEDATA (FILE_SEQ, SEQ, DATA) VALUES (990502, 1, '" & F10 & "'), (990502, 2, 'M701,METFORMIN,TAB,500MG,60,TWICE DAILY,DR WHO,1;0;1;0,00000000002,2')")
+        F.Refresh_List.PerformClick()
+        Select_Label("VFATEST10, IDA")
+        Select_Med(0)
+        Assert.Equal("Compressed - Multiple 4:1 " & Layout, F.Hist_Print_Detail.Text)
+        Assert.True(F.Next_Btn.Visible)                         ' days 1-28, then 29-30
+        F.Next_Btn.PerformClick()
+        Assert.True(MM.PTL_Matrix(0, 16))                       ' day 29, morning, in day 1's cell
+        Assert.False(MM.PTL_Matrix(2, 16))                      ' day 3 not shown on this pass
+    End Sub
+
     <Fact>
     Public Sub A_PRN_Medication_Lights_As_Many_Cells_As_Its_Label_Printed()
         MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 2, .Color = "Red"})
@@ -251,6 +281,23 @@ Public Class VisualFillerAidTests
         Assert.Equal("000000000|Invalid Pill Bottle Barcode Scanned !", Asked)
         Assert.True(MM.PTL_Matrix(0, 16))
         Assert.Equal(Color.LightGreen, F.DGV_Med.Rows(0).Cells(0).Style.BackColor)
+    End Sub
+
+    <Fact>
+    Public Sub A_GS1_Bottle_Code_Of_GTIN_And_Serial_Is_Accepted()
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 1, .Color = "Green"})
+        MM.Config.Common.Visual_Filler_NDC_Chk = True
+        Select_Label("VFATEST, JOHN")
+        Dim Shown As String = Nothing
+        Using Tm = When_Open(Of Zentaza.NDC_Validation)(Sub(D)
+                                                               D.Pill_Bottle.Text = "010030000000000121ABC123"   ' (01)00300000000001(21)ABC123
+                                                               Shown = D.Msg2.Text
+                                                               If Shown <> "" Then D.Cancel_Button.PerformClick()
+                                                           End Sub)
+            Select_Med(0)
+        End Using
+        Assert.Equal("", Shown)
+        Assert.True(MM.PTL_Matrix(0, 16))                       ' ASPIRIN's morning, day 1
     End Sub
 
     <Fact>
@@ -307,6 +354,49 @@ Public Class VisualFillerAidTests
         Assert.Equal(Before + 2, CInt(Hist("SELECT AUTO FROM STATS2 WHERE PRINT_TYPE = 'VFA' AND MOIS = @MOIS", "DISPSTATS")))
     End Sub
 
+    ''' <summary>A 2014/01/16 label with these M lines, laid as print history stores it; the board's list is read again.</summary>
+    Private Shared Sub Add_Label(Tstamp As String, Name As String, Days As Integer, ParamArray M_Lines As String())
+        Dim F_Line As String = "FF7," & Name.Replace(", ", ",") & ",,1950/01/01,,,,,,,2014/01/16," & Days
+        Hist("INSERT INTO HISTORY (CALL_TSTMP, NAME, DATERANGE, LABEL_TYPE, RESULT, FILENAME, F_LINE, FACILITY, CALLER, PAPERTYPE, PAPERSIZE, CONFIG, NBMEDS, PTL_FILLED, VERSION) VALUES " &
+             "('" & Tstamp & "', '" & Name & "', '2014/01/16 - 2014/01/22', 'STD', 'Success', 'VFA_F7.TXT', '" & F_Line & "', '', 'PC', 'BLISTER', 'LETTER', 'CFG1', 1, 'N', '')")
+        Hist("INSERT INTO HIST_SOFTFILE (CALL_TSTAMP, SEQ, LINE) VALUES ('" & Tstamp & "', 0, '" & F_Line & "')")
+        For i = 0 To M_Lines.Length - 1
+            Hist("INSERT INTO HIST_SOFTFILE (CALL_TSTAMP, SEQ, LINE) VALUES ('" & Tstamp & "', " & (i + 1) & ", '" & M_Lines(i) & "')")
+        Next
+        Hist("INSERT INTO HIST_SOFTFILE_DETAIL (CALL_TSTAMP, NB_CELLS, PRINT_DETAIL) VALUES ('" & Tstamp & "', 28, 'Standard')")
+        F.Refresh_List.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub Pack_Filled_Records_A_Half_Tablet_Under_A_Comma_Decimal_Culture()
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 0.5, .Color = "Green"})
+        Add_Label("2014-01-10 09:55:00.30", "VFATEST12, LUC", 7, "M701,WARFARIN,TAB,5MG,4,HALF DAILY,DR WHO,0&COMMA5;0;0;0,00000000009,2")   ' 0,5 a day, as a comma-decimal pharmacy writes it
+        Dim Culture = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fr-FR")
+        Try
+            Select_Label("VFATEST12, LUC")
+            Select_Med(0)
+            F.Pack_filled.PerformClick()
+        Finally
+            Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+        Assert.Equal("Y", Hist("SELECT PTL_FILLED FROM HISTORY WHERE NAME = 'VFATEST12, LUC'"))
+        Assert.Equal(3.5D, CDec(Hist("SELECT QTY FROM PTL_RACK_STATS WHERE PATIENT_NAME = 'VFATEST12, LUC' AND MED_NAME = 'WARFARIN'", "DISPSTATS")))
+    End Sub
+
+    <Fact>
+    Public Sub A_Form_That_Goes_In_No_Pack_Is_Left_Out_Even_Repeated()
+        Add_Label("2014-01-10 10:00:00.40", "VFATEST8, KIM", 28, "M801,ASPIRIN,TAB,81MG,28,TAKE ONE DAILY,DR WHO,1;0;0;0,00000000001,2",
+                  "M802,VENTOLIN,INHALER,100MCG,1,TWO PUFFS,DR WHO,1;0;0;0,00000000007,2", "M802,VENTOLIN,INHALER,100MCG,1,TWO PUFFS,DR WHO,1;0;0;0,00000000007,2")
+        Add_Label("2014-01-10 10:05:00.50", "VFATEST9, TOM", 28, "M901,VENTOLIN,INHALER,100MCG,1,TWO PUFFS,DR WHO,1;0;0;0,00000000007,2")
+        Select_Label("VFATEST8, KIM")
+        Assert.Equal("ASPIRIN", Meds())
+        Select_Label("VFATEST9, TOM")
+        Assert.Equal("", Meds())
+        Assert.False(F.Pack_filled.Visible)            ' nothing to fill
+    End Sub
+
     <Fact>
     Public Sub Qty_To_Colour_Configuration_Is_Saved_And_Used_By_The_Board()
         Using Tm = When_Open(Of Zentaza.Qty_Color_Cfg)(Sub(D)
@@ -326,6 +416,25 @@ Public Class VisualFillerAidTests
     End Sub
 
     <Theory>
+    <InlineData(False)>
+    <InlineData(True)>                                  ' from the pack pages saved for the label
+    Public Sub A_Count_Of_No_Colour_Takes_The_First_Other_Colour(Pages As Boolean)
+        If Pages Then
+            ' ASPIRIN's line carries no med guid: one page, case 1 holding one.
+            Hist("INSERT INTO VFA_PAGES (PACK_GUID, FILENO, PAGENO, PACK_DATES, MOT_TIME, TP_COLORS, DATA) VALUES ('VFAPACK1', 'VFA_F1.TXT', 1, 'Days 1-7', '1', '', '1|1')")
+            Hist("INSERT INTO VFA_BLISTER (PACK_GUID, MED_GUID) VALUES ('VFAPACK1', '')")
+        End If
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 2, .Color = "Green"})
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 99, .Color = "Red"})
+        MM.Qty_To_Color.Add(New Global.Common.Non_SQL.PTL_Qty_Color_Struc With {.Qty = 99, .Color = "Blue"})
+        Select_Label("VFATEST, JOHN")
+        Select_Med(0)                                   ' ASPIRIN, one in the morning: red, not blue
+        Assert.Equal(Pages, MM.VFA_DATA.Count = 1)
+        Assert.True(MM.PTL_Matrix(0, 0))
+        Assert.False(MM.PTL_Matrix(0, 32))
+    End Sub
+
+    <Theory>
     <InlineData("VFATEST, JOHN", 1, "METFORMIN|00000000002")>
     <InlineData("VFATEST6, SAM", 1, "WARFARIN|00000000009|False|0.5|True")>   ' half a tablet, Mondays (item 8)
     Public Sub View_Med_Shows_The_Selected_Medication(Label As String, Med As Integer, Expected As String)
@@ -339,6 +448,15 @@ Public Class VisualFillerAidTests
             F.Hist_View_Med.PerformClick()
         End Using
         Assert.StartsWith(Expected, Shown)
+    End Sub
+
+    <Theory>
+    <InlineData(0, "Noon : Qty = 1, Every Day")>        ' the morning's every other day starts past the 28 days
+    <InlineData(1, "Noon : Qty = 1 on Mon, Wed")>       ' the evening's Fridays hold no pill: no line of their own
+    Public Sub Each_Slot_Of_An_Intake_Code_Shows_Its_Own_Line(Med As Integer, Expected As String)
+        Select_Label("VFATEST7, KIM")
+        Select_Med(Med)
+        Assert.Single(F.Result.Text.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries), Function(L) L = Expected)
     End Sub
 
     <Fact>
