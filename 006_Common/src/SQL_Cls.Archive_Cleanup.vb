@@ -72,9 +72,9 @@ Partial Public Class SQL_Cls : Implements IDisposable
 
             'Get number of manual logs to delete
             sqc.Cmd.CommandText = "SELECT COALESCE(MAX(CHANGE_ID)+1,-1) FROM MANUAL_LOG WHERE TSTMP < '" & cutoff & "'"
-            Dim ml_vlk As Integer = 0
+            Dim ml_Cutoff_ID As Integer = 0
             Try
-                ml_vlk = sqc.Cmd.ExecuteScalar
+                ml_Cutoff_ID = sqc.Cmd.ExecuteScalar
             Catch ex As Exception
                 Send_Error(Reflection.MethodBase.GetCurrentMethod().Name, sqc.Cmd.CommandText, ex.Message)
             End Try
@@ -111,9 +111,9 @@ Partial Public Class SQL_Cls : Implements IDisposable
             total += sqc.Cmd.ExecuteScalar
             sqc.Cmd.CommandText = "SELECT COUNT(*) FROM HIST_PRINTOUT WHERE CALL_TSTMP < '" & cutoff & "'"
             total += sqc.Cmd.ExecuteScalar
-            sqc.Cmd.CommandText = "SELECT COUNT(*) FROM MANUAL_LOG WHERE CHANGE_ID < " & ml_vlk.ToString
+            sqc.Cmd.CommandText = "SELECT COUNT(*) FROM MANUAL_LOG WHERE CHANGE_ID < " & ml_Cutoff_ID.ToString
             total += sqc.Cmd.ExecuteScalar
-            sqc.Cmd.CommandText = "SELECT COUNT(*) FROM MANUAL_LOG_DETAILS WHERE CHANGE_ID < " & ml_vlk.ToString
+            sqc.Cmd.CommandText = "SELECT COUNT(*) FROM MANUAL_LOG_DETAILS WHERE CHANGE_ID < " & ml_Cutoff_ID.ToString
             total += sqc.Cmd.ExecuteScalar
             Catch ex As Exception
                 sqc.Dispose()
@@ -237,15 +237,15 @@ Partial Public Class SQL_Cls : Implements IDisposable
                 End If
 
                 RaiseEvent SplashBox_Progress(Start_PCT + 16, "Cleaning Up Manual Logs")
-                If ml_vlk > 0 Then
-                    sqc.Cmd.CommandText = "DELETE FROM MANUAL_LOG WHERE CHANGE_ID < " & ml_vlk.ToString
+                If ml_Cutoff_ID > 0 Then
+                    sqc.Cmd.CommandText = "DELETE FROM MANUAL_LOG WHERE CHANGE_ID < " & ml_Cutoff_ID.ToString
                     Try
                         items_process += sqc.Cmd.ExecuteNonQuery
                         RaiseEvent Task_Progress(items_process, total)
                     Catch ex As Exception
                         Send_Error(Reflection.MethodBase.GetCurrentMethod().Name, sqc.Cmd.CommandText, ex.Message)
                     End Try
-                    sqc.Cmd.CommandText = "DELETE FROM MANUAL_LOG_DETAILS WHERE CHANGE_ID < " & ml_vlk.ToString
+                    sqc.Cmd.CommandText = "DELETE FROM MANUAL_LOG_DETAILS WHERE CHANGE_ID < " & ml_Cutoff_ID.ToString
                     Try
                         items_process += sqc.Cmd.ExecuteNonQuery
                         RaiseEvent Task_Progress(items_process, total)
