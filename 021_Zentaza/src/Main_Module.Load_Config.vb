@@ -59,7 +59,7 @@ Partial Module Main_Module
 
         Full_Cfg = Common.Exec_Load_Config(False, True, True, True)
         For X As Integer = 0 To Form1.Config_List.Items.Count - 1
-            If Form1.Config_List.Items(X).ToString.ToUpper.Trim = Cfg_Mgr.Cfg_Name.ToUpper.ToUpper.Trim Then
+            If Form1.Config_List.Items(X).ToString.ToUpper.Trim = Cfg_Mgr.Cfg_Name.ToUpper.Trim Then
                 Form1.Config_List.SelectedIndex = X
             End If
         Next

@@ -165,7 +165,7 @@ Partial Module Main_Module
     ''' </summary>
     Private Sub ShowTabPage(ByVal tp As TabPage, ByVal TabCtrl As TabControl)
         Remove_All_change_Handlers()
-        Call ShowTabPage(tp, CType(TabCtrl.TabPages.Count, Int32), TabCtrl)
+        Call ShowTabPage(tp, TabCtrl.TabPages.Count, TabCtrl)
         Set_All_change_Handlers()
 
     End Sub
