@@ -2,7 +2,7 @@ Partial Class Form1
     Inherits System.Windows.Forms.Form
 
     ' The layout in its plain form: the frame, the menu and the two tab controls are built here;
-    ' each page is filled by one Layout_* sub (Form1.4 to Form1.9.Designer.vb). Pages and boxes
+    ' each page is filled by one Layout_* sub (Form1.<Page>_Tab.Designer.vb). Pages and boxes
     ' flow their controls, so no control needs a computed position. Only the controls that the
     ' code reads, writes or handles are created, each with Name equal to its field.
     Private Sub InitializeComponent()
