@@ -78,7 +78,7 @@ Public Class Comm_Method
             End_Time = Now()
             ' The reply time covers building the message, writing it and reading the reply; for
             ' example, a start at 10:00:00.000 and an end at 10:00:01.250 gives 1250 ms.
-            Dim Timer_Dif As Long = CInt(CType(End_Time - Start_Time, TimeSpan).TotalMilliseconds)
+            Dim Timer_Dif As Long = CInt((End_Time - Start_Time).TotalMilliseconds)
             If Xmit_Stats.Processed_Ok Then
                 Me.Invoke(Com, "Valid Connection in " & Timer_Dif.ToString & " ms", Color.Green, Curr_Test)
             Else
@@ -154,7 +154,7 @@ Public Class Comm_Method
         ' result is shown.
         If Stats_Client.SessionState = ESessionState.ssOpen Then
             End_Time = Now
-            Dim Timer_Dif As Long = CInt(CType(End_Time - Start_Time, TimeSpan).TotalMilliseconds)
+            Dim Timer_Dif As Long = CInt((End_Time - Start_Time).TotalMilliseconds)
             Stats_Client.CloseSession()
             Dim Com As New SetText_CallBack(AddressOf SetText)
             Me.Invoke(Com, "Valid Socket Connection in " & Timer_Dif.ToString & " ms", Color.Green, Curr_Test)

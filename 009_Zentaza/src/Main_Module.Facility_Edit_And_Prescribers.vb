@@ -422,7 +422,7 @@ Partial Module Main_Module
             Prescribers_Struc.Prescriber_Zip = Form1.Presc_Zip.Text
             ' The ID comes back from the read-only ID box. CInt throws if that box is empty or not
             ' numeric.
-            Prescribers_Struc.Presc_ID = CInt(Form1.Presc_ID.Text.ToString)
+            Prescribers_Struc.Presc_ID = CInt(Form1.Presc_ID.Text)
 
             Config.Common.Prescribers.RemoveAt(Prescribers_Idx)
             Config.Common.Prescribers.Insert(Prescribers_Idx, Prescribers_Struc)

@@ -466,7 +466,7 @@ Partial Module Main_Module
             Logo_Text = Logo_Text & Config.Std.Field_Titles(Field_Counter).RXLIST_Profile_Title.ToString.Replace("'", "''") & "|"
             Logo_Text = Logo_Text & Config.Std.Field_Titles(Field_Counter).SNList_Title.ToString.Replace("'", "''")
             sql_List.Add(INSERT_Config_String & "FIELD TITLE','" & Logo_Text &
-                     "'," & Field_Counter.ToString.ToString & ",'N'," & Curr_Cfg_No.ToString & ")")
+                     "'," & Field_Counter.ToString & ",'N'," & Curr_Cfg_No.ToString & ")")
 
         Next
 

@@ -13,7 +13,7 @@ Imports Zentaza_Common
 Partial Module Main_Module
     Public Sub Set_Buttons()
         Not_Ok_Msg = ""
-        If Form1.Dflt_ph_name.Text.ToString.Trim.Length = 0 Or Form1.Dflt_Ph_Adr1.Text.Trim.Length = 0 Or Form1.Dflt_ph_City.Text.Trim.Length = 0 _
+        If Form1.Dflt_ph_name.Text.Trim.Length = 0 Or Form1.Dflt_Ph_Adr1.Text.Trim.Length = 0 Or Form1.Dflt_ph_City.Text.Trim.Length = 0 _
                 Or Form1.Dflt_Ph_State.SelectedIndex <= 0 Or Form1.Dflt_Ph_Email.Text.Trim.Length <= 0 Or Form1.Dflt_Ph_Phone.Text.Trim.Length < 10 _
                 Or Form1.Pharm_NPI.Text.Trim.Length < 10 Or Form1.Pharmacist.Text.Trim.Length < 4 Or Not System.Text.RegularExpressions.Regex.IsMatch(Form1.Dflt_Ph_Email.Text, "\b[A-Za-z0-9._%+-]+@[A-Za-z0-9.-]+\.[A-Za-z]{2,}\b") _
                 Or Form1.Dflt_Ph_State.SelectedIndex <= 0 Or Form1.Dflt_ph_Zip.Text.Trim.Length = 0 Then

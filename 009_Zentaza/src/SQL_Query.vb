@@ -521,7 +521,7 @@ Close_Conn:
                 Local_DB.Cmd.Parameters.Clear()
                 Local_DB.Cmd.Parameters.AddWithValue("@ENGINE", DB_Engine.Text)
                 Local_DB.Cmd.Parameters.AddWithValue("@DB_NAME", Database_List.Text)
-                Local_DB.Cmd.Parameters.AddWithValue("@TB_NAME", TreeView1.Nodes(0).Nodes(y).Text.ToString)
+                Local_DB.Cmd.Parameters.AddWithValue("@TB_NAME", TreeView1.Nodes(0).Nodes(y).Text)
                 Local_DB.Rdr = Local_DB.Cmd.ExecuteReader()
 
                 While Local_DB.Rdr.Read
@@ -537,7 +537,7 @@ Close_Conn:
                 Local_DB.Cmd.Parameters.Clear()
                 Local_DB.Cmd.Parameters.AddWithValue("@ENGINE", DB_Engine.Text)
                 Local_DB.Cmd.Parameters.AddWithValue("@DB_NAME", Database_List.Text)
-                Local_DB.Cmd.Parameters.AddWithValue("@TB_NAME", TreeView1.Nodes(0).Nodes(y).Text.ToString)
+                Local_DB.Cmd.Parameters.AddWithValue("@TB_NAME", TreeView1.Nodes(0).Nodes(y).Text)
                 Local_DB.Rdr = Local_DB.Cmd.ExecuteReader()
 
                 While Local_DB.Rdr.Read

@@ -148,10 +148,10 @@ Public Class SecurityCenter
                 Sql_cls.Cmd.CommandText &= "@user_name,@password,'Y','N',"
                 Sql_cls.Cmd.CommandText &= "@email_addr,@last_tmst,"
                 Sql_cls.Cmd.CommandText &= "@mod_userid)"
-                Sql_cls.Cmd.Parameters.AddWithValue("@logon_user_id", Me.Userid2_TB.Text.ToString)
-                Sql_cls.Cmd.Parameters.AddWithValue("@user_name", Me.UserName_TB.Text.ToString)
-                Sql_cls.Cmd.Parameters.AddWithValue("@password", Me.Userid2_TB.Text.ToString)
-                Sql_cls.Cmd.Parameters.AddWithValue("@email_addr", Me.Email_TB.Text.ToString)
+                Sql_cls.Cmd.Parameters.AddWithValue("@logon_user_id", Me.Userid2_TB.Text)
+                Sql_cls.Cmd.Parameters.AddWithValue("@user_name", Me.UserName_TB.Text)
+                Sql_cls.Cmd.Parameters.AddWithValue("@password", Me.Userid2_TB.Text)
+                Sql_cls.Cmd.Parameters.AddWithValue("@email_addr", Me.Email_TB.Text)
                 Sql_cls.Cmd.Parameters.AddWithValue("@last_tmst", dt_string)
                 Sql_cls.Cmd.Parameters.AddWithValue("@mod_userid", usrProfile.pUserProfile.Logon_User_Id)
                 Try
@@ -169,23 +169,23 @@ Public Class SecurityCenter
             End If
             Dim u As New Users_Struc
             u.User_Id = next_user_id
-            u.Logon_User_Id = Me.Userid2_TB.Text.ToString
-            u.User_Name = Me.UserName_TB.Text.ToString
-            u.Password = Me.Userid2_TB.Text.ToString
-            u.Email_addr = Me.Email_TB.Text.ToString
+            u.Logon_User_Id = Me.Userid2_TB.Text
+            u.User_Name = Me.UserName_TB.Text
+            u.Password = Me.Userid2_TB.Text
+            u.Email_addr = Me.Email_TB.Text
             u.New_Flg = "Y"
             u.Keep_Flg = "N"
             u.Last_Tmst = dt_string
             u.Mod_Userid = usrProfile.pUserProfile.Logon_User_Id
             Users_lst.Add(u)
-            Me.ComboBox1.Items.Add(Me.Userid2_TB.Text.ToString())
+            Me.ComboBox1.Items.Add(Me.Userid2_TB.Text)
             Me.ComboBox1.Sorted = True
             Dim a As New User_By_Roles_Struc
             a.User_Id = next_user_id
             a.Role_Id = 0
             a.Role_Name = ""
-            a.Logon_User_Id = Me.Userid2_TB.Text.ToString
-            a.User_Name = Me.UserName_TB.Text.ToString
+            a.Logon_User_Id = Me.Userid2_TB.Text
+            a.User_Name = Me.UserName_TB.Text
             User_Roles_lst.Add(a)
             Dim str As String = (u.User_Name.ToString & "  (" & u.Logon_User_Id.ToString & ")").PadRight(60)
             Dim usrNode As New TreeNode(str)
