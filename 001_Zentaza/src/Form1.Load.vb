@@ -78,12 +78,10 @@ Partial Public Class Form1
     ''' </summary>
     Public Function GetCulture() As CultureInfo
         Dim cIsoLanguageName As CultureInfo = New CultureInfo("en-US")
-        Dim cul As CultureInfo
         For i As Integer = 0 To Cmn_Nonsql.Language_List.Count - 1
             If Cmn_Nonsql.Language_List.Item(i).Abbrev.ToUpper.Trim = Langue.ToUpper.Trim Then
                 If Cmn_Nonsql.Language_List.Item(i).Culture.Trim.Length > 0 Then
-                    cul = New CultureInfo(Cmn_Nonsql.Language_List(i).Culture)
-                    Return cul
+                    Return New CultureInfo(Cmn_Nonsql.Language_List(i).Culture)
                 End If
             End If
         Next

@@ -34,9 +34,7 @@ Partial Public Class Form1
             ' obj is read late-bound, so it must carry SECTION and INFO members, and a Nothing
             ' argument throws here.
             Dim param2 As String = obj.SECTION + obj.INFO
-            Dim temp As Integer
-            temp = param1.CompareTo(param2)
-            Return temp
+            Return param1.CompareTo(param2)
         End Function
     End Structure
 
