@@ -735,7 +735,7 @@ Start_Again:
             SQLiteC.Conn.Close()
             MySQLC.Conn.Close()
         Next
-        ProgressBar1.Value = CInt(0)
+        ProgressBar1.Value = 0
         ProgressBar1.Visible = False
         Label1.Visible = False
         Label1.Text = ""
