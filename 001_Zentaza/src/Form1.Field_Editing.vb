@@ -572,15 +572,15 @@ Partial Public Class Form1
         If e.ColumnIndex = C_MaxWidth And In_edit_Mode Then
             ' The RXAM, RXPM, RXSP and RXHS columns share a single width. Editing one of them
             ' copies its width to all four.
-            If HeaderGrid2.Rows(e.RowIndex).Cells(0).Value = "RXAM" Or HeaderGrid2.Rows(e.RowIndex).Cells(0).Value = "RXPM" _
-                Or HeaderGrid2.Rows(e.RowIndex).Cells(0).Value = "RXSP" Or HeaderGrid2.Rows(e.RowIndex).Cells(0).Value = "RXHS" Then
+            If HeaderGrid2.Rows(e.RowIndex).Cells(C_Info).Value = "RXAM" Or HeaderGrid2.Rows(e.RowIndex).Cells(C_Info).Value = "RXPM" _
+                Or HeaderGrid2.Rows(e.RowIndex).Cells(C_Info).Value = "RXSP" Or HeaderGrid2.Rows(e.RowIndex).Cells(C_Info).Value = "RXHS" Then
                 ' The handler is detached while the other widths are written, so those writes do
                 ' not re-enter it.
                 RemoveHandler HeaderGrid2.CellValueChanged, AddressOf dgvHDR2_CellValueChanged
                 For i As Integer = 0 To HeaderGrid2.RowCount - 1
 
-                    If HeaderGrid2.Rows(i).Cells(0).Value = "RXAM" Or HeaderGrid2.Rows(i).Cells(0).Value = "RXPM" _
-            Or HeaderGrid2.Rows(i).Cells(0).Value = "RXSP" Or HeaderGrid2.Rows(i).Cells(0).Value = "RXHS" Then
+                    If HeaderGrid2.Rows(i).Cells(C_Info).Value = "RXAM" Or HeaderGrid2.Rows(i).Cells(C_Info).Value = "RXPM" _
+            Or HeaderGrid2.Rows(i).Cells(C_Info).Value = "RXSP" Or HeaderGrid2.Rows(i).Cells(C_Info).Value = "RXHS" Then
 
                         HeaderGrid2.Rows(i).Cells(C_MaxWidth).Value = HeaderGrid2.Rows(e.RowIndex).Cells(C_MaxWidth).Value
 

@@ -10,18 +10,18 @@ Partial Public Class Form1
         If e.ColumnIndex = C_MaxWidth And In_edit_Mode Then
             ' A width change on any dose-time column is copied to all four so they stay equally
             ' wide.
-            If HeaderGrid1.Rows(e.RowIndex).Cells(0).Value = "RXAM" Or
-                HeaderGrid1.Rows(e.RowIndex).Cells(0).Value = "RXPM" Or
-                HeaderGrid1.Rows(e.RowIndex).Cells(0).Value = "RXSP" Or
-                HeaderGrid1.Rows(e.RowIndex).Cells(0).Value = "RXHS" Then
+            If HeaderGrid1.Rows(e.RowIndex).Cells(C_Info).Value = "RXAM" Or
+                HeaderGrid1.Rows(e.RowIndex).Cells(C_Info).Value = "RXPM" Or
+                HeaderGrid1.Rows(e.RowIndex).Cells(C_Info).Value = "RXSP" Or
+                HeaderGrid1.Rows(e.RowIndex).Cells(C_Info).Value = "RXHS" Then
                 ' Detached while the other three widths are written, so those writes do not
                 ' re-enter this handler.
                 RemoveHandler HeaderGrid1.CellValueChanged, AddressOf dgvHDR1_CellValueChanged
                 For i As Integer = 0 To HeaderGrid1.RowCount - 1
-                    If HeaderGrid1.Rows(i).Cells(0).Value = "RXAM" Or
-                    HeaderGrid1.Rows(i).Cells(0).Value = "RXPM" Or
-                    HeaderGrid1.Rows(i).Cells(0).Value = "RXSP" Or
-                    HeaderGrid1.Rows(i).Cells(0).Value = "RXHS" Then
+                    If HeaderGrid1.Rows(i).Cells(C_Info).Value = "RXAM" Or
+                    HeaderGrid1.Rows(i).Cells(C_Info).Value = "RXPM" Or
+                    HeaderGrid1.Rows(i).Cells(C_Info).Value = "RXSP" Or
+                    HeaderGrid1.Rows(i).Cells(C_Info).Value = "RXHS" Then
                         HeaderGrid1.Rows(i).Cells(C_MaxWidth).Value = HeaderGrid1.Rows(e.RowIndex).Cells(C_MaxWidth).Value
                     End If
                 Next
@@ -179,7 +179,7 @@ Partial Public Class Form1
                     Beep()
                     sender.rows(e.rowindex).cells(e.columnindex).value = 400
                     e.Cancel = True
-                ElseIf newval < 21 And sender.Rows(e.RowIndex).Cells(0).Value = "RXAM" Then
+                ElseIf newval < 21 And sender.Rows(e.RowIndex).Cells(C_Info).Value = "RXAM" Then
                     Beep()
                     sender.rows(e.rowindex).cells(e.columnindex).value = 21
                     e.Cancel = True
@@ -188,7 +188,7 @@ Partial Public Class Form1
                     Dim rt As Integer = 0
                     For i As Object = 0 To sender.RowCount - 1
                         If sender.Rows(i).Cells(C_Info).Value.ToString.StartsWith("--") Then Continue For
-                        If sender.Rows(e.RowIndex).Cells(0).Value = "RXAM" And sender.Rows(e.RowIndex).Cells(C_MaxWidth).Value < 21 Then
+                        If sender.Rows(e.RowIndex).Cells(C_Info).Value = "RXAM" And sender.Rows(e.RowIndex).Cells(C_MaxWidth).Value < 21 Then
                             sender.Rows(e.RowIndex).Cells(C_MaxWidth).Value = 21
                         ElseIf sender.Rows(e.RowIndex).Cells(C_MaxWidth).Value < 10 Then
                             sender.Rows(e.RowIndex).Cells(C_MaxWidth).Value = 10
@@ -202,7 +202,7 @@ Partial Public Class Form1
                     rt += newval
                     If rt > 820 Then
                         ' 820 is the max row width for svg file with 800px width and the 4 buttons
-                        AdjustColumnWidths(sender, False, sender.Rows(e.RowIndex).Cells(0).value)
+                        AdjustColumnWidths(sender, False, sender.Rows(e.RowIndex).Cells(C_Info).value)
                     Else
                         In_edit_Mode = True ' locked when drawing etc
                     End If

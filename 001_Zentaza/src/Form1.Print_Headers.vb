@@ -28,7 +28,7 @@ Partial Public Class Form1
                 ' grid chosen by Hdr_Format. The last RXAM row wins; without one the 9-point font
                 ' stays.
                 For i = 0 To PrintGrid.RowCount - 1
-                    If PrintGrid.Rows(i).Cells(0).Value = "RXAM" Then
+                    If PrintGrid.Rows(i).Cells(C_Info).Value = "RXAM" Then
                         printfont = Set_New_Font(PrintGrid.Rows(i).Cells(C_Font_Nm).Value.ToString, PrintGrid.Rows(i).Cells(C_Font_Sz).Value.ToString, PrintGrid.Rows(i).Cells(C_Font_St).Value.ToString, GraphicsUnit.World, 0, False)
                     End If
                 Next
@@ -36,13 +36,13 @@ Partial Public Class Form1
                 If Config.Std.Hdr_Format = "2" Then
                     'need to get the RXAM print font
                     For i = 0 To HeaderGrid2.RowCount - 1
-                        If HeaderGrid2.Rows(i).Cells(0).Value = "RXAM" Then
+                        If HeaderGrid2.Rows(i).Cells(C_Info).Value = "RXAM" Then
                             printfont = Set_New_Font(HeaderGrid2.Rows(i).Cells(C_Font_Nm).Value.ToString, HeaderGrid2.Rows(i).Cells(C_Font_Sz).Value.ToString, HeaderGrid2.Rows(i).Cells(C_Font_St).Value.ToString, GraphicsUnit.World, 0, False)
                         End If
                     Next
                 Else
                     For i = 0 To HeaderGrid1.RowCount - 1
-                        If HeaderGrid1.Rows(i).Cells(0).Value = "RXAM" Then
+                        If HeaderGrid1.Rows(i).Cells(C_Info).Value = "RXAM" Then
                             printfont = Set_New_Font(HeaderGrid1.Rows(i).Cells(C_Font_Nm).Value.ToString, HeaderGrid1.Rows(i).Cells(C_Font_Sz).Value.ToString, HeaderGrid1.Rows(i).Cells(C_Font_St).Value.ToString, GraphicsUnit.World, 0, False)
                         End If
                     Next

@@ -63,7 +63,7 @@ Partial Public Class Form1
         ' Intake-time rows RXAM, RXPM, RXSP and RXHS stay within 21..27, and every other row is at
         ' least 10.
         For Cnt2 = 0 To dgv.Rows.Count - 1
-            If dgv.Rows(Cnt2).Cells(0).Value.ToString = "RXAM" Or dgv.Rows(Cnt2).Cells(0).Value.ToString = "RXPM" Or dgv.Rows(Cnt2).Cells(0).Value.ToString = "RXSP" Or dgv.Rows(Cnt2).Cells(0).Value.ToString = "RXHS" Then
+            If dgv.Rows(Cnt2).Cells(C_Info).Value.ToString = "RXAM" Or dgv.Rows(Cnt2).Cells(C_Info).Value.ToString = "RXPM" Or dgv.Rows(Cnt2).Cells(C_Info).Value.ToString = "RXSP" Or dgv.Rows(Cnt2).Cells(C_Info).Value.ToString = "RXHS" Then
                 If dgv.Rows(Cnt2).Cells(C_MaxWidth).Value < 21 Then
                     dgv.Rows(Cnt2).Cells(C_MaxWidth).Value = 21
                 ElseIf dgv.Rows(Cnt2).Cells(C_MaxWidth).Value > 27 Then
@@ -75,7 +75,7 @@ Partial Public Class Form1
         Next
 
         For Cnt2 = 0 To dgv.Rows.Count - 1
-            If dgv.Rows(Cnt2).Cells(0).Value.ToString = "RXAM" Or dgv.Rows(Cnt2).Cells(0).Value.ToString = "RXPM" Or dgv.Rows(Cnt2).Cells(0).Value.ToString = "RXSP" Or dgv.Rows(Cnt2).Cells(0).Value.ToString = "RXHS" Then
+            If dgv.Rows(Cnt2).Cells(C_Info).Value.ToString = "RXAM" Or dgv.Rows(Cnt2).Cells(C_Info).Value.ToString = "RXPM" Or dgv.Rows(Cnt2).Cells(C_Info).Value.ToString = "RXSP" Or dgv.Rows(Cnt2).Cells(C_Info).Value.ToString = "RXHS" Then
                 'Watch for all others to be >= 10
                 If dgv.Rows(Cnt2).Cells(C_MaxWidth).Value < 21 Then
                     dgv.Rows(Cnt2).Cells(C_MaxWidth).Value = 21
@@ -97,7 +97,7 @@ Partial Public Class Form1
             ' gives ceil(6.3) = 7, so every row shrinks by 7, and an edge of 740 gives +6.
             ADJUST_AMT = (Math.Ceiling((MAX_WIDTH - 800) / dgv.RowCount)) * -1
             For Cnt2 = 0 To dgv.Rows.Count - 1
-                If dgv.Rows(Cnt2).Cells(0).Value.ToString = "RXAM" Then
+                If dgv.Rows(Cnt2).Cells(C_Info).Value.ToString = "RXAM" Then
                     ' An RXAM row already inside 21..27 freezes the intake-time rows, so the
                     ' amount is spread over the other RowCount - 4 rows instead.
                     If dgv.Rows(Cnt2).Cells(C_MaxWidth).Value >= 21 And dgv.Rows(Cnt2).Cells(C_MaxWidth).Value <= 27 Then
@@ -105,11 +105,11 @@ Partial Public Class Form1
                         ADJUSTABLE = False
                     End If
                 End If
-                Select Case dgv.Rows(Cnt2).Cells(0).Value.ToString
+                Select Case dgv.Rows(Cnt2).Cells(C_Info).Value.ToString
                     ' Only these rows take the second, finer correction, and ADJUST_CNT counts
                     ' them.
                     Case "RXNAME", "RXINSTR", "RXDESC", "RXPRESC"
-                        If dgv.Rows(Cnt2).Cells(0).Value.ToString <> NO_ADJUST_ROW Then
+                        If dgv.Rows(Cnt2).Cells(C_Info).Value.ToString <> NO_ADJUST_ROW Then
                             ADJUST_CNT = ADJUST_CNT + 1
                         End If
                 End Select
@@ -117,7 +117,7 @@ Partial Public Class Form1
 
             'Initial Adjust
             For Cnt2 = 0 To dgv.Rows.Count - 1
-                Select Case dgv.Rows(Cnt2).Cells(0).Value.ToString
+                Select Case dgv.Rows(Cnt2).Cells(C_Info).Value.ToString
                     Case "RXAM", "RXPM", "RXSP", "RXHS"
                         ' Intake-time rows move only if the result stays inside 21..27. Rows in
                         ' Case Else are not held to the minimum of 10 here.
@@ -125,7 +125,7 @@ Partial Public Class Form1
                             dgv.Rows(Cnt2).Cells(C_MaxWidth).Value += ADJUST_AMT
                         End If
                     Case Else
-                        If dgv.Rows(Cnt2).Cells(0).Value.ToString <> NO_ADJUST_ROW Then
+                        If dgv.Rows(Cnt2).Cells(C_Info).Value.ToString <> NO_ADJUST_ROW Then
                             dgv.Rows(Cnt2).Cells(C_MaxWidth).Value += ADJUST_AMT
                         End If
                 End Select
@@ -143,9 +143,9 @@ Partial Public Class Form1
                 ' 3.5, stored as 4, so each row shrinks by 4 and the edge lands at 799.
                 ADJUST_AMT = (ADJUST / ADJUST_CNT) * -1
                 For Cnt2 = 0 To dgv.Rows.Count - 1
-                    Select Case dgv.Rows(Cnt2).Cells(0).Value.ToString
+                    Select Case dgv.Rows(Cnt2).Cells(C_Info).Value.ToString
                         Case "RXNAME", "RXINSTR", "RXDESC", "RXPRESC"
-                            If dgv.Rows(Cnt2).Cells(0).Value.ToString <> NO_ADJUST_ROW Then
+                            If dgv.Rows(Cnt2).Cells(C_Info).Value.ToString <> NO_ADJUST_ROW Then
                                 dgv.Rows(Cnt2).Cells(C_MaxWidth).Value += ADJUST_AMT
                                 ADJUST = ADJUST - ADJUST_AMT
                             End If

@@ -366,11 +366,11 @@ Partial Public Class Form1
                 Dim found_NoMed As Boolean = False
                 If cbo_Info.Text = "MEDFONT" Or cbo_Info.Text = "NO_MEDS" Then
                     For iXPos = 0 To dgvBlist.RowCount - 1
-                        If dgvBlist.Rows(iXPos).Cells(0).Value.ToString = "NO_MEDS" Then
+                        If dgvBlist.Rows(iXPos).Cells(C_Info).Value.ToString = "NO_MEDS" Then
                             found_NoMed = True
-                        ElseIf dgvBlist.Rows(iXPos).Cells(0).Value.ToString = "MEDS" Then
+                        ElseIf dgvBlist.Rows(iXPos).Cells(C_Info).Value.ToString = "MEDS" Then
                             found_med = True
-                        ElseIf dgvBlist.Rows(iXPos).Cells(0).Value.ToString = "MEDFONT" Then
+                        ElseIf dgvBlist.Rows(iXPos).Cells(C_Info).Value.ToString = "MEDFONT" Then
                             found_med = True
                         End If
                     Next
