@@ -143,7 +143,7 @@ Public Class Main
             files__list = My.Computer.FileSystem.GetFiles(System.IO.Path.GetTempPath().ToString, FileIO.SearchOption.SearchTopLevelOnly, File_Name)
             If files__list.Count > 0 Then
                 For dummy = 0 To files__list.Count - 1
-                    Dim fruits() As String
+                    Dim Name_Parts() As String
                     filess_info = My.Computer.FileSystem.GetFileInfo(files__list(dummy))
                     Installers_s_Date = filess_info.CreationTime
                     If Installers_s_Date > Latest_Installer_Date Then
@@ -151,10 +151,10 @@ Public Class Main
                         If Return_Value = "NAME" Then
                             MSI_Name = filess_info.Name
                         Else
-                            fruits = Split(filess_info.Name, "_")
+                            Name_Parts = Split(filess_info.Name, "_")
                             ' The version is the text after the last underscore, so
                             ' "Zentaza_Installer_5.2.1.msi" gives "5.2.1".
-                            MSI_Name = fruits(fruits.Length - 1)
+                            MSI_Name = Name_Parts(Name_Parts.Length - 1)
                             MSI_Name = MSI_Name.ToUpper.Replace(".MSI", "")
                         End If
 
