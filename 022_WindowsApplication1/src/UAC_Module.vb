@@ -32,13 +32,13 @@ Module UAC_Module
         End If
     End Sub
     Public Function Enough_Disk_Space() As Boolean
-        Const Ten_MB = 100 * 1024 * 1024
+        Const Hundred_MB = 100 * 1024 * 1024
 
         Dim AllDrives() As DriveInfo = DriveInfo.GetDrives()
 
         For I As Integer = 0 To AllDrives.Count - 1
             If AllDrives(I).RootDirectory.ToString.StartsWith("C:\") Then
-                If AllDrives(I).TotalFreeSpace < Ten_MB Then
+                If AllDrives(I).TotalFreeSpace < Hundred_MB Then
                     Error_List.Add("C: Drive has less than 100 MB of free Space.  Please cleanup drive before using Zentaza")
                     Return False
                 End If
