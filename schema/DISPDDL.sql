@@ -1,5 +1,5 @@
 -- DISPDDL: the table definitions from which Common's Validate_*/Create_* code creates and
--- upgrades every table (SQL_Cls.2/32-36). Build: sqlite3 DISPDDL.DB3 < schema/DISPDDL.sql
+-- upgrades every table (SQL_Cls.HL7_And_Stmt_Builders, SQLite_Tables, SQLite_Validate, MySQL_Fields, MySQL_Tables, MySQL_Validate). Build: sqlite3 DISPDDL.DB3 < schema/DISPDDL.sql
 -- DDL_DEF: one row per column. ENGINE is MYSQL (MariaDB here) or SQLITE. COL_WIDTH 0 writes the
 -- type bare and its COL_DEFAULT unquoted; a width > 0 writes TYPE ( n ) and a quoted default.
 -- KEY 'PRI' puts the column in the table's primary key. COL_DEFAULT is never NULL (readers CStr it).
