@@ -423,7 +423,7 @@ Public Class DrugInfo
                     ' The stored day is placed in the current year and month, so the picker shows
                     ' that day of this month. For example, "1MTH(15DY)" gives the 15th of this
                     ' month.
-                    DT_Am.Value = Cmn_NonSQL.REturn_Date(CStr(Now.Year) & Now.Month.ToString.PadLeft(2, Chr(48)) & CStr(Int_Time.Substring(Day_Cpt + 4, Int_Time.IndexOf("DY") - Day_Cpt - 4)).ToString.PadLeft(2, Chr(48)), #12/31/2099#)
+                    DT_Am.Value = Cmn_NonSQL.REturn_Date(CStr(Now.Year) & Now.Month.ToString.PadLeft(2, Chr(48)) & Int_Time.Substring(Day_Cpt + 4, Int_Time.IndexOf("DY") - Day_Cpt - 4).PadLeft(2, Chr(48)), #12/31/2099#)
                 Else
                     'Monthly on Day
                     Day_Cpt = Int_Time.IndexOf("MTH")
@@ -450,7 +450,7 @@ Public Class DrugInfo
                     ' Days 1 to 28 contain exactly four of each weekday, so occurrences 1 to 4 are
                     ' always found. A larger digit leaves the picker on day 28.
                     For Day_No As Integer = 1 To 28
-                        DT_Am.Value = Cmn_NonSQL.REturn_Date(CStr(Now.Year) & Now.Month.ToString.PadLeft(2, Chr(48)) & CStr(Day_No).ToString.PadLeft(2, Chr(48)), #12/31/2099#)
+                        DT_Am.Value = Cmn_NonSQL.REturn_Date(CStr(Now.Year) & Now.Month.ToString.PadLeft(2, Chr(48)) & CStr(Day_No).PadLeft(2, Chr(48)), #12/31/2099#)
                         If DT_Am.Value.DayOfWeek = Starting_Day Then
                             cpt = cpt + 1
                             ' Compares an Integer with a one-character string, which relies on
@@ -608,7 +608,7 @@ Public Class DrugInfo
                     Noon_ListBox.SetItemChecked(Chk_Mth_1, True)
 
                     Day_Cpt = Int_Time.IndexOf("MTH")
-                    DT_Noon.Value = Cmn_NonSQL.REturn_Date(Now.Year & Now.Month.ToString.PadLeft(2, Chr(48)) & CStr(Int_Time.Substring(Day_Cpt + 4, Int_Time.IndexOf("DY") - Day_Cpt - 4).ToString.PadLeft(2, Chr(48))), #12/31/2099#)
+                    DT_Noon.Value = Cmn_NonSQL.REturn_Date(Now.Year & Now.Month.ToString.PadLeft(2, Chr(48)) & Int_Time.Substring(Day_Cpt + 4, Int_Time.IndexOf("DY") - Day_Cpt - 4).PadLeft(2, Chr(48)), #12/31/2099#)
                 Else
                     'Monthly on Day
                     Day_Cpt = Int_Time.IndexOf("MTH")
@@ -630,7 +630,7 @@ Public Class DrugInfo
                     End If
                     cpt = 0
                     For Day_No As Integer = 1 To 28
-                        DT_Noon.Value = Cmn_NonSQL.REturn_Date(CStr(Now.Year) & Now.Month.ToString.PadLeft(2, Chr(48)) & CStr(Day_No).ToString.PadLeft(2, Chr(48)), #12/31/2099#)
+                        DT_Noon.Value = Cmn_NonSQL.REturn_Date(CStr(Now.Year) & Now.Month.ToString.PadLeft(2, Chr(48)) & CStr(Day_No).PadLeft(2, Chr(48)), #12/31/2099#)
                         If DT_Noon.Value.DayOfWeek = Starting_Day Then
                             cpt = cpt + 1
                             If cpt = Int_Time.Substring(Day_Cpt + 4, 1) Then
@@ -778,7 +778,7 @@ Public Class DrugInfo
                     Ev_ListBox.SetItemChecked(Chk_Mth_1, True)
 
                     Day_Cpt = Int_Time.IndexOf("MTH")
-                    DT_Ev.Value = Cmn_NonSQL.REturn_Date(Now.Year & Now.Month.ToString.PadLeft(2, Chr(48)) & CStr(Int_Time.Substring(Day_Cpt + 4, Int_Time.IndexOf("DY") - Day_Cpt - 4).ToString.PadLeft(2, Chr(48))), #12/31/2099#)
+                    DT_Ev.Value = Cmn_NonSQL.REturn_Date(Now.Year & Now.Month.ToString.PadLeft(2, Chr(48)) & Int_Time.Substring(Day_Cpt + 4, Int_Time.IndexOf("DY") - Day_Cpt - 4).PadLeft(2, Chr(48)), #12/31/2099#)
                 Else
                     'Monthly on Day
                     Day_Cpt = Int_Time.IndexOf("MTH")
@@ -800,7 +800,7 @@ Public Class DrugInfo
                     End If
                     cpt = 0
                     For Day_No As Integer = 1 To 28
-                        DT_Ev.Value = Cmn_NonSQL.REturn_Date(CStr(Now.Year).Substring(2, 2) & Now.Month.ToString.PadLeft(2, Chr(48)) & CStr(Day_No).ToString.PadLeft(2, Chr(48)), #12/31/2099#)
+                        DT_Ev.Value = Cmn_NonSQL.REturn_Date(CStr(Now.Year).Substring(2, 2) & Now.Month.ToString.PadLeft(2, Chr(48)) & CStr(Day_No).PadLeft(2, Chr(48)), #12/31/2099#)
                         If DT_Ev.Value.DayOfWeek = Starting_Day Then
                             cpt = cpt + 1
                             If cpt = Int_Time.Substring(Day_Cpt + 4, 1) Then
@@ -947,7 +947,7 @@ Public Class DrugInfo
                     Bed_ListBox.SetItemChecked(Chk_Mth_1, True)
 
                     Day_Cpt = Int_Time.IndexOf("MTH")
-                    DT_Bed.Value = Cmn_NonSQL.REturn_Date(Now.Year & Now.Month.ToString.PadLeft(2, Chr(48)) & CStr(Int_Time.Substring(Day_Cpt + 4, Int_Time.IndexOf("DY") - Day_Cpt - 4).ToString.PadLeft(2, Chr(48))), #12/31/2099#)
+                    DT_Bed.Value = Cmn_NonSQL.REturn_Date(Now.Year & Now.Month.ToString.PadLeft(2, Chr(48)) & Int_Time.Substring(Day_Cpt + 4, Int_Time.IndexOf("DY") - Day_Cpt - 4).PadLeft(2, Chr(48)), #12/31/2099#)
                 Else
                     'Monthly on Day
                     Day_Cpt = Int_Time.IndexOf("MTH")
@@ -969,7 +969,7 @@ Public Class DrugInfo
                     End If
                     cpt = 0
                     For Day_No As Integer = 1 To 28
-                        DT_Bed.Value = Cmn_NonSQL.REturn_Date(CStr(Now.Year) & Now.Month.ToString.PadLeft(2, Chr(48)) & CStr(Day_No).ToString.PadLeft(2, Chr(48)), #12/31/2099#)
+                        DT_Bed.Value = Cmn_NonSQL.REturn_Date(CStr(Now.Year) & Now.Month.ToString.PadLeft(2, Chr(48)) & CStr(Day_No).PadLeft(2, Chr(48)), #12/31/2099#)
                         If DT_Bed.Value.DayOfWeek = Starting_Day Then
                             cpt = cpt + 1
                             If cpt = Int_Time.Substring(Day_Cpt + 4, 1) Then
