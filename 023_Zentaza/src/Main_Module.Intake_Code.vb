@@ -367,8 +367,8 @@ Partial Module Main_Module
                             Temp_Code = Temp_Code & Temp_NewDate
                         End If
 
-                    ElseIf SubSet(m).IndexOf("^") > 0 Then 'meaning that specific dates will be applied
-                        p = SubSet(m).IndexOf("^")
+                    ElseIf SubSet(m).IndexOf(Chapeau) > 0 Then 'meaning that specific dates will be applied
+                        p = SubSet(m).IndexOf(Chapeau)
                         Temp_Qty = SubSet(m).Substring(0, p)
                         ' The format is qty^n:n:..., where each n is a 1-based column number, so 1
                         ' is the print start date. For example, "2^1:3" puts 2 in columns 0 and 2.
