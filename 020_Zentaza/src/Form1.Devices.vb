@@ -336,7 +336,7 @@ Partial Public Class Form1
                     If Parms.Length >= 5 Then
                         Pill_Rack_To_Add.Batch = Parms(4)
                         Try
-                            Pill_Rack_To_Add.Expiry = DateTime.ParseExact(Parms(5), "MM/yyyy", Nothing)
+                            Pill_Rack_To_Add.Expiry = DateTime.ParseExact(Parms(5), Expiry_Format, Nothing)
                         Catch ex As Exception
                             Pill_Rack_To_Add.Expiry = New DateTime(2099, 12, 31)
                         End Try

@@ -52,7 +52,7 @@ Public Class Pill_Rack
             MsgBox("Please enter the NDC of the drawer's medication", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
-        Save_Drawer(NDC.Text.Trim & "|" & Vacuum_Strength.Value.ToString & "|" & Unit.Text & "|" & Barcode.Text.Trim & "|" & Batch.Text.Trim & "|" & Format(Expiry.Value, "MM/yyyy") & "|" & Pill_Bottle.Text.Trim)
+        Save_Drawer(NDC.Text.Trim & "|" & Vacuum_Strength.Value.ToString & "|" & Unit.Text & "|" & Barcode.Text.Trim & "|" & Batch.Text.Trim & "|" & Format(Expiry.Value, Expiry_Format) & "|" & Pill_Bottle.Text.Trim)
     End Sub
 
     Private Sub Delete_Btn_Click(sender As Object, e As EventArgs) Handles Delete_Btn.Click

@@ -1265,7 +1265,7 @@ Public Class Reports_PTL
                 OneString += "Batch : " & NDC_Rack_List(t - 1).Batch.Trim & "   "
             End If
             If NDC_Rack_List(t - 1).Expiry.Year <> 2099 Then
-                OneString += "Expiry : " & Format(NDC_Rack_List(t - 1).Expiry, "MM/yyyy")
+                OneString += "Expiry : " & Format(NDC_Rack_List(t - 1).Expiry, Expiry_Format)
             End If
 
             If OneString.Trim.Length > 0 Then
@@ -1359,7 +1359,7 @@ Public Class Reports_PTL
             If NDC_Rack_List(t - 1).Batch.Trim.Length > 0 Then
                 OneString += "Batch : " & NDC_Rack_List(t - 1).Batch.Trim & "   "
             End If
-            OneString += "Expiry : " & Format(NDC_Rack_List(t - 1).Expiry, "MM/yyyy")
+            OneString += "Expiry : " & Format(NDC_Rack_List(t - 1).Expiry, Expiry_Format)
             Print_Information_Soft(ev, OneString, ArialNarrow8Reg, Xpos + 40, Ypos + 28, Orient)
 
             Box1.X += Box1.Width
