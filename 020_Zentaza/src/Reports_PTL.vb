@@ -1394,7 +1394,6 @@ Public Class Reports_PTL
 
         ' Records the page header shared by all reports. Returns 53, the first Y below the address
         ' line.
-        Dim pos As Single
         Dim OneLine As String
 
         Orient.Alignment = StringAlignment.Near
@@ -1419,8 +1418,7 @@ Public Class Reports_PTL
         Print_Information_Soft(ev, Rpt_Name, ArialNarrow16Bold, 425, 10, Orient)
         Orient.Alignment = StringAlignment.Near
 
-        pos = 53
-        Return pos
+        Return 53
 
     End Function
 
