@@ -20,12 +20,12 @@ Public Class SelectColumnView
             deselectBtn.Enabled = True
             ' Top row cannot move up and the last row cannot move down, which keeps Index - 1 and
             ' Index + 1 in range in the move handlers.
-            If CType(targetlst.SelectedRows(0).Index, Integer) = 0 Then
+            If targetlst.SelectedRows(0).Index = 0 Then
                 upBtn.Enabled = False
             Else
                 upBtn.Enabled = True
             End If
-            If CType(targetlst.SelectedRows(0).Index, Integer) = targetlst.Rows.Count - 1 Then
+            If targetlst.SelectedRows(0).Index = targetlst.Rows.Count - 1 Then
                 downBtn.Enabled = False
             Else
                 downBtn.Enabled = True
