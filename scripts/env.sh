@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# Prepares this machine as the suite's installer would (see ../shared/PLAN.md): MariaDB on
+# Prepares this machine as the suite's installer would: MariaDB on
 # 127.0.0.1:3306, CUPS with a cups-pdf printer as default, DataDir with DISPDDL.DB3, the stand-in
 # servers from stubs/. Idempotent: a second call reuses what runs. Source it or run it.
 set -u
