@@ -105,7 +105,7 @@ Public Class SQL_Connectors
                 ' SQLite error 26 means the file is not a database, which is what a wrong or
                 ' unexpected key produces. The file is then retried with no password. If that
                 ' works, it is rekeyed so the next open succeeds on the first attempt.
-                If ex.ErrorCode = 26 Then
+                If ex.ErrorCode = SQLiteErrorCode.NotADb Then
                     Try
                         Conn.SetPassword("")
                         Conn.Open()
