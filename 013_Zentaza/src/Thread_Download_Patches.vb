@@ -303,7 +303,7 @@ Public Class Thread_Download_Patches
 			End If
 
 			Request.ContentType = "text/xml; charset=utf-8"
-			Request.ContentLength = CLng(test.Length)
+			Request.ContentLength = test.Length
 			Request.Method = "POST"
 			Request.Timeout = 60000
 			Request.KeepAlive = False
