@@ -75,14 +75,14 @@ Public Class Main
             DBMS.ExportInfo.ExportDebug_File = ExportInfo.ExportDebug_File
             DBMS.ExportInfo.IntervalForProgressReport = ExportInfo.IntervalForProgressReport
             ''----------------------------------------------------------------------------------
-            Dim SQL_SCChain As New SQL_Connectors
+            Dim SQLCon As New SQL_Connectors
             ' The argument only selects the constructor that creates Conn and Cmd. Its value is
             ' never read.
             Dim SQL As New SQL_Connectors.MySQL_Connectors(1)
             ' If the connection cannot be opened, no file is written and nothing is raised. The
             ' caller only sees that no progress events arrived.
             Try
-                If SQL_SCChain.Open_MySQL(SQL.Conn, DB, SQL_Auth) = True Then
+                If SQLCon.Open_MySQL(SQL.Conn, DB, SQL_Auth) = True Then
                     SQL.Cmd = SQL.Conn.CreateCommand
                     DBMS.Command = SQL.Cmd
                     DBMS.ExportToFile(filePath)
@@ -131,10 +131,10 @@ Public Class Main
             DBMS.ImportInfo.IntervalForProgressReport = ImportInfo.IntervalForProgressReport
             DBMS.ImportInfo.TargetDatabase = ImportInfo.TargetDatabase
             ''----------------------------------------------------------------------------------
-            Dim SQL_SCChain As New SQL_Connectors
+            Dim SQLCon As New SQL_Connectors
             Dim SQL As New SQL_Connectors.MySQL_Connectors(1)
             Try
-                If SQL_SCChain.Open_MySQL(SQL.Conn, DB, SQL_Auth) = True Then
+                If SQLCon.Open_MySQL(SQL.Conn, DB, SQL_Auth) = True Then
                     SQL.Cmd = SQL.Conn.CreateCommand
                     DBMS.Command = SQL.Cmd
                     ' Version is passed through unchanged and is not checked here.
@@ -186,11 +186,11 @@ Public Class Main
             DBMS.ExportInfo.ExportDebug_File = ExportInfo.ExportDebug_File
             DBMS.ExportInfo.IntervalForProgressReport = ExportInfo.IntervalForProgressReport
             ''----------------------------------------------------------------------------------
-            Dim SQL_SCChain As New SQL_Connectors
+            Dim SQLCon As New SQL_Connectors
             Dim SQL As New SQL_Connectors.SQLite_Connectors(1)
             ' Passing True for User_Msg means some open failures show a message box to the user.
             Try
-                If SQL_SCChain.Open_Sqlite(SQL.Conn, DB, True, True) = True Then
+                If SQLCon.Open_Sqlite(SQL.Conn, DB, True, True) = True Then
                     SQL.Cmd = SQL.Conn.CreateCommand
                     DBMS.Command = SQL.Cmd
                     DBMS.ExportToFile(filePath)
@@ -223,9 +223,9 @@ Public Class Main
             DBMS.ImportInfo.TargetDatabase = ImportInfo.TargetDatabase
             DBMS.ExportInfo.GetTotalRowsBeforeExport = ExportInfo.GetTotalRowsBeforeExport
             ''----------------------------------------------------------------------------------
-            Dim SQL_SCChain As New SQL_Connectors
+            Dim SQLCon As New SQL_Connectors
             Dim SQL As New SQL_Connectors.SQLite_Connectors(1)
-            If SQL_SCChain.Open_Sqlite(SQL.Conn, DB, True, True) = True Then
+            If SQLCon.Open_Sqlite(SQL.Conn, DB, True, True) = True Then
                 SQL.Cmd = SQL.Conn.CreateCommand
                 ' Any exception from ImportFromFile is swallowed, so a failed import returns -1
                 ' just like a failed open.
