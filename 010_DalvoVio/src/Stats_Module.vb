@@ -28,12 +28,12 @@ Module Stats_Module
         Dim Y As Integer
 
 
-        Dim Stats_Timer As New Common.SQL_Cls.SQL_Connectors(1)
+        Dim SQL As New Common.SQL_Cls.SQL_Connectors(1)
 
         ' Y counts STATS2 rows so the header is added only once. An empty STATS2 leaves Message
         ' empty.
         Y = 0
-        With Stats_Timer
+        With SQL
 
             If Common.OpenConnection2(.Conn, Common.Stats_DataBase, True, False) Then
                 Try
@@ -146,12 +146,12 @@ Public Class Thread_Stats : Implements IDisposable
 Public Sub Delete_Stats()
 
 
-        Dim Stats_Timer As New Common.SQL_Cls.SQL_Connectors(1)
+        Dim SQL As New Common.SQL_Cls.SQL_Connectors(1)
 
         '
         'Connect to MySQL
         '
-        With Stats_Timer
+        With SQL
 
             If Common.OpenConnection2(.Conn, Common.Stats_DataBase, True, False) Then
                 .Cmd = .Conn.CreateCommand
