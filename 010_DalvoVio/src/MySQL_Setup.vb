@@ -31,7 +31,7 @@ Public Class MySQL_Setup
         Me.Test_Conn.Enabled = False
         Me.Button1.Enabled = False
 
-        If Server_Name.Text.ToString.Trim.Length = 0 Or
+        If Server_Name.Text.Trim.Length = 0 Or
                 Admin_PW.Text.Trim.Length = 0 Or
                 Admin_Userid.Text.Trim.Length = 0 Or
                 Port_No.Text.Trim.Length = 0 Then

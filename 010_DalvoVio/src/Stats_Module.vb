@@ -56,7 +56,7 @@ Module Stats_Module
                         Message += Config.Common.Pharm_Adr1 & "$$" & Config.Common.Pharm_Adr2 & "$$"
                         Message += Config.Common.Pharm_City & "$$" & Config.Common.Pharm_State & "$$"
                         Message += Config.Common.Pharm_Zip & "$$" & Config.Common.Pharm_Phone & "$$"
-                        Message += Environment.MachineName.ToString & "$$"
+                        Message += Environment.MachineName & "$$"
                         Message += My.Application.Info.Version.ToString & "$$"
                         Message += Config.Common.Interface_Name & "$$"
                         Message += Config.Common.Pharm_DEA.ToString & "$$"

@@ -387,7 +387,7 @@ Public Class Form1
         SuccessFul_Update.Visible = False
         Dim forceLTC As Boolean = False
         If Not Environment.GetEnvironmentVariable("ZentazaDomain") Is Nothing Then
-            If Environment.GetEnvironmentVariable("ZentazaDomain").ToString = "LTC" Then
+            If Environment.GetEnvironmentVariable("ZentazaDomain") = "LTC" Then
                 forceLTC = True
             End If
         End If

@@ -59,7 +59,7 @@ Public Class Thread_Download_Patches
 		xml_msg &= "xmlns=" & Chr(34) & "Zentaza_Server" & Chr(34) & ">" & vbCrLf
 		xml_msg &= "<Msg>"
 		xml_msg &= In_Struc.Task & "##" &
-								   In_Struc.Parameters.ToString & "##" &
+								   In_Struc.Parameters & "##" &
 								  In_Struc.Processed_Ok.ToString & "##" &
 								   In_Struc.Status_Active.ToString & "##" &
 								   In_Struc.Version & "##" &
