@@ -54,7 +54,7 @@ Module UAC_Module
 
     Public Function AddFileSecurity(ByVal filePath As String, ByVal username As String, ByVal power As String) As Boolean
 
-        Dim robust_add As Boolean = False
+        Dim Success As Boolean = False
         If My.Computer.FileSystem.DirectoryExists(filePath) = True Then
             Dim dInfo As New System.IO.DirectoryInfo(filePath)
             Try
@@ -64,13 +64,13 @@ Module UAC_Module
                 FileSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(username, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.InheritanceFlags.None, System.Security.AccessControl.PropagationFlags.None, Security.AccessControl.AccessControlType.Allow))
                 FileSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(username, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.InheritanceFlags.ContainerInherit, System.Security.AccessControl.PropagationFlags.InheritOnly, Security.AccessControl.AccessControlType.Allow))
                 dInfo.SetAccessControl(FileSecurity)
-                robust_add = True
+                Success = True
             Catch fcoe As Exception
                 Error_Message = "Security Error = " & fcoe.Message
-                robust_add = False
+                Success = False
             End Try
         End If
-        Return robust_add
+        Return Success
     End Function
 
 End Module
