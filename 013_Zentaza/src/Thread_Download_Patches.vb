@@ -344,7 +344,7 @@ Public Class Thread_Download_Patches
 	End Sub
 
 	Private Sub Receive_Stats_Response(ByRef return_msg() As Byte) Handles Patch_BS_Client.OnBinaryMessage
-		If Patch_BS_Client.SessionState = pritaNex.ESessionState.ssOpen Then
+		If Patch_BS_Client.SessionState = 2 Then
 			Patch_BS_Client.CloseSession()
 			Xmit_Stats = Return_Stats_Response(return_msg)
 			If Xmit_Stats.Processed_Ok Then
