@@ -246,7 +246,7 @@ exit_Function:
             ' Only on code 26 does it retry with the password. ChangePassword("") then removes it,
             ' so later plain opens succeed. The connection is left open. Any other SQLite error
             ' returns False.
-            If ex.ErrorCode = 26 Then
+            If ex.ErrorCode = SQLiteErrorCode.NotADb Then
                 Try
                     MyCommand.Dispose()
                     Conn.Close()
