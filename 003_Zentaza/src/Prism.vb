@@ -330,7 +330,7 @@ Public Class Prism
 
                     Try
                         intake = New intakeTimeStrc
-                        intake.medDate = CDate(medTimeRead.Date)
+                        intake.medDate = medTimeRead.Date
                         Try
                             ' Val reads only a leading number, so a quantity that is not a number
                             ' yields 0.
@@ -397,7 +397,7 @@ Public Class Prism
                                 Get_Medicament_Data(medicament, currentRow)
                                 medicament.qtyTotal = 0
                                 Try
-                                    medicament.startMedDate = CDate(medTimeRead.Date)
+                                    medicament.startMedDate = medTimeRead.Date
                                 Catch ex As Exception
                                     medicament.startMedDate = referenceDate
                                 End Try
@@ -420,8 +420,8 @@ Public Class Prism
                             Get_Patient_Data(patient, currentRow, Cfg)
                             patient.medicamentLst = New List(Of medicamentStrc)
                             Try
-                                patient.startDate = CDate(medTimeRead.Date)
-                                medicament.startMedDate = CDate(medTimeRead.Date)
+                                patient.startDate = medTimeRead.Date
+                                medicament.startMedDate = medTimeRead.Date
                             Catch ex As Exception
                                 patient.startDate = referenceDate
                             End Try
@@ -437,7 +437,7 @@ Public Class Prism
 
                         Try
                             intake = New intakeTimeStrc
-                            intake.medDate = CDate(medTimeRead.Date)
+                            intake.medDate = medTimeRead.Date
                             Try
                                 intake.qty = CDec(Val(currentRow(7)))
                             Catch ex As Exception
@@ -455,7 +455,7 @@ Public Class Prism
                                 ' 08:00 and 0.5 at 09:00, both in the morning band, become one
                                 ' entry of 1.5.
                                 While indexDate < medicament.morningLst.Count And notFound = False
-                                    If medicament.morningLst(indexDate).medDate = CDate(medTimeRead.Date) Then
+                                    If medicament.morningLst(indexDate).medDate = medTimeRead.Date Then
                                         Dim tempValue As intakeTimeStrc = New intakeTimeStrc
                                         tempValue.qty = intake.qty + medicament.morningLst(indexDate).qty
                                         tempValue.medDate = medTimeRead.Date
@@ -475,7 +475,7 @@ Public Class Prism
                             ElseIf medTimeRead.TimeOfDay >= HOA_Times.Noon_Time.TimeOfDay And medTimeRead.TimeOfDay < HOA_Times.Evening_Time.TimeOfDay Then
 
                                 While indexDate < medicament.noonLst.Count And notFound = False
-                                    If medicament.noonLst(indexDate).medDate = CDate(medTimeRead.Date) Then
+                                    If medicament.noonLst(indexDate).medDate = medTimeRead.Date Then
                                         Dim tempValue As intakeTimeStrc = New intakeTimeStrc
                                         tempValue.qty = intake.qty + medicament.noonLst(indexDate).qty
                                         tempValue.medDate = medTimeRead.Date
@@ -493,7 +493,7 @@ Public Class Prism
                             ElseIf medTimeRead.TimeOfDay >= HOA_Times.Evening_Time.TimeOfDay And medTimeRead.TimeOfDay < HOA_Times.Bedtime_Time.TimeOfDay Then
 
                                 While indexDate < medicament.eveningLst.Count And notFound = False
-                                    If medicament.eveningLst(indexDate).medDate = CDate(medTimeRead.Date) Then
+                                    If medicament.eveningLst(indexDate).medDate = medTimeRead.Date Then
                                         Dim tempValue As intakeTimeStrc = New intakeTimeStrc
                                         tempValue.qty = intake.qty + medicament.eveningLst(indexDate).qty
                                         tempValue.medDate = medTimeRead.Date
@@ -510,7 +510,7 @@ Public Class Prism
 
                             Else
                                 While indexDate < medicament.bedtimeLst.Count And notFound = False
-                                    If medicament.bedtimeLst(indexDate).medDate = CDate(medTimeRead.Date) Then
+                                    If medicament.bedtimeLst(indexDate).medDate = medTimeRead.Date Then
                                         Dim tempValue As intakeTimeStrc = New intakeTimeStrc
                                         tempValue.qty = intake.qty + medicament.bedtimeLst(indexDate).qty
                                         tempValue.medDate = medTimeRead.Date

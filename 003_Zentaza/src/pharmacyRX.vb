@@ -783,7 +783,7 @@ Public Class pharmacyRX
 
         If medicament.morningLst.Count > 0 Then
             ' The slot's reference quantity is its first entry, rounded to two places.
-            qty = Format(CDec(medicament.morningLst(countList).qty), "#0.00")
+            qty = Format(medicament.morningLst(countList).qty, "#0.00")
 
             While isEqual = True And countList < medicament.morningLst.Count
                 If countList = 0 Then
@@ -814,7 +814,7 @@ Public Class pharmacyRX
 
             If medicament.noonLst.Count > 0 Then
                 If qty = 0 Then
-                    qty = Format(CDec(medicament.noonLst(countList).qty), "#0.00")
+                    qty = Format(medicament.noonLst(countList).qty, "#0.00")
                 End If
                 While isEqual = True And countList < medicament.noonLst.Count
 
@@ -841,7 +841,7 @@ Public Class pharmacyRX
         If isEqual = True Then
             If medicament.eveningLst.Count > 0 Then
                 If qty = 0 Then
-                    qty = Format(CDec(medicament.eveningLst(countList).qty), "#0.00")
+                    qty = Format(medicament.eveningLst(countList).qty, "#0.00")
                 End If
                 While isEqual = True And countList < medicament.eveningLst.Count
                     If countList = 0 Then
@@ -867,7 +867,7 @@ Public Class pharmacyRX
         If isEqual = True Then
             If medicament.bedtimeLst.Count > 0 Then
                 If qty = 0 Then
-                    qty = Format(CDec(medicament.bedtimeLst(countList).qty), "#0.00")
+                    qty = Format(medicament.bedtimeLst(countList).qty, "#0.00")
                 End If
                 While isEqual = True And countList < medicament.bedtimeLst.Count
                     If countList = 0 Then
