@@ -92,8 +92,8 @@ Public Class Menu_Dialog
         ' The box shows checked when either the run flag or Always_Import is set. Clicking row 16
         ' toggles only Import_Run_In_DB, so with Always_Import on it stays checked.
         chkCell.Value = Import_Run_In_DB.Checked Or Config.Common.Always_Import
-        DGV_Menu(0, 16) = chkCell
-        DGV_Menu.Rows(16).Cells(1).Value = "Import Next Run in Database"
+        DGV_Menu(0, Menu_Import) = chkCell
+        DGV_Menu.Rows(Menu_Import).Cells(1).Value = "Import Next Run in Database"
 
         '' Set Version Number
         '' --------------------
@@ -259,9 +259,9 @@ Public Class Menu_Dialog
         End If
         ' The import toggle row is hidden in TERMINAL mode and in LTC mode.
         If Config.Common.Extract_Manual_Pick = "TERMINAL" Or Common.Run_In_LTC_Mode Then
-            DGV_Menu.Rows(16).Visible = False
+            DGV_Menu.Rows(Menu_Import).Visible = False
         Else
-            DGV_Menu.Rows(16).Visible = True 'Always show in Manual / Both Mode otherwise no way to import manually
+            DGV_Menu.Rows(Menu_Import).Visible = True 'Always show in Manual / Both Mode otherwise no way to import manually
         End If
         Set_Menu_Items_Enabled()
 
@@ -418,27 +418,27 @@ Public Class Menu_Dialog
             Case 9
                 RestoreABackupMenuItem_Click()
 
-            Case 10
+            Case Menu_Intake_Code
                 GenIntakeTimeMenu_Click()
 
             Case 11
                 PwdChgMenuItem_Click()
 
-            Case 12
+            Case Menu_ErrorRpt
                 PrintErrorReportMenuItem_Click()
 
-            Case 15
+            Case Menu_Manual_Print
                 ManualPrintItem_Click()
 
-            Case 13
+            Case Menu_Patcher
                 Run_Patcher_Click()
 
-            Case 14
+            Case Menu_View_Stats
                 ' Hidden before opening, so the row is gone until Utilities is expanded again.
                 DGV_Menu.Rows(Menu_View_Stats).Visible = False
                 Gen_Stats_Click()
 
-            Case 16
+            Case Menu_Import
                 ' Only the flag changes here. The checkbox cell is refreshed the next time
                 ' Menu_Dialog_Load runs.
                 Import_Run_In_DB.Checked = Not Import_Run_In_DB.Checked
