@@ -15,7 +15,7 @@ Public Class Restore_Dialog
     ''' <summary>
     ''' Only keeps the latest progress report in Args.
     ''' </summary>
-    Public Sub Test(ByVal Args1 As SQLBackup.ImportProgressArgs) Handles mb.ImportProgressChanged
+    Public Sub Restore_Progress(ByVal Args1 As SQLBackup.ImportProgressArgs) Handles mb.ImportProgressChanged
         Args = Args1
     End Sub
 #End Region
