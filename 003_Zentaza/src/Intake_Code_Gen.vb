@@ -88,7 +88,7 @@ Public Class Intake_Code_Gen
                 ' CheckedIndices are ascending, so tags are appended in list order, not click
                 ' order. Ticking Monday and Sunday gives "(SU)(MO)" whichever was ticked first.
                 For idx = 0 To AM_ListBox.CheckedItems.Count - 1
-                    If AM_ListBox.CheckedIndices(idx) = 1 Then
+                    If AM_ListBox.CheckedIndices(idx) = Chk_Ev_Oth_Day Then
                         ' Every other day is written as a 2-day interval: "SPC02" followed by the
                         ' start date as yyMMdd, the same layout as the every-xx-days tag.
                         Qty1 &= "SPC02"
@@ -97,7 +97,7 @@ Public Class Intake_Code_Gen
                         Qty1 &= DT_Am.Value.Month.ToString.PadLeft(2, "0")
                         Qty1 &= DT_Am.Value.Day.ToString.PadLeft(2, "0")
                     End If
-                    If AM_ListBox.CheckedIndices(idx) = 2 Then
+                    If AM_ListBox.CheckedIndices(idx) = Chk_Ev_xx_days Then
                         ' AM_xxdays ranges from 3 to 99, so the interval always pads to exactly
                         ' two digits; 7 becomes "SPC07".
                         Qty1 &= "SPC" & AM_xxdays.Value.ToString.PadLeft(2, "0")
@@ -105,14 +105,14 @@ Public Class Intake_Code_Gen
                         Qty1 &= DT_Am.Value.Month.ToString.PadLeft(2, "0")
                         Qty1 &= DT_Am.Value.Day.ToString.PadLeft(2, "0")
                     End If
-                    If AM_ListBox.CheckedIndices(idx) = 5 Then Qty1 &= "ODDS"
-                    If AM_ListBox.CheckedIndices(idx) = 6 Then Qty1 &= "EVEN"
+                    If AM_ListBox.CheckedIndices(idx) = Chk_Odd Then Qty1 &= "ODDS"
+                    If AM_ListBox.CheckedIndices(idx) = Chk_Even Then Qty1 &= "EVEN"
                     ' Monthly on a day number. Set_buttons rejects days over 28 so the day exists
                     ' in every month.
-                    If AM_ListBox.CheckedIndices(idx) = 3 Then 'MONTHLY 1st Type, i.e Day 1st of every month                   
+                    If AM_ListBox.CheckedIndices(idx) = Chk_Mth_1 Then 'MONTHLY 1st Type, i.e Day 1st of every month                   
                         Qty1 &= "MTH(" & DT_Am.Value.Day.ToString & "DY)"
                     End If
-                    If AM_ListBox.CheckedIndices(idx) = 4 Then
+                    If AM_ListBox.CheckedIndices(idx) = Chk_Mth_2 Then
                         ' Week of the month from the day number: days 1-7 give 1, 8-14 give 2 and
                         ' 22-28 give 4. Day 15 on a Wednesday gives "MTH(3WE)". The first two
                         ' letters of the English DayOfWeek name match the weekday tags.
@@ -120,8 +120,8 @@ Public Class Intake_Code_Gen
                         Qty1 &= "MTH(" & Week_No.ToString & DT_Am.Value.DayOfWeek.ToString.ToUpper.Substring(0, 2) & ")"
                     End If
 
-                    If AM_ListBox.CheckedIndices(idx) = 8 Then Qty1 &= Sun_Abbrev
-                    If AM_ListBox.CheckedIndices(idx) = 9 Then Qty1 &= Mon_Abbrev
+                    If AM_ListBox.CheckedIndices(idx) = Chk_Sun Then Qty1 &= Sun_Abbrev
+                    If AM_ListBox.CheckedIndices(idx) = Chk_Mon Then Qty1 &= Mon_Abbrev
                     If AM_ListBox.CheckedIndices(idx) = Chk_Tue Then Qty1 &= Tue_Abbrev
                     If AM_ListBox.CheckedIndices(idx) = Chk_Wed Then Qty1 &= Wed_Abbrev
                     If AM_ListBox.CheckedIndices(idx) = Chk_Thu Then Qty1 &= Thu_Abbrev
@@ -151,29 +151,29 @@ Public Class Intake_Code_Gen
             If Noon_Qty.Value > 0 Then
                 Qty2 = Noon_Qty.Value.ToString
                 For idx = 0 To Noon_ListBox.CheckedItems.Count - 1
-                    If Noon_ListBox.CheckedIndices(idx) = 3 Then 'MONTHLY 1st Type, i.e Day 1st of every month
+                    If Noon_ListBox.CheckedIndices(idx) = Chk_Mth_1 Then 'MONTHLY 1st Type, i.e Day 1st of every month
                         Qty2 &= "MTH(" & DT_Noon.Value.Day.ToString & "DY)"
                     End If
-                    If Noon_ListBox.CheckedIndices(idx) = 2 Then
+                    If Noon_ListBox.CheckedIndices(idx) = Chk_Ev_xx_days Then
                         Qty2 &= "SPC" & PM_xxdays.Value.ToString.PadLeft(2, "0")
                         Qty2 &= DT_Noon.Value.Year.ToString.Substring(2, 2)
                         Qty2 &= DT_Noon.Value.Month.ToString.PadLeft(2, "0")
                         Qty2 &= DT_Noon.Value.Day.ToString.PadLeft(2, "0")
                     End If
-                    If Noon_ListBox.CheckedIndices(idx) = 4 Then
+                    If Noon_ListBox.CheckedIndices(idx) = Chk_Mth_2 Then
                         Dim Week_No As Integer
                         Week_No = (DT_Noon.Value.Day + 6) \ 7
                         Qty2 &= "MTH(" & Week_No.ToString & DT_Noon.Value.DayOfWeek.ToString.ToUpper.Substring(0, 2) & ")"
                     End If
-                    If Noon_ListBox.CheckedIndices(idx) = 5 Then Qty2 &= "ODDS"
-                    If Noon_ListBox.CheckedIndices(idx) = 6 Then Qty2 &= "EVEN"
-                    If Noon_ListBox.CheckedIndices(idx) = 1 Then
+                    If Noon_ListBox.CheckedIndices(idx) = Chk_Odd Then Qty2 &= "ODDS"
+                    If Noon_ListBox.CheckedIndices(idx) = Chk_Even Then Qty2 &= "EVEN"
+                    If Noon_ListBox.CheckedIndices(idx) = Chk_Ev_Oth_Day Then
                         Qty2 &= "SPC02"
                         Qty2 &= DT_Noon.Value.Year.ToString.Substring(2, 2)
                         Qty2 &= DT_Noon.Value.Month.ToString.PadLeft(2, "0")
                         Qty2 &= DT_Noon.Value.Day.ToString.PadLeft(2, "0")
-                    ElseIf Noon_ListBox.CheckedIndices(idx) = 8 Then : Qty2 &= Sun_Abbrev
-                    ElseIf Noon_ListBox.CheckedIndices(idx) = 9 Then : Qty2 &= Mon_Abbrev
+                    ElseIf Noon_ListBox.CheckedIndices(idx) = Chk_Sun Then : Qty2 &= Sun_Abbrev
+                    ElseIf Noon_ListBox.CheckedIndices(idx) = Chk_Mon Then : Qty2 &= Mon_Abbrev
                     ElseIf Noon_ListBox.CheckedIndices(idx) = Chk_Tue Then : Qty2 &= Tue_Abbrev
                     ElseIf Noon_ListBox.CheckedIndices(idx) = Chk_Wed Then : Qty2 &= Wed_Abbrev
                     ElseIf Noon_ListBox.CheckedIndices(idx) = Chk_Thu Then : Qty2 &= Thu_Abbrev
@@ -197,25 +197,25 @@ Public Class Intake_Code_Gen
             If Ev_Qty.Value > 0 Then
                 Qty3 = Ev_Qty.Value.ToString
                 For idx = 0 To Ev_ListBox.CheckedItems.Count - 1
-                    If Ev_ListBox.CheckedIndices(idx) = 3 Then 'MONTHLY 1st Type, i.e Day 1st of every month
+                    If Ev_ListBox.CheckedIndices(idx) = Chk_Mth_1 Then 'MONTHLY 1st Type, i.e Day 1st of every month
                         Qty3 &= "MTH(" & DT_Ev.Value.Day.ToString & "DY)"
-                    ElseIf Ev_ListBox.CheckedIndices(idx) = 2 Then
+                    ElseIf Ev_ListBox.CheckedIndices(idx) = Chk_Ev_xx_days Then
                         Qty3 &= "SPC" & SP_xxdays.Value.ToString.PadLeft(2, "0")
                         Qty3 &= DT_Ev.Value.Year.ToString.Substring(2, 2)
                         Qty3 &= DT_Ev.Value.Month.ToString.PadLeft(2, "0")
                         Qty3 &= DT_Ev.Value.Day.ToString.PadLeft(2, "0")
-                    ElseIf Ev_ListBox.CheckedIndices(idx) = 4 Then
+                    ElseIf Ev_ListBox.CheckedIndices(idx) = Chk_Mth_2 Then
                         Dim Week_No As Integer = (DT_Ev.Value.Day + 6) \ 7
                         Qty3 &= "MTH(" & Week_No.ToString & DT_Ev.Value.DayOfWeek.ToString.ToUpper.Substring(0, 2) & ")"
-                    ElseIf Ev_ListBox.CheckedIndices(idx) = 1 Then
+                    ElseIf Ev_ListBox.CheckedIndices(idx) = Chk_Ev_Oth_Day Then
                         Qty3 &= "SPC02"
                         Qty3 &= DT_Ev.Value.Year.ToString.Substring(2, 2)
                         Qty3 &= DT_Ev.Value.Month.ToString.PadLeft(2, "0")
                         Qty3 &= DT_Ev.Value.Day.ToString.PadLeft(2, "0")
-                    ElseIf Ev_ListBox.CheckedIndices(idx) = 5 Then : Qty3 &= "ODDS"
-                    ElseIf Ev_ListBox.CheckedIndices(idx) = 6 Then : Qty3 &= "EVEN"
-                    ElseIf Ev_ListBox.CheckedIndices(idx) = 8 Then : Qty3 &= Sun_Abbrev
-                    ElseIf Ev_ListBox.CheckedIndices(idx) = 9 Then : Qty3 &= Mon_Abbrev
+                    ElseIf Ev_ListBox.CheckedIndices(idx) = Chk_Odd Then : Qty3 &= "ODDS"
+                    ElseIf Ev_ListBox.CheckedIndices(idx) = Chk_Even Then : Qty3 &= "EVEN"
+                    ElseIf Ev_ListBox.CheckedIndices(idx) = Chk_Sun Then : Qty3 &= Sun_Abbrev
+                    ElseIf Ev_ListBox.CheckedIndices(idx) = Chk_Mon Then : Qty3 &= Mon_Abbrev
                     ElseIf Ev_ListBox.CheckedIndices(idx) = Chk_Tue Then : Qty3 &= Tue_Abbrev
                     ElseIf Ev_ListBox.CheckedIndices(idx) = Chk_Wed Then : Qty3 &= Wed_Abbrev
                     ElseIf Ev_ListBox.CheckedIndices(idx) = Chk_Thu Then : Qty3 &= Thu_Abbrev
@@ -238,25 +238,25 @@ Public Class Intake_Code_Gen
             If Bed_Qty.Value > 0 Then
                 Qty4 = Bed_Qty.Value.ToString
                 For idx = 0 To Bed_ListBox.CheckedItems.Count - 1
-                    If Bed_ListBox.CheckedIndices(idx) = 3 Then 'MONTHLY 1st Type, i.e Day 1st of every month
+                    If Bed_ListBox.CheckedIndices(idx) = Chk_Mth_1 Then 'MONTHLY 1st Type, i.e Day 1st of every month
                         Qty4 &= "MTH(" & DT_Bed.Value.Day.ToString & "DY)"
-                    ElseIf Bed_ListBox.CheckedIndices(idx) = 2 Then
+                    ElseIf Bed_ListBox.CheckedIndices(idx) = Chk_Ev_xx_days Then
                         Qty4 &= "SPC" & HS_xxdays.Value.ToString.PadLeft(2, "0")
                         Qty4 &= DT_Bed.Value.Year.ToString.Substring(2, 2)
                         Qty4 &= DT_Bed.Value.Month.ToString.PadLeft(2, "0")
                         Qty4 &= DT_Bed.Value.Day.ToString.PadLeft(2, "0")
-                    ElseIf Bed_ListBox.CheckedIndices(idx) = 4 Then
+                    ElseIf Bed_ListBox.CheckedIndices(idx) = Chk_Mth_2 Then
                         Dim Week_No As Integer = (DT_Bed.Value.Day + 6) \ 7
                         Qty4 &= "MTH(" & Week_No.ToString & DT_Bed.Value.DayOfWeek.ToString.ToUpper.Substring(0, 2) & ")"
-                    ElseIf Bed_ListBox.CheckedIndices(idx) = 1 Then
+                    ElseIf Bed_ListBox.CheckedIndices(idx) = Chk_Ev_Oth_Day Then
                         Qty4 &= "SPC02"
                         Qty4 &= DT_Bed.Value.Year.ToString.Substring(2, 2)
                         Qty4 &= DT_Bed.Value.Month.ToString.PadLeft(2, "0")
                         Qty4 &= DT_Bed.Value.Day.ToString.PadLeft(2, "0")
-                    ElseIf Bed_ListBox.CheckedIndices(idx) = 5 Then : Qty4 &= "ODDS"
-                    ElseIf Bed_ListBox.CheckedIndices(idx) = 6 Then : Qty4 &= "EVEN"
-                    ElseIf Bed_ListBox.CheckedIndices(idx) = 8 Then : Qty4 &= Sun_Abbrev
-                    ElseIf Bed_ListBox.CheckedIndices(idx) = 9 Then : Qty4 &= Mon_Abbrev
+                    ElseIf Bed_ListBox.CheckedIndices(idx) = Chk_Odd Then : Qty4 &= "ODDS"
+                    ElseIf Bed_ListBox.CheckedIndices(idx) = Chk_Even Then : Qty4 &= "EVEN"
+                    ElseIf Bed_ListBox.CheckedIndices(idx) = Chk_Sun Then : Qty4 &= Sun_Abbrev
+                    ElseIf Bed_ListBox.CheckedIndices(idx) = Chk_Mon Then : Qty4 &= Mon_Abbrev
                     ElseIf Bed_ListBox.CheckedIndices(idx) = Chk_Tue Then : Qty4 &= Tue_Abbrev
                     ElseIf Bed_ListBox.CheckedIndices(idx) = Chk_Wed Then : Qty4 &= Wed_Abbrev
                     ElseIf Bed_ListBox.CheckedIndices(idx) = Chk_Thu Then : Qty4 &= Thu_Abbrev
@@ -511,10 +511,10 @@ Public Class Intake_Code_Gen
 
                 All_Times(idx) = AM_ListBox.CheckedIndices(idx)
                 ' Times counts monthly choices, and a non-zero count later shows the date picker.
-                If AM_ListBox.CheckedIndices(idx) = 3 Or AM_ListBox.CheckedIndices(idx) = 4 Then Times += 1
-                If AM_ListBox.CheckedIndices(idx) = 7 Then Custom_Date = True
-                If AM_ListBox.CheckedIndices(idx) = 2 Then AM_xxdays.Visible = True
-                If AM_ListBox.CheckedIndices(idx) = 3 Then 'MONTHLY 1st Type, i.e Day 1st of every month                   
+                If AM_ListBox.CheckedIndices(idx) = Chk_Mth_1 Or AM_ListBox.CheckedIndices(idx) = Chk_Mth_2 Then Times += 1
+                If AM_ListBox.CheckedIndices(idx) = Chk_Custom Then Custom_Date = True
+                If AM_ListBox.CheckedIndices(idx) = Chk_Ev_xx_days Then AM_xxdays.Visible = True
+                If AM_ListBox.CheckedIndices(idx) = Chk_Mth_1 Then 'MONTHLY 1st Type, i.e Day 1st of every month                   
                     ' Days 29 to 31 do not occur in every month.
                     If DT_Am.Value.Day > 28 Then
                         Good_AM = False
@@ -524,7 +524,7 @@ Public Class Intake_Code_Gen
                         Mth_Am.Text = "Day " & DT_Am.Value.Day.ToString & " of each Month"
                     End If
                 End If
-                If AM_ListBox.CheckedIndices(idx) = 4 Then
+                If AM_ListBox.CheckedIndices(idx) = Chk_Mth_2 Then
 
                     ' Uses the same week formula as Set_Intake_code. Days 29-31 give week 5, which
                     ' is refused.
@@ -653,10 +653,10 @@ Process_Noon:
             Mth_Noon.Visible = False
             For idx = 0 To Noon_ListBox.CheckedItems.Count - 1
                 All_Times(idx) = Noon_ListBox.CheckedIndices(idx)
-                If Noon_ListBox.CheckedIndices(idx) = 7 Then Custom_Date_Noon = True
-                If Noon_ListBox.CheckedIndices(idx) = 2 Then PM_xxdays.Visible = True
-                If Noon_ListBox.CheckedIndices(idx) = 3 Or Noon_ListBox.CheckedIndices(idx) = 4 Then Times += 1
-                If Noon_ListBox.CheckedIndices(idx) = 3 Then 'MONTHLY 1st Type, i.e Day 1st of every month
+                If Noon_ListBox.CheckedIndices(idx) = Chk_Custom Then Custom_Date_Noon = True
+                If Noon_ListBox.CheckedIndices(idx) = Chk_Ev_xx_days Then PM_xxdays.Visible = True
+                If Noon_ListBox.CheckedIndices(idx) = Chk_Mth_1 Or Noon_ListBox.CheckedIndices(idx) = Chk_Mth_2 Then Times += 1
+                If Noon_ListBox.CheckedIndices(idx) = Chk_Mth_1 Then 'MONTHLY 1st Type, i.e Day 1st of every month
                     If DT_Noon.Value.Day > 28 Then
                         Good_PM = False
                         Error_Info.Text = "Dates supported are from Day 1 to 28"
@@ -666,7 +666,7 @@ Process_Noon:
 
                     End If
                 End If
-                If Noon_ListBox.CheckedIndices(idx) = 4 Then
+                If Noon_ListBox.CheckedIndices(idx) = Chk_Mth_2 Then
                     If ((DT_Noon.Value.Day + 6) \ 7) > 4 Then
                         Good_PM = False
                         Error_Info.Text = "Cannot support 5th Day in a month"
@@ -780,10 +780,10 @@ Process_Evening:
             Custom_Date_PM = False
             For idx = 0 To Ev_ListBox.CheckedItems.Count - 1
                 All_Times(idx) = Ev_ListBox.CheckedIndices(idx)
-                If Ev_ListBox.CheckedIndices(idx) = 3 Or Ev_ListBox.CheckedIndices(idx) = 4 Then Times += 1
-                If Ev_ListBox.CheckedIndices(idx) = 7 Then Custom_Date_PM = True
-                If Ev_ListBox.CheckedIndices(idx) = 2 Then SP_xxdays.Visible = True
-                If Ev_ListBox.CheckedIndices(idx) = 3 Then 'MONTHLY 1st Type, i.e Day 1st of every month
+                If Ev_ListBox.CheckedIndices(idx) = Chk_Mth_1 Or Ev_ListBox.CheckedIndices(idx) = Chk_Mth_2 Then Times += 1
+                If Ev_ListBox.CheckedIndices(idx) = Chk_Custom Then Custom_Date_PM = True
+                If Ev_ListBox.CheckedIndices(idx) = Chk_Ev_xx_days Then SP_xxdays.Visible = True
+                If Ev_ListBox.CheckedIndices(idx) = Chk_Mth_1 Then 'MONTHLY 1st Type, i.e Day 1st of every month
                     If DT_Ev.Value.Day > 28 Then
                         Good_SP = False
                         Error_Info.Text = "Dates supported are from Day 1 to 28"
@@ -793,7 +793,7 @@ Process_Evening:
 
                     End If
                 End If
-                If Ev_ListBox.CheckedIndices(idx) = 4 Then
+                If Ev_ListBox.CheckedIndices(idx) = Chk_Mth_2 Then
                     If ((DT_Ev.Value.Day + 6) \ 7) > 4 Then
                         Good_SP = False
                         Error_Info.Text = "Cannot support 5th Day in a month"
@@ -906,10 +906,10 @@ Process_NightTime:
             Custom_Date_HS = False
             For idx = 0 To Bed_ListBox.CheckedItems.Count - 1
                 All_Times(idx) = Bed_ListBox.CheckedIndices(idx)
-                If Bed_ListBox.CheckedIndices(idx) = 3 Or Bed_ListBox.CheckedIndices(idx) = 4 Then Times += 1
-                If Bed_ListBox.CheckedIndices(idx) = 7 Then Custom_Date_HS = True
-                If Bed_ListBox.CheckedIndices(idx) = 2 Then HS_xxdays.Visible = True
-                If Bed_ListBox.CheckedIndices(idx) = 3 Then 'MONTHLY 1st Type, i.e Day 1st of every month
+                If Bed_ListBox.CheckedIndices(idx) = Chk_Mth_1 Or Bed_ListBox.CheckedIndices(idx) = Chk_Mth_2 Then Times += 1
+                If Bed_ListBox.CheckedIndices(idx) = Chk_Custom Then Custom_Date_HS = True
+                If Bed_ListBox.CheckedIndices(idx) = Chk_Ev_xx_days Then HS_xxdays.Visible = True
+                If Bed_ListBox.CheckedIndices(idx) = Chk_Mth_1 Then 'MONTHLY 1st Type, i.e Day 1st of every month
                     If DT_Bed.Value.Day > 28 Then
                         Good_HS = False
                         Error_Info.Text = "Dates supported are from Day 1 to 28"
@@ -918,7 +918,7 @@ Process_NightTime:
                         Mth_Bed.Text = "Day " & DT_Bed.Value.Day.ToString & " of each Month"
                     End If
                 End If
-                If Bed_ListBox.CheckedIndices(idx) = 4 Then
+                If Bed_ListBox.CheckedIndices(idx) = Chk_Mth_2 Then
                     If ((DT_Bed.Value.Day + 6) \ 7) > 4 Then
                         Good_HS = False
                         Error_Info.Text = "Cannot support 5th Day in a month"

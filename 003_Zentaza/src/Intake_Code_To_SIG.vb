@@ -147,14 +147,14 @@ Public Class Intake_Code_To_SIG
             ' A bare number means every day at that quantity. Zero leaves the slot unchecked.
             If IsNumeric(Int_Time) Then
                 If CSng(Int_Time) <> 0 Then
-                    AM_ListBox.SetItemChecked(0, True)
+                    AM_ListBox.SetItemChecked(Chk_EveryDay, True)
                 End If
             ElseIf Int_Time.IndexOf("SPC") > 0 Then     ' Specific Date Intake
                 i = Int_Time.IndexOf("SPC")
                 ' The every-xx-days box has a Minimum of 3. A code written for item 2 therefore
                 ' always carries 03 to 99 here and never the 02 that marks item 1.
                 If (Int_Time.Substring(i + 3, 2) = "02") Then   ' Since 2011 SPC day created by mistake should be SPC02 followed by Date
-                    AM_ListBox.SetItemChecked(1, True)
+                    AM_ListBox.SetItemChecked(Chk_Ev_Oth_Day, True)
                     DT_Am.Visible = True
                     DT_Am.Value = REturn_Date(Int_Time.Substring(i + 5, 6), #12/31/2099#)
                     Int_Time = Int_Time.Substring(0, i)
@@ -163,7 +163,7 @@ Public Class Intake_Code_To_SIG
                     ' from 7 and 8, and the date from 9 to 14.
                     AM_xxdays.Value = CDec(Int_Time.Substring(i + 3, 2))
                     AM_xxdays.Visible = True
-                    AM_ListBox.SetItemChecked(2, True)
+                    AM_ListBox.SetItemChecked(Chk_Ev_xx_days, True)
                     DT_Am.Visible = True
                     DT_Am.Value = REturn_Date(Int_Time.Substring(i + 5, 6), #12/31/2099#)
                     Int_Time = Int_Time.Substring(0, i)
@@ -181,7 +181,7 @@ Public Class Intake_Code_To_SIG
                 ' this test separates them.
                 If Int_Time.IndexOf("DY") > 0 Then
                     ' Format is MTH<day>DY
-                    AM_ListBox.SetItemChecked(3, True)
+                    AM_ListBox.SetItemChecked(Chk_Mth_1, True)
                     i = Int_Time.IndexOf("MTH")
                     istart = Int_Time.IndexOf("DY")
                     ' Substring(i + 4) skips MTH(, and the day runs up to DY. In 2.00MTH(15DY), i
@@ -231,7 +231,7 @@ Public Class Intake_Code_To_SIG
                             End If
                         End If
                     Next d
-                    AM_ListBox.SetItemChecked(4, True)
+                    AM_ListBox.SetItemChecked(Chk_Mth_2, True)
 
                 End If
                 DT_Am.Visible = True
@@ -344,19 +344,19 @@ Public Class Intake_Code_To_SIG
             ' Shall not happen. done only when PM = AM
         ElseIf IsNumeric(Int_Time) Then
             If CSng(Int_Time) <> 0 Then
-                Noon_ListBox.SetItemChecked(0, True)
+                Noon_ListBox.SetItemChecked(Chk_EveryDay, True)
             End If
         ElseIf Int_Time.IndexOf("SPC") > 0 Then
             i = Int_Time.IndexOf("SPC")
             If (Int_Time.Substring(i + 3, 2) = "02") Then   ' Since 2011 SPC day created by mistake should be SPC02 followed by Date
-                Noon_ListBox.SetItemChecked(1, True)
+                Noon_ListBox.SetItemChecked(Chk_Ev_Oth_Day, True)
                 DT_Noon.Visible = True
                 DT_Noon.Value = REturn_Date(Int_Time.Substring(i + 5, 6), #12/31/2099#)
                 Int_Time = Int_Time.Substring(0, i)
             Else
                 PM_xxdays.Value = CDec(Int_Time.Substring(i + 3, 2))
                 PM_xxdays.Visible = True
-                Noon_ListBox.SetItemChecked(2, True)
+                Noon_ListBox.SetItemChecked(Chk_Ev_xx_days, True)
                 DT_Noon.Visible = True
                 DT_Noon.Value = REturn_Date(Int_Time.Substring(i + 5, 6), #12/31/2099#)
                 Int_Time = Int_Time.Substring(0, i)
@@ -372,7 +372,7 @@ Public Class Intake_Code_To_SIG
         ElseIf Int_Time.IndexOf("MTH") > 0 Then
             If Int_Time.IndexOf("DY") > 0 Then
                 ' Format is MTH<day>DY
-                Noon_ListBox.SetItemChecked(3, True)
+                Noon_ListBox.SetItemChecked(Chk_Mth_1, True)
                 i = Int_Time.IndexOf("MTH")
                 istart = Int_Time.IndexOf("DY")
                 DT_Noon.Value = REturn_Date(Now.Year.ToString + Now.Month.ToString.PadLeft(2, "0") + Int_Time.Substring(i + 4, istart - i - 4).ToString.PadLeft(2, "0"), #12/31/2099#)
@@ -407,7 +407,7 @@ Public Class Intake_Code_To_SIG
                         End If
                     End If
                 Next d
-                Noon_ListBox.SetItemChecked(4, True)
+                Noon_ListBox.SetItemChecked(Chk_Mth_2, True)
 
             End If
             DT_Noon.Visible = True
@@ -508,19 +508,19 @@ Public Class Intake_Code_To_SIG
             ' Shall not happen. done only when PM = AM
         ElseIf IsNumeric(Int_Time) Then
             If CSng(Int_Time) <> 0 Then
-                Ev_ListBox.SetItemChecked(0, True)
+                Ev_ListBox.SetItemChecked(Chk_EveryDay, True)
             End If
         ElseIf Int_Time.IndexOf("SPC") > 0 Then
             i = Int_Time.IndexOf("SPC")
             If (Int_Time.Substring(i + 3, 2) = "02") Then   ' Since 2011 SPC day created by mistake should be SPC02 followed by Date
-                Ev_ListBox.SetItemChecked(1, True)
+                Ev_ListBox.SetItemChecked(Chk_Ev_Oth_Day, True)
                 DT_Ev.Visible = True
                 DT_Ev.Value = REturn_Date(Int_Time.Substring(i + 5, 6), #12/31/2099#)
                 Int_Time = Int_Time.Substring(0, i)
             Else
                 SP_xxdays.Value = CDec(Int_Time.Substring(i + 3, 2))
                 SP_xxdays.Visible = True
-                Ev_ListBox.SetItemChecked(2, True)
+                Ev_ListBox.SetItemChecked(Chk_Ev_xx_days, True)
                 DT_Ev.Visible = True
                 DT_Ev.Value = REturn_Date(Int_Time.Substring(i + 5, 6), #12/31/2099#)
                 Int_Time = Int_Time.Substring(0, i)
@@ -536,7 +536,7 @@ Public Class Intake_Code_To_SIG
         ElseIf Int_Time.IndexOf("MTH") > 0 Then
             If Int_Time.IndexOf("DY") > 0 Then
                 ' Format is MTH<day>DY
-                Ev_ListBox.SetItemChecked(3, True)
+                Ev_ListBox.SetItemChecked(Chk_Mth_1, True)
                 i = Int_Time.IndexOf("MTH")
                 istart = Int_Time.IndexOf("DY")
                 DT_Ev.Value = REturn_Date(Now.Year.ToString + Now.Month.ToString.PadLeft(2, "0") + Int_Time.Substring(i + 4, istart - i - 4).ToString.PadLeft(2, "0"), #12/31/2099#)
@@ -573,7 +573,7 @@ Public Class Intake_Code_To_SIG
                         End If
                     End If
                 Next d
-                Ev_ListBox.SetItemChecked(4, True)
+                Ev_ListBox.SetItemChecked(Chk_Mth_2, True)
 
             End If
             DT_Ev.Visible = True
@@ -674,19 +674,19 @@ Public Class Intake_Code_To_SIG
             ' Shall not happen. done only when PM = AM
         ElseIf IsNumeric(Int_Time) Then
             If CSng(Int_Time) <> 0 Then
-                Bed_ListBox.SetItemChecked(0, True)
+                Bed_ListBox.SetItemChecked(Chk_EveryDay, True)
             End If
         ElseIf Int_Time.IndexOf("SPC") > 0 Then
             i = Int_Time.IndexOf("SPC")
             If (Int_Time.Substring(i + 3, 2) = "02") Then   ' Since 2011 SPC day created by mistake should be SPC02 followed by Date
-                Bed_ListBox.SetItemChecked(1, True)
+                Bed_ListBox.SetItemChecked(Chk_Ev_Oth_Day, True)
                 DT_Bed.Visible = True
                 DT_Bed.Value = REturn_Date(Int_Time.Substring(i + 5, 6), #12/31/2099#)
                 Int_Time = Int_Time.Substring(0, i)
             Else
                 HS_xxdays.Value = CDec(Int_Time.Substring(i + 3, 2))
                 HS_xxdays.Visible = True
-                Bed_ListBox.SetItemChecked(2, True)
+                Bed_ListBox.SetItemChecked(Chk_Ev_xx_days, True)
                 DT_Bed.Visible = True
                 DT_Bed.Value = REturn_Date(Int_Time.Substring(i + 5, 6), #12/31/2099#)
                 Int_Time = Int_Time.Substring(0, i)
@@ -702,7 +702,7 @@ Public Class Intake_Code_To_SIG
         ElseIf Int_Time.IndexOf("MTH") > 0 Then
             If Int_Time.IndexOf("DY") > 0 Then
                 ' Format is MTH<day>DY
-                Bed_ListBox.SetItemChecked(3, True)
+                Bed_ListBox.SetItemChecked(Chk_Mth_1, True)
                 i = Int_Time.IndexOf("MTH")
                 istart = Int_Time.IndexOf("DY")
                 DT_Bed.Value = REturn_Date(Now.Year.ToString + Now.Month.ToString.PadLeft(2, "0") + Int_Time.Substring(i + 4, istart - i - 4).ToString.PadLeft(2, "0"), #12/31/2099#)
@@ -740,7 +740,7 @@ Public Class Intake_Code_To_SIG
                         End If
                     End If
                 Next d
-                Bed_ListBox.SetItemChecked(4, True)
+                Bed_ListBox.SetItemChecked(Chk_Mth_2, True)
 
             End If
             DT_Bed.Visible = True
@@ -872,7 +872,7 @@ Public Class Intake_Code_To_SIG
                     ' Item 1, every other day: SPC02 and then the start date as yyMMdd, meaning
                     ' the last two digits of the year followed by padded month and day. The
                     ' readers take these six characters right after the two frequency digits.
-                    If AM_ListBox.CheckedIndices(i) = 1 Then
+                    If AM_ListBox.CheckedIndices(i) = Chk_Ev_Oth_Day Then
                         ' every other day : Qty SPC + 02 + (yy = -2) + MM + dd
                         AM_New_RefInt = AM_New_RefInt + "SPC02" + DT_Am.Value.Year.ToString.Substring(2, 2)
                         AM_New_RefInt = AM_New_RefInt + DT_Am.Value.Month.ToString.PadLeft(2, "0")
@@ -882,7 +882,7 @@ Public Class Intake_Code_To_SIG
                     ' Item 2: SPC, then the frequency padded to two digits, then the same yyMMdd
                     ' start date. The box allows 3 to 99, so 5 becomes 05 and no value needs a
                     ' third digit.
-                    If AM_ListBox.CheckedIndices(i) = 2 Then
+                    If AM_ListBox.CheckedIndices(i) = Chk_Ev_xx_days Then
                         ' each X days : Qty SPC + Freq ( 02 days) + (yy = -2) + MM + dd
                         AM_New_RefInt = AM_New_RefInt + "SPC" + AM_xxdays.Value.ToString.PadLeft(2, "0") + DT_Am.Value.Year.ToString.Substring(2, 2)
                         AM_New_RefInt = AM_New_RefInt + DT_Am.Value.Month.ToString.PadLeft(2, "0")
@@ -896,14 +896,14 @@ Public Class Intake_Code_To_SIG
                     End If
                     ' Item 3: the day number is not padded, so day 5 gives MTH(5DY). The reader
                     ' takes whatever lies between MTH( and DY.
-                    If AM_ListBox.CheckedIndices(i) = 3 Then
+                    If AM_ListBox.CheckedIndices(i) = Chk_Mth_1 Then
                         ' Each month on day DT_Am.Value.Day : Qty + MTH + Day number + "day"
                         AM_New_RefInt = AM_New_RefInt + "MTH(" + DT_Am.Value.Day.ToString + "DY)"
                     End If
                     ' (Day + 6) \ 7 gives which occurrence of its weekday the date is. Days 1 to 7
                     ' give 1, days 8 to 14 give 2, and day 15 gives 21 \ 7 = 3. Days 29 to 31 give
                     ' 5, which Set_buttons refuses.
-                    If AM_ListBox.CheckedIndices(i) = 4 Then
+                    If AM_ListBox.CheckedIndices(i) = Chk_Mth_2 Then
                         ' Each same week day of each month (ex : Second Tuesday of Each month) : Qty + MTH + Occurence + "day"
                         Dim occurence As Integer = (DT_Am.Value.Day + 6) \ 7
                         ' Upper-cased, the first two letters of a DayOfWeek name are SU, MO, TU,
@@ -965,17 +965,17 @@ Public Class Intake_Code_To_SIG
                 ' is appended in CheckedIndices order, so the If and ElseIf layout does not change
                 ' the result.
                 For i As Integer = 0 To Noon_ListBox.CheckedItems.Count - 1
-                    If Noon_ListBox.CheckedIndices(i) = 3 Then
+                    If Noon_ListBox.CheckedIndices(i) = Chk_Mth_1 Then
                         ' Each month on day DT_Noon.Value.Day : Qty + MTH + Day number + "day"
                         PM_New_RefInt = PM_New_RefInt + "MTH(" + DT_Noon.Value.Day.ToString + "DY)"
                     End If
-                    If Noon_ListBox.CheckedIndices(i) = 2 Then
+                    If Noon_ListBox.CheckedIndices(i) = Chk_Ev_xx_days Then
                         ' each X days : Qty SPC + Freq ( 02 days) + (yy = -2) + MM + dd
                         PM_New_RefInt = PM_New_RefInt + "SPC" + PM_xxdays.Value.ToString.PadLeft(2, "0") + DT_Noon.Value.Year.ToString.Substring(2, 2)
                         PM_New_RefInt = PM_New_RefInt + DT_Noon.Value.Month.ToString.PadLeft(2, "0")
                         PM_New_RefInt = PM_New_RefInt + DT_Noon.Value.Day.ToString.PadLeft(2, "0")
                     End If
-                    If Noon_ListBox.CheckedIndices(i) = 4 Then
+                    If Noon_ListBox.CheckedIndices(i) = Chk_Mth_2 Then
                         ' Each same week day of each month (ex : Second Tuesday of Each month) : Qty + MTH + Occurence + "day"
                         Dim occurence As Integer = (DT_Noon.Value.Day + 6) \ 7
                         PM_New_RefInt = PM_New_RefInt + "MTH(" + occurence.ToString + DT_Noon.Value.DayOfWeek.ToString.ToUpper.Substring(0, 2) + ")"
@@ -986,7 +986,7 @@ Public Class Intake_Code_To_SIG
                     If Noon_ListBox.CheckedIndices(i) = Chk_Even Then
                         PM_New_RefInt = PM_New_RefInt + "EVEN"   ' EVEN Days
                     End If
-                    If Noon_ListBox.CheckedIndices(i) = 1 Then
+                    If Noon_ListBox.CheckedIndices(i) = Chk_Ev_Oth_Day Then
                         ' every other day : Qty SPC + 02 + (yy = -2) + MM + dd
                         PM_New_RefInt = PM_New_RefInt + "SPC02" + DT_Noon.Value.Year.ToString.Substring(2, 2)
                         PM_New_RefInt = PM_New_RefInt + DT_Noon.Value.Month.ToString.PadLeft(2, "0")
@@ -1031,19 +1031,19 @@ Public Class Intake_Code_To_SIG
                 SP_New_RefInt = Ev_Qty.Value.ToString
                 ' Same markers as the morning part, in a single ElseIf chain.
                 For i As Integer = 0 To Ev_ListBox.CheckedItems.Count - 1
-                    If Ev_ListBox.CheckedIndices(i) = 3 Then
+                    If Ev_ListBox.CheckedIndices(i) = Chk_Mth_1 Then
                         ' Each month on day DT_Ev.Value.Day : Qty + MTH + Day number + "day"
                         SP_New_RefInt = SP_New_RefInt + "MTH(" + DT_Ev.Value.Day.ToString + "DY)"
-                    ElseIf Ev_ListBox.CheckedIndices(i) = 2 Then
+                    ElseIf Ev_ListBox.CheckedIndices(i) = Chk_Ev_xx_days Then
                         ' each X days : Qty SPC + Freq ( 02 days) + (yy = -2) + MM + dd
                         SP_New_RefInt = SP_New_RefInt + "SPC" + SP_xxdays.Value.ToString.PadLeft(2, "0") + DT_Ev.Value.Year.ToString.Substring(2, 2)
                         SP_New_RefInt = SP_New_RefInt + DT_Ev.Value.Month.ToString.PadLeft(2, "0")
                         SP_New_RefInt = SP_New_RefInt + DT_Ev.Value.Day.ToString.PadLeft(2, "0")
-                    ElseIf Ev_ListBox.CheckedIndices(i) = 4 Then
+                    ElseIf Ev_ListBox.CheckedIndices(i) = Chk_Mth_2 Then
                         ' Each same week day of each month (ex : Second Tuesday of Each month) : Qty + MTH + Occurence + "day"
                         Dim occurence As Integer = (DT_Ev.Value.Day + 6) \ 7
                         SP_New_RefInt = SP_New_RefInt + "MTH(" + occurence.ToString + DT_Ev.Value.DayOfWeek.ToString.ToUpper.Substring(0, 2) + ")"
-                    ElseIf Ev_ListBox.CheckedIndices(i) = 1 Then
+                    ElseIf Ev_ListBox.CheckedIndices(i) = Chk_Ev_Oth_Day Then
                         ' every other day : Qty SPC + 02 + (yy = -2) + MM + dd
                         SP_New_RefInt = SP_New_RefInt + "SPC02" + DT_Ev.Value.Year.ToString.Substring(2, 2)
                         SP_New_RefInt = SP_New_RefInt + DT_Ev.Value.Month.ToString.PadLeft(2, "0")
@@ -1090,19 +1090,19 @@ Public Class Intake_Code_To_SIG
                 HS_New_RefInt = Bed_Qty.Value.ToString
                 ' Same markers as the morning part, in a single ElseIf chain.
                 For i As Integer = 0 To Bed_ListBox.CheckedItems.Count - 1
-                    If Bed_ListBox.CheckedIndices(i) = 3 Then
+                    If Bed_ListBox.CheckedIndices(i) = Chk_Mth_1 Then
                         ' Each month on day DT_Bed.Value.Day : Qty + MTH + Day number + "day"
                         HS_New_RefInt = HS_New_RefInt + "MTH(" + DT_Bed.Value.Day.ToString + "DY)"
-                    ElseIf Bed_ListBox.CheckedIndices(i) = 2 Then
+                    ElseIf Bed_ListBox.CheckedIndices(i) = Chk_Ev_xx_days Then
                         ' each X days : Qty SPC + Freq ( 02 days) + (yy = -2) + MM + dd
                         HS_New_RefInt = HS_New_RefInt + "SPC" + HS_xxdays.Value.ToString.PadLeft(2, "0") + DT_Bed.Value.Year.ToString.Substring(2, 2)
                         HS_New_RefInt = HS_New_RefInt + DT_Bed.Value.Month.ToString.PadLeft(2, "0")
                         HS_New_RefInt = HS_New_RefInt + DT_Bed.Value.Day.ToString.PadLeft(2, "0")
-                    ElseIf Bed_ListBox.CheckedIndices(i) = 4 Then
+                    ElseIf Bed_ListBox.CheckedIndices(i) = Chk_Mth_2 Then
                         ' Each same week day of each month (ex : Second Tuesday of Each month) : Qty + MTH + Occurence + "day"
                         Dim occurence As Integer = (DT_Bed.Value.Day + 6) \ 7
                         HS_New_RefInt = HS_New_RefInt + "MTH(" + occurence.ToString + DT_Bed.Value.DayOfWeek.ToString.ToUpper.Substring(0, 2) + ")"
-                    ElseIf Bed_ListBox.CheckedIndices(i) = 1 Then
+                    ElseIf Bed_ListBox.CheckedIndices(i) = Chk_Ev_Oth_Day Then
                         ' every other day : Qty SPC + 02 + (yy = -2) + MM + dd
                         HS_New_RefInt = HS_New_RefInt + "SPC02" + DT_Bed.Value.Year.ToString.Substring(2, 2)
                         HS_New_RefInt = HS_New_RefInt + DT_Bed.Value.Month.ToString.PadLeft(2, "0")
@@ -1444,19 +1444,19 @@ Public Class Intake_Code_To_SIG
 
                 All_Cheks(k) = AM_ListBox.CheckedIndices(k) ' set all value into array for easy access.
                 ' Index 3 & 4 monthly on day or each week month day of week
-                If AM_ListBox.CheckedIndices(k) = 3 Or AM_ListBox.CheckedIndices(k) = 4 Then
+                If AM_ListBox.CheckedIndices(k) = Chk_Mth_1 Or AM_ListBox.CheckedIndices(k) = Chk_Mth_2 Then
                     Mth_Daw_Am = Mth_Daw_Am + 1
                 End If
 
-                If AM_ListBox.CheckedIndices(k) = 7 Then
+                If AM_ListBox.CheckedIndices(k) = Chk_Custom Then
                     AM_Chk = True
                 End If
 
-                If AM_ListBox.CheckedIndices(k) = 2 Then
+                If AM_ListBox.CheckedIndices(k) = Chk_Ev_xx_days Then
                     AM_xxdays.Visible = True
                 End If
 
-                If AM_ListBox.CheckedIndices(k) = 3 Then ' same day every month display Day number
+                If AM_ListBox.CheckedIndices(k) = Chk_Mth_1 Then ' same day every month display Day number
                     ' Only days 1 to 28 exist in every month, so later days are refused for the
                     ' monthly schedule.
                     If DT_Am.Value.Day > 28 Then
@@ -1468,7 +1468,7 @@ Public Class Intake_Code_To_SIG
                     End If
                 End If
                 'Display month (*th Day)
-                If AM_ListBox.CheckedIndices(k) = 4 Then ' in case freq = 4 all occurence of a same week day every month
+                If AM_ListBox.CheckedIndices(k) = Chk_Mth_2 Then ' in case freq = 4 all occurence of a same week day every month
                     'Check the date is eligible
                     If (DT_Am.Value.Day + 6) \ 7 > 4 Then
                         ' A result above 4 means day 29 or later, a fifth occurrence that some
@@ -1495,7 +1495,7 @@ Public Class Intake_Code_To_SIG
                 ' weekday are refused as well.
                 AM_Labels_ok = False
                 Error_Info.Text = "Only Days of the Week can be combined"
-            ElseIf All_Cheks(0) = 7 And Selected_Dates_AM.Count = 0 Then
+            ElseIf All_Cheks(0) = Chk_Custom And Selected_Dates_AM.Count = 0 Then
                 AM_Labels_ok = False
                 Error_Info.Text = "Select at least 1 date with the Custom Dates"
             Else
@@ -1535,7 +1535,7 @@ AM_Display:
         MonthCalendar_AM.Visible = False
         ' The calendar replaces the date picker and month label when custom dates are the lowest
         ' checked item.
-        If AM_Chk And All_Cheks(0) = 7 Then
+        If AM_Chk And All_Cheks(0) = Chk_Custom Then
             MonthCalendar_AM.Visible = True
             DT_Am.Visible = False
             Mth_Am.Visible = False
@@ -1543,7 +1543,7 @@ AM_Display:
         If AM_Labels_ok And AM_Qty.Value > 0 And Not AM_Qty_Empty Then
             ' Items 1 and 2 need a start date, and the monthly items take their day from the
             ' picker. Only those items show DT_Am.
-            If All_Cheks(0) = 1 Or All_Cheks(0) = 2 Or Mth_Daw_Am > 0 Then
+            If All_Cheks(0) = Chk_Ev_Oth_Day Or All_Cheks(0) = Chk_Ev_xx_days Or Mth_Daw_Am > 0 Then
                 DT_Am.Visible = True
             Else
                 DT_Am.Visible = False
@@ -1613,19 +1613,19 @@ AM_Display:
             Mth_Noon.Visible = False
             For k = 0 To Noon_ListBox.CheckedItems.Count - 1
                 All_Cheks(k) = Noon_ListBox.CheckedIndices(k) ' set all value into array for easy access.
-                If Noon_ListBox.CheckedIndices(k) = 7 Then
+                If Noon_ListBox.CheckedIndices(k) = Chk_Custom Then
                     Noon_Chk = True
                 End If
-                If Noon_ListBox.CheckedIndices(k) = 2 Then
+                If Noon_ListBox.CheckedIndices(k) = Chk_Ev_xx_days Then
                     PM_xxdays.Visible = True
                 End If
 
 
-                If Noon_ListBox.CheckedIndices(k) = 3 Or Noon_ListBox.CheckedIndices(k) = 4 Then
+                If Noon_ListBox.CheckedIndices(k) = Chk_Mth_1 Or Noon_ListBox.CheckedIndices(k) = Chk_Mth_2 Then
                     Mth_Daw_Noon += 1
 
                 End If
-                If Noon_ListBox.CheckedIndices(k) = 3 Then ' same day every month display Day number
+                If Noon_ListBox.CheckedIndices(k) = Chk_Mth_1 Then ' same day every month display Day number
                     If DT_Noon.Value.Day > 28 Then
                         Noon_Labels_ok = False
                         Error_Info.Text = "Dates supported are from Day 1 to 28"
@@ -1635,7 +1635,7 @@ AM_Display:
                     End If
                 End If
                 'Display month (*th Day)
-                If Noon_ListBox.CheckedIndices(k) = 4 Then
+                If Noon_ListBox.CheckedIndices(k) = Chk_Mth_2 Then
                     'Check the date is eligible
                     If (DT_Noon.Value.Day + 6) \ 7 > 4 Then
                         Noon_Labels_ok = False
@@ -1655,7 +1655,7 @@ AM_Display:
             If (All_Cheks(0) >= 0 And All_Cheks(0) < 8) And All_Cheks(1) >= 0 Then
                 Noon_Labels_ok = False
                 Error_Info.Text = "Only Days of the Week can be combined"
-            ElseIf All_Cheks(0) = 7 And Selected_Dates_PM.Count = 0 Then
+            ElseIf All_Cheks(0) = Chk_Custom And Selected_Dates_PM.Count = 0 Then
                 Noon_Labels_ok = False
                 Error_Info.Text = "Select at least 1 date with the Custom Dates"
             Else
@@ -1689,13 +1689,13 @@ AM_Display:
 
 Noon_Display:
         MonthCalendar_PM.Visible = False
-        If Noon_Chk And All_Cheks(0) = 7 Then
+        If Noon_Chk And All_Cheks(0) = Chk_Custom Then
             MonthCalendar_PM.Visible = True
             DT_Noon.Visible = False
             Mth_Noon.Visible = False
         End If
         If Noon_Labels_ok And Noon_Qty.Value > 0 And Not Noon_Qty_Empty Then
-            If All_Cheks(0) = 1 Or All_Cheks(0) = 2 Or Mth_Daw_Noon > 0 Then
+            If All_Cheks(0) = Chk_Ev_Oth_Day Or All_Cheks(0) = Chk_Ev_xx_days Or Mth_Daw_Noon > 0 Then
                 DT_Noon.Visible = True
             Else
                 DT_Noon.Visible = False
@@ -1769,19 +1769,19 @@ Noon_Display:
             For k = 0 To Ev_ListBox.CheckedItems.Count - 1
                 All_Cheks(k) = Ev_ListBox.CheckedIndices(k) ' set all value into array for easy access.
 
-                If Ev_ListBox.CheckedIndices(k) = 3 Or Ev_ListBox.CheckedIndices(k) = 4 Then
+                If Ev_ListBox.CheckedIndices(k) = Chk_Mth_1 Or Ev_ListBox.CheckedIndices(k) = Chk_Mth_2 Then
                     Mth_Daw_Ev += 1
 
                 End If
 
-                If Ev_ListBox.CheckedIndices(k) = 7 Then
+                If Ev_ListBox.CheckedIndices(k) = Chk_Custom Then
                     Ev_Chk = True
                 End If
-                If Ev_ListBox.CheckedIndices(k) = 2 Then
+                If Ev_ListBox.CheckedIndices(k) = Chk_Ev_xx_days Then
                     SP_xxdays.Visible = True
                 End If
 
-                If Ev_ListBox.CheckedIndices(k) = 3 Then ' same day every month display Day number
+                If Ev_ListBox.CheckedIndices(k) = Chk_Mth_1 Then ' same day every month display Day number
                     If DT_Ev.Value.Day > 28 Then
                         Ev_Labels_ok = False
                         Error_Info.Text = "Dates supported are from Day 1 to 28"
@@ -1791,7 +1791,7 @@ Noon_Display:
                     End If
                 End If
                 'Display month (*th Day)
-                If Ev_ListBox.CheckedIndices(k) = 4 Then
+                If Ev_ListBox.CheckedIndices(k) = Chk_Mth_2 Then
                     'Check the date is eligible
                     If (DT_Ev.Value.Day + 6) \ 7 > 4 Then
                         Ev_Labels_ok = False
@@ -1811,7 +1811,7 @@ Noon_Display:
             If (All_Cheks(0) >= 0 And All_Cheks(0) < 8) And All_Cheks(1) >= 0 Then
                 Ev_Labels_ok = False
                 Error_Info.Text = "Only Days of the Week can be combined"
-            ElseIf All_Cheks(0) = 7 And Selected_Dates_SP.Count = 0 Then
+            ElseIf All_Cheks(0) = Chk_Custom And Selected_Dates_SP.Count = 0 Then
                 Ev_Labels_ok = False
                 Error_Info.Text = "Select at least 1 date with the Custom Dates"
             Else
@@ -1843,14 +1843,14 @@ Noon_Display:
             End If
         End If
         MonthCalendar_SP.Visible = False
-        If Ev_Chk And All_Cheks(0) = 7 Then
+        If Ev_Chk And All_Cheks(0) = Chk_Custom Then
             MonthCalendar_SP.Visible = True
             DT_Ev.Visible = False
             Mth_Ev.Visible = False
         End If
 Ev_Display:
         If Ev_Labels_ok And Ev_Qty.Value > 0 And Not Ev_Qty_Empty Then
-            If All_Cheks(0) = 1 Or All_Cheks(0) = 2 Or Mth_Daw_Ev > 0 Then
+            If All_Cheks(0) = Chk_Ev_Oth_Day Or All_Cheks(0) = Chk_Ev_xx_days Or Mth_Daw_Ev > 0 Then
                 DT_Ev.Visible = True
             Else
                 DT_Ev.Visible = False
@@ -1923,18 +1923,18 @@ Ev_Display:
             For k = 0 To Bed_ListBox.CheckedItems.Count - 1
                 All_Cheks(k) = Bed_ListBox.CheckedIndices(k) ' set all value into array for easy access.
 
-                If Bed_ListBox.CheckedIndices(k) = 3 Or Bed_ListBox.CheckedIndices(k) = 4 Then
+                If Bed_ListBox.CheckedIndices(k) = Chk_Mth_1 Or Bed_ListBox.CheckedIndices(k) = Chk_Mth_2 Then
                     Mth_Daw_Bed += 1
 
                 End If
 
-                If Bed_ListBox.CheckedIndices(k) = 7 Then
+                If Bed_ListBox.CheckedIndices(k) = Chk_Custom Then
                     Bed_Chk = True
                 End If
-                If Bed_ListBox.CheckedIndices(k) = 2 Then
+                If Bed_ListBox.CheckedIndices(k) = Chk_Ev_xx_days Then
                     HS_xxdays.Visible = True
                 End If
-                If Bed_ListBox.CheckedIndices(k) = 3 Then ' same day every month display Day number
+                If Bed_ListBox.CheckedIndices(k) = Chk_Mth_1 Then ' same day every month display Day number
                     If DT_Bed.Value.Day > 28 Then
                         Bed_Labels_ok = False
                         Error_Info.Text = "Dates supported are from Day 1 to 28"
@@ -1944,7 +1944,7 @@ Ev_Display:
                     End If
                 End If
                 'Display month (*th Day)
-                If Bed_ListBox.CheckedIndices(k) = 4 Then
+                If Bed_ListBox.CheckedIndices(k) = Chk_Mth_2 Then
                     'Check the date is eligible
                     If (DT_Bed.Value.Day + 6) \ 7 > 4 Then
                         Bed_Labels_ok = False
@@ -1964,7 +1964,7 @@ Ev_Display:
             If (All_Cheks(0) >= 0 And All_Cheks(0) < 8) And All_Cheks(1) >= 0 Then
                 Bed_Labels_ok = False
                 Error_Info.Text = "Only Days of the Week can be combined"
-            ElseIf All_Cheks(0) = 7 And Selected_Dates_HS.Count = 0 Then
+            ElseIf All_Cheks(0) = Chk_Custom And Selected_Dates_HS.Count = 0 Then
                 Bed_Labels_ok = False
                 Error_Info.Text = "Select at least 1 date with the Custom Dates"
             Else
@@ -1997,13 +1997,13 @@ Ev_Display:
 
 Bed_Display:
         MonthCalendar_HS.Visible = False
-        If Bed_Chk And All_Cheks(0) = 7 Then
+        If Bed_Chk And All_Cheks(0) = Chk_Custom Then
             MonthCalendar_HS.Visible = True
             DT_Bed.Visible = False
             Mth_Bed.Visible = False
         End If
         If Bed_Labels_ok And Bed_Qty.Value > 0 And Not Bed_Qty_Empty Then
-            If All_Cheks(0) = 1 Or All_Cheks(0) = 2 Or Mth_Daw_Bed > 0 Then
+            If All_Cheks(0) = Chk_Ev_Oth_Day Or All_Cheks(0) = Chk_Ev_xx_days Or Mth_Daw_Bed > 0 Then
                 DT_Bed.Visible = True
             Else
                 DT_Bed.Visible = False

@@ -70,7 +70,7 @@ Public Class Manual_Import
                 Dec_Qty = Me.RxQty.Value.ToString
 
                 For k = 0 To Me.AM_ListBox.CheckedItems.Count - 1  'Note Intake--> 1 = Every other day    2 = Every xx days
-                    If Me.AM_ListBox.CheckedIndices(k) = 1 Then
+                    If Me.AM_ListBox.CheckedIndices(k) = Chk_Ev_Oth_Day Then
                         ' Every other day is coded as every 2 days, followed by the yymmdd start
                         ' date from DT_Am.
                         Dec_Qty = Dec_Qty & "SPC" & "02"
@@ -79,7 +79,7 @@ Public Class Manual_Import
                         Dec_Qty = Dec_Qty & CType(DT_Am.Value.Month, String).PadLeft(2, "0")
                         Dec_Qty = Dec_Qty & CType(DT_Am.Value.Day, String).PadLeft(2, "0")
                     End If
-                    If Me.AM_ListBox.CheckedIndices(k) = 2 Then   'SPCdddyymmdd   ('ddd' = # Of days Ev xx Days)
+                    If Me.AM_ListBox.CheckedIndices(k) = Chk_Ev_xx_days Then   'SPCdddyymmdd   ('ddd' = # Of days Ev xx Days)
                         ' AM_xxdays ranges 3-99, so the count always fits two digits; 5 gives
                         ' "SPC05".
                         Dec_Qty = Dec_Qty & "SPC" & CType(Me.AM_xxdays.Value, String).PadLeft(2, "0")
@@ -161,7 +161,7 @@ Public Class Manual_Import
             AM_ListBox.SetItemChecked(i, False)
         Next
         ' Every Day is the default intake.
-        AM_ListBox.SetItemChecked(0, True)
+        AM_ListBox.SetItemChecked(Chk_EveryDay, True)
 
         ' Set_buttons attaches the event handlers on exit, so they first become active here.
         Set_buttons()
@@ -279,7 +279,7 @@ Public Class Manual_Import
 
                 If Me.AM_ListBox.CheckedIndices(i) = Chk_Custom Then Custom_selected = True
 
-                If Me.AM_ListBox.CheckedIndices(i) = 2 Then
+                If Me.AM_ListBox.CheckedIndices(i) = Chk_Ev_xx_days Then
                     AM_xxdays.Visible = True
                 End If
 
