@@ -124,13 +124,13 @@ Public Class Pioneer_Rx : Implements IDisposable
     Public Function Valid_HOA(ByVal row() As String) As Boolean
         Dim medQty As Decimal
         Try
-            medQty = CDec(row(9))
+            medQty = CDec(row(LC_Qty))
         Catch ex As Exception
             Result.Valid = False
             Dim msg As Interface_Conversion_Message
             msg.Error_Field = 9
             msg.Error_Row = New List(Of String)
-            msg.Message = "Qty is invalid : " & row(9).ToString
+            msg.Message = "Qty is invalid : " & row(LC_Qty).ToString
             msg.Severity = 2
             msg.Error_Row = New List(Of String)
             For i As Integer = 0 To row.Length - 1
@@ -141,23 +141,23 @@ Public Class Pioneer_Rx : Implements IDisposable
         End Try
 
         ' A blank date skips the time check entirely, so such a row is kept here.
-        If Len(row(7).ToString.Trim) > 0 Then
+        If Len(row(LC_Date).ToString.Trim) > 0 Then
             'otherwise if time is not blank, let's verify if date and time are valid
             Try
                 'determine if the date provided has a valid date.  If the date is invalid, it will fallback to the catch statement below.
-                If row(8).Trim.Length = 0 And medQty = -1 Then
+                If row(LC_Time).Trim.Length = 0 And medQty = -1 Then
                     row(Pioneer_Rx.LC_Drug_form) = "ZZT"
                     Return True
                 Else
                     ' Unlike isPRN, this check is case-sensitive and matches PRN anywhere in the
                     ' time text.
-                    If row(8).ToString.Contains("PRN") Then
+                    If row(LC_Time).ToString.Contains("PRN") Then
                         medTimeRead = datePRN
                         Return True
                     Else
                         ' The date text and the converted time must together parse as
                         ' yyyyMMddHHmm, twelve digits in all. Any failure lands in the catch.
-                        medTimeRead = Date.ParseExact(row(7).ToString & Cmn_NonSQL.Return_Military_Time(row(8).ToString, "HHmm", HOA_Times), "yyyyMMddHHmm", Nothing)
+                        medTimeRead = Date.ParseExact(row(LC_Date).ToString & Cmn_NonSQL.Return_Military_Time(row(LC_Time).ToString, "HHmm", HOA_Times), "yyyyMMddHHmm", Nothing)
                     End If
                 End If
             Catch ex As Exception
@@ -232,23 +232,23 @@ Public Class Pioneer_Rx : Implements IDisposable
         ' Fills the shared patient, FN and LN from currentRow rather than from a parameter, so
         ' callers must set currentRow first. The name keeps its commas; create_Pioneer_File deals
         ' with them.
-        patient.patientName = currentRow(0)
-        patient.patientID = currentRow(1).Replace(",", Repl_Comma)
-        patient.patientWing = currentRow(3).Replace(",", Repl_Comma)
+        patient.patientName = currentRow(LC_Patient_Name)
+        patient.patientID = currentRow(LC_Patient_ID).Replace(",", Repl_Comma)
+        patient.patientWing = currentRow(LC_Wing).Replace(",", Repl_Comma)
         patient.Location = ""
         ' Location starts with the wing unless it is blank or DEFAULT in any case. Room and bed
         ' follow as "/room/bed" when either is present, so wing W2, room 10 and a blank bed give
         ' "W2/10/".
-        If currentRow(3).Trim.Length > 0 And currentRow(3).Trim.ToUpper <> "DEFAULT" Then patient.Location = currentRow(3).Replace(",", Repl_Comma)
-        If currentRow(4).Trim.Length > 0 Or currentRow(5).Trim.Length > 0 Then
+        If currentRow(LC_Wing).Trim.Length > 0 And currentRow(LC_Wing).Trim.ToUpper <> "DEFAULT" Then patient.Location = currentRow(LC_Wing).Replace(",", Repl_Comma)
+        If currentRow(LC_Room).Trim.Length > 0 Or currentRow(LC_Bed).Trim.Length > 0 Then
             If patient.Location.Trim.Length > 0 Then
-                patient.Location &= "/" & currentRow(4).Replace(",", Repl_Comma) & "/" & currentRow(5).Replace(",", Repl_Comma)
+                patient.Location &= "/" & currentRow(LC_Room).Replace(",", Repl_Comma) & "/" & currentRow(LC_Bed).Replace(",", Repl_Comma)
             Else
                 ' With no usable wing, room 10 and bed B give "10/B".
-                patient.Location = currentRow(4).Replace(",", Repl_Comma) & "/" & currentRow(5).Replace(",", Repl_Comma)
+                patient.Location = currentRow(LC_Room).Replace(",", Repl_Comma) & "/" & currentRow(LC_Bed).Replace(",", Repl_Comma)
             End If
         End If
-        patient.Facility = currentRow(2).Replace(",", Repl_Comma)
+        patient.Facility = currentRow(LC_Facility).Replace(",", Repl_Comma)
         patient.Language = currentRow(Pioneer_Rx.LC_Patient_language).Replace(",", Repl_Comma)
         patient.Address1 = currentRow(Pioneer_Rx.LC_Patient_address).Replace(",", Repl_Comma)
 
@@ -361,7 +361,7 @@ Public Class Pioneer_Rx : Implements IDisposable
             ' The intake-time lookup is repeated only when first name, last name, NDC or drug name
             ' change. It uses the same cache key as Get_Med_Data.
             If FN & LN & medicament.NDC & medicament.Drug_Name <> LastMed_Patient Then
-                HOA_Times = Common.Find_Intake_Time_To_Use(currentRow(2), FN, LN, patient.BirthDate, Config.Common, NDC, MedNAme, RxNo)
+                HOA_Times = Common.Find_Intake_Time_To_Use(currentRow(LC_Facility), FN, LN, patient.BirthDate, Config.Common, NDC, MedNAme, RxNo)
                 LastMed_Patient = FN & LN & medicament.NDC & medicament.Drug_Name
             End If
             Time_Lookup = Date.ParseExact(Cmn_NonSQL.Return_Military_Time(The_Time, "HHmm", HOA_Times), "HHmm", Nothing)
@@ -629,7 +629,7 @@ Public Class Pioneer_Rx : Implements IDisposable
         ' Follows the same cache rule as Set_Slot. The lookup here also passes the facility field
         ' and the patient's birth date.
         If FN & LN & medicament.NDC & medicament.Drug_Name <> LastMed_Patient Then
-            HOA_Times = Common.Find_Intake_Time_To_Use(CurrentRow(2), FN, LN, patient.BirthDate, Config.Common, medicament.NDC, medicament.Drug_Name, medicament.orderNumber)
+            HOA_Times = Common.Find_Intake_Time_To_Use(CurrentRow(LC_Facility), FN, LN, patient.BirthDate, Config.Common, medicament.NDC, medicament.Drug_Name, medicament.orderNumber)
             LastMed_Patient = FN & LN & medicament.NDC & medicament.Drug_Name
 
         End If
@@ -760,7 +760,7 @@ Public Class Pioneer_Rx : Implements IDisposable
                 If validateLine(currentRow) Then
                     ' A change in patient ID, field 1, closes the current patient even if the name
                     ' is the same.
-                    If currentRow(1) = row(1) Then
+                    If currentRow(LC_Patient_ID) = row(LC_Patient_ID) Then
                         'same patient as previous so far
                         If (patient.startDate > medTimeRead.Date And Not isPRN(medTimeRead.Date, currentRow(Pioneer_Rx.LC_Time))) Or (patient.startDate = datePRN And Not isPRN(medTimeRead.Date, currentRow(Pioneer_Rx.LC_Time))) Then patient.startDate = medTimeRead.Date
                         ' A new medication starts when the grouping field changes. The index is
@@ -1245,13 +1245,13 @@ Public Class Pioneer_Rx : Implements IDisposable
         End If
 
         Try
-            Med_Qty = CDec(row(9))
+            Med_Qty = CDec(row(LC_Qty))
         Catch ex As Exception
             Result.Valid = False
             Dim msg As Interface_Conversion_Message
             msg.Error_Field = 9
             msg.Error_Row = New List(Of String)
-            msg.Message = "Qty is invalid : " & row(9).ToString
+            msg.Message = "Qty is invalid : " & row(LC_Qty).ToString
             msg.Severity = 2
             msg.Error_Row = New List(Of String)
             For i As Integer = 0 To row.Length - 1
@@ -1262,11 +1262,11 @@ Public Class Pioneer_Rx : Implements IDisposable
         End Try
 
         ' The date alone is parsed first so a bad date gets its own message before the time check.
-        If Len(row(7).ToString.Trim) > 0 Then
+        If Len(row(LC_Date).ToString.Trim) > 0 Then
             'otherwise if time is not blank, let's verify if date and time are valid
             Try
                 'determine if the date provided has a valid date.  If the date is invalid, it will fallback to the catch statement below.
-                medTimeRead = Date.ParseExact(row(7).ToString, "yyyyMMdd", Nothing)
+                medTimeRead = Date.ParseExact(row(LC_Date).ToString, "yyyyMMdd", Nothing)
             Catch ex As Exception
                 Result.Valid = False
                 Dim msg As Interface_Conversion_Message
@@ -1283,27 +1283,27 @@ Public Class Pioneer_Rx : Implements IDisposable
             End Try
         End If
 
-        If Len(row(7).ToString.Trim) > 0 Then
+        If Len(row(LC_Date).ToString.Trim) > 0 Then
             'otherwise if time is not blank, let's verify if date and time are valid
             Try
                 'determine if the date provided has a valid date.  If the date is invalid, it will fallback to the catch statement below.
-                If row(8).Trim.Length = 0 And Med_Qty = -1 Then
+                If row(LC_Time).Trim.Length = 0 And Med_Qty = -1 Then
                     row(Pioneer_Rx.LC_Drug_form) = "ZZT"
                     Return True
                 Else
-                    If row(8).ToString.Contains("PRN") Then
+                    If row(LC_Time).ToString.Contains("PRN") Then
                         medTimeRead = datePRN
                         Return True
                     Else
                         ' The converted time must parse as HHmm by itself and again together with
                         ' the date.
-                        Dim time As String = Cmn_NonSQL.Return_Military_Time(row(8).ToString, "HHmm", HOA_Times)
+                        Dim time As String = Cmn_NonSQL.Return_Military_Time(row(LC_Time).ToString, "HHmm", HOA_Times)
 
                         'To validte time only
                         medTimeRead = Date.ParseExact(time, "HHmm", Nothing)
 
                         'to validate date
-                        medTimeRead = Date.ParseExact(row(7).ToString & time, "yyyyMMddHHmm", Nothing)
+                        medTimeRead = Date.ParseExact(row(LC_Date).ToString & time, "yyyyMMddHHmm", Nothing)
                     End If
                 End If
             Catch ex As Exception
