@@ -177,7 +177,7 @@ Public Class PacMed_Generic_NDC
                             ' The key is patient name (column 1), Rx number, time and quantity.
                             ' The raw line is kept after the key so that sorting P_Tdos orders
                             ' rows by those values.
-                            Line_Tmp = Field(1) + "###" + Field(LC_RxNo) + "###" + Field(LC_Time) + "###" + Field(LC_Qty) + "###"
+                            Line_Tmp = Field(LC_Patient_Name) + "###" + Field(LC_RxNo) + "###" + Field(LC_Time) + "###" + Field(LC_Qty) + "###"
                             Found_Line = False
                             For ncount As Integer = 0 To S_Line.Count - 1
                                 If S_Line.Item(ncount) = Line_Tmp Then
@@ -592,7 +592,7 @@ Public Class PacMed_Generic_NDC
                         ' Column 1 is the patient name. A change there closes the current patient.
                         ' Within one patient, a change of the new Rx number closes the current
                         ' medication.
-                        If patient.medicamentLst IsNot Nothing AndAlso currentRow(1) = lastRow(1) Then
+                        If patient.medicamentLst IsNot Nothing AndAlso currentRow(LC_Patient_Name) = lastRow(LC_Patient_Name) Then
                             If currentRow(LC_NewRXNo).ToString <> lastRow(LC_NewRXNo).ToString Then
                                 patient.medicamentLst.Add(medicament) ' if same patient add medicament 
                                 medicament = New medicamentStrc
