@@ -286,7 +286,7 @@ exit_for:
         Dim Suggested_Free_MB As Long
         ' The total rows in units of 2^20 are multiplied by 300. For example, 2,097,152 rows gives
         ' 2 × 300 = 600.
-        Suggested_Free_MB = CLng(CDbl(Total_Table_Rows) / 1024 / 1024 * 300)
+        Suggested_Free_MB = CLng(Total_Table_Rows / 1024 / 1024 * 300)
 
         ' Only a drive whose root starts with C:\ is checked. With no such drive the check passes.
         For Each drive In System.IO.DriveInfo.GetDrives()
