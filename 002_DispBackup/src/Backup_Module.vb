@@ -63,7 +63,7 @@ Module Backup_Module
     ''' </summary>
     Sub Doit() Handles D.DoWork
         Base_Total_Time = 0
-        Form1.MySQL_Backup()
+        Form1.Backup_Table()
         ' Adds the finished table's row total to Cur_Total_Rows, so overall progress counts every
         ' completed table in full. Args is then cleared so Show_Table_Progress does nothing until
         ' the next table reports.
@@ -297,7 +297,7 @@ Module Backup_Module
 
         DB_Backup_Start_Time = Now
 
-        ' Tbl and Tbl_No are module fields that Form1.MySQL_Backup reads from the worker thread,
+        ' Tbl and Tbl_No are module fields that Form1.Backup_Table reads from the worker thread,
         ' so they must be set before RunWorkerAsync and left alone until the worker finishes.
         For cTbLNo As Integer = 0 To Tbl_List.Count - 1
 

@@ -93,7 +93,7 @@ Partial Public Class Form1
     ''' This exports the table Tbl_List(Tbl_No) names, with whichever engine it names. Tbl_No must
     ''' be set first. False when the export throws.
     ''' </summary>
-    Public Function MySQL_Backup() As Boolean
+    Public Function Backup_Table() As Boolean
         Dim Tbl As New List(Of String) From {Tbl_List(Tbl_No).Tb_Name}
         mb.ExportInfo.TablesToBeExportedList = Tbl
         mb.ExportInfo.EnableEncryption = True

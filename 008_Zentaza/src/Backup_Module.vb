@@ -61,7 +61,7 @@ Module Backup_Module
 
     Public Sub Doit() Handles D.DoWork
         Base_Total_Time = 0
-        If Not Form1.MySQL_Backup Then
+        If Not Form1.Backup_Table Then
             Backup_Err_Found = True
             ' Tbl_No is the index that Backup_Databases set just before starting this worker, so
             ' it must not change until the worker has started.
