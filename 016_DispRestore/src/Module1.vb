@@ -47,7 +47,7 @@ Module Module1
         Restore_Detail1.DB = DB
         Restore_Detail1.Engine = Engine
         Restore_Detail1.Table = Table
-        Restore_Detail1.Rowcount = Restore_Dialog.MySQL_Restore(DB, Table, Engine, SQL_Cls.DataDir + "\Restore")
+        Restore_Detail1.Rowcount = Restore_Dialog.Restore_Backup_File(DB, Table, Engine, SQL_Cls.DataDir + "\Restore")
 
         Restore_Details_List.Add(Restore_Detail1)
 

@@ -27,7 +27,7 @@ Public Class Restore_Dialog
     ''' gives "Sales-Orders.MYSQLBKP". Returns the import result, or 0 when the SQLite import
     ''' throws.
     ''' </summary>
-    Public Function MySQL_Restore(ByVal DB As String, ByVal Tbl As String, ByVal Engine As String, Optional ByVal Restore_Dir As String = Nothing) As Integer
+    Public Function Restore_Backup_File(ByVal DB As String, ByVal Tbl As String, ByVal Engine As String, Optional ByVal Restore_Dir As String = Nothing) As Integer
         Dim retVal As Integer = 0
         mb.ImportInfo.ErrorLogFile = SQL_Cls.DataDir + "\RestoreErr.Txt"
         mb.ImportInfo.EnableEncryption = True
