@@ -56,8 +56,7 @@ Module Module1
         If My.Computer.FileSystem.FileExists(SQL_Cls.DataDir + "\EXTRACT.LOG") Then
             Dim SR As New StreamReader(SQL_Cls.DataDir + "\EXTRACT.LOG")
             While SR.EndOfStream = False
-                Dim Str As String = SR.ReadLine
-                Restore_Dialog.Restore_Error.Rows.Add(Str)
+                Restore_Dialog.Restore_Error.Rows.Add(SR.ReadLine)
             End While
             SR.Close()
             SR.Dispose()
