@@ -61,7 +61,7 @@ lay_datadir() {
   fi
   # the files the installer lays into DataDir (tray icon, agreement texts: placeholders here)
   cp -u "$ROOT"/install/DataDir/* "$DATADIR"/ 2>/dev/null
-  # the saved server login (Common's Load_MySql_Auth), as 022's MySQL setup would save it
+  # the saved server login (Common's Load_MySql_Auth), as Installation_Conversion_Task's MySQL setup would save it
   if [ ! -f "$DATADIR/MYSQLCFG.DB3" ] && [ -f "$DATADIR/DISPDDL.DB3" ]; then
     local cols
     cols=$(sqlite3 "$DATADIR/DISPDDL.DB3" "SELECT group_concat(COL_NAME || ' ' || COL_TYPE, ', ') FROM DDL_DEF
@@ -108,12 +108,12 @@ install_programs() {
   # MONO_IOMAP=all. The suite's programs start each other from there, so the built programs are laid
   # in as the installer would.
   mkdir -p "$PROGRAMDIR" "$PROGRAMDIR_LTC"
-  for d in "$ROOT"/0*/src/bin/Debug; do
+  for d in "$ROOT"/*/bin/Debug; do
     ls "$d"/*.exe >/dev/null 2>&1 && cp -ru "$d"/. "$PROGRAMDIR"/ && cp -ru "$d"/. "$PROGRAMDIR_LTC"/
   done
   # Custom Set Maker's barcode fonts for this user: Mono draws a private font's text blank, so its
   # CustomFont takes the family by name from the machine's fonts
-  mkdir -p ~/.local/share/fonts && cp -u "$ROOT"/001_Zentaza/src/Resources/*.ttf ~/.local/share/fonts/ && fc-cache >/dev/null 2>&1
+  mkdir -p ~/.local/share/fonts && cp -u "$ROOT"/Custom_Set_Maker/Resources/*.ttf ~/.local/share/fonts/ && fc-cache >/dev/null 2>&1
   return 0
 }
 

@@ -135,7 +135,7 @@ Module Program
 
 #Region "Stats port"
     Private Function Answer_Stats(ByVal msg As String) As String
-        ' 013's patcher sends its stats message in the SOAP envelope of the web service: the fields are in <Msg>
+        ' Zentaza_Patcher's patcher sends its stats message in the SOAP envelope of the web service: the fields are in <Msg>
         If msg.Contains("<Msg>") Then msg = msg.Substring(msg.IndexOf("<Msg>") + 5).Split({"</Msg>"}, StringSplitOptions.None)(0)
         Dim f() As String = Split(msg, "##")
         ' Parameters may hold "##" of their own: the fields after them are found from the

@@ -6,7 +6,7 @@
 '    reports, installation info and the like are acknowledged and logged; EULA and BAA agreements are
 '    recorded and accepted; REFRESH_PHOTOS / REFRESHDB_60 return the records of files/pill_photos.txt
 '    ("ID|PHOTO|LAST_UPDT") and files/drug_data.txt (14-15 "|" fields, LAST_UPDT 12th) in the served
-'    folder newer than the date asked for; PATCH (013's Patch_WS/Service1.asmx) and PATCH_PATCHER
+'    folder newer than the date asked for; PATCH (Zentaza_Patcher's Patch_WS/Service1.asmx) and PATCH_PATCHER
 '    list the files under download/Patches/<version>/ as Name;Ext;FileMajor;Size;AppVer; VERSION*
 '    answers the newest version held there and files/support_userids.txt. Every licence-key request
 '    (KEY RESET or any other key task) is refused: this stand-in issues no key.

@@ -7,7 +7,7 @@ Imports Xunit
 ''' Exec_Load_Config / Exec_Load_Common_Config against the config tables that Common's Validate_*
 ''' code creates: DISPCFG on the server (a scratch schema, the login's store ID ZC5 giving
 ''' DISPCFG_ZC5) and DISPCFG.DB3 (LCL_CONFIG) in a fresh DataDir. Rows the programs write
-''' (009/021 Save_Config) go in as those programs' statements write them.
+''' (ZentazaConfig/RptConfig Save_Config) go in as those programs' statements write them.
 ''' </summary>
 Public Class ConfigTests
     Implements IDisposable
@@ -87,7 +87,7 @@ Public Class ConfigTests
         Dim Lng As New Non_SQL.Language_Struc With {.Abbrev = "IT", .Full = "Italian", .AM_Long = "Mattina", .PM_Long = "Mezzogiorno",
             .SP_Long = "Sera", .HS_Long = "Notte", .PRN_Text = "Al bisogno", .Unused_Text = "-- Non usato --"}
         Cmn.Save_Modified_Languages(New List(Of Non_SQL.Language_Struc) From {Lng})
-        ' Standard, reporting and the rest as 009's and 021's Save_Config write them.
+        ' Standard, reporting and the rest as ZentazaConfig's and RptConfig's Save_Config write them.
         Exec("INSERT INTO dispcfg_zc5.CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMACIST','Ann Lee',0,'N'),('PHARMACIST','Bo Diaz',1,'N')",
              "INSERT INTO dispcfg_zc5.CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('COLOR SET NAME','Night',0,'N'),('COLOR AM','0',-16776961,'N')",
              "INSERT INTO dispcfg_zc5.CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('DRUG FORM','TAB|Tablet|True',0,'N')",
@@ -171,7 +171,7 @@ Public Class ConfigTests
 
     <Fact>
     Public Sub A_Store_Pharmacist_Typed_With_Digits_First_Loads()
-        ' as 009's Basic_Config saves the pharmacist box of a new store
+        ' as ZentazaConfig's Basic_Config saves the pharmacist box of a new store
         Exec("INSERT INTO dispcfg_zc5.STORES (ITEM, VALUECHAR, VALUEINT, STORE_NO) VALUES ('PHARMACIST','5551234567 Ann Lee',0,1)")
 
         Assert.Equal("5551234567 Ann Lee", Cmn.Exec_Load_Config(False, True, False, False).Common.Pharm_Info(1).Pharmacist.Single)

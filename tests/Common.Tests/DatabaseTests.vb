@@ -20,7 +20,7 @@ Public Class DatabaseTests
         Return New SQL_Cls(Nothing)
     End Function
 
-    ''' <summary>022's install sequence, in its order.</summary>
+    ''' <summary>Installation_Conversion_Task's install sequence, in its order.</summary>
     Private Shared Function Install(Cmn As SQL_Cls) As List(Of String)
         Dim Errs As New List(Of String)
         Errs.AddRange(Cmn.Validate_SQlite_Config_DB(Cmn.Run_In_LTC_Mode))

@@ -85,7 +85,7 @@ Public Class MembersTests
     Public Sub Languages_Carry_Cultures()
         Dim Fr = Cmn.Language_List.First(Function(L) L.Abbrev = "FR")
         Assert.Equal("French", Fr.Full)
-        ' 001 writes label dates in the patient's language through the culture.
+        ' Custom_Set_Maker writes label dates in the patient's language through the culture.
         Assert.Equal("janvier", #1/31/2020#.ToString("MMMM", New Globalization.CultureInfo(Fr.Culture)))
         For Each L In Cmn.Language_List.Where(Function(X) X.Culture.Length > 0)
             Assert.NotNull(New Globalization.CultureInfo(L.Culture))

@@ -2,7 +2,7 @@ Imports Xunit
 Imports Zentaza
 
 ''' <summary>
-''' Installation Tasks' job: the firewall rule through 022's Firewall module, against the
+''' Installation Tasks' job: the firewall rule through Installation_Conversion_Task's Firewall module, against the
 ''' NetFwTypeLib stand-in (found by its ProgId; its rules live in this process).
 ''' </summary>
 Public Class FirewallTests
