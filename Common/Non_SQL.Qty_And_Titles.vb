@@ -1,4 +1,5 @@
 Imports System.Drawing
+Imports System.Text.RegularExpressions
 Partial Public Class Non_SQL
     Implements IDisposable
 
@@ -432,6 +433,14 @@ again:  While True
         Next
         Return ""
     End Function
+    ''' <summary>
+    ''' Where Title starts a word of Name, or -1, as IndexOf answers: the "DRA " that ends the first
+    ''' name in "SANDRA JONES" is no title.
+    ''' </summary>
+    Public Shared Function Title_Index(ByVal Name As String, ByVal Title As String) As Integer
+        Dim Found As Match = Regex.Match(Name, "\b" & Regex.Escape(Title))
+        Return If(Found.Success, Found.Index, -1)
+    End Function
     Public Function Get_Presc_Data(ByVal ID As Integer, ByVal Name As String, ByVal Presc_List As List(Of Non_SQL.Prescribers_Struc),
                                    Optional ByVal Presc_Form As Integer = 0) As Prescriber_Info_Struc
         Dim RetVal As New Prescriber_Info_Struc
@@ -474,17 +483,17 @@ again:  While True
             ' gets 3, not 5.
             If Name.IndexOf("DR.") >= 0 And Name.IndexOf("DR.") <= 2 Then
                 RetVal.Prescriber_Title = 3
-            ElseIf Name.IndexOf("DR ") >= 0 And Name.IndexOf("DR ") <= 2 Then
+            ElseIf Title_Index(Name, "DR ") >= 0 And Title_Index(Name, "DR ") <= 2 Then
                 RetVal.Prescriber_Title = 3
-            ElseIf Name.IndexOf("DRA ") >= 0 And Name.IndexOf("DRA ") <= 2 Then
+            ElseIf Title_Index(Name, "DRA ") >= 0 And Title_Index(Name, "DRA ") <= 2 Then
                 RetVal.Prescriber_Title = 3
             ElseIf Name.IndexOf("DOCTOR") >= 0 And Name.IndexOf("DOCTOR") <= 2 Then
                 RetVal.Prescriber_Title = 3
             ElseIf Name.IndexOf("DR.") > 0 Then
                 RetVal.Prescriber_Title = 4
-            ElseIf Name.IndexOf("DR ") > 0 Then
+            ElseIf Title_Index(Name, "DR ") > 0 Then
                 RetVal.Prescriber_Title = 4
-            ElseIf Name.IndexOf("DRA ") > 0 Then
+            ElseIf Title_Index(Name, "DRA ") > 0 Then
                 RetVal.Prescriber_Title = 4
             ElseIf Name.IndexOf("DOCTOR") > 0 Then
                 RetVal.Prescriber_Title = 4
@@ -502,8 +511,8 @@ again:  While True
                 RetVal.Prescriber_Title = 7
             End If
             Name = Name.Replace("DR.", "")
-            Name = Name.Replace("DR ", "")
-            Name = Name.Replace("DRA ", "")
+            Name = Regex.Replace(Name, "\bDR ", "")
+            Name = Regex.Replace(Name, "\bDRA ", "")
             Name = Name.Replace("DOCTOR", "")
             Name = Name.Replace("PHD", "")
             Name = Name.Replace("PH.D", "")

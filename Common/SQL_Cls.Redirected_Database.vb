@@ -1,5 +1,6 @@
 Imports System.Data.SQLite
 Imports MySql.Data.MySqlClient
+Imports System.Text.RegularExpressions
 
 Partial Public Class SQL_Cls
     Implements IDisposable
@@ -38,17 +39,17 @@ Partial Public Class SQL_Cls
                         ' check.
                         If Name.IndexOf("DR.") > 0 And Name.IndexOf("DR.") <= 2 Then
                             Title = 3
-                        ElseIf Name.IndexOf("DR ") > 0 And Name.IndexOf("DR ") <= 2 Then
+                        ElseIf Non_SQL.Title_Index(Name, "DR ") > 0 And Non_SQL.Title_Index(Name, "DR ") <= 2 Then
                             Title = 3
-                        ElseIf Name.IndexOf("DRA ") > 0 And Name.IndexOf("DRA ") <= 2 Then
+                        ElseIf Non_SQL.Title_Index(Name, "DRA ") > 0 And Non_SQL.Title_Index(Name, "DRA ") <= 2 Then
                             Title = 3
                         ElseIf Name.IndexOf("DOCTOR") > 0 And Name.IndexOf("DOCTOR") <= 2 Then
                             Title = 3
                         ElseIf Name.IndexOf("DR.") > 0 Then
                             Title = 4
-                        ElseIf Name.IndexOf("DR ") > 0 Then
+                        ElseIf Non_SQL.Title_Index(Name, "DR ") > 0 Then
                             Title = 4
-                        ElseIf Name.IndexOf("DRA ") > 0 Then
+                        ElseIf Non_SQL.Title_Index(Name, "DRA ") > 0 Then
                             Title = 4
                         ElseIf Name.IndexOf("DOCTOR") > 0 Then
                             Title = 4
@@ -68,8 +69,8 @@ Partial Public Class SQL_Cls
                         Presc.Title = Title
 
                         Name = Name.Replace("DR.", "")
-                        Name = Name.Replace("DR ", "")
-                        Name = Name.Replace("DRA ", "")
+                        Name = Regex.Replace(Name, "\bDR ", "")
+                        Name = Regex.Replace(Name, "\bDRA ", "")
                         Name = Name.Replace("DOCTOR", "")
                         Name = Name.Replace("PHD", "")
                         Name = Name.Replace("PH.D", "")

@@ -82,6 +82,20 @@ Public Class MembersTests
     End Sub
 
     <Fact>
+    Public Sub Prescribers_Taken_From_Meds_Keep_Their_Names()
+        ' "SANDRA " ends in the letters of the title "DRA ".
+        With_Scratch_Base("ZT_MEMBERS_PRESC",
+            Sub(Cls)
+                Cls.Config_DataBase = "ZT_MEMBERS_PRESC"
+                Cls.Transfer_Prescribers_Config()
+                Assert.Equal({"PRESC FIRSTNAME|SANDRA", "PRESC LASTNAME|JONES", "PRESC TITLE|0"}, Zentaza.TestSupport.Query("SELECT CONCAT_WS('|', ITEM, VALUECHAR) FROM ZT_MEMBERS_PRESC.PRESCRIBERS WHERE ITEM <> 'PRESC ID' ORDER BY ITEM").ToArray)
+            End Sub,
+            "CREATE TABLE ZT_MEMBERS_PRESC.MEDS (PRESCRIBER VARCHAR(50))",
+            "INSERT INTO ZT_MEMBERS_PRESC.MEDS VALUES ('Sandra Jones')",
+            "CREATE TABLE ZT_MEMBERS_PRESC.PRESCRIBERS (ITEM VARCHAR(50), VALUECHAR VARCHAR(200), VALUEINT INT)")
+    End Sub
+
+    <Fact>
     Public Sub Languages_Carry_Cultures()
         Dim Fr = Cmn.Language_List.First(Function(L) L.Abbrev = "FR")
         Assert.Equal("French", Fr.Full)
