@@ -33,17 +33,17 @@ Partial Public Class SQL_Cls
                     Do While Conn_I.Rdr.Read = True
                         Dim Name As String = Conn_I.Rdr(0).ToString.ToUpper
                         Dim Title As Integer = 0
-                        ' Order matters. The checks for a title at index 1 or 2 come before the
+                        ' Order matters. The checks for a title at index 0 to 2 come before the
                         ' checks for the same title anywhere later, so a title near the start gets
                         ' 3 and one further in gets 4. The PHD checks also come before the MD
                         ' check.
-                        If Name.IndexOf("DR.") > 0 And Name.IndexOf("DR.") <= 2 Then
+                        If Name.IndexOf("DR.") >= 0 And Name.IndexOf("DR.") <= 2 Then
                             Title = 3
-                        ElseIf Non_SQL.Title_Index(Name, "DR ") > 0 And Non_SQL.Title_Index(Name, "DR ") <= 2 Then
+                        ElseIf Non_SQL.Title_Index(Name, "DR ") >= 0 And Non_SQL.Title_Index(Name, "DR ") <= 2 Then
                             Title = 3
-                        ElseIf Non_SQL.Title_Index(Name, "DRA ") > 0 And Non_SQL.Title_Index(Name, "DRA ") <= 2 Then
+                        ElseIf Non_SQL.Title_Index(Name, "DRA ") >= 0 And Non_SQL.Title_Index(Name, "DRA ") <= 2 Then
                             Title = 3
-                        ElseIf Name.IndexOf("DOCTOR") > 0 And Name.IndexOf("DOCTOR") <= 2 Then
+                        ElseIf Name.IndexOf("DOCTOR") >= 0 And Name.IndexOf("DOCTOR") <= 2 Then
                             Title = 3
                         ElseIf Name.IndexOf("DR.") > 0 Then
                             Title = 4
