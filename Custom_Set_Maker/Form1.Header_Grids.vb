@@ -211,6 +211,10 @@ Partial Public Class Form1
                 MsgBox("Invalid Integer Value")
                 e.Cancel = True
             End Try
+            ' The width fitter reattaches validation when it ends; removed first so it is attached
+            ' once.
+            RemoveHandler HeaderGrid1.CellValidating, AddressOf dgvHDR2_CellValidating
+            RemoveHandler HeaderGrid2.CellValidating, AddressOf dgvHDR2_CellValidating
             AddHandler HeaderGrid1.CellValidating, AddressOf dgvHDR2_CellValidating
             AddHandler HeaderGrid2.CellValidating, AddressOf dgvHDR2_CellValidating
         End If

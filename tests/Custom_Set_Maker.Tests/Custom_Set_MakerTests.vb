@@ -200,6 +200,29 @@ Public Class Custom_Set_MakerTests
     End Sub
 
     <Fact>
+    Public Sub Width_Edits_That_Refit_The_Header_Leave_Its_Validation_Attached_Once()
+        Sql("INSERT INTO CUSTOMSET (SET_NO, SECTION, INFO, LOC_X, LOC_Y, JUSTIFY, FORMAT, FONTSTYLE, FONTNAME, FONTSIZE, MAX_WIDTH, TEXT) VALUES " &
+            "(8, 'HDR1', 'RXNAME', 0, 0, 'LEFT', '', 'REGULAR', 'Arial', 8, 270, ''), " &
+            "(8, 'HDR1', 'RXDESC', 270, 0, 'LEFT', '', 'REGULAR', 'Arial', 8, 270, ''), " &
+            "(8, 'HDR1', 'RXINSTR', 540, 0, 'LEFT', '', 'REGULAR', 'Arial', 8, 270, '')", "DISPCUST")
+        Open_Form()
+        F.TabControl1.SelectedIndex = 1
+        ' The user types a width of 300 in the first field, twice: each time the row passes 820, so
+        ' the header is refitted.
+        For Each Edit In {1, 2}
+            F.HeaderGrid1.CurrentCell = F.HeaderGrid1.Rows(0).Cells(3)
+            F.HeaderGrid1.BeginEdit(True)
+            F.HeaderGrid1.EditingControl.Text = "300"
+            F.HeaderGrid1.EndEdit()
+            Application.DoEvents()
+        Next
+        ' The grid's validation handlers: the form's check runs once for each edit.
+        Dim Key = GetType(DataGridView).GetFields(Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).First(Function(Fi) Fi.Name.ToUpper.Contains("CELLVALIDATING")).GetValue(Nothing)
+        Dim Handlers = CType(GetType(System.ComponentModel.Component).GetProperty("Events", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(F.HeaderGrid1), System.ComponentModel.EventHandlerList)(Key)
+        Assert.Single(Handlers.GetInvocationList)
+    End Sub
+
+    <Fact>
     Public Sub Added_Field_Joins_The_Grid_And_Remove_Takes_It_Out()
         Open_Form()
         F.TabControl1.SelectedIndex = 0
