@@ -170,12 +170,12 @@ Partial Public Class PrintAll_Dialog
 
         If SelectAllToolStripMenuItem.Checked Then
             If FacilityCListBox.SelectedItems.Count > 0 Then
-                Chk_Fac_Ctrl_Drug.Checked = True
+                Chk_Fac_MOR.Checked = True
             Else
-                Chk_Fac_Ctrl_Drug.Checked = False
+                Chk_Fac_MOR.Checked = False
             End If
         Else
-            Chk_Fac_Ctrl_Drug.Checked = False
+            Chk_Fac_MOR.Checked = False
         End If
 
         If DataGridView2.RowCount > 100 Then
@@ -212,12 +212,12 @@ Partial Public Class PrintAll_Dialog
 
         If SelectAllToolStripMenuItem.Checked Then
             If FacilityCListBox.SelectedItems.Count > 0 Then
-                Chk_Fac_Ctrl_Drug.Checked = True
+                Chk_Fac_POC.Checked = True
             Else
-                Chk_Fac_Ctrl_Drug.Checked = False
+                Chk_Fac_POC.Checked = False
             End If
         Else
-            Chk_Fac_Ctrl_Drug.Checked = False
+            Chk_Fac_POC.Checked = False
         End If
 
         If DataGridView2.RowCount > 100 Then

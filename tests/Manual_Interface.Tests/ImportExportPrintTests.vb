@@ -233,6 +233,30 @@ Public Class ImportExportPrintTests
     End Sub
 
     <Fact>
+    Public Sub Select_All_On_The_MOR_Column_Ticks_The_Facility_MOR_Box()
+        Select_Only("MIXP")
+        Dim MOR_Box As Boolean, CDR_Box As Boolean
+        Actions("PrintAll_Dialog") = Function(Fm)
+                                         Dim Pd = CType(Fm, Zentaza.PrintAll_Dialog)
+                                         Dim Shown As Boolean = Pd.MOR_ToolStripMenuItem.Checked
+                                         Pd.MOR_ToolStripMenuItem.Checked = True
+                                         Pd.FacilityCListBox.SelectedItem = "MIXP HOME"
+                                         ' What a right-click on an MOR cell sets before the menu opens.
+                                         Pd.Label_MenuStrip1.Tag = "MOR"
+                                         Pd.SelectAllToolStripMenuItem.PerformClick()
+                                         MOR_Box = Pd.Chk_Fac_MOR.Checked
+                                         CDR_Box = Pd.Chk_Fac_Ctrl_Drug.Checked
+                                         ' The column choice is saved on close: put back as it was.
+                                         Pd.MOR_ToolStripMenuItem.Checked = Shown
+                                         Fm.BeginInvoke(Sub() Pd.Cancel_Button.PerformClick())
+                                         Return True
+                                     End Function
+        F.PrintCurrent_Btn.PerformClick()
+        Assert.True(MOR_Box)
+        Assert.False(CDR_Box)
+    End Sub
+
+    <Fact>
     Public Sub Print_Patient_List_Prints_The_Facility_Patients_To_PDF()
         Dim PDF As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         Dim Before = If(IO.Directory.Exists(PDF), IO.Directory.GetFiles(PDF, "*.pdf"), {})
