@@ -196,20 +196,20 @@ Public Class eMAR_Beacons
             End If
             Cn.Rdr.Close()
 
-            ' Packs over 32 days, or beacons at 40% or more, pass these tests. Each branch falls
-            ' through to the next one, so a pack that clears one limit is still checked against
-            ' the later ones. For example, a 14-day pack at 25% is refused.
+            ' Packs over 32 days, or beacons at 40% or more, pass these tests. Each pack length
+            ' is checked against its own limit only: up to 8 days needs 20%, up to 14 days 30%,
+            ' up to 21 days 35%, up to 32 days 40%. For example, an 8-day pack at 30% passes.
             If Pack_Battery < 40 Then
                 If Valid_Pack <= 8 And Pack_Battery < 20 Then
                     Valid_Batt = False
                 Else
-                    If Valid_Pack <= 14 And Pack_Battery < 30 Then
+                    If Valid_Pack > 8 And Valid_Pack <= 14 And Pack_Battery < 30 Then
                         Valid_Batt = False
                     Else
-                        If Valid_Pack <= 21 And Pack_Battery < 35 Then
+                        If Valid_Pack > 14 And Valid_Pack <= 21 And Pack_Battery < 35 Then
                             Valid_Batt = False
                         Else
-                            If Valid_Pack <= 32 And Pack_Battery < 40 Then
+                            If Valid_Pack > 21 And Valid_Pack <= 32 And Pack_Battery < 40 Then
                                 Valid_Batt = False
                             End If
                         End If

@@ -393,10 +393,13 @@ Public Class ImportExportPrintTests
         Assert.Empty(Said)
     End Sub
 
-    <Fact>
-    Public Sub Manage_Beacons_Associates_The_Pack_Here_And_In_The_Cloud_Database()
+    ''' <summary>
+    ''' Manage Beacons: associates a beacon at the given battery level with a confirmed pack running from tomorrow to 7 days
+    ''' later; the beacon then recorded for the pack here and in the cloud's LTCPACK ("" where refused).
+    ''' </summary>
+    Private Shared Function Associate_Beacon(Battery As Integer) As String()
         ' The cloud's stand-in databases LORA and LTCDSPSR, as scripts/env.sh lays them on this machine.
-        SA("INSERT INTO LORA.LORA VALUES ('MIXPBEACON000001', 90)")
+        SA("INSERT INTO LORA.LORA VALUES ('MIXPBEACON000001', " & Battery & ")")
         Try
             SA("INSERT INTO LTCDSPSR.LTCPACK VALUES ('MIXP-PACK-3', '9', 'ANNA', 'MIXP', '')")
             SA("INSERT INTO PACK (PACK_GUID, PACK_ID, LTC, IDNO, FIRSTNAME, LASTNAME, BIRTHDATE, DATE_DEBUT, DATE_FIN, CALL_TSTMP, PRINT_TYPE, PRINT_TMST, PRINT_INFO, STATUS, LORA_BEACON) VALUES " &
@@ -415,12 +418,24 @@ Public Class ImportExportPrintTests
                                           Return True
                                       End Function
             F.ManageBeaconsToolStripMenuItem.PerformClick()
-            Assert.Equal("MIXPBEACON000001", SA("SELECT LORA_BEACON FROM PACK WHERE PACK_GUID = 'MIXP-PACK-3'", MM.Common.eMAR_DataBase))
-            Assert.Equal("MIXPBEACON000001", SA("SELECT LORA_BEACON FROM LTCDSPSR.LTCPACK WHERE PACK_GUID = 'MIXP-PACK-3'"))
+            Return {SA("SELECT LORA_BEACON FROM PACK WHERE PACK_GUID = 'MIXP-PACK-3'", MM.Common.eMAR_DataBase).ToString,
+                    SA("SELECT LORA_BEACON FROM LTCDSPSR.LTCPACK WHERE PACK_GUID = 'MIXP-PACK-3'").ToString}
         Finally
             SA("DELETE FROM LTCDSPSR.LTCPACK WHERE PACK_GUID = 'MIXP-PACK-3'")
             SA("DELETE FROM LORA.LORA WHERE DEVICE_SERIAL = 'MIXPBEACON000001'")
         End Try
+    End Function
+
+    <Fact>
+    Public Sub Manage_Beacons_Associates_The_Pack_Here_And_In_The_Cloud_Database()
+        Assert.Equal({"MIXPBEACON000001", "MIXPBEACON000001"}, Associate_Beacon(90))
+    End Sub
+
+    <Fact>
+    Public Sub Manage_Beacons_Takes_A_Beacon_At_30_Percent_For_A_Week_Long_Pack()
+        ' A pack of 8 days or less needs 20 %: the limits of longer packs (30, 35, 40 %) are not its own.
+        Assert.Equal({"MIXPBEACON000001", "MIXPBEACON000001"}, Associate_Beacon(30))
+        Assert.DoesNotContain(Said, Function(T) T.Contains("Battery Level only at"))
     End Sub
 
     <Fact>
