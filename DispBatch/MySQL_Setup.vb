@@ -41,7 +41,7 @@ Public Class MySQL_Setup
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Test_Conn.Click
         Dim Db As New SQL_Cls.DBMS_Auth_Struc
         Db.Password = Cmn_NonSQL.AES_Decrypt("")
-        Db.Port = CInt(Port_No.Text)
+        Db.Port = Port_No.Text
         Db.Server = Server_Name.Text
         Db.User = "Zentaza"
         Db.New_Install = False

@@ -222,4 +222,22 @@ Public Class DispBatchTests
         Assert.Null(Sql("SELECT LICENSE FROM LICENSE WHERE WS_ID = @VALUE", Machine_GUID, "DISPSTATS"))
         Assert.Equal("No License Found", Main_Module.Common.Get_Current_License(Machine_GUID).Msg)
     End Sub
+
+    ''' <summary>Test Connection with a port that is not a number saves and tests what was typed, as the installer's dialog does.</summary>
+    <Fact>
+    Public Sub MySQL_Setup_Test_With_A_Port_Not_A_Number_Saves_And_Tests_It()
+        Dim Saved As Global.Common.SQL_Cls.DBMS_Auth_Struc = Main_Module.Common.Load_MySql_Auth()
+        Try
+            Using F As New MySQL_Setup
+                F.Show()
+                Application.DoEvents()
+                F.Server_Name.Text = "LOCALHOST"
+                F.Port_No.Text = "33O6"
+                Answer_Message_Boxes(Sub() F.Test_Conn.PerformClick())
+                Assert.Equal("33O6", Main_Module.Common.Load_MySql_Auth().Port)
+            End Using
+        Finally
+            Main_Module.Common.Save_Connection_Detail(Saved)   ' the dialog saves what it tests
+        End Try
+    End Sub
 End Class
