@@ -98,13 +98,10 @@ Public Class Thread_Drug_Data_Receive
                             Photo_ID = -1
                         End Try
 
-                        ' Blank fields are filled from the held 9-character NDC record when the
-                        ' first 9 characters match. The test compares Rec_NDC, which holds the
-                        ' last NDC read from the database, with Hold_NDC. Both start as the same
-                        ' sentinel, so the first line passes and a blank CSA becomes "N". An
-                        ' NDC_NO shorter than 9 characters makes Substring throw into the outer
-                        ' Catch, which ends the run before any write.
-                        If Rec_NDC.Substring(0, 9) = Hold_NDC.Substring(0, 9) Then
+                        ' Blank fields are filled from the held 9-character NDC record when this
+                        ' line's NDC begins with it. Left takes an NDC shorter than 9 characters
+                        ' whole, so it matches no held record.
+                        If Strings.Left(NDC, 9) = Hold_NDC.Substring(0, 9) Then
                             If Drug_Form.Trim.Length = 0 Then
                                 If hold_drugform.Trim.Length > 0 Then
                                     Drug_Form = hold_drugform
