@@ -15,6 +15,7 @@ Public Class Thread_Refresh_Photos
         Dim Tmp_Cmd As New SQL_Connectors(1)
         Dim Cmd_List As New List(Of String)
         Dim Photo_List As New List(Of String)
+        Dim Updt_List As New List(Of String)
         Dim Pill_Photo_Split As String
         Dim Pill_Photo As String
         Dim Master_Photo As String
@@ -59,22 +60,24 @@ Public Class Thread_Refresh_Photos
                     ' when its stored photo differs, so unchanged photos cause no writes.
                     If Pill_Photo_Split Is Nothing OrElse _
                             Pill_Photo_Split.Equals(DBNull.Value) Then
-                        Tmp_Cmd.Cmd.CommandText = "INSERT INTO PILL_PHOTOS ( PHOTO_ID, PHOTO) " _
+                        Tmp_Cmd.Cmd.CommandText = "INSERT INTO PILL_PHOTOS ( PHOTO_ID, PHOTO, LAST_UPDT) " _
                             & "VALUES ("
                         Tmp_Cmd.Cmd.CommandText &= Pill_Photo_ID.ToString & ","
-                        Tmp_Cmd.Cmd.CommandText &= "@PHOTO" & ")"
-                        ' Cmd_List and Photo_List are parallel lists, so an entry in one must
-                        ' always be added together with its entry in the other. Index i of
-                        ' Cmd_List is run with the photo at index i of Photo_List.
+                        Tmp_Cmd.Cmd.CommandText &= "@PHOTO, @LAST_UPDT" & ")"
+                        ' Cmd_List, Photo_List and Updt_List are parallel lists, so an entry in
+                        ' one must always be added together with its entries in the others.
+                        ' Index i of Cmd_List is run with the photo and LAST_UPDT at index i.
                         Cmd_List.Add(Tmp_Cmd.Cmd.CommandText)
                         Photo_List.Add(Pill_Photo.ToString)
+                        Updt_List.Add(Master_Photo)
                     Else
                         If Pill_Photo_Split <> Pill_Photo Then
                             Tmp_Cmd.Cmd.CommandText = " UPDATE PILL_PHOTOS" _
-                                & " SET PHOTO = @PHOTO "
+                                & " SET PHOTO = @PHOTO, LAST_UPDT = @LAST_UPDT "
                             Tmp_Cmd.Cmd.CommandText &= " WHERE PHOTO_ID = " & Pill_Photo_ID.ToString
                             Cmd_List.Add(Tmp_Cmd.Cmd.CommandText)
                             Photo_List.Add(Pill_Photo.ToString)
+                            Updt_List.Add(Master_Photo)
                         End If
                     End If
                 Next
@@ -91,9 +94,10 @@ Public Class Thread_Refresh_Photos
                         Try
                             Tmp_Cmd.Cmd.CommandText = Cmd_List.Item(Cmd_Ctr)
                             ' The same command object is reused for every statement, so the
-                            ' previous @PHOTO must be cleared first.
+                            ' previous @PHOTO and @LAST_UPDT must be cleared first.
                             Tmp_Cmd.Cmd.Parameters.Clear()
                             Tmp_Cmd.Cmd.Parameters.AddWithValue("@PHOTO", Photo_List.Item(Cmd_Ctr))
+                            Tmp_Cmd.Cmd.Parameters.AddWithValue("@LAST_UPDT", Updt_List.Item(Cmd_Ctr))
                             Tmp_Cmd.Cmd.ExecuteNonQuery()
                             ctr += 1
                         Catch ex As Exception

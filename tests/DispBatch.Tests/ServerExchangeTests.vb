@@ -126,6 +126,60 @@ Public Class ServerExchangeTests
         End Try
     End Sub
 
+    ''' <summary>Runs Act (by socket) with Lines added to the vendor's served file Name, then puts the file back.</summary>
+    Private Shared Sub With_Served_Lines(Name As String, Lines As String, Act As Action)
+        Dim Served As String = Path.Combine(Vendor_Dir, "files", Name)
+        Dim Kept As String = If(File.Exists(Served), File.ReadAllText(Served), Nothing)
+        File.AppendAllText(Served, Lines)
+        Try
+            Config.Common.Comm_Method = "S"
+            Act()
+        Finally
+            If Kept Is Nothing Then File.Delete(Served) Else File.WriteAllText(Served, Kept)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Job 3: a line fills its blank fields only from the held 9-digit NDC it begins with, not from
+    ''' the drug of the stored line before it.
+    ''' </summary>
+    <Fact>
+    Public Sub Drug_Data_Blanks_Are_Not_Filled_From_Another_Drug()
+        Const Held As String = "999991001", Other As String = "88888100101"
+        Sql("INSERT INTO NDC (NDC_NO, DRUG_NAME, DRUG_DESC, DRUG_MFG, VERIFIED_STATUS, SOURCE, MANUAL_STATUS, LAST_UPDT) VALUES (@VALUE, 'HELDDRUG 5MG', 'BLUE OVAL', 'HELD MFG', 'NDM', 'F', '', '2001-01-01 00:00:00')", Held, "ZENTAZA")
+        Dim Stamp As String = Format(Cmn_NonSQL.REturn_Date(New Thread_Drug_Data_Receive().Get_Last_DB_Date(), Now).AddMinutes(1), "yyyy-MM-dd HH:mm:ss")
+        Try
+            With_Served_Lines("drug_data.txt", Held & "|TAB|HELDDRUG 5MG|BLUE OVAL|HELD MFG|H5|HELDDRUG|NDM|HELDBRAND|2||" & Stamp & "|-1|Y" & vbLf &
+                                               Other & "|CAP|OTHERDRUG 1MG||||OTHERDRUG|N|OTHERBRAND|N||" & Stamp & "|-1|Y" & vbLf,
+                Sub()
+                    Dim T As New Thread_Drug_Data_Receive
+                    T.Receive_New_Drugs()
+                    Assert.True(Wait_For(Function() Sql("SELECT COUNT(*) FROM NDC WHERE NDC_NO = @VALUE", Other, "ZENTAZA") > 0))
+                End Sub)
+            Assert.Equal("", Sql("SELECT DRUG_DESC FROM NDC WHERE NDC_NO = @VALUE", Other, "ZENTAZA"))
+        Finally
+            Sql("DELETE FROM NDC WHERE NDC_NO IN ('" & Held & "', @VALUE)", Other, "ZENTAZA")
+        End Try
+    End Sub
+
+    ''' <summary>The refresh stores each new photo with the vendor's LAST_UPDT, the date the next refresh asks from.</summary>
+    <Fact>
+    Public Sub Photo_Refresh_Stores_The_Vendor_Date()
+        Const Photo_ID As String = "990001"
+        Dim Stamp As String = Format(Cmn_NonSQL.REturn_Date(New Thread_Refresh_Photos().Get_Last_DB_Date(), Now).AddMinutes(1), "yyyy-MM-dd HH:mm:ss")
+        Try
+            With_Served_Lines("pill_photos.txt", Photo_ID & "|TESTPHOTO|" & Stamp & vbLf,
+                Sub()
+                    Dim T As New Thread_Refresh_Photos
+                    T.Receive_New_Photos()
+                    Assert.True(Wait_For(Function() Sql("SELECT COUNT(*) FROM PILL_PHOTOS WHERE PHOTO_ID = @VALUE", Photo_ID, "PILL_PHOTOS") > 0))
+                End Sub)
+            Assert.Equal(Stamp, Format(Sql("SELECT LAST_UPDT FROM PILL_PHOTOS WHERE PHOTO_ID = @VALUE", Photo_ID, "PILL_PHOTOS"), "yyyy-MM-dd HH:mm:ss"))
+        Finally
+            Sql("DELETE FROM PILL_PHOTOS WHERE PHOTO_ID = @VALUE", Photo_ID, "PILL_PHOTOS")
+        End Try
+    End Sub
+
     ''' <summary>Job 4: the installer and its change notes are downloaded; the update screen lists the changes.</summary>
     <Fact>
     Public Sub New_Version_Is_Downloaded_And_Its_Changes_Shown()
