@@ -8,7 +8,7 @@
 set -eu
 ROOT="$(cd "$(dirname "${BASH_SOURCE[0]}")/../.." && pwd)"
 CERTS="$ROOT/.run/certs"
-NAMES="DNS:smtp.gmail.com,DNS:translate.yandex.net,DNS:patch-web-b.example,DNS:www.vendor-site.example,DNS:*.example,DNS:zentaza.ngrok.example,DNS:zentaza.pagekite.example,DNS:localhost,IP:127.0.0.1${ZENTAZA_TLS_NAMES:+,$ZENTAZA_TLS_NAMES}"
+NAMES="DNS:smtp.gmail.com,DNS:translate.yandex.net,DNS:patch-web-a.example,DNS:patch-web-b.example,DNS:updates.example,DNS:www.patch-server.example,DNS:www.vendor-updates.example,DNS:downloads.vendor-updates.example,DNS:downloads.vendor.example,DNS:www.pill-photo-source.example,DNS:www.vendor-site.example,DNS:*.example,DNS:zentaza.ngrok.example,DNS:zentaza.pagekite.example,DNS:localhost,IP:127.0.0.1${ZENTAZA_TLS_NAMES:+,$ZENTAZA_TLS_NAMES}"
 mkdir -p "$CERTS"
 cd "$CERTS"
 if [ ! -f ca.crt ]; then

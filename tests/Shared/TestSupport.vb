@@ -187,5 +187,23 @@ Namespace Global.Zentaza.TestSupport
             GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)?.SetValue(Nothing, Here)
             Threading.SynchronizationContext.SetSynchronizationContext(Saved)
         End Sub
+
+        ''' <summary>
+        ''' Runs Act and returns the paths of the requests it made over TLS (the certificate check is
+        ''' seen, its verdict kept as it is).
+        ''' </summary>
+        Public Function Paths_Over_Tls(Act As Action) As List(Of String)
+            Dim Paths As New List(Of String)
+            Net.ServicePointManager.ServerCertificateValidationCallback = Function(Req, Cert, Chain, Errors)
+                                                                              SyncLock Paths : Paths.Add(TryCast(Req, Net.HttpWebRequest)?.RequestUri.AbsolutePath) : End SyncLock
+                                                                              Return Errors = Net.Security.SslPolicyErrors.None
+                                                                          End Function
+            Try
+                Act()
+            Finally
+                Net.ServicePointManager.ServerCertificateValidationCallback = Nothing
+            End Try
+            Return Paths
+        End Function
     End Module
 End Namespace
