@@ -156,7 +156,7 @@ Public Class Form1
                 Me.Focus()
                 Me.Common.DoEvents()
 
-                _Downloader.DownloadFileWithProgress("http://downloads.vendor.example/download/MASTER_DRUG.zip",
+                _Downloader.DownloadFileWithProgress("https://downloads.vendor.example/download/MASTER_DRUG.zip",
                                                      SQL_Cls.DataDir & "\MASTER_DRUG.zip")
 
 

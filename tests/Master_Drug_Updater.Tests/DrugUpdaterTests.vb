@@ -89,6 +89,13 @@ Public Class DrugUpdaterTests
     End Sub
 
     <Fact>
+    Public Sub Master_Is_Downloaded_Over_Tls()
+        Serve_Master(7100000)
+        Assert.Contains("/download/MASTER_DRUG.zip", Paths_Over_Tls(Sub() Assert.True(Run_Updater().IsDisposed)))
+        Assert.Equal({"990010001", "990020002"}, Query("SELECT NDC_NO FROM ZENTAZA_" & Store & ".NDC ORDER BY 1"))
+    End Sub
+
+    <Fact>
     Public Sub Package_Codes_Keep_Their_Own_Photo_And_Fill_A_Blank_One()
         ' Longer codes after the 9-character 990020002 (photo 5) take its photo only where theirs is 0.
         Serve_Master(7100000, "UPDATE NDC SET PHOTO_ID = 5 WHERE NDC_NO = '990020002';
