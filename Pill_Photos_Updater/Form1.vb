@@ -127,7 +127,7 @@ Public Class Form1
                 End Try
             End If
 
-            _Downloader.DownloadFileWithProgress("http://www.pill-photo-source.example/download/MASTER_DRUG_PHOTOS.zip", DataDir & "\PILL_PHOTOS.zip")
+            _Downloader.DownloadFileWithProgress("https://www.pill-photo-source.example/download/MASTER_DRUG_PHOTOS.zip", DataDir & "\PILL_PHOTOS.zip")
 
         Catch ex As Exception
             Error_Box.Items.Add("Error Downloading the latest Zentaza Package")

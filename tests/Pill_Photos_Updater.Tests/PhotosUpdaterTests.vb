@@ -90,6 +90,13 @@ Public Class PhotosUpdaterTests
     End Sub
 
     <Fact>
+    Public Sub Photos_Are_Downloaded_Over_Tls()
+        Serve_Photos(40000)
+        Assert.Contains("/download/MASTER_DRUG_PHOTOS.zip", Paths_Over_Tls(Sub() Assert.True(Run_Updater(60).IsDisposed)))
+        Assert.Equal(3, Query("SELECT PHOTO_ID FROM PILL_PHOTOS.PILL_PHOTOS WHERE PHOTO_ID BETWEEN " & First_ID & " AND " & (First_ID + 2)).Count)
+    End Sub
+
+    <Fact>
     Public Sub Download_Of_100_KB_Or_Less_Is_Not_Unzipped()
         Serve_Photos(20000)
         Assert.InRange(New FileInfo(Served_Zip).Length, 1, 100000)
