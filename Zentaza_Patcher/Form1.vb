@@ -40,9 +40,9 @@ Public Class Form1
                 End If
             Catch ex As Exception
             End Try
-            Debug("Downloading from : http://updates.example/download/Patches/" & My.Application.Info.Version.ToString & "/" & Component & "." & Extension)
+            Debug("Downloading from : https://updates.example/download/Patches/" & My.Application.Info.Version.ToString & "/" & Component & "." & Extension)
             Debug("Saving To : " & DataDir & "\Patches\" & Component & "_" & PatchNo.ToString & "." & Extension)
-            Downloader.DownloadFileWithProgress("http://updates.example/download/Patches/" & My.Application.Info.Version.ToString & "/" & Component & "." & Extension, DataDir & "\Patches\" & Component & "_" & PatchNo.ToString & "." & Extension)
+            Downloader.DownloadFileWithProgress("https://updates.example/download/Patches/" & My.Application.Info.Version.ToString & "/" & Component & "." & Extension, DataDir & "\Patches\" & Component & "_" & PatchNo.ToString & "." & Extension)
         Catch ex As Exception
             Debug("Error downloading : " & ex.Message)
             Me.Invoke(eb, ex.Message)

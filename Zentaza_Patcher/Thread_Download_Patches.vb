@@ -297,7 +297,7 @@ Public Class Thread_Download_Patches
 			Dim test As Byte() = System.Text.Encoding.UTF8.GetBytes(Data_String)
 			' contact the server
 			If Comm_Method = "WP" Then
-				Request = CType(Net.WebRequest.Create("http://patch-web-a.example/Patch_WS/Service1.asmx"), Net.HttpWebRequest)
+				Request = CType(Net.WebRequest.Create("https://patch-web-a.example/Patch_WS/Service1.asmx"), Net.HttpWebRequest)
 			Else
 				Request = CType(Net.WebRequest.Create("https://patch-web-b.example/Patch_WS/Service1.asmx"), Net.HttpWebRequest)
 			End If

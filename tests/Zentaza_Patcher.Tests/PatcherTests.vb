@@ -1,4 +1,6 @@
 Imports System.IO
+Imports System.Net
+Imports System.Net.Security
 Imports Xunit
 Imports Zentaza
 
@@ -50,6 +52,32 @@ Public Class PatcherTests
             Assert.Equal("patch notes " & Patch_Name, File.ReadAllText(Path.Combine(Module1.ProgramDir, Patch_Name & ".txt")))
             Assert.Contains("Patch Applied : " & Patch_Name & ".txt V0", F.Success_Box.Items.Cast(Of String))
         Finally
+            F.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PageKite_Run_Asks_And_Downloads_Over_Tls()
+        Dim Over_Tls As New List(Of String)
+        ServicePointManager.ServerCertificateValidationCallback = Function(Req, Cert, Chain, Errors)
+                                                                      SyncLock Over_Tls : Over_Tls.Add(TryCast(Req, HttpWebRequest)?.RequestUri.AbsolutePath) : End SyncLock
+                                                                      Return Errors = SslPolicyErrors.None
+                                                                  End Function
+        Dim F As New Form1
+        Try
+            F.Show()
+            ' As started with the argument WP (its start takes WG where it is given none).
+            Module1.Comm_Method = "WP"
+            Dim Until As Date = Now.AddSeconds(60)
+            While Not F.Timer_Close.Enabled AndAlso Now < Until
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            End While
+            Assert.Equal("patch notes " & Patch_Name, File.ReadAllText(Path.Combine(Module1.ProgramDir, Patch_Name & ".txt")))
+            Assert.Contains("/Patch_WS/Service1.asmx", Over_Tls)
+            Assert.Contains("/download/Patches/" & Path.GetFileName(Served) & "/" & Patch_Name & ".txt", Over_Tls)
+        Finally
+            ServicePointManager.ServerCertificateValidationCallback = Nothing
             F.Close()
         End Try
     End Sub
