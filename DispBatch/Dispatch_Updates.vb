@@ -214,12 +214,12 @@ Public Class Thread_Download
         Try
             Common.DoEvents()
             If Common.Run_In_LTC_Mode Then
-                Downloader.DownloadFileWithProgress("http://downloads.vendor-updates.example/download/Zentaza_eMAR_Installer_" + Version + ".exe",
+                Downloader.DownloadFileWithProgress("https://downloads.vendor-updates.example/download/Zentaza_eMAR_Installer_" + Version + ".exe",
                                                     SQL_Cls.DataDir + "\Zentaza_Installer_" + Version + ".exe")
             Else
-                Download2.DownloadFileWithProgress("http://downloads.vendor-updates.example/download/Changes_" + Version + ".txt",
+                Download2.DownloadFileWithProgress("https://downloads.vendor-updates.example/download/Changes_" + Version + ".txt",
                                     SQL_Cls.DataDir + "\Changes_" + Version + ".txt")
-                Downloader.DownloadFileWithProgress("http://downloads.vendor-updates.example/download/Zentaza_Installer_" + Version + ".exe",
+                Downloader.DownloadFileWithProgress("https://downloads.vendor-updates.example/download/Zentaza_Installer_" + Version + ".exe",
                                                     SQL_Cls.DataDir + "\Zentaza_Installer_" + Version + ".exe")
             End If
 

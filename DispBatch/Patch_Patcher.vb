@@ -29,7 +29,7 @@ Public Class Patch_Patcher
                 End If
             Catch ex As Exception
             End Try
-            Downloader.DownloadFileWithProgress("http://www.patch-server.example/download/Patches/" & My.Application.Info.Version.ToString & "/" & Component & "." & Extension, SQL_Cls.DataDir & "\Patches\" & Component & "_" & PatchNo.ToString & "." & Extension)
+            Downloader.DownloadFileWithProgress("https://www.patch-server.example/download/Patches/" & My.Application.Info.Version.ToString & "/" & Component & "." & Extension, SQL_Cls.DataDir & "\Patches\" & Component & "_" & PatchNo.ToString & "." & Extension)
             If My.Computer.FileSystem.FileExists(SQL_Cls.ProgramDir & "\" & Component & "." & Extension) = True Then
                 Component_Info = FileVersionInfo.GetVersionInfo(SQL_Cls.ProgramDir & "\" & Component & "." & Extension)
                 Try

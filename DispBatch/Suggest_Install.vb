@@ -33,10 +33,10 @@ Public NotInheritable Class Suggest_Install
         Try
             Common.DoEvents()
             If Common.Run_In_LTC_Mode Then
-                _Downloader.DownloadFileWithProgress("http://www.vendor-updates.example/download/Zentaza_eMAR_Installer_" & Version & ".exe", SQL_Cls.DataDir & "\" & "Zentaza_Installer_" & Version & ".exe")
+                _Downloader.DownloadFileWithProgress("https://www.vendor-updates.example/download/Zentaza_eMAR_Installer_" & Version & ".exe", SQL_Cls.DataDir & "\" & "Zentaza_Installer_" & Version & ".exe")
             Else
-                _Downloader2.DownloadFile("http://www.vendor-updates.example/download/Changes_" & Version & ".txt", SQL_Cls.DataDir & "\" & "Changes_" & Version & ".txt")
-                _Downloader.DownloadFileWithProgress("http://www.vendor-updates.example/download/Zentaza_Installer_" & Version & ".exe", SQL_Cls.DataDir & "\" & "Zentaza_Installer_" & Version & ".exe")
+                _Downloader2.DownloadFile("https://www.vendor-updates.example/download/Changes_" & Version & ".txt", SQL_Cls.DataDir & "\" & "Changes_" & Version & ".txt")
+                _Downloader.DownloadFileWithProgress("https://www.vendor-updates.example/download/Zentaza_Installer_" & Version & ".exe", SQL_Cls.DataDir & "\" & "Zentaza_Installer_" & Version & ".exe")
             End If
 
         Catch ex As Exception

@@ -207,6 +207,32 @@ Public Class ServerExchangeTests
         End Try
     End Sub
 
+    ''' <summary>Job 4: the installer and its change notes come over TLS.</summary>
+    <Fact>
+    Public Sub New_Version_Is_Downloaded_Over_Tls()
+        Const Version As String = "11.9.1.0"
+        Dim Names As String() = {"Changes_" & Version & ".txt", "Zentaza_Installer_" & Version & ".exe"}
+        Dim Www As String = Path.Combine(If(Environment.GetEnvironmentVariable("ZENTAZA_WWW"), Path.Combine(Root, ".run", "www")), "download")
+        For Each Name In Names : File.WriteAllText(Path.Combine(Www, Name), "installer") : Next
+        Try
+            Dim T As New Thread_Download
+            Dim Over_Tls As List(Of String) = Paths_Over_Tls(Sub()
+                                                                  T.Download(Version)
+                                                                  ' its worker's end is awaited too: a test that ends before it does not finish
+                                                                  Assert.True(Wait_For(Function() Not T.Thread.IsBusy))
+                                                              End Sub)
+            For Each Name In Names
+                Assert.Contains("/download/" & Name, Over_Tls)
+                Assert.Equal(9, New FileInfo(Global.Common.SQL_Cls.DataDir & "/" & Name).Length)
+            Next
+        Finally
+            For Each Name In Names
+                File.Delete(Path.Combine(Www, Name))
+                File.Delete(Global.Common.SQL_Cls.DataDir & "/" & Name)
+            Next
+        End Try
+    End Sub
+
     ''' <summary>Job 5: an intake code is built from the morning column and its SIG saved to SIG_CONVERT.</summary>
     <Fact>
     Public Sub Intake_Code_Is_Generated_And_Its_SIG_Saved()
