@@ -109,19 +109,17 @@ Public Class ServerExchangeTests
     <Fact>
     Public Sub Drug_Data_Is_Replicated_Into_NDC()
         Const NDC As String = "99999000101"
-        Dim Drug_File As String = Path.Combine(Vendor_Dir, "files", "drug_data.txt")
-        Dim Kept As String = If(File.Exists(Drug_File), File.ReadAllText(Drug_File), Nothing)
         Dim Since As Date = Cmn_NonSQL.REturn_Date(New Thread_Drug_Data_Receive().Get_Last_DB_Date(), Now)
         Dim Line As String = NDC & "|TAB|TESTDRUGUM 10MG|WHITE ROUND|TEST MFG|T10|TESTDRUGUM|Y|TESTBRAND|N||" & Format(Since.AddMinutes(1), "yyyy-MM-dd HH:mm:ss") & "|-1|Y"
-        File.AppendAllText(Drug_File, Line & vbLf)
         Try
-            Config.Common.Comm_Method = "S"
-            Dim T As New Thread_Drug_Data_Receive
-            T.Receive_New_Drugs()
-            Assert.True(Wait_For(Function() Sql("SELECT COUNT(*) FROM NDC WHERE NDC_NO = @VALUE", NDC, "ZENTAZA") > 0))
-            Assert.Equal("TESTDRUGUM 10MG", Sql("SELECT DRUG_NAME FROM NDC WHERE NDC_NO = @VALUE", NDC, "ZENTAZA"))
+            With_Served_Lines("drug_data.txt", Line & vbLf,
+                Sub()
+                    Dim T As New Thread_Drug_Data_Receive
+                    T.Receive_New_Drugs()
+                    Assert.True(Wait_For(Function() Sql("SELECT COUNT(*) FROM NDC WHERE NDC_NO = @VALUE", NDC, "ZENTAZA") > 0))
+                    Assert.Equal("TESTDRUGUM 10MG", Sql("SELECT DRUG_NAME FROM NDC WHERE NDC_NO = @VALUE", NDC, "ZENTAZA"))
+                End Sub)
         Finally
-            If Kept Is Nothing Then File.Delete(Drug_File) Else File.WriteAllText(Drug_File, Kept)
             Sql("DELETE FROM NDC WHERE NDC_NO = @VALUE", NDC, "ZENTAZA")
         End Try
     End Sub
