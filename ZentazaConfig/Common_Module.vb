@@ -517,11 +517,12 @@ Module Common_Module
             If Common.OpenConnection2(Connectors.Conn, Common.Config_DataBase, True, False) Then
 
                 Connectors.Cmd = Connectors.Conn.CreateCommand()
-                ' Finds the index (VALUEINT) of the existing built-in set. If no row matches, or
-                ' the query fails, Def_Index stays -1 and a new index is taken further down.
+                ' Finds the index (VALUEINT) of the existing built-in set. If no row matches
+                ' (ExecuteScalar returns Nothing), or the query fails, Def_Index is -1 and a new
+                ' index is taken further down.
                 Connectors.Cmd.CommandText = "SELECT COALESCE(VALUEINT,-1) FROM INT_TIMES WHERE ITEM = 'INTAKE NAME' AND VALUECHAR = 'Zentaza' "
                 Try
-                    Def_Index = Connectors.Cmd.ExecuteScalar
+                    Def_Index = If(Connectors.Cmd.ExecuteScalar, -1)
                     If Def_Index.Equals(DBNull.Value) Then
                         Def_Index = -1
                     End If
@@ -533,7 +534,7 @@ Module Common_Module
                 ' only the first matching row. -1 means that no default could be read.
                 Connectors.Cmd.CommandText = "SELECT COALESCE(VALUEINT,-1) FROM INT_TIMES WHERE ITEM = 'INT DEFAULT' AND VALUECHAR = 'True' "
                 Try
-                    Res = Connectors.Cmd.ExecuteScalar
+                    Res = If(Connectors.Cmd.ExecuteScalar, -1)
                     If Res.Equals(DBNull.Value) Then
                         Res = -1
                     End If
@@ -547,9 +548,10 @@ Module Common_Module
                 If Def_Index >= 0 Then
                     Delete_List.Add("DELETE FROM INT_TIMES WHERE VALUEINT = " & Def_Index.ToString)
                 Else
-                    ' There is no built-in set yet, so the inserted rows take their index from the
-                    ' largest VALUEINT in the table.
-                    Connectors.Cmd.CommandText = "SELECT MAX(VALUEINT) FROM INT_TIMES "
+                    ' There is no built-in set yet, so the inserted rows take the index after the
+                    ' largest VALUEINT in the table (0 when the table is empty), leaving the other
+                    ' sets as they are.
+                    Connectors.Cmd.CommandText = "SELECT COALESCE(MAX(VALUEINT) + 1, 0) FROM INT_TIMES "
                     Try
                         Def_Index = Connectors.Cmd.ExecuteScalar
                         If Def_Index.Equals(DBNull.Value) Then
