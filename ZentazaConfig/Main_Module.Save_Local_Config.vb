@@ -146,16 +146,14 @@ Partial Module Main_Module
             Try
                 Ext_cls.Trx = Ext_cls.Conn.BeginTransaction
                 Ext_cls.Cmd.Transaction = Ext_cls.Trx
-                ' All deletes run and commit before any insert, so the new KEEP 'N' rows are never
-                ' caught by them.
+                ' All deletes run before any insert, so the new KEEP 'N' rows are never caught by
+                ' them; deletes and inserts share one transaction, so a failed insert leaves the
+                ' stored rows as they were (Dispose closes the connection, rolling it back).
                 For I As Integer = 0 To SQL_List2.Count - 1
                     Ext_cls.Cmd.CommandText = SQL_List2(I)
                     Ext_cls.Cmd.ExecuteNonQuery()
                 Next
-                Ext_cls.Trx.Commit()
 
-                Ext_cls.Trx = Ext_cls.Conn.BeginTransaction
-                Ext_cls.Cmd.Transaction = Ext_cls.Trx
                 For I As Integer = 0 To SQL_List.Count - 1
                     Ext_cls.Cmd.CommandText = SQL_List(I)
                     Ext_cls.Cmd.ExecuteNonQuery()
