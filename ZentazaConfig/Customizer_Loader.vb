@@ -26,11 +26,15 @@ Public Class Customizer_Loader
         System.Threading.Thread.Sleep(500)
 
     End Sub
-    Public Sub Delete_Set(Set_Name As String)
+    ''' <summary>
+    ''' Given Trx_Cnx (Insert_New_Set replacing the set), the rows are deleted on its connection inside
+    ''' its open transaction, so a failed insert rolls the delete back too.
+    ''' </summary>
+    Public Sub Delete_Set(Set_Name As String, Optional Trx_Cnx As SQL_Cls.SQL_Connectors = Nothing)
         Dim SetNo As Integer
-        Dim Cnx As New SQL_Cls.SQL_Connectors(1)
-        If Common.OpenConnection2(Cnx.Conn, Common.Custom_DataBase, True, False) Then
-            Cnx.Cmd = Cnx.Conn.CreateCommand
+        Dim Cnx As SQL_Cls.SQL_Connectors = If(Trx_Cnx, New SQL_Cls.SQL_Connectors(1))
+        If Trx_Cnx IsNot Nothing OrElse Common.OpenConnection2(Cnx.Conn, Common.Custom_DataBase, True, False) Then
+            If Trx_Cnx Is Nothing Then Cnx.Cmd = Cnx.Conn.CreateCommand
             Cnx.Cmd.CommandText = "SELECT SET_NO FROM SETS WHERE UPPER(LTRIM(RTRIM(SET_NAME))) = @SetName"
             Cnx.Cmd.Parameters.AddWithValue("@SetName", Set_Name.ToUpper.Trim)
             Try
@@ -50,9 +54,10 @@ Public Class Customizer_Loader
             Catch ex As Exception
 
             End Try
-            Cnx.Conn.Close()
+            Cnx.Cmd.Parameters.Clear()
+            If Trx_Cnx Is Nothing Then Cnx.Conn.Close()
         End If
-        Cnx.Dispose()
+        If Trx_Cnx Is Nothing Then Cnx.Dispose()
     End Sub
     Public Function Set_Already_Exists(Set_Name As String) As Boolean
         Dim Result As Integer = 0
@@ -71,7 +76,7 @@ Public Class Customizer_Loader
         Cnx.Dispose()
         Return (Result >= 1)
     End Function
-    Public Function Insert_New_Set(Set_Name As String) As Boolean
+    Public Function Insert_New_Set(Set_Name As String, Optional Replace As Boolean = False) As Boolean
         Dim Cnx As New SQL_Cls.SQL_Connectors(1)
         Dim Line As String
         Dim Result As Boolean = True
@@ -97,6 +102,7 @@ Public Class Customizer_Loader
             Try
                 Cnx.Trx = Cnx.Conn.BeginTransaction
                 Cnx.Cmd.Transaction = Cnx.Trx
+                If Replace Then Delete_Set(Set_Name, Cnx)
                 Dim Seperator As Integer
                 While Not CustomFile.EndOfStream
                     Line = CustomFile.ReadLine()
@@ -146,8 +152,7 @@ Public Class Customizer_Loader
 
         If Set_Already_Exists(Set_Name) Then
             If MsgBox("This Custom Set already Exists." & vbNewLine & vbNewLine & "Do you want to replace it ?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                Delete_Set(Set_Name)
-                Return Insert_New_Set(Set_Name)
+                Return Insert_New_Set(Set_Name, True)
             End If
         Else
             Return Insert_New_Set(Set_Name)
