@@ -121,7 +121,7 @@ Public Class Comm_Method
     ''' The reply comes back through the ReceivedBinaryMessage event, and a denied session comes
     ''' back through SessionDenied.
     ''' </summary>
-    Public Sub Run_Socket_Thread() Handles Thread_Socket.DoWork
+    Public Sub Run_Socket_Thread()
         Try
             Start_Time = Now
             ' When the services run on this machine the session opens against the local computer
