@@ -121,7 +121,7 @@ Public Class New_Color_Set
         Set_Buttons()
     End Sub
 
-    Private Sub Reset_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Reset_Click(sender As System.Object, e As System.EventArgs) Handles Reset.Click
         AM_Sel.BackColor = Color.Yellow
         PM_Sel.BackColor = Color.White
         SP_Sel.BackColor = Color.FromArgb(&HFFFFBE32)
