@@ -86,6 +86,16 @@ Public Class ZentazaConfigDialogTests
         Conn.Close()
     End Function
 
+    ''' <summary>Runs Text on the local store (LCL_CONFIG's database).</summary>
+    Private Shared Sub Local_Sql(Text As String)
+        Dim Conn As SQLiteConnection = Nothing
+        Assert.True(Common_Module.Common.OpenConnection2(Conn, Common_Module.Common.Local_Config_DataBase, True, True))
+        Using Cmd As New SQLiteCommand(Text, Conn)
+            Cmd.ExecuteNonQuery()
+        End Using
+        Conn.Close()
+    End Sub
+
     Private Sub Answer(Fits As Func(Of Form, Boolean), Act As Action(Of Form))
         Answers.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(Fits, Act))
     End Sub
@@ -587,5 +597,88 @@ Public Class ZentazaConfigDialogTests
         Assert.Empty(Answers)
         Assert.Equal(4L, Sql("SELECT COUNT(*) FROM CMN_CONFIG WHERE ITEM IN ('ICON AM', 'ICON PM', 'ICON SP', 'ICON HS') AND VALUECHAR = '' AND KEEP = 'Y'"))
         Assert.Equal("N", Sql("SELECT KEEP FROM CMN_CONFIG WHERE ITEM = 'ICON PRN'"))
+    End Sub
+
+    <Fact>
+    Public Sub Socket_Test_Runs_Its_Worker_Once_Per_Click()
+        Dim Runs As Integer
+        Answer(Of Comm_Method)(Sub(D)
+                                   D.Try_Socket.PerformClick()
+                                   Pump_Until(Function() D.Socket_Result.Text.Length > 0)
+                                   ' The handlers DoWork runs (Mono's BackgroundWorker keeps them in its DoWork field).
+                                   Runs = CType(GetType(System.ComponentModel.BackgroundWorker).GetField("DoWork", BindingFlags.NonPublic Or BindingFlags.Instance).
+                                                GetValue(D.Thread_Socket), [Delegate]).GetInvocationList.Length
+                                   D.Button5.PerformClick()
+                               End Sub)
+        F.SwitchWebServiceProviderToolStripMenuItem.PerformClick()
+        Assert.Empty(Answers)
+        Assert.Equal(1, Runs)
+    End Sub
+
+    <Fact>
+    Public Sub Resetting_The_Zentaza_Intake_Set_Keeps_A_Renamed_Set()
+        ' The pharmacy renamed the built-in set: the reset lays a new Zentaza set beside it.
+        Sql("UPDATE INT_TIMES SET VALUECHAR = 'Clinic19' WHERE ITEM = 'INTAKE NAME' AND VALUECHAR = 'Zentaza'")
+        Try
+            Message("Intake Time Reset")
+            Common_Module.Reset_Zentaza_Int_Time_Click(Nothing, Nothing)
+            Assert.Empty(Answers)
+            Assert.Equal(1L, Sql("SELECT COUNT(*) FROM INT_TIMES WHERE ITEM = 'INTAKE NAME' AND VALUECHAR = 'Clinic19'"))
+            Assert.Equal(1L, Sql("SELECT COUNT(*) FROM INT_TIMES WHERE ITEM = 'INTAKE NAME' AND VALUECHAR = 'Zentaza'"))
+        Finally
+            Sql("DELETE FROM INT_TIMES WHERE VALUEINT = (SELECT * FROM (SELECT VALUEINT FROM INT_TIMES WHERE ITEM = 'INTAKE NAME' AND VALUECHAR = 'Zentaza') T)")
+            Sql("UPDATE INT_TIMES SET VALUECHAR = 'Zentaza' WHERE ITEM = 'INTAKE NAME' AND VALUECHAR = 'Clinic19'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Replacing_A_Custom_Set_With_One_That_Fails_To_Load_Keeps_The_Old_Set()
+        Dim Name As String = "Replaced Set 19"
+        Dim Line As String = "(0,""TOP"",""FILE_ID"",""Barcode"",""Arial"",""Regular"",10,5,5,100,""LEFT"","""")"
+        Sql("INSERT INTO SETS (SET_NO, SET_NAME) VALUES (9919, @VALUE)", Name, "DISPCUST")
+        Sql("INSERT INTO CUSTOMSET (SET_NO,SECTION,INFO,FORMAT,FONTNAME,FONTSTYLE,FONTSIZE,LOC_X,LOC_Y,MAX_WIDTH,JUSTIFY,TEXT) VALUES " & Line.Replace("(0,", "(9919,").Replace("""", "'"), "", "DISPCUST")
+        ' The new set's second line holds two values only, so the table refuses it.
+        File.WriteAllText(Global.Common.SQL_Cls.DataDir & "\CustomInstr.txt", Line & vbLf & "(0,""TOP"")" & vbLf)
+        Try
+            Message("already Exists", "Yes")
+            Using D As New Customizer_Loader
+                Assert.False(D.Do_Apply_Customization(Name))
+            End Using
+            Assert.Empty(Answers)
+            Assert.Equal(1L, Sql("SELECT COUNT(*) FROM SETS WHERE SET_NAME = @VALUE", Name, "DISPCUST"))
+            Assert.Equal(1L, Sql("SELECT COUNT(*) FROM CUSTOMSET WHERE SET_NO = 9919", "", "DISPCUST"))
+        Finally
+            Sql("DELETE FROM CUSTOMSET WHERE SET_NO = 9919", "", "DISPCUST")
+            Sql("DELETE FROM SETS WHERE SET_NAME = @VALUE", Name, "DISPCUST")
+            File.Delete(Global.Common.SQL_Cls.DataDir & "\CustomInstr.txt")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub A_Workstation_Save_That_Fails_Keeps_The_Stored_Settings()
+        Dim Before As String = F.Patient_Photo_Dir.Text
+        F.Patient_Photo_Dir.Text = "/tmp/photos-19a"
+        Main_Module.Save_Local_Config()
+        F.Patient_Photo_Dir.Text = "/tmp/photos-19b"
+        ' The local store refuses one row, as it does when its file is locked or the disk is full.
+        Local_Sql("CREATE TRIGGER Refuse_19 BEFORE INSERT ON LCL_CONFIG WHEN NEW.ITEM = 'COMM FOLDER' BEGIN SELECT RAISE(ABORT, 'refused'); END")
+        Try
+            Main_Module.Save_Local_Config()
+        Finally
+            Local_Sql("DROP TRIGGER Refuse_19")
+        End Try
+        Assert.Equal("/tmp/photos-19a", Local_Value("PHOTO DIR", "VALUECHAR"))
+        F.Patient_Photo_Dir.Text = Before
+        Main_Module.Save_Local_Config()
+    End Sub
+
+    <Fact>
+    Public Sub New_Colour_Set_Reset_Values_Puts_Back_The_Opening_Colours()
+        Using D As New New_Color_Set
+            D.Show()
+            D.AM_Sel.BackColor = Color.Red
+            D.Reset.PerformClick()
+            Assert.Equal(Color.Yellow, D.AM_Sel.BackColor)
+        End Using
     End Sub
 End Class
