@@ -30,6 +30,10 @@ Partial Public Class SQL_Cls
             Dim SQL As New SQL_Connectors(1)
             If OpenConnection2(SQL.Conn, History_DataBase, True, False) Then
                 SQL.Cmd = SQL.Conn.CreateCommand
+                ' The named lock, held from the MAX read to the insert, makes workstations that log
+                ' at the same moment take their CHANGE_IDs one after the other.
+                SQL.Cmd.CommandText = "DO GET_LOCK('MANUAL_LOG', 10)"
+                SQL.Cmd.ExecuteNonQuery()
 
                 SQL.Cmd.CommandText = "SELECT MAX(CHANGE_ID) FROM MANUAL_LOG"
                 Try
@@ -72,6 +76,8 @@ Partial Public Class SQL_Cls
                         Log_ID = -1
                     End Try
                 End If
+                SQL.Cmd.CommandText = "DO RELEASE_LOCK('MANUAL_LOG')"
+                SQL.Cmd.ExecuteNonQuery()
                 SQL.Conn.Close()
             End If
             SQL.Dispose()

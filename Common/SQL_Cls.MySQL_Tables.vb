@@ -165,11 +165,13 @@ Partial Public Class SQL_Cls
             ' With no key present, the removal steps are skipped and only the add runs.
             Dim Key_Cnt As Integer = CInt(MySQL.Cmd.ExecuteScalar)
             Dim Drops As New List(Of String)
+            Dim Restores As String = ""
             If Key_Cnt > 0 Then
                 ' AUTO_INCREMENT columns are redefined first because MySQL refuses to drop a key
-                ' that still holds an auto-increment column. MODIFY with only the data type drops
-                ' every attribute not restated, AUTO_INCREMENT among them.
-                MySQL.Cmd.CommandText = "select data_type, column_name from information_schema.columns"
+                ' that still holds an auto-increment column. MODIFY with the full column type
+                ' (UNSIGNED included) and NOT NULL drops only AUTO_INCREMENT, which the new key
+                ' puts back when the column leads it (MySQL wants it first in a key).
+                MySQL.Cmd.CommandText = "select column_type, column_name from information_schema.columns"
                 MySQL.Cmd.CommandText &= " where table_schema = @DB"
                 MySQL.Cmd.CommandText &= " and table_name = @TB"
                 MySQL.Cmd.CommandText &= " And column_key = 'PRI'"
@@ -177,7 +179,8 @@ Partial Public Class SQL_Cls
                 Try
                     MySQL.Rdr = MySQL.Cmd.ExecuteReader
                     Do While MySQL.Rdr.Read
-                        Drops.Add("ALTER TABLE " & Key_Info.Tb_Name & " MODIFY " & MySQL.Rdr(1).ToString & " " & MySQL.Rdr(0).ToString)
+                        Drops.Add("ALTER TABLE " & Key_Info.Tb_Name & " MODIFY " & MySQL.Rdr(1).ToString & " " & MySQL.Rdr(0).ToString & " NOT NULL")
+                        If Key_Info.Fields.Take(1).Contains(MySQL.Rdr(1).ToString, StringComparer.OrdinalIgnoreCase) Then Restores &= ", MODIFY " & MySQL.Rdr(1).ToString & " " & MySQL.Rdr(0).ToString & " NOT NULL AUTO_INCREMENT"
                     Loop
                     MySQL.Rdr.Close()
                 Catch ex As Exception
@@ -213,7 +216,7 @@ Partial Public Class SQL_Cls
                 Primary_Key &= ")"
 
                 Try
-                    MySQL.Cmd.CommandText = "ALTER TABLE " & Key_Info.Tb_Name & " ADD PRIMARY KEY " & Primary_Key
+                    MySQL.Cmd.CommandText = "ALTER TABLE " & Key_Info.Tb_Name & " ADD PRIMARY KEY " & Primary_Key & Restores
                     MySQL.Cmd.ExecuteNonQuery()
                 Catch ex As Exception
                     Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, MySQL.Cmd.CommandText, ex.Message)

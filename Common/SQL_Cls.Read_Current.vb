@@ -412,7 +412,10 @@ Fast_Read:
                 MySQL_Connectors.Cmd = MySQL_Connectors.Conn.CreateCommand
                 ' The next CHANGE_ID is the current maximum plus one; for example, a maximum of 41
                 ' gives 42. On an empty table MAX returns NULL, CInt throws, and the Catch starts
-                ' the numbering at 1.
+                ' the numbering at 1. The named lock, held from the MAX read to the insert, makes
+                ' workstations that log at the same moment take their CHANGE_IDs in turn.
+                MySQL_Connectors.Cmd.CommandText = "DO GET_LOCK('MANUAL_LOG', 10)"
+                MySQL_Connectors.Cmd.ExecuteNonQuery()
                 MySQL_Connectors.Cmd.CommandText = "SELECT MAX(CHANGE_ID) FROM MANUAL_LOG"
                 Try
                     ID = CInt(MySQL_Connectors.Cmd.ExecuteScalar) + 1
@@ -443,6 +446,8 @@ Fast_Read:
                     Send_Error(MethodBase.GetCurrentMethod.Name, MySQL_Connectors.Cmd.CommandText, ex.Message)
                     ID = -1
                 End Try
+                MySQL_Connectors.Cmd.CommandText = "DO RELEASE_LOCK('MANUAL_LOG')"
+                MySQL_Connectors.Cmd.ExecuteNonQuery()
                 MySQL_Connectors.Conn.Close()
             End If
             MySQL_Connectors.Dispose()

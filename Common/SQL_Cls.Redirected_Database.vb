@@ -155,7 +155,7 @@ Create_Prescribers:
             End If
         Catch ex As Exception
             Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, Conn.Cmd.CommandText, ex.Message)
-            Conn.Trx.Rollback()
+            If Conn.Trx IsNot Nothing Then Conn.Trx.Rollback()
         End Try
         Conn.Conn.Close()
 

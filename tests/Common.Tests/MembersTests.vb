@@ -96,6 +96,46 @@ Public Class MembersTests
     End Sub
 
     <Fact>
+    Public Sub Prescribers_From_Meds_Without_A_Prescriber_Column_Are_Not_Taken()
+        ' The MEDS read fails before any transaction is begun.
+        With_Scratch_Base("ZT_MEMBERS_PRESC",
+            Sub(Cls)
+                Cls.Config_DataBase = "ZT_MEMBERS_PRESC"
+                Cls.Transfer_Prescribers_Config()
+                Assert.Empty(Zentaza.TestSupport.Query("SELECT ITEM FROM ZT_MEMBERS_PRESC.PRESCRIBERS"))
+            End Sub,
+            "CREATE TABLE ZT_MEMBERS_PRESC.MEDS (NAME VARCHAR(50))",
+            "CREATE TABLE ZT_MEMBERS_PRESC.PRESCRIBERS (ITEM VARCHAR(50), VALUECHAR VARCHAR(200), VALUEINT INT)")
+    End Sub
+
+    <Fact>
+    Public Sub Rebuilt_Key_Keeps_An_Unsigned_Generated_Id()
+        With_Scratch_Base("ZT_MEMBERS_KEY",
+            Sub(Cls)
+                Dim Key As New Non_SQL.Primary_Key_Struc With {.DB_Name = "ZT_MEMBERS_KEY", .Tb_Name = "LOG", .Fields = New List(Of String) From {"ID", "NAME"}}
+                Assert.Empty(Cls.MySQL_Set_Primary_Key(Key))
+                Zentaza.TestSupport.Query("INSERT INTO ZT_MEMBERS_KEY.LOG (NAME) VALUES ('B')")
+                Assert.Equal({"1|A", "2|B"}, Zentaza.TestSupport.Query("SELECT CONCAT_WS('|', ID, NAME) FROM ZT_MEMBERS_KEY.LOG ORDER BY ID").ToArray)
+                Assert.Equal("int(10) unsigned", Zentaza.TestSupport.Query("SELECT COLUMN_TYPE FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = 'ZT_MEMBERS_KEY' AND COLUMN_NAME = 'ID'").Single)
+            End Sub,
+            "CREATE TABLE ZT_MEMBERS_KEY.LOG (ID INT UNSIGNED NOT NULL AUTO_INCREMENT PRIMARY KEY, NAME VARCHAR(10) NOT NULL)",
+            "INSERT INTO ZT_MEMBERS_KEY.LOG (NAME) VALUES ('A')")
+    End Sub
+
+    <Fact>
+    Public Sub Log_Headers_Saved_At_Once_Get_Their_Own_Change_Ids()
+        ' Workstations saving changes of different patients at the same moment.
+        With_Scratch_Base("ZT_MEMBERS_LOG",
+            Sub(Cls)
+                Dim Ids As New Concurrent.ConcurrentBag(Of Integer)
+                Threading.Tasks.Parallel.For(1, 41, New Threading.Tasks.ParallelOptions With {.MaxDegreeOfParallelism = 4},
+                    Sub(I) Ids.Add(If(I Mod 2 = 0, Cls.Insert_Log(I, "P" & I, "TESTER", True, "TEST"), Cls.Insert_Log_Reuse(I, "P" & I, "TESTER", True, "TEST"))))
+                Assert.Equal(Enumerable.Range(1, 40), Ids.OrderBy(Function(X) X))
+            End Sub,
+            "CREATE TABLE ZT_MEMBERS_LOG.MANUAL_LOG (CHANGE_ID INT PRIMARY KEY, IDNO INT, USERID VARCHAR(50), PC_NAME VARCHAR(50), PATIENT_NAME VARCHAR(100), SOURCE VARCHAR(50), TSTMP DATETIME)")
+    End Sub
+
+    <Fact>
     Public Sub Languages_Carry_Cultures()
         Dim Fr = Cmn.Language_List.First(Function(L) L.Abbrev = "FR")
         Assert.Equal("French", Fr.Full)
