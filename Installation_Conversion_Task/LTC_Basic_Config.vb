@@ -13,12 +13,15 @@ Public Class LTC_Basic_Config : Inherits Form
 
             ODBC_Connector.Cmd.Transaction = ODBC_Connector.Trx
 
-            ' PHARMDEA is cleared here, and this dialog never writes it back.
-            ODBC_Connector.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM IN ('PHARMNAME','PHARMADR1','PHARMADR2','PHARMCITY','PHARMSTATE','PHARMZIP','PHARMPHONE','PHARMFAX','PHARMDEA','PHARMACIST','PHARM_EMAIL')"
+            ' PHARMDEA has no field here, so its stored row is left as it is.
+            ODBC_Connector.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM IN ('PHARMNAME','PHARMADR1','PHARMADR2','PHARMCITY','PHARMSTATE','PHARMZIP','PHARMPHONE','PHARMFAX','PHARMACIST','PHARM_EMAIL')"
             ODBC_Connector.Cmd.ExecuteNonQuery()
-            ' Only the eMAR ID row whose value equals the current text is removed. Other FACILITY
-            ' EMAR ID rows remain, which is why Load reads a list and shows only its first item.
-            ODBC_Connector.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM = 'FACILITY EMAR ID' AND VALUECHAR = '" & Facility_Emar_ID.Text.Replace("'", "''") & "'"
+            ' The eMAR ID row shown at load (the first one) and any row equal to the current text are
+            ' removed, so the save replaces or clears the shown ID. Other FACILITY EMAR ID rows remain,
+            ' which is why Load reads a list and shows only its first item.
+            ODBC_Connector.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM = 'FACILITY EMAR ID' AND VALUECHAR IN (@SHOWN, @VAL)"
+            ODBC_Connector.Cmd.Parameters.AddWithValue("@SHOWN", If(UAC_Module.Config.Common.Facility_EMAR_ID.Count > 0, UAC_Module.Config.Common.Facility_EMAR_ID.Item(0), ""))
+            ODBC_Connector.Cmd.Parameters.AddWithValue("@VAL", Facility_Emar_ID.Text)
             ODBC_Connector.Cmd.ExecuteNonQuery()
             ODBC_Connector.Cmd.CommandText = "INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PHARMNAME','" & Me.Dflt_ph_name.Text.Replace("'", "''") & "',0,'N')"
             ODBC_Connector.Cmd.ExecuteNonQuery()

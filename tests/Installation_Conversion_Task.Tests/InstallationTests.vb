@@ -156,6 +156,42 @@ Public Class InstallationTests
     End Sub
 
     <Fact>
+    Public Sub LTC_Basic_Config_Keeps_The_Stored_DEA()
+        Lay_Config_Row("PHARMDEA", "AB1234563")
+        Save_LTC_Pharmacy("")
+        Assert.Equal({"AB1234563"}, Query("SELECT VALUECHAR FROM dispcfg_zt22.CMN_CONFIG WHERE ITEM = 'PHARMDEA'"))
+    End Sub
+
+    <Fact>
+    Public Sub LTC_Basic_Config_Replaces_Or_Clears_The_Shown_Facility_eMAR_ID()
+        Lay_Config_Row("FACILITY EMAR ID", "11111111-2222-3333-4444-555555555555")
+        For Each ID In {"aaaaaaaa-bbbb-cccc-dddd-eeeeeeeeeeee", ""}
+            Save_LTC_Pharmacy(ID)
+            Assert.Equal(If(ID = "", New String() {}, {ID}), Query("SELECT VALUECHAR FROM dispcfg_zt22.CMN_CONFIG WHERE ITEM = 'FACILITY EMAR ID'"))
+        Next
+    End Sub
+
+    ''' <summary>The configuration databases made, with a CMN_CONFIG row Item holding Value.</summary>
+    Private Shared Sub Lay_Config_Row(Item As String, Value As String)
+        UAC_Module.Common.Create_Databases()
+        UAC_Module.Common.Validate_Config_DB(False)
+        Query("INSERT INTO dispcfg_zt22.CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('" & Item & "','" & Value & "',0,'N')")
+    End Sub
+
+    ''' <summary>LTC_Basic_Config opened on the stored configuration, filled in with eMAR ID ID and saved.</summary>
+    Private Shared Sub Save_LTC_Pharmacy(ID As String)
+        UAC_Module.Config.Common = UAC_Module.Common.Exec_Load_Config(False, True, False, False).Common
+        Using F As New LTC_Basic_Config
+            F.Show()
+            F.Dflt_ph_name.Text = "Care Home Pharmacy" : F.Dflt_Ph_Adr1.Text = "12 Elm Street" : F.Dflt_ph_City.Text = "Salem"
+            F.Dflt_Ph_State.SelectedIndex = 1 : F.Dflt_ph_Zip.Text = "97301" : F.Dflt_Ph_Phone.Text = "5035550123"
+            F.Pharmacist.Text = "Ann Smith" : F.Dflt_Ph_Email.Text = "rx@carehome.com" : F.Facility_Emar_ID.Text = ID
+            Assert.True(F.Button1.Enabled)
+            F.Button1.PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LTC_Install_Runs_In_The_LTC_DataDir_And_Makes_The_LTC_Databases()
         ' LTC mode takes CommonApplicationData\Zentaza_LTC, as scripts/env.sh lays it; its saved login is put back after
         Dim Saved_Programs As String = SQL_Cls.ProgramDir
