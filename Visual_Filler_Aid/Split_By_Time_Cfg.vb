@@ -30,14 +30,21 @@ Public Class Split_By_Time_Cfg
             SQL_Item.Cmd = SQL_Item.Conn.CreateCommand
             SQL_Item.Trx = SQL_Item.Conn.BeginTransaction
             SQL_Item.Cmd.Transaction = SQL_Item.Trx
-            ' Deleting first keeps a single PTL_MOT row when the setting is saved repeatedly.
+            ' Deleting first keeps a single PTL_MOT row when the setting is saved repeatedly. The
+            ' DELETE and the INSERT are committed together, so a failed INSERT keeps the stored row.
             SQL_Item.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM = 'PTL_MOT'"
+            Try
             SQL_Item.Cmd.ExecuteNonQuery()
-            SQL_Item.Trx.Commit()
             ' Stores the list index as VALUEINT, so the order of the MOT_Cfg items defines what
             ' the saved value means.
             SQL_Item.Cmd.CommandText = "INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PTL_MOT',''," & MOT_Cfg.SelectedIndex.ToString & ",'Y')"
             SQL_Item.Cmd.ExecuteNonQuery()
+            SQL_Item.Trx.Commit()
+            Catch ex As Exception
+                SQL_Item.Trx.Rollback()
+                SQL_Item.Dispose()
+                Throw
+            End Try
             SQL_Item.Conn.Close()
         End If
         SQL_Item.Dispose()

@@ -386,6 +386,22 @@ Public Class VisualFillerAidTests
     End Sub
 
     <Fact>
+    Public Sub Split_By_Time_Setting_Stays_When_Its_Save_Fails()
+        Dim Saved = Hist("SELECT VALUEINT FROM CMN_CONFIG WHERE ITEM = 'PTL_MOT'", "DISPCFG")
+        Hist("DELETE FROM CMN_CONFIG WHERE ITEM = 'PTL_MOT'; INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PTL_MOT','',1,'Y')", "DISPCFG")
+        Hist("CREATE TRIGGER VFA_TEST_NO_PTL_MOT BEFORE INSERT ON CMN_CONFIG FOR EACH ROW IF NEW.ITEM = 'PTL_MOT' THEN SIGNAL SQLSTATE '45000'; END IF", "DISPCFG")
+        Try
+            Using Cfg As New Zentaza.Split_By_Time_Cfg
+                Assert.ThrowsAny(Of Exception)(Sub() Cfg.Save_Config())
+            End Using
+            Assert.Equal(1, CInt(Hist("SELECT VALUEINT FROM CMN_CONFIG WHERE ITEM = 'PTL_MOT'", "DISPCFG")))
+        Finally
+            Hist("DROP TRIGGER VFA_TEST_NO_PTL_MOT", "DISPCFG")
+            Hist("DELETE FROM CMN_CONFIG WHERE ITEM = 'PTL_MOT'" & If(Saved Is Nothing, "", "; INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PTL_MOT',''," & CInt(Saved) & ",'Y')"), "DISPCFG")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub A_Form_That_Goes_In_No_Pack_Is_Left_Out_Even_Repeated()
         Add_Label("2014-01-10 10:00:00.40", "VFATEST8, KIM", 28, "M801,ASPIRIN,TAB,81MG,28,TAKE ONE DAILY,DR WHO,1;0;0;0,00000000001,2",
                   "M802,VENTOLIN,INHALER,100MCG,1,TWO PUFFS,DR WHO,1;0;0;0,00000000007,2", "M802,VENTOLIN,INHALER,100MCG,1,TWO PUFFS,DR WHO,1;0;0;0,00000000007,2")
