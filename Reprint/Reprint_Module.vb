@@ -341,7 +341,7 @@ Module Reprint_Module
         If Common.OpenConnection2(SQL_Conn1.Conn, DB_To_Use, True, True) = True Then
             For DG_Line_INDEX = 0 To Reprint.DataGridView2.SelectedRows.Count - 1
                 SQL_Conn1.Cmd.CommandText = "SELECT DATA FROM HIST_FILEDATA_ROOT T1, HIST_FILEDATA T2 "
-                SQL_Conn1.Cmd.CommandText += " WHERE T1.FILE_SEQ = T2.FILE_SEQ "
+                SQL_Conn1.Cmd.CommandText += " WHERE T1.FILE_SEQ = T2.FILE_SEQ  AND DATA <> ''"
                 SQL_Conn1.Cmd.CommandText += "  AND  T1.FILENAME = '" + Reprint.DataGridView2.SelectedRows(DG_Line_INDEX).Cells(6).Value.ToString.Replace("'", "''") + "'"
                 SQL_Conn1.Cmd.CommandText += " ORDER BY SEQ"
 

@@ -166,6 +166,14 @@ Public Class ReprintTests
     End Sub
 
     <Fact>
+    Public Sub MAR_Reprint_Skips_The_Empty_Lines_Of_The_Stored_File()
+        Hist("INSERT INTO HIST_FILEDATA (FILE_SEQ, SEQ, DATA) VALUES (990101, 4, '')")
+        Select_Only("RPTEST, JOHN")
+        F.MAR_Button.PerformClick()
+        Assert.Equal(String.Join(vbCrLf, {"F1001,RPTEST,JOHN", "T MAR", "IRPTEST_F1.TXT|" & T1, M1, M2, ""}), Request("DSPREPRINT.TXT"))
+    End Sub
+
+    <Fact>
     Public Sub Remove_Deletes_The_Pack_From_The_Seven_History_Tables()
         Select_Only("RPTEST, JOHN")
         F.RemoveEntryToolStripMenuItem.PerformClick()
