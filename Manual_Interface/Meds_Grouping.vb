@@ -442,13 +442,14 @@ Close_Form:
                 ' Labels change only when the row has more than one '##' piece. A PRN slot gets
                 ' "(PRN)" appended, and any other slot gets a 1-based prefix: slot 0 shows "(1)
                 ' Name". Only white items take the per-slot ListBox_Color, so warning colors stay
-                ' visible.
+                ' visible. Slot 0 stays white: entry 0 is no slot color, and the hover handlers let only
+                ' white and entries 1 to 7 be dragged.
                 If Int_Times_L2.Length > 1 Then 'prefix only if there are PRNs or if intake_times are enough to explain the number ofsplits
                     If Int_Times_L2(I).Contains("PRN") Then
                         My_Med_Name &= "(PRN)"
                     ElseIf BackGround_Color = Color.White Then
                         My_Med_Name = "(" & (I + 1).ToString & ") " & My_Med_Name
-                        BackGround_Color = ListBox_Color(I) 'try to differentiate between intake times
+                        If I > 0 Then BackGround_Color = ListBox_Color(I) 'try to differentiate between intake times
                     Else
                         My_Med_Name = "(" & (I + 1).ToString & ") " & My_Med_Name
                     End If

@@ -300,6 +300,24 @@ Public Class PatientEditingTests
     End Sub
 
     <Fact>
+    Public Sub Med_Grouping_Lets_Each_Numbered_Slot_Of_A_Med_Be_Dragged()
+        SA("UPDATE MEDS SET INTAKE_TIME = '1##2;0##0;0##0;0##0', INSTRUCTIONS = 'TAKE ONE##TAKE TWO', SPC_PROCESS = 'STD|STD' WHERE IDNO = 99201")
+        Start()
+        Dim Cursors_Shown As New List(Of String)
+        Dialog_Actions("Meds_Grouping") = Sub(Dlg)
+                                              Dim G = CType(Dlg, Zentaza.Meds_Grouping)
+                                              For Each Item As ListViewItem In G.STD_Lv.Items    ' the mouse rests on each slot
+                                                  GetType(ListView).GetMethod("OnItemMouseHover", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                                                      Invoke(G.STD_Lv, {New ListViewItemMouseHoverEventArgs(Item)})
+                                                  Cursors_Shown.Add(Item.Text & If(G.STD_Lv.Cursor Is Cursors.Hand, " Hand", " No"))
+                                              Next
+                                              G.Cancel_Button.PerformClick()
+                                          End Sub
+        Edit_Patient("MIEDITA", Sub(P) P.Int_Time_Cust.PerformClick())
+        Assert.Equal({"(1) MIDRUGA Hand", "(2) MIDRUGA Hand"}, Cursors_Shown.OrderBy(Function(S) S))
+    End Sub
+
+    <Fact>
     Public Sub Groups_Of_Two_Intake_Times_Are_Saved_From_The_Open_Patient()
         ' a second medication in group GR1, the groups on two intake-time sets
         SA("INSERT INTO MEDS (IDNO, PILL_NO, RXNO, NDC, NAME, DESCRIPTION, DRUG_FORM, INTAKE_TIME, INSTRUCTIONS, REPEATABILITY, ON_HOLD, PROFILE_ONLY, MANUAL_INPUT, SPC_PROCESS, START_DATE, END_DATE) VALUES " &
