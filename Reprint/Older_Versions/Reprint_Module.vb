@@ -337,7 +337,7 @@ Module Reprint_Module
             For i = 0 To Reprint.DataGridView2.SelectedRows.Count - 1
                 'Position on next patient file
                 Conn.Cmd.CommandText = "SELECT DATA FROM HIST_FILEDATA_ROOT T1, HIST_FILEDATA T2 "
-                Conn.Cmd.CommandText &= " WHERE T1.FILE_SEQ = T2.FILE_SEQ "
+                Conn.Cmd.CommandText &= " WHERE T1.FILE_SEQ = T2.FILE_SEQ  AND DATA <> ''"
                 Conn.Cmd.CommandText &= "  AND  T1.FILENAME = '" & Reprint.DataGridView2.SelectedRows(i).Cells(6).Value.ToString.Replace("'", "''") & "'"
                 Conn.Cmd.CommandText &= " ORDER BY SEQ"
                 Conn.Rdr = Conn.Cmd.ExecuteReader
@@ -537,7 +537,7 @@ Module Reprint_Module
                     mcount = 0
                     'Position on next patient file
                     Conn.Cmd.CommandText = "SELECT DATA FROM HIST_FILEDATA_ROOT T1, HIST_FILEDATA T2 "
-                    Conn.Cmd.CommandText &= " WHERE T1.FILE_SEQ = T2.FILE_SEQ "
+                    Conn.Cmd.CommandText &= " WHERE T1.FILE_SEQ = T2.FILE_SEQ  AND DATA <> ''"
                     Conn.Cmd.CommandText &= "  AND  T1.FILENAME = '" & Reprint.DataGridView2.SelectedRows(i).Cells(6).Value.ToString.Replace("'", "''") & "'"
                     Conn.Cmd.CommandText &= " ORDER BY SEQ"
                     Conn.Rdr = Conn.Cmd.ExecuteReader
