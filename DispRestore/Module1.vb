@@ -40,23 +40,27 @@ Module Module1
     ''' Runs on the worker thread and restores the single file described by DB, Table, Engine and
     ''' FI. The caller's loop waits for the worker before it changes those fields, so they stay
     ''' fixed for the whole run. Base_Total_Time is reset so the estimate for this file starts
-    ''' fresh.
+    ''' fresh. The dialog comes as the argument: on this thread Restore_Dialog would be another,
+    ''' hidden instance (a default form instance is per thread).
     ''' </summary>
-    Public Sub Doit() Handles D.DoWork
+    Public Sub Doit(sender As Object, e As DoWorkEventArgs) Handles D.DoWork
+        Dim Dialog As Restore_Dialog = CType(e.Argument, Restore_Dialog)
         Base_Total_Time = 0
         Restore_Detail1.DB = DB
         Restore_Detail1.Engine = Engine
         Restore_Detail1.Table = Table
-        Restore_Detail1.Rowcount = Restore_Dialog.Restore_Backup_File(DB, Table, Engine, SQL_Cls.DataDir + "\Restore")
+        Restore_Detail1.Rowcount = Dialog.Restore_Backup_File(DB, Table, Engine, SQL_Cls.DataDir + "\Restore")
 
         Restore_Details_List.Add(Restore_Detail1)
 
         ' EXTRACT.LOG is emptied at the start of each restore, so these are only this run's
-        ' extraction errors. They are copied into the grid after every file.
+        ' extraction errors. They are copied into the grid after every file, on the dialog's thread
+        ' (BeginInvoke: the restore loop waits for this worker without always pumping messages).
         If My.Computer.FileSystem.FileExists(SQL_Cls.DataDir + "\EXTRACT.LOG") Then
             Dim SR As New StreamReader(SQL_Cls.DataDir + "\EXTRACT.LOG")
             While SR.EndOfStream = False
-                Restore_Dialog.Restore_Error.Rows.Add(SR.ReadLine)
+                Dim Line As String = SR.ReadLine
+                Dialog.BeginInvoke(Sub() Dialog.Restore_Error.Rows.Add(Line))
             End While
             SR.Close()
             SR.Dispose()
@@ -144,7 +148,7 @@ Module Module1
                 Common.DoEvents()
                 ' This returns at once. The wait at the top of the next pass holds the loop until
                 ' this file is done.
-                D.RunWorkerAsync()
+                D.RunWorkerAsync(Restore_Dialog)
 
             Catch ex As Exception
                 Restore_Dialog.Restore_Error.Visible = True

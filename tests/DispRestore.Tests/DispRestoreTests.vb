@@ -147,6 +147,30 @@ Public Class DispRestoreTests
     End Sub
 
     <Fact>
+    Public Sub Extract_Errors_Reach_The_Dialog_The_User_Sees()
+        Dim Restore_Dir As String = Global.Common.SQL_Cls.DataDir & "\Restore"
+        Directory.CreateDirectory(Restore_Dir)
+        For Each F As String In Directory.GetFiles(Restore_Dir) : File.Delete(F) : Next
+        ' A backup of a database this server has not: nothing is imported, the log is still read.
+        File.WriteAllText(Restore_Dir & "\NOSUCHDB-NOTABLE.MYSQLBKP", "--")
+        File.WriteAllText(Global.Common.SQL_Cls.DataDir & "\EXTRACT.LOG", "Zip entry damaged" & vbCrLf)
+        Dim Dialog As Restore_Dialog = DispRestore.My.MyProject.Forms.Restore_Dialog
+        Dim Handle As IntPtr = Dialog.Handle
+
+        Module1.Restore_All_Sql_Database_Backups(30, 65)
+        While Module1.D.IsBusy
+            Application.DoEvents() : Thread.Sleep(50)
+        End While
+        Application.DoEvents()
+
+        Dim Rows As List(Of String) = Dialog.Restore_Error.Rows.Cast(Of DataGridViewRow).Select(Function(R) CStr(R.Cells(0).Value)).ToList
+        DispRestore.My.MyProject.Forms.Restore_Dialog = Nothing
+        File.Delete(Restore_Dir & "\NOSUCHDB-NOTABLE.MYSQLBKP")
+        File.Delete(Global.Common.SQL_Cls.DataDir & "\EXTRACT.LOG")
+        Assert.Contains("Zip entry damaged", Rows)
+    End Sub
+
+    <Fact>
     Public Sub OK_Starts_DispBatch_From_ProgramDir()
         ' DispBatch as scripts/env.sh installs it: started by a path it can't resolve, it dies at
         ' once reading its own file version; started right, it is still up seconds later.
