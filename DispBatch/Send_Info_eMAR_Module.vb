@@ -136,6 +136,7 @@ Module Send_Info_eMAR_Module
             ' form.
             smtp.SendAsync(message, G)
         Catch smtpex As SmtpException
+            MsgBox("Error Sending info to Zentaza")
             message.Dispose()
             smtp.Dispose()
         Catch ex As Exception
