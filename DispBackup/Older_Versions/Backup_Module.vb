@@ -675,7 +675,8 @@ Module Backup_Module
             Form1.Backup_Success.Visible = True
 
         Catch ex As Exception
-            Common.Log_Backup_Detail("Error Backing Up the file :  " & Current_file & " - " & ex.Message, Bkup_Date)
+            Common.Log_Backup_Detail("Error Backing Up the file :  " & Dtl_BackupFile & " - " & ex.Message, Bkup_Date)
+            Form1.Backup_Error.Visible = True
             BKDBLayNo += 1
         End Try
 
