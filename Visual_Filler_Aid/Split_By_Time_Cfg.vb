@@ -34,12 +34,12 @@ Public Class Split_By_Time_Cfg
             ' DELETE and the INSERT are committed together, so a failed INSERT keeps the stored row.
             SQL_Item.Cmd.CommandText = "DELETE FROM CMN_CONFIG WHERE ITEM = 'PTL_MOT'"
             Try
-            SQL_Item.Cmd.ExecuteNonQuery()
-            ' Stores the list index as VALUEINT, so the order of the MOT_Cfg items defines what
-            ' the saved value means.
-            SQL_Item.Cmd.CommandText = "INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PTL_MOT',''," & MOT_Cfg.SelectedIndex.ToString & ",'Y')"
-            SQL_Item.Cmd.ExecuteNonQuery()
-            SQL_Item.Trx.Commit()
+                SQL_Item.Cmd.ExecuteNonQuery()
+                ' Stores the list index as VALUEINT, so the order of the MOT_Cfg items defines what
+                ' the saved value means.
+                SQL_Item.Cmd.CommandText = "INSERT INTO CMN_CONFIG (ITEM, VALUECHAR, VALUEINT, KEEP) VALUES ('PTL_MOT',''," & MOT_Cfg.SelectedIndex.ToString & ",'Y')"
+                SQL_Item.Cmd.ExecuteNonQuery()
+                SQL_Item.Trx.Commit()
             Catch ex As Exception
                 SQL_Item.Trx.Rollback()
                 SQL_Item.Dispose()
