@@ -274,14 +274,15 @@ Partial Public Class SQL_Cls
         If MySQL_Auth.Store_ID.Trim.Length > 0 And DB.Contains("_") = False Then DB = DB & "_" & MySQL_Auth.Store_ID
         If OpenConnection2(MySQL.Conn, DB, False, False) = True Then
             MySQL.Cmd = MySQL.Conn.CreateCommand
-            ' This count is not limited by schema, so a table of this name in any visible database
-            ' counts.
-            MySQL.Cmd.CommandText = "SELECT COUNT(*) FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = @TB"
+            ' Both counts are limited to the target database, so another store's table of this
+            ' name does not count.
+            MySQL.Cmd.CommandText = "SELECT COUNT(*) FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = @TB AND TABLE_SCHEMA = @DB"
             MySQL.Cmd.Parameters.AddWithValue("@TB", Table)
+            MySQL.Cmd.Parameters.AddWithValue("@DB", DB)
             MySQL_Column_Count = CInt(MySQL.Cmd.ExecuteScalar)
             If MySQL_Column_Count >= 1 Then
-                MySQL.Cmd.CommandText = "SELECT COUNT(*) FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = @TB AND COLUMN_NAME = @FIELD"
-                ' @TB, added above, is reused by this second query.
+                MySQL.Cmd.CommandText = "SELECT COUNT(*) FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = @TB AND TABLE_SCHEMA = @DB AND COLUMN_NAME = @FIELD"
+                ' @TB and @DB, added above, are reused by this second query.
                 MySQL.Cmd.Parameters.AddWithValue("@FIELD", New_Field)
                 Local_Column_Count = CInt(MySQL.Cmd.ExecuteScalar)
                 If Local_Column_Count = 0 Then

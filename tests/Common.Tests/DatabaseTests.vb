@@ -144,6 +144,21 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub Column_Rename_Is_Applied_Though_Another_Store_Has_The_New_Name()
+        With_Fresh_Install(
+            Sub(Cmn)
+                Query("CREATE DATABASE DISPCFG_ZT5")
+                Try
+                    Query("CREATE TABLE DISPCFG_ZT5.CFG_MGR (CFG_NAME VARCHAR(100))")
+                    Assert.Empty(Cmn.MySQL_Rename_Column("DISPCFG", "CFG_MGR", "NAME", "CFG_NAME", "VARCHAR(100) NOT NULL DEFAULT ''"))
+                    Assert.Equal({"0|MAIN CONFIG"}, Query("SELECT CONFIG_NO, CFG_NAME FROM DISPCFG_" & Store & ".CFG_MGR"))
+                Finally
+                    Query("DROP DATABASE DISPCFG_ZT5")
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Validate_All_Databases_Restores_A_Dropped_Table_And_Date_Column()
         With_Fresh_Install(
             Sub(Cmn)
