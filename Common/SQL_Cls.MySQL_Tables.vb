@@ -402,10 +402,10 @@ Partial Public Class SQL_Cls
                         If SqLite.Reader(4).ToString.Trim.Length > 0 Then Primary_Keys.Add(SqLite.Reader(0).ToString)
                         If SqLite.Reader(1).ToString.StartsWith("DATETIME") Or SqLite.Reader(1) = "DATE" Then
                             If SqLite.Reader(3).ToString.Trim.Length > 0 Then
-                                ' Defaults containing CURRENT, such as CURRENT_TIMESTAMP, are left
-                                ' unquoted so MySQL reads them as expressions. Other date defaults
-                                ' are quoted.
-                                If SqLite.Reader(3).ToString.ToUpper.Contains("CURRENT") Then
+                                ' Defaults containing CURRENT, such as CURRENT_TIMESTAMP, and NULL
+                                ' are left unquoted so MySQL reads them as expressions. Other date
+                                ' defaults are quoted.
+                                If SqLite.Reader(3).ToString.ToUpper.Contains("CURRENT") Or SqLite.Reader(3).ToString.Trim.ToUpper = "NULL" Then
                                     MySQL.Cmd.CommandText &= " DEFAULT " & SqLite.Reader(3).ToString
                                 Else
                                     MySQL.Cmd.CommandText &= " DEFAULT '" & SqLite.Reader(3).ToString & "'"

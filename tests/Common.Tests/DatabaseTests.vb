@@ -159,6 +159,16 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub Date_Columns_With_A_NULL_Default_Are_Created_Nullable()
+        With_Fresh_Install(
+            Sub(Cmn)
+                Lite_Rows("DISPDDL.DB3", "INSERT INTO DDL_DEF VALUES ('ZENTAZASA', 'ZT_DATES', 'MYSQL', 'SEEN', 'DATETIME', 2, 'NULL', ''), ('ZENTAZASA', 'ZT_DATES', 'MYSQL', 'DAY', 'DATE', 0, 'NULL', '')")
+                Assert.Empty(Cmn.Create_MySQL_Table("ZENTAZASA", "ZT_DATES"))
+                Assert.Equal({"SEEN|datetime(2)|YES|NULL", "DAY|date|YES|NULL"}, Query("SELECT COLUMN_NAME, COLUMN_TYPE, IS_NULLABLE, COLUMN_DEFAULT FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = 'zentazasa_" & Store.ToLower & "' AND TABLE_NAME = 'ZT_DATES' ORDER BY ORDINAL_POSITION"))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Validate_All_Databases_Restores_A_Dropped_Table_And_Date_Column()
         With_Fresh_Install(
             Sub(Cmn)
