@@ -337,9 +337,10 @@ Partial Public Class SQL_Cls
                             End If
                         End If
                     Catch ex As Exception
-                        ' Failures in the type-change steps are logged or ignored and leave
-                        ' Return_Msg unchanged, so later steps still run.
+                        ' Failures in the type-change steps are logged and returned in
+                        ' Return_Msg, and later steps still run.
                         Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, Conns.Cmd.CommandText, ex.Message)
+                        Return_Msg = "Error Modifying Field:" & Field & " in table:" & Table & " : " & ex.Message
                     End Try
                 End If
                 ' Only an exact FLOAT target converts an existing integer column.
@@ -352,6 +353,7 @@ Partial Public Class SQL_Cls
                         Conns.Cmd.ExecuteNonQuery()
                     Catch ex As Exception
                         Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, Conns.Cmd.CommandText, ex.Message)
+                        Return_Msg = "Error Modifying Field:" & Field & " in table:" & Table & " : " & ex.Message
                     End Try
                 End If
                 If OK = True And Curr_Fld_Type.Contains("VARCHAR") And Type.ToUpper.Contains("DATETIME") Then
@@ -364,7 +366,8 @@ Partial Public Class SQL_Cls
                         End If
                         Conns.Cmd.ExecuteNonQuery()
                     Catch ex As Exception
-
+                        Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, Conns.Cmd.CommandText, ex.Message)
+                        Return_Msg = "Error Modifying Field:" & Field & " in table:" & Table & " : " & ex.Message
                     End Try
                 End If
                 ' This is only done if a different precision is needed
@@ -378,7 +381,8 @@ Partial Public Class SQL_Cls
                         End If
                         Conns.Cmd.ExecuteNonQuery()
                     Catch ex As Exception
-
+                        Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, Conns.Cmd.CommandText, ex.Message)
+                        Return_Msg = "Error Modifying Field:" & Field & " in table:" & Table & " : " & ex.Message
                     End Try
                 End If
                 ' Modify the Field to MEDIUMTEXT if it is currently TEXT and target is MEDIUM
@@ -387,7 +391,8 @@ Partial Public Class SQL_Cls
                         Conns.Cmd.CommandText = "ALTER TABLE " & Table & " MODIFY COLUMN " & Field & " " & Type
                         Conns.Cmd.ExecuteNonQuery()
                     Catch ex As Exception
-
+                        Send_Error(System.Reflection.MethodBase.GetCurrentMethod.Name, Conns.Cmd.CommandText, ex.Message)
+                        Return_Msg = "Error Modifying Field:" & Field & " in table:" & Table & " : " & ex.Message
                     End Try
                 End If
                 ' Check if Default needs to change

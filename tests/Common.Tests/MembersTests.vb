@@ -332,6 +332,16 @@ Public Class MembersTests
     End Sub
 
     <Fact>
+    Public Sub Failed_Change_Of_A_Column_To_DATETIME_Is_Reported()
+        ' As Validate_MySQL_DB_Fields passes a DATETIME row of DDL_DEF that has no default.
+        With_Scratch_Base("ZT_MEMBERS_ALTER",
+            Sub(Cls)
+                Assert.NotEqual("", Cls.Validate_MySQL_DB_Field("ZT_MEMBERS_ALTER", "T", "D", "DATETIME", "", Nothing))
+            End Sub,
+            "CREATE TABLE ZT_MEMBERS_ALTER.T (D VARCHAR(20) NOT NULL DEFAULT '')")
+    End Sub
+
+    <Fact>
     Public Sub Orphan_Meds_Log_Only_The_Meds_Deleted()
         ' The import still holds med 3: med 1 is an orphan, med 2 (profile only) stays.
         With_Scratch_Base("ZT_MEMBERS_ORPHAN",
