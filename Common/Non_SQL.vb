@@ -237,7 +237,7 @@ Partial Public Class Non_SQL
                             Case 11
                                 AM_PM = "AT NOON"
                             Case 12
-                                AM_PM = "AT NOON"
+                                AM_PM = "AT BEDTIME"
                         End Select
                     Case 2  '  gérer les  P.M
                         Dosage_Time = "P"
@@ -265,7 +265,7 @@ Partial Public Class Non_SQL
                             Case 11
                                 AM_PM = "AT BEDTIME"
                             Case 12
-                                AM_PM = "AT BEDTIME"
+                                AM_PM = "AT NOON"
                         End Select
                 End Select
 

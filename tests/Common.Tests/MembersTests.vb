@@ -342,6 +342,12 @@ Public Class MembersTests
     End Sub
 
     <Fact>
+    Public Sub Directions_At_Twelve_Read_Noon_And_Midnight()
+        Assert.Equal(Non_SQL.Cleanup_SIG("1 TAB AT NOON"), Non_SQL.Cleanup_SIG("1 TAB AT 12 PM"))
+        Assert.Equal(Non_SQL.Cleanup_SIG("1 TAB AT BEDTIME"), Non_SQL.Cleanup_SIG("1 TAB AT 12 A.M."))
+    End Sub
+
+    <Fact>
     Public Sub Orphan_Meds_Log_Only_The_Meds_Deleted()
         ' The import still holds med 3: med 1 is an orphan, med 2 (profile only) stays.
         With_Scratch_Base("ZT_MEMBERS_ORPHAN",
