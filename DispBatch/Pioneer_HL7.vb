@@ -91,11 +91,12 @@ Public Class Pioneer_HL7
 
         Do
 
-          ' Reading stops once nothing is buffered. Non-ASCII bytes decode as '?'.
+          ' Reading goes on while bytes are buffered and, for a framed message (start block 0x0B),
+          ' until its end block 0x1C has come or the peer closes. Non-ASCII bytes decode as '?'.
           i = clientStream.Read(bytes_2_Rcv, 0, bytes_2_Rcv.Length)
           data.AppendFormat("{0}", Encoding.ASCII.GetString(bytes_2_Rcv, 0, i))
 
-        Loop While clientStream.DataAvailable
+        Loop While clientStream.DataAvailable OrElse (i > 0 AndAlso data.Chars(0) = Chr(11) AndAlso data.ToString.IndexOf(Chr(28)) < 0)
 
         Console.WriteLine("You received the following message : " & data.ToString())
 

@@ -256,10 +256,13 @@ Public Class ExtractTests
 
     ''' <summary>
     ''' Pioneer_HL7's client handler prints the message it reads and answers "OK" (run on a
-    ''' loopback connection).
+    ''' loopback connection). A framed message (0x0B ... 0x1C 0x0D) whose second part comes in a
+    ''' later segment, half a second after the first, is read to its end.
     ''' </summary>
-    <Fact>
-    Public Sub Pioneer_HL7_Prints_Message_And_Answers_OK()
+    <Theory>
+    <InlineData("MSH|^~\&|PIONEER|", "")>
+    <InlineData(Chr(11) & "MSH|^~\&|PIONEER|" & vbCr, "PID|1||4711||ZZTESTPIO^LINDA" & vbCr & Chr(28) & vbCr)>
+    Public Sub Pioneer_HL7_Prints_Message_And_Answers_OK(First_Part As String, Second_Part As String)
         Dim Listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         Listener.Start()
         Dim Out As New StringWriter, Std_Out As TextWriter = Console.Out
@@ -267,11 +270,18 @@ Public Class ExtractTests
         Try
             Using Client As New Net.Sockets.TcpClient("127.0.0.1", CType(Listener.LocalEndpoint, Net.IPEndPoint).Port)
                 Dim Server_Side As Net.Sockets.TcpClient = Listener.AcceptTcpClient
-                Dim Msg As Byte() = Text.Encoding.ASCII.GetBytes("MSH|^~\&|PIONEER|")
+                Dim Msg As Byte() = Text.Encoding.ASCII.GetBytes(First_Part)
                 Client.GetStream.Write(Msg, 0, Msg.Length)
                 Threading.Thread.Sleep(200)
+                Dim Rest As New Threading.Thread(Sub()
+                                                     Threading.Thread.Sleep(500)
+                                                     Dim Bytes As Byte() = Text.Encoding.ASCII.GetBytes(Second_Part)
+                                                     Client.GetStream.Write(Bytes, 0, Bytes.Length)
+                                                 End Sub)
+                Rest.Start()
                 Dim HL7 As New Pioneer_HL7
                 GetType(Pioneer_HL7).GetMethod("HandleClientComm", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(HL7, {Server_Side})
+                Rest.Join()
                 Dim Reply(1) As Byte
                 Client.GetStream.Read(Reply, 0, 2)
                 Assert.Equal("OK", Text.Encoding.ASCII.GetString(Reply))
@@ -280,6 +290,6 @@ Public Class ExtractTests
             Console.SetOut(Std_Out)
             Listener.Stop()
         End Try
-        Assert.Contains("You received the following message : MSH|^~\&|PIONEER|", Out.ToString)
+        Assert.Contains("You received the following message : " & First_Part & Second_Part, Out.ToString)
     End Sub
 End Class
