@@ -402,6 +402,7 @@ Public Class Repacks_Confirm
 
         Dim SQL_Sup As New SQL_Cls.SQL_Connectors(1)
         Dim Repack_GUID As String = ""
+        Dim My_Result As Windows.Forms.DialogResult = Windows.Forms.DialogResult.Abort
 
         ' retrieve the repack guid.
 
@@ -413,8 +414,8 @@ Public Class Repacks_Confirm
             End If
         End If
 
-        ' If the connection cannot be opened, nothing is written, but the form still closes with
-        ' OK.
+        ' If the connection cannot be opened or the update fails, nothing is written and the form
+        ' closes with Abort.
         If Common.OpenConnection2(SQL_Sup.Conn, Common.eMAR_DataBase, True, False) = False Then
             GoTo Exit_Click
         End If
@@ -430,11 +431,12 @@ Public Class Repacks_Confirm
                                    "' WHERE PACK_GUID = @PACK_GUID"
         SQL_Sup.Cmd.Parameters.AddWithValue("@REPACK_GUID", Repack_GUID)
         SQL_Sup.Cmd.Parameters.AddWithValue("@PACK_GUID", New_PACK_Guid)
-        ' Errors from the update are ignored, so the caller gets OK whether or not the row
-        ' changed.
+        ' An error from the update is shown, and the caller gets Abort instead of OK.
         Try
             SQL_Sup.Cmd.ExecuteNonQuery()
+            My_Result = Windows.Forms.DialogResult.OK
         Catch ex As Exception
+            MsgBox("Error Confirming Pack ID :" & Pack_info.PACK_ID & " : " & ex.Message)
         End Try
 
         SQL_Sup.Conn.Close()
@@ -443,7 +445,7 @@ Public Class Repacks_Confirm
 Exit_Click:
         SQL_Sup.Dispose()
 
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = My_Result
         Me.Close()
 
     End Sub
@@ -453,6 +455,7 @@ Exit_Click:
                                 ByVal e As System.EventArgs) Handles No_Repack_Btn.Click
 
         Dim SQL_Sup As New SQL_Cls.SQL_Connectors(1)
+        Dim My_Result As Windows.Forms.DialogResult = Windows.Forms.DialogResult.Abort
 
         If Common.OpenConnection2(SQL_Sup.Conn, Common.eMAR_DataBase, True, False) = False Then
             GoTo Exit_Click
@@ -469,7 +472,9 @@ Exit_Click:
         SQL_Sup.Cmd.Parameters.AddWithValue("@PACK_GUID", New_PACK_Guid)
         Try
             SQL_Sup.Cmd.ExecuteNonQuery()
+            My_Result = Windows.Forms.DialogResult.OK
         Catch ex As Exception
+            MsgBox("Error Confirming Pack ID :" & Pack_info.PACK_ID & " : " & ex.Message)
         End Try
 
         SQL_Sup.Conn.Close()
@@ -478,7 +483,7 @@ Exit_Click:
 Exit_Click:
         SQL_Sup.Dispose()
 
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.DialogResult = My_Result
         Me.Close()
 
     End Sub
@@ -491,6 +496,7 @@ Exit_Click:
         If Other_Repack.ShowDialog = Windows.Forms.DialogResult.OK Then
 
             Dim SQL_Sup As New SQL_Cls.SQL_Connectors(1)
+            Dim My_Result As Windows.Forms.DialogResult = Windows.Forms.DialogResult.Abort
 
             If Common.OpenConnection2(SQL_Sup.Conn, Common.eMAR_DataBase, True, False) = False Then
                 GoTo Exit_Click
@@ -508,7 +514,9 @@ Exit_Click:
             SQL_Sup.Cmd.Parameters.AddWithValue("@PACK_GUID", New_PACK_Guid)
             Try
                 SQL_Sup.Cmd.ExecuteNonQuery()
+                My_Result = Windows.Forms.DialogResult.OK
             Catch ex As Exception
+                MsgBox("Error Confirming Pack ID :" & Pack_info.PACK_ID & " : " & ex.Message)
             End Try
 
             SQL_Sup.Conn.Close()
@@ -517,7 +525,7 @@ Exit_Click:
 Exit_Click:
             SQL_Sup.Dispose()
 
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            Me.DialogResult = My_Result
             Me.Close()
         Else
             ' Cancelling Other_Repack writes nothing and keeps this form open for another choice.

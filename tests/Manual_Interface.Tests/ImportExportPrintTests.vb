@@ -438,13 +438,18 @@ Public Class ImportExportPrintTests
         Assert.DoesNotContain(Said, Function(T) T.Contains("Battery Level only at"))
     End Sub
 
-    <Fact>
-    Public Sub Confirming_A_Repack_Records_The_Pack_It_Replaces()
+    ''' <summary>A confirmed pack (ID 1) and a new one (ID 9, MIXP-PACK-5) with the same medication that may replace it.</summary>
+    Private Shared Sub Add_Repack_Pair()
         SA("INSERT INTO PACK (PACK_GUID, PACK_ID, LTC, IDNO, FIRSTNAME, LASTNAME, BIRTHDATE, DATE_DEBUT, DATE_FIN, CALL_TSTMP, PRINT_TYPE, PRINT_TMST, PRINT_INFO, STATUS) VALUES " &
            "('MIXP-PACK-4', '1', '', 99401, 'ANNA', 'MIXP', '1950-02-03', '2026-12-01', '2026-12-14', '2026-11-30', 'SCH', '2026-11-30', '', 'C'), " &
            "('MIXP-PACK-5', '9', '', 99401, 'ANNA', 'MIXP', '1950-02-03', '2026-12-08', '2026-12-14', '2026-12-07', 'SCH', '2026-12-07', '', 'N')", MM.Common.eMAR_DataBase)
         SA("INSERT INTO PACK_DETAIL (PACK_GUID, RX_NO, NDC_NO, DRUG_NAME, INTAKE_CODE) VALUES ('MIXP-PACK-4', 'RX4011', '00000009941', 'MIXPOL', '1;0;0;0'), " &
            "('MIXP-PACK-5', 'RX4011', '00000009941', 'MIXPOL', '1;0;0;0')", MM.Common.eMAR_DataBase)
+    End Sub
+
+    <Fact>
+    Public Sub Confirming_A_Repack_Records_The_Pack_It_Replaces()
+        Add_Repack_Pair()
         Dim Offered As String = ""
         Actions("Repacks_Confirm") = Function(Fm)
                                          Dim Rc = CType(Fm, Zentaza.Repacks_Confirm)
@@ -455,6 +460,26 @@ Public Class ImportExportPrintTests
         Confirm_Pack("MIXP-PACK-5")
         Assert.Equal("Confirm Re-Pack of Pack ID = 1", Offered)
         Assert.Equal("MIXP-PACK-4|C|" & vbLf & "MIXP-PACK-5|C|MIXP-PACK-4", Rows("SELECT PACK_GUID, STATUS, REPACK_GUID FROM " & MM.Common.eMAR_DataBase & ".PACK WHERE PACK_GUID LIKE 'MIXP%' ORDER BY 1"))
+    End Sub
+
+    <Theory>
+    <InlineData("Repack_Button_0")>
+    <InlineData("No_Repack_Btn")>
+    Public Sub A_Repack_Choice_The_Database_Refuses_Leaves_The_Pack_Unconfirmed(Btn_Name As String)
+        Add_Repack_Pair()
+        SA("CREATE TRIGGER MIXP_REFUSE BEFORE UPDATE ON PACK FOR EACH ROW IF NEW.PACK_GUID = 'MIXP-PACK-5' THEN SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'refused'; END IF", MM.Common.eMAR_DataBase)
+        Try
+            Actions("Repacks_Confirm") = Function(Fm)
+                                             Dim Bt = Fm.Controls.Find(Btn_Name, True).Cast(Of Button).First
+                                             Fm.BeginInvoke(Sub() Bt.PerformClick())
+                                             Return True
+                                         End Function
+            Confirm_Pack("MIXP-PACK-5")
+        Finally
+            SA("DROP TRIGGER MIXP_REFUSE", MM.Common.eMAR_DataBase)
+        End Try
+        Assert.Contains(Said, Function(T) T.Contains("Error Confirming Pack ID :9 : refused"))
+        Assert.Contains(Said, Function(T) T.Contains("0 Packs Confirmed !"))
     End Sub
 
     <Fact>
