@@ -106,11 +106,7 @@ Module UAC_Module
             While SQL_Stuff.Rdr.Read
                 Pill_No = CType(SQL_Stuff.Rdr.Item(1), Integer)
                 If Pill_No < 500 Then
-                    If Pill_No >= 100 Then
-                        Pill_No = Pill_No + 400
-                    Else
-                        Pill_No = Pill_No + 500
-                    End If
+                    Pill_No = Pill_No + 500
                     _Updates.Add(" UPDATE MEDS SET KEEP = 'Y', " & _
                                  "PILL_NO = " & Pill_No.ToString & _
                                  " WHERE IDNO = " & SQL_Stuff.Rdr.Item(0).ToString & _

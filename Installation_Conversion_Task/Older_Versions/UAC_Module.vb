@@ -146,11 +146,7 @@ Module UAC_Module
             While Connector.Rdr.Read
                 Dim Pill_No As Integer = CInt(Connector.Rdr(1))
                 If Pill_No < 500 Then
-                    If Pill_No >= 100 Then
-                        Pill_No = Pill_No + 400
-                    Else
-                        Pill_No = Pill_No + 500
-                    End If
+                    Pill_No = Pill_No + 500
                     Cmd_Txt.Add(" UPDATE MEDS SET KEEP = 'Y', PILL_NO = " & Pill_No.ToString & " WHERE IDNO = " & Connector.Rdr(0).ToString & " AND PILL_NO = " & Connector.Rdr(1).ToString)
                 End If
             End While

@@ -134,6 +134,17 @@ Public Class InstallationTests
     End Sub
 
     <Fact>
+    Public Sub eMAR_Pill_Numbers_Below_500_Move_Up_Without_Colliding()
+        UAC_Module.Common.Create_Databases()
+        UAC_Module.Common.Validate_MySQL_Database(UAC_Module.Common.Manual_Interface_DataBase)
+        Query("INSERT INTO zentazasa_zt22.MEDS (IDNO, PILL_NO, KEEP, PROFILE_ONLY) VALUES (1,5,'Y','Y'),(1,105,'N','Y')")
+
+        UAC_Module.Change_eMAR_Pill_No()
+
+        Assert.Equal({"505", "605"}, Query("SELECT PILL_NO FROM zentazasa_zt22.MEDS WHERE IDNO = 1 ORDER BY PILL_NO"))
+    End Sub
+
+    <Fact>
     Public Sub Basic_Config_Saves_The_Pharmacy_Details()
         UAC_Module.Common.Create_Databases()
         UAC_Module.Common.Validate_Config_DB(False)
