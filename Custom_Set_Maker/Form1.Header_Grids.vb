@@ -202,6 +202,8 @@ Partial Public Class Form1
                     rt += newval
                     If rt > 820 Then
                         ' 820 is the max row width for svg file with 800px width and the 4 buttons
+                        ' The new width is stored first, so the others are fitted around it.
+                        sender.Rows(e.RowIndex).Cells(C_MaxWidth).Value = newval
                         AdjustColumnWidths(sender, False, sender.Rows(e.RowIndex).Cells(C_Info).value)
                     Else
                         In_edit_Mode = True ' locked when drawing etc

@@ -199,27 +199,45 @@ Public Class Custom_Set_MakerTests
         Assert.Equal(0, F.HeaderGrid1.RowCount)
     End Sub
 
-    <Fact>
-    Public Sub Width_Edits_That_Refit_The_Header_Leave_Its_Validation_Attached_Once()
+    ''' <summary>Three header fields of 270 (810 in all) on the header's tab.</summary>
+    Private Sub Open_Header_Of_Three()
         Sql("INSERT INTO CUSTOMSET (SET_NO, SECTION, INFO, LOC_X, LOC_Y, JUSTIFY, FORMAT, FONTSTYLE, FONTNAME, FONTSIZE, MAX_WIDTH, TEXT) VALUES " &
             "(8, 'HDR1', 'RXNAME', 0, 0, 'LEFT', '', 'REGULAR', 'Arial', 8, 270, ''), " &
             "(8, 'HDR1', 'RXDESC', 270, 0, 'LEFT', '', 'REGULAR', 'Arial', 8, 270, ''), " &
             "(8, 'HDR1', 'RXINSTR', 540, 0, 'LEFT', '', 'REGULAR', 'Arial', 8, 270, '')", "DISPCUST")
         Open_Form()
         F.TabControl1.SelectedIndex = 1
-        ' The user types a width of 300 in the first field, twice: each time the row passes 820, so
-        ' the header is refitted.
-        For Each Edit In {1, 2}
-            F.HeaderGrid1.CurrentCell = F.HeaderGrid1.Rows(0).Cells(3)
-            F.HeaderGrid1.BeginEdit(True)
-            F.HeaderGrid1.EditingControl.Text = "300"
-            F.HeaderGrid1.EndEdit()
-            Application.DoEvents()
-        Next
+    End Sub
+
+    ''' <summary>The user types a width in the first header field.</summary>
+    Private Sub Type_Width(Width As String)
+        F.HeaderGrid1.CurrentCell = F.HeaderGrid1.Rows(0).Cells(3)
+        F.HeaderGrid1.BeginEdit(True)
+        F.HeaderGrid1.EditingControl.Text = Width
+        F.HeaderGrid1.EndEdit()
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub Width_Edits_That_Refit_The_Header_Leave_Its_Validation_Attached_Once()
+        Open_Header_Of_Three()
+        ' The user types a width of 300 in the first field, then 350: each time the row passes 820,
+        ' so the header is refitted.
+        Type_Width("300")
+        Type_Width("350")
         ' The grid's validation handlers: the form's check runs once for each edit.
         Dim Key = GetType(DataGridView).GetFields(Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).First(Function(Fi) Fi.Name.ToUpper.Contains("CELLVALIDATING")).GetValue(Nothing)
         Dim Handlers = CType(GetType(System.ComponentModel.Component).GetProperty("Events", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(F.HeaderGrid1), System.ComponentModel.EventHandlerList)(Key)
         Assert.Single(Handlers.GetInvocationList)
+    End Sub
+
+    <Fact>
+    Public Sub A_Width_That_Passes_820_Is_Kept_And_The_Others_Refit_Around_It()
+        Open_Header_Of_Three()
+        ' 300 + 270 + 270 = 840: the other two shrink so the row ends at 800.
+        Type_Width("300")
+        Dim G = F.HeaderGrid1.Rows.Cast(Of DataGridViewRow).Select(Function(R) R.Cells(3).Value & "@" & R.Cells(1).Value)
+        Assert.Equal("300@0|250@300|250@550", String.Join("|", G))
     End Sub
 
     <Fact>
