@@ -189,13 +189,12 @@ Public Class Qty_Color_Cfg
 
         '>>>>> Strings without ";" and 4 characters are qty
         If Pointer = -1 Then
-            ' Each character goes through CSng on its own, so a non-digit raises here, and nothing
-            ' in this method catches it.
+            ' Each character goes through Val on its own, so a non-digit gives 0 for its slot.
             If Tmp_String.Length = 4 And Not (Tmp_String.StartsWith("PRN") Or Tmp_String.StartsWith("XXXX")) Then
-                Tot_Qty(0) = CSng(Tmp_String(0).ToString)
-                Tot_Qty(1) = CSng(Tmp_String(1).ToString)
-                Tot_Qty(2) = CSng(Tmp_String(2).ToString)
-                Tot_Qty(3) = CSng(Tmp_String(3).ToString)
+                Tot_Qty(0) = CSng(Val(Tmp_String(0).ToString))
+                Tot_Qty(1) = CSng(Val(Tmp_String(1).ToString))
+                Tot_Qty(2) = CSng(Val(Tmp_String(2).ToString))
+                Tot_Qty(3) = CSng(Val(Tmp_String(3).ToString))
                 Not_Ev_Day += 1
             ElseIf Tmp_String.StartsWith("PRN") Then
                 Tot_Qty(0) = Get_PRN_Qty_Int(Tmp_String)

@@ -431,6 +431,13 @@ Public Class VisualFillerAidTests
         Assert.False(MM.PTL_Matrix(0, 16))
     End Sub
 
+    <Fact>
+    Public Sub A_Four_Character_Code_With_Letters_Gives_Its_Quantity_To_The_Colour_Scan()
+        Using D As New Zentaza.Qty_Color_Cfg
+            Assert.Equal(2, D.Get_Intake_Qties("prn2").Sum)
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(False)>
     <InlineData(True)>                                  ' from the pack pages saved for the label
