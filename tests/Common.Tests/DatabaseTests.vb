@@ -144,6 +144,31 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub Column_Rename_Is_Applied_Though_Another_Store_Has_The_New_Name()
+        With_Fresh_Install(
+            Sub(Cmn)
+                Query("CREATE DATABASE DISPCFG_ZT5")
+                Try
+                    Query("CREATE TABLE DISPCFG_ZT5.CFG_MGR (CFG_NAME VARCHAR(100))")
+                    Assert.Empty(Cmn.MySQL_Rename_Column("DISPCFG", "CFG_MGR", "NAME", "CFG_NAME", "VARCHAR(100) NOT NULL DEFAULT ''"))
+                    Assert.Equal({"0|MAIN CONFIG"}, Query("SELECT CONFIG_NO, CFG_NAME FROM DISPCFG_" & Store & ".CFG_MGR"))
+                Finally
+                    Query("DROP DATABASE DISPCFG_ZT5")
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Date_Columns_With_A_NULL_Default_Are_Created_Nullable()
+        With_Fresh_Install(
+            Sub(Cmn)
+                Lite_Rows("DISPDDL.DB3", "INSERT INTO DDL_DEF VALUES ('ZENTAZASA', 'ZT_DATES', 'MYSQL', 'SEEN', 'DATETIME', 2, 'NULL', ''), ('ZENTAZASA', 'ZT_DATES', 'MYSQL', 'DAY', 'DATE', 0, 'NULL', '')")
+                Assert.Empty(Cmn.Create_MySQL_Table("ZENTAZASA", "ZT_DATES"))
+                Assert.Equal({"SEEN|datetime(2)|YES|NULL", "DAY|date|YES|NULL"}, Query("SELECT COLUMN_NAME, COLUMN_TYPE, IS_NULLABLE, COLUMN_DEFAULT FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = 'zentazasa_" & Store.ToLower & "' AND TABLE_NAME = 'ZT_DATES' ORDER BY ORDINAL_POSITION"))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Validate_All_Databases_Restores_A_Dropped_Table_And_Date_Column()
         With_Fresh_Install(
             Sub(Cmn)
